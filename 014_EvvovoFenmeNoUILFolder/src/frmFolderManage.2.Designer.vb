@@ -1,0 +1,52 @@
+Partial Class FrmFolderManage
+    Inherits Evvovo.FenmeNo.BRL.UserControl.CustomForm
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents cmdSearch As System.Windows.Forms.Button
+    Friend WithEvents txtSearch As System.Windows.Forms.TextBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuStripFolder As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripMenuItemSaveFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemNewFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRenameFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDeleteFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRefresh As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemCopyFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemPasteFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemSet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripMenuItemNewProduct As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControlListView As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageContentListView As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageSearchObject As System.Windows.Forms.TabPage
+    Friend WithEvents lvFolder As Evvovo.FenmeNo.BRL.UserControl.CustomListView
+    Friend WithEvents ContextMenuStripSearchListView As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItemOpenFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripRelate As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItemRelate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSearchExport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents cdlFindFileSave As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemObjStructure As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjCompareView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjViewWithPlug As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjDownload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemObjUsed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjVersion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjCompare As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjSysDoc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjWkf As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemObjPutin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemNewpart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemNewdoc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemObjCheckin As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,158 @@
+Imports Evvovo.FenmeNo.DEL.SystemLog
+Imports Evvovo.FenmeNo.DEL.Rule
+Imports Evvovo.FenmeNo.BRL.Common.My.Resources
+Imports Evvovo.FenmeNo.Common.Resource
+Imports Evvovo.FenmeNo.DEL.ClassProp
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.DEL.SystemParameter
+Imports Evvovo.FenmeNo.DEL.InterFace
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.DEL.Common.Data
+
+
+Public Class ClassDesign
+
+    Public Shared Function MakeOid(ByVal clsId As String, ByVal id As String) As String
+        Dim oid As String
+        oid = "@" & clsId & "@" & id
+        Return oid
+    End Function
+
+    Public Shared Sub SplitOid(ByVal oid As String, Optional ByRef clsId As String = "", Optional ByRef id As String = "")
+        Dim tmp As Integer
+        ' The split uses the last "@", so everything after it is taken as the id.
+        tmp = InStrRev(oid, "@")
+        ' The identifier must start with "@", have a non-empty class part and have a non-empty id
+        ' part. Otherwise a message is shown and clsId and id keep the values they came in with.
+        If Not Left(oid, 1) = "@" Or tmp = 2 Or tmp >= Len(oid) Then
+            MsgBox(ResourceComm.GetResourceInfo("C_objdaihao") & ":" & oid & ResourceComm.GetResourceInfo("M_Illegal") & "。")
+            Exit Sub
+        End If
+
+        ' For "@prt@001", tmp is 5, so clsId is Mid(oid, 2, 3) = "prt" and id is "001".
+        clsId = Mid(oid, 2, tmp - 2)
+        id = Mid(oid, tmp + 1)
+    End Sub
+
+
+    Public Shared Function ObjectFactoryFromOID(ByVal oid As String) As BaseDataSet
+
+    End Function
+
+    '设置缺省值
+    Public Shared Sub PdmObject_dbSetDefaultValue(ByVal pdmObj As IPdmObject)
+        Dim clsProp As ClassProps
+        Dim col As DataColumn
+        Dim baseData As BaseDataSet
+        Dim objValue As Object
+
+        baseData = pdmObj
+
+        '设置零件本身属性的缺省属性
+        clsProp = ClassAllProps(pdmObj.ClsId)
+        Do While Not clsProp.EOF
+            objValue = baseData.CurrentDataRow(clsProp.Prop)
+            ' Only cells that are Nothing, DBNull or "" are filled, and only when the class
+            ' defines a non-blank default. Values already present are never overwritten.
+            If (IsNothing(objValue) Or IsDBNull(objValue) Or objValue.ToString() = "") And Not (IsDBNull(clsProp.DefaultValue) Or Trim(clsProp.DefaultValue) = "") Then
+                col = baseData.DataSetColumns(clsProp.Prop)
+                baseData.CurrentDataRow(clsProp.Prop) = clsProp.DefaultValue
+            End If
+            clsProp.MoveNext()
+        Loop
+    End Sub
+
+    '验证对象数据是否完整
+    Public Shared Function PdmObject_Validate(ByVal pdmObj As IPdmObject) As Boolean
+        Dim clsProp As ClassProps
+        Dim baseData As BaseDataSet
+        Dim objValue As Object
+
+        baseData = pdmObj
+        clsProp = ClassAllProps(pdmObj.ClsId)
+
+        Do While Not clsProp.EOF
+            ' Properties with bit &H100 or &H10 set in Attr are not checked.
+            If (clsProp.Attr And &H110) = 0 Then
+                objValue = baseData.CurrentDataRow(clsProp.Prop)
+                ' A property counts as missing only if it is blank after trimming and has no
+                ' default. The check stops at the first missing property.
+                If (IsNothing(objValue) Or IsDBNull(objValue) Or Trim(objValue.ToString()) = "") And Trim(clsProp.DefaultValue) = "" Then
+                    PdmObject_Validate = False
+                    MsgBox(pdmObj.Oid & "." & clsProp.Name & ResourceComm.GetResourceInfo("M_AttributeValueNotNull"), MsgBoxStyle.Information)
+                    Exit Function
+                End If
+            End If
+            clsProp.MoveNext()
+        Loop
+        Return True
+    End Function
+
+    '设置缺省值
+    Public Shared Sub PdmObject_SetDefaultValue(ByVal pdmObj As IPdmObject)
+        Dim baseData As BaseDataSet
+        Dim Isempty As Boolean
+        Dim stateDefObj As StateDef
+
+        ' Dictionary defaults apply to every class, including the psn, wkg and org classes that
+        ' return just below.
+        PdmObject_dbSetDefaultValue(pdmObj)
+
+        '考虑子类重载该函数时调用基类方法
+        With pdmObj
+            If .ClsId = "psn" Or .ClsId = "wkg" Or .ClsId = "org" Then
+                Exit Sub
+            End If
+
+            baseData = pdmObj
+
+            '设置创建者
+            Isempty = IsDBNull(baseData.CurrentDataRow("creator"))
+            If Not Isempty Then Isempty = Trim(.Creator) = ""
+            If Isempty Then .Creator = Define.g_PdmSystem.CurUser
+
+            '设置创建时间
+            Isempty = IsDBNull(baseData.CurrentDataRow("createTime"))
+            ' Unlike creator, a createTime that is present but blank is left alone.
+            If Isempty Then .CreateTime = CDate(DelCommFunc.DatNow())
+
+            '设置状态
+            Isempty = IsDBNull(baseData.CurrentDataRow("state"))
+            If Not Isempty Then Isempty = Trim(baseData.CurrentDataRow("state")) = ""
+            If Isempty Then
+                stateDefObj = New StateDef
+                stateDefObj.DbSelect("WHERE class='" & Replace(pdmObj.ClsId, "'", "''") & "' AND attr = 1", BaseDataSet.SelectType.SelectForBrowse)
+                If stateDefObj.RecordCount > 0 Then
+                    baseData.CurrentDataRow("state") = stateDefObj.State
+                Else
+                    ' When the class has no state with attr = 1, a single space is stored.
+                    baseData.CurrentDataRow("state") = " "
+                End If
+            End If
+        End With
+    End Sub
+
+    Public Shared Function Stateable_TransformState(ByVal stateable As IStateable, ByVal msg As String) As Boolean
+    End Function
+
+    Public Shared Sub Stateable_TransformHistory(ByVal stateable As IStateable, ByVal stateTrans As StateTransform)
+
+    End Sub
+
+
+    Public Shared Function Stateable_AvailableTransform(ByVal stateable As IStateable, ByVal otherConditions As String) As StateTransform
+    End Function
+
+    Public Shared Function ClassAllProps(ByVal clsId As String) As ClassProps
+        ' Matches the class itself plus every class listed in ClassHierarchy with this class as
+        ' classChild. Matching ignores case, and results are ordered by dispIndex.
+        Dim filterStr As String = "WHERE upper(class)='" & UCase(Replace(clsId, "'", "''")) & _
+            "' OR upper(class) IN(SELECT upper(class) FROM ClassHierarchy WHERE upper(classChild)='" & UCase(Replace(clsId, "'", "''")) & "') ORDER BY dispIndex"
+        ClassAllProps = New ClassProps
+        ClassAllProps.DbSelect(filterStr, BaseDataSet.SelectType.SelectForBrowse)
+        ' An empty result still returns the ClassProps object. Callers' loops then end at once.
+        If ClassAllProps.RecordCount = 0 Then
+            MsgBox(ResourceComm.GetResourceInfo("M_class") & clsId & ResourceComm.GetResourceInfo("M_DataDictionaryNotDefined"), MsgBoxStyle.Information)
+        End If
+    End Function
+End Class

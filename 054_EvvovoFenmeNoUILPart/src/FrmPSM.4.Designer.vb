@@ -1,0 +1,56 @@
+Partial Class FrmPSM
+    Inherits Evvovo.FenmeNo.BRL.UserControl.CustomForm
+
+    Friend WithEvents txtDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Public WithEvents lvInfo As Evvovo.FenmeNo.BRL.UserControl.CustomListView
+    Public WithEvents TabPageSubDoc As System.Windows.Forms.TabPage
+    Public WithEvents TabPageSubPart As System.Windows.Forms.TabPage
+    Public WithEvents stBom As System.Windows.Forms.TabControl
+    Public WithEvents _stBom_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents cmdAllCheckOut As System.Windows.Forms.Button
+    Public WithEvents cmdQuery As System.Windows.Forms.Button
+    Public WithEvents cmdDel As System.Windows.Forms.Button
+    Public WithEvents cmdApply As System.Windows.Forms.Button
+    Public WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents Picture1 As System.Windows.Forms.Panel
+    Public WithEvents chkCfg As System.Windows.Forms.CheckBox
+    Public WithEvents cboType As System.Windows.Forms.ComboBox
+    Public WithEvents cmdCode As System.Windows.Forms.Button
+    Public WithEvents cboDocType As System.Windows.Forms.ComboBox
+    Public WithEvents cboType2 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdAttrCode As System.Windows.Forms.Button
+    Friend WithEvents BindingSource1 As System.Windows.Forms.BindingSource
+    Friend WithEvents mnupoppart As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnupopdoc As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnupopmanualbom1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnucfgcol As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuCopy As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuCopyLV As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents _stbPsmNum_Panel1 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents ToolStripStatusLabelPartName As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents _stbPsmNum_Panel3 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents ToolStripStatusLabelSubPartNum As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents _stbPsmNum_Panel5 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents ToolStripStatusLabelGrpNum As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents _stbPsmNum_Panel7 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents ToolStripStatusLabelFunNum As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents _stbPsmNum_Panel9 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents ToolStripStatusLabelDocNum As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents stbPsmNum As System.Windows.Forms.StatusStrip
+    Public WithEvents tvPS As Evvovo.FenmeNo.UIL.Common.CustomProductTreeView
+    Friend WithEvents CustomResourceControlPartProp As Evvovo.FenmeNo.BRL.UserControl.CustomResourceControl
+    Friend WithEvents CustomResourceControlSubPart As Evvovo.FenmeNo.BRL.UserControl.CustomResourceControl
+    Friend WithEvents ButtonCfg As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Toolbar1ViewdocWithPlug As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnupopdocplugview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Toolbar2ViewDocWithPlug As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnupoppartfolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnupopexpandall As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents PanelSearch As System.Windows.Forms.Panel
+    Friend WithEvents txtSearch As System.Windows.Forms.TextBox
+    Friend WithEvents cmdSearch As System.Windows.Forms.Button
+    Friend WithEvents ButtonSearchNext As System.Windows.Forms.Button
+End Class

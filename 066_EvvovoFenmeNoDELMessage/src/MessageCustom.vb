@@ -1,0 +1,92 @@
+Imports System
+Imports System.Data.SqlClient
+Imports System.Windows.Forms
+
+Imports Evvovo.FenmeNo.DEL.Common.Data
+Imports Evvovo.FenmeNo.Common.Declare.PDMGlobal
+''' <summary>
+''' Typed access to the "FenmeNoMsgCustom" table. Every property reads or writes the row at
+''' CurrentRow, so a row must be loaded and CurrentRow must be in range first.
+''' </summary>
+Public Class MessageCustom
+    Inherits BaseDataSet
+    Private Const DefDB As String = "FenmeNoMsgCustom"
+    Public Property MsgSource() As String
+        Get
+            ' ToString turns a DBNull column into an empty string instead of raising an error.
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSource").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSource") = Value
+        End Set
+    End Property
+    Public Property MsgId() As String
+        Get
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgId").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgId") = Value
+        End Set
+    End Property
+    Public Property MsgType() As String
+        Get
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType") = Value
+        End Set
+    End Property
+    Public Property MsgProcess() As String
+        Get
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgProcess").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgProcess") = Value
+        End Set
+    End Property
+    Public Property MsgInceptor() As String
+        Get
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgInceptor").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgInceptor") = Value
+        End Set
+    End Property
+    Public Property MsgContent() As String
+        Get
+            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgContent").ToString
+            Return sTmp
+        End Get
+        Set(ByVal Value As String)
+            Tables(DefDB).Rows(Me.CurrentRow).Item("MsgContent") = Value
+        End Set
+    End Property
+    Public Sub SendMsg(ByVal sMsgSource As String, ByVal sMsgId As String, ByVal sMsgType As String, _
+                  ByVal sWorkFlow As String, ByVal sWorkFlowStepName As String)
+        ' Single quotes in each value are doubled, so O'Neil becomes O''Neil and stays inside its
+        ' SQL literal. Source, id and type must all match.
+        DbSelect("where msgSource = '" & Replace(sMsgSource, "'", "''") & "' and msgId = '" & Replace(sMsgId, "'", "''") & "' and msgType = '" & Replace(sMsgType, "'", "''") & "'", BaseDataSet.SelectType.Reader)
+        Dim sArrInceptor() As String
+        Dim i As Integer
+        ' Recipients are read only when the query returned a row.
+        If (EOF = False) Then
+            ' MsgInceptor holds comma-separated recipients. For example, "a,b,c" splits into three
+            ' entries, with UBound 2.
+            sArrInceptor = Split(MsgInceptor, ",")
+            For i = 0 To UBound(sArrInceptor) - 1
+            Next
+        End If
+    End Sub
+
+    Public Sub New()
+        ' The base gets the same name that the properties use as the table key, so the two must
+        ' stay in step.
+        MyBase.New(DefDB)
+    End Sub
+
+End Class

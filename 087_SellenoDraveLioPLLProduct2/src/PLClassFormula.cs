@@ -1,0 +1,31 @@
+using Selleno.DraveLio.Common;
+using Selleno.DraveLio.Common.Interface.Product;
+using Selleno.DraveLio.DEL.Product;
+using Selleno.DraveLio.PLL.Common;
+
+namespace Selleno.DraveLio.PLL.Product2
+{
+	/// <summary>
+	/// PLClassFormula 的摘要说明。
+	/// </summary>
+	public class PLClassFormula
+	{
+		#region	远程代理		
+		public static IClassFormula Agent
+		{
+			get
+			{
+				// A fresh proxy is fetched from RemoteProxy on every read of this property.
+				return RemoteProxy.GetObject(typeof(IClassFormula)) as IClassFormula;
+			}
+		}
+		#endregion
+
+		public PLClassFormula()
+		{
+
+		}
+
+
+	}
+}

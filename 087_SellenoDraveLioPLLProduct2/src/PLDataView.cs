@@ -1,0 +1,27 @@
+using Selleno.DraveLio.Common;
+using Selleno.DraveLio.Common.Interface.Product;
+using Selleno.DraveLio.DEL.Product;
+using Selleno.DraveLio.PLL.Common;
+
+namespace Selleno.DraveLio.PLL.Product2
+{
+	/// <summary>
+	/// PLDataView 的摘要说明。
+	/// </summary>
+	public class PLDataView
+	{
+        public static IDataView Agent
+        {
+            get
+            {
+                // A fresh proxy is fetched from RemoteProxy on every read of this property.
+                return RemoteProxy.GetObject(typeof(IDataView)) as IDataView;
+            }
+        }
+
+		public PLDataView()
+		{
+	
+		}
+	}
+}
