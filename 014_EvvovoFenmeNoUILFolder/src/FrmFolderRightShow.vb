@@ -28,7 +28,7 @@ Friend Partial Class FrmFolderRightShow
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim FileName As String
-            FileName = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_savefile"), TiTleKeyword & ResourceComm.GetResourceInfo("M_permisList"), ResourceComm.GetResourceInfo(" M_excel"), cdlFindFileSave, True)
+            FileName = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_savefile"), TiTleKeyword & ResourceComm.GetResourceInfo("M_permisList"), ResourceComm.GetResourceInfo("M_excel"), cdlFindFileSave, True)
             ' An empty name means the dialog was cancelled, so nothing is exported.
             If FileName <> "" Then UilCommFunc.InputToExcel(FileName, lvRightReport, True)
             Me.Cursor = Cursors.Default

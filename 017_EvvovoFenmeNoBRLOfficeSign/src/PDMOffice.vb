@@ -505,7 +505,7 @@ Public Class PDMOffice
             ' Twelve header columns: id, name, then ten rights in the order the catch-all loop
             ' tests them.
             colIndex = 1
-            wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjID") '对象ID
+            wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjId") '对象ID
             colIndex = colIndex + 1
             wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjName") '即对象名
             colIndex = colIndex + 1
@@ -623,7 +623,7 @@ Public Class PDMOffice
             wksheet.Cells(rowIndex, 1) = ResourceComm.GetResourceInfo("M_UserHasRightOnSystemTClassIs")
             rowIndex = rowIndex + 1
             colIndex = 1
-            wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjID") '对象ID
+            wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjId") '对象ID
             colIndex = colIndex + 1
             wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjName") '即对象名
             colIndex = colIndex + 1
@@ -708,7 +708,7 @@ Public Class PDMOffice
                 wksheet.Cells(rowIndex, 1) = ResourceComm.GetResourceInfo("M_UserHasRightOnSpecificObjIS")
                 rowIndex = rowIndex + 1
                 colIndex = 1
-                wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjID") '对象ID
+                wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("M_ObjId") '对象ID
                 colIndex = colIndex + 1
                 wksheet.Cells(rowIndex, colIndex) = ResourceComm.GetResourceInfo("C_oidStyle")
                 rowIndex = rowIndex + 1

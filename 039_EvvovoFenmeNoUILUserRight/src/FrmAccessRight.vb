@@ -120,7 +120,7 @@ Public Class FrmAccessRight
         colDocType = g_DocType.GetDocType(superdocId)                       '获取所有的文档
         For i = 1 To colDocType.Count
             arrDoctype = colDocType.Item(i)
-            nodeDoc.Nodes.Add(arrDoctype(0), arrDoctype(1) + " 【" + ResourceComm.GetResourceInfo("M_Seculevel") + ":" + GetSecurityLevel(arrDoctype(0)) + "】", 3, 3)     '文档只显示名称
+            nodeDoc.Nodes.Add(arrDoctype(0), arrDoctype(1) + " 【" + ResourceComm.GetResourceInfo("M_seculevel") + ":" + GetSecurityLevel(arrDoctype(0)) + "】", 3, 3)     '文档只显示名称
             ' Index i - 1 is the node just added only while nodeDoc has no children before this
             ' loop. Each call gets a fresh node, so this holds.
             nodeDoc.Nodes(i - 1).Tag = ResourceComm.GetResourceInfo("t")
@@ -222,7 +222,7 @@ Public Class FrmAccessRight
 
         '加入部件安全级别列
         If TvClass.SelectedNode.Name = "partrevision" Then
-            LvObject.Columns.Add("securitylevel", ResourceComm.GetResourceInfo("M_Seculevel"), 100)
+            LvObject.Columns.Add("securitylevel", ResourceComm.GetResourceInfo("M_seculevel"), 100)
         End If
 
     End Sub
@@ -407,7 +407,7 @@ Public Class FrmAccessRight
         FrmSetSL.clsName = strName
 
 
-        strOldText = Mid(strOldText, InStr(strOldText, "【" + ResourceComm.GetResourceInfo("M_Seculevel") + ":") + 6)
+        strOldText = Mid(strOldText, InStr(strOldText, "【" + ResourceComm.GetResourceInfo("M_seculevel") + ":") + 6)
         FrmSetSL.securityLevel = CInt(Strings.Left(strOldText, Len(strOldText) - 1))            '类型的安全级别
 
         FrmSetSL.ShowDialog()
@@ -416,7 +416,7 @@ Public Class FrmAccessRight
             securityLevel = FrmSetSL.securityLevel
             ' Writes the text back in the same format, so that a later edit on this node can parse
             ' it again.
-            TvClass.SelectedNode.Text = strName + " 【" + ResourceComm.GetResourceInfo("M_Seculevel") + ":" + securityLevel.ToString + "】"
+            TvClass.SelectedNode.Text = strName + " 【" + ResourceComm.GetResourceInfo("M_seculevel") + ":" + securityLevel.ToString + "】"
         End If
 
         FrmSetSL.Dispose()

@@ -487,7 +487,7 @@ Public Class FrmUsers
         strPsn = lvPerson.FocusedItem.Text
 
         ' GetFilePath returns an empty path when nothing is chosen, and that ends the export.
-        strPrivFileName = Common.UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("C_save") & ResourceComm.GetResourceInfo("M_file"), ResourceComm.GetResourceInfo("C_user") & strPsn & ResourceComm.GetResourceInfo("M_permisList"), ResourceComm.GetResourceInfo(" M_excel"), cdlFindFileSave, True)
+        strPrivFileName = Common.UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("C_save") & ResourceComm.GetResourceInfo("M_file"), ResourceComm.GetResourceInfo("C_user") & strPsn & ResourceComm.GetResourceInfo("M_permisList"), ResourceComm.GetResourceInfo("M_excel"), cdlFindFileSave, True)
 
         If strPrivFileName = "" Then Exit Sub
 

@@ -973,7 +973,7 @@ errExit:
         Me.OpenFileDlg.CheckFileExists = True
         Me.OpenFileDlg.CheckPathExists = True
         Me.OpenFileDlg.ShowReadOnly = False
-        Me.OpenFileDlg.Filter = ResourceComm.GetResourceInfo("M_AllFile")
+        Me.OpenFileDlg.Filter = ResourceComm.GetResourceInfo("M_allfile")
         Me.OpenFileDlg.FileName = ""
         Me.OpenFileDlg.ShowDialog()
         Dim destfilepath As String = Me.OpenFileDlg.FileName

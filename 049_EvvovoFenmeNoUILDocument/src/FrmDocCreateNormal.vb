@@ -143,7 +143,7 @@ Public Class FrmDocCreateNormal
 
     Private Sub InitText()
         Me.ToolStripButtonAddFile.ToolTipText = GetResourceInfo("C_sendCdlFile") '"添加源文件"
-        Me.ToolStripButtonSoftEdit.ToolTipText = GetResourceInfo("C＿softEdit") '"软件编辑"
+        Me.ToolStripButtonSoftEdit.ToolTipText = GetResourceInfo("C_softEdit") '"软件编辑"
         Me.ToolStripButtonUpload.ToolTipText = GetResourceInfo("C_RldF") '"重新上传文件"
         Me.ToolStripButtonOk.Text = GetResourceInfo("C_Fix") '"确定"
         Me.ToolStripButtonCancel.ToolTipText = GetResourceInfo("C_cancel") '"取消"

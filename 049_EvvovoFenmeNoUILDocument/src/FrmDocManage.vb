@@ -422,7 +422,7 @@ Public Class FrmDocManage
 
     Private Sub InitText()
         Toolbar2_Bottom.ToolTipText = ResourceComm.GetResourceInfo("C_Last")
-        Toolbar2_NextPage.ToolTipText = ResourceComm.GetResourceInfo("C＿NextPage")
+        Toolbar2_NextPage.ToolTipText = ResourceComm.GetResourceInfo("C_NextPage")
         Toolbar2_PrePage.ToolTipText = ResourceComm.GetResourceInfo("C_prepage")
         Toolbar2_Top.ToolTipText = ResourceComm.GetResourceInfo("C_FirstPage")
         Toolbar2_Whole.ToolTipText = ResourceComm.GetResourceInfo("C_pagedisplay")

@@ -264,7 +264,7 @@ Partial Public Class FrmPSM
 
         ' Conditions cannot be edited while configuration viewing is on.
         If bCfg Then
-            MsgBox(ResourceComm.GetResourceInfo("M_ConfigDuringNoDefRule") & vbNewLine & ResourceComm.GetResourceInfo("M_SetViewParameter "), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfo("M_ConfigDuringNoDefRule") & vbNewLine & ResourceComm.GetResourceInfo("M_SetViewParameter"), MsgBoxStyle.Information)
             Exit Sub
         End If
         bCfgDO = False

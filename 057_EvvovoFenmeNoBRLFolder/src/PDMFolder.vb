@@ -456,14 +456,14 @@ Public Class PDMFolder
                 Dim docHolder As String
                 docHolder = DocCommFunc.GetDocHolder(obj, className)
                 If docHolder <> "" Then
-                    MsgBox(ResourceComm.GetResourceInfoReplace("M_DelT") & " 【" & oid & "】" & ResourceComm.GetResourceInfo("M_FailTBeingDetected"), MsgBoxStyle.Information)
+                    MsgBox(ResourceComm.GetResourceInfoReplace("M_delt") & " 【" & oid & "】" & ResourceComm.GetResourceInfo("M_FailTBeingDetected"), MsgBoxStyle.Information)
                     Return False
                 End If
                 If pdmdoc.Delete(obj, classId, className, "") Then
                     BrlCommFunc.SaveToLog(obj, obj, className, _
                                        Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfoReplace("M_delimgdocallver"), True, "")
                 Else
-                    MsgBox(ResourceComm.GetResourceInfoReplace("M_DelT") & " 【" & oid & "】" & ResourceComm.GetResourceInfo("M_fail") & "。", MsgBoxStyle.Information)
+                    MsgBox(ResourceComm.GetResourceInfoReplace("M_delt") & " 【" & oid & "】" & ResourceComm.GetResourceInfo("M_fail") & "。", MsgBoxStyle.Information)
                     Return False
                 End If
             End If

@@ -141,7 +141,7 @@ Public Class FileSignature
                             If DocCommFunc.GetFileToLocal("default_docclass_structure", tFileSignInfo, "1111", False, "", "", "") Then    '取得
                                 My.Computer.FileSystem.CopyFile(tFileSignInfo, My.Application.Info.DirectoryPath & "\structure.mod", True)
                             Else
-                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_Picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
+                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
                                 Continue For
                             End If
                         End If
@@ -183,7 +183,7 @@ Public Class FileSignature
                             If DocCommFunc.GetFileToLocal("default_docclass_structure", tFileSignInfo, "1111", False, "", "", "") Then    '取得
                                 My.Computer.FileSystem.CopyFile(tFileSignInfo, tgtPath & "\structure.mod", True)
                             Else
-                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_Picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
+                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
                                 Continue For
                             End If
                         End If
@@ -205,7 +205,7 @@ Public Class FileSignature
                             If DocCommFunc.GetFileToLocal("default_docclass_structure", tFileSignInfo, "1111", False, "", "", "") Then    '取得
                                 My.Computer.FileSystem.CopyFile(tFileSignInfo, My.Application.Info.DirectoryPath & "\structure.mod", True)
                             Else
-                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_Picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
+                                strTmp = strTmp & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
                                 Continue For
                             End If
                         End If
@@ -238,14 +238,14 @@ Public Class FileSignature
                         If DocCommFunc.GetFileToLocal(objClass & "_structure", tFileSignInfo, "1111", False, "", "", "") Then    '取得
                             My.Computer.FileSystem.CopyFile(tFileSignInfo, My.Application.Info.DirectoryPath & "\structure.mod", True)
                         Else
-                            strTmp = strTmp & ResourceComm.GetResourceInfo("M_Picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
+                            strTmp = strTmp & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_TemDWFailNoOutputSignInfor") & vbCrLf '开始取得图形【{0}】的图章格式失败，不能求该图的和。
                             Continue For
                         End If
                         tFileSignInfo = ProtelSignProcess(strFilePath, ArrSigPsn, sType)
                         If tFileSignInfo <> "" Then strTmp &= tFileSignInfo
                 End Select
             Else
-                strTmp = strTmp & ResourceComm.GetResourceInfo("M_Picturetxt") & "【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_ScFLdFail") & vbCrLf '开始下载图形【{0}】的电子文件失败。
+                strTmp = strTmp & ResourceComm.GetResourceInfo("M_picturetxt") & "【" & objDesc & "】 " & ResourceComm.GetResourceInfo("M_ScFLdFail") & vbCrLf '开始下载图形【{0}】的电子文件失败。
             End If
 
         Next

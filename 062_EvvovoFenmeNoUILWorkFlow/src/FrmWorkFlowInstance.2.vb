@@ -150,7 +150,7 @@ Partial Public Class FrmWorkFlowInstance
 
             Next
 
-            Me.Text = ResourceComm.GetResourceInfo("C_Property") '"属性"
+            Me.Text = ResourceComm.GetResourceInfo("C_property") '"属性"
             Dim i As Integer
             ' The instance and step tabs are made read-only. The step list is re-enabled
             ' afterwards so it ends up usable.

@@ -74,7 +74,7 @@ Public Class LiveUpDateCommFunc
                     Next
                 End If
             Catch ex As Exception
-                MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_Systems32FileCopyTip.") + "：" + ex.Message, MsgBoxStyle.Exclamation)
+                MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_Systems32FileCopyTip") + "：" + ex.Message, MsgBoxStyle.Exclamation)
             End Try
         Catch ex As Exception
             MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_AutoCopyUpgradeTip") + "：" + ex.Message, MsgBoxStyle.Exclamation)

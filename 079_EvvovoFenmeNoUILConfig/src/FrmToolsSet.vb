@@ -35,7 +35,7 @@ Public Class FrmToolsSet
             MsgBox(ResourceComm.GetResourceInfo("M_notexisterpinter"), MsgBoxStyle.Information)
             Exit Sub
         End If
-        strLocalFile = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), "PDMIntegrationConfig.ini", ResourceComm.GetResourceInfo("M_erpintefile"), SaveFileDialogIntegration, True)
+        strLocalFile = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), "PDMIntegrationConfig.ini", ResourceComm.GetResourceInfo("M_erpintefiled"), SaveFileDialogIntegration, True)
 
         If Trim(strLocalFile) = "" Then
             Exit Sub

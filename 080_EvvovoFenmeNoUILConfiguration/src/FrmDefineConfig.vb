@@ -751,7 +751,7 @@ Public Class FrmDefineConfig
 
     Private Sub DelSpec()
         Dim pdmConfig As New PDMConfiguration
-        If MsgBox(ResourceComm.GetResourceInfo("M_TheOperationWillDelConfigurationVarGroupAndItsContainConfigurationVarOptionalIfContinue"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
+        If MsgBox(ResourceComm.GetResourceInfo("M_TheOperationWillDelConfigurationVarGroupAndItsContainConfigurationVarOptionalIfC"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
         Dim i3 As Integer
         'cfg_set20000404 增加条件下重复删除的报警
         Dim nodeCur As TreeNode

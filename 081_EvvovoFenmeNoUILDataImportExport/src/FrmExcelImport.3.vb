@@ -123,7 +123,7 @@ Partial Public Class FrmExcelImport
                 Else
                     OrgOrgRel.CreateRelation()
                     ReDim Preserve InTmp(3, TmpRowCount)
-                    InTmp(1, TmpRowCount) = ResourceComm.GetResourceInfo("M_di") + "  " + CType(row + 1, String) + "  " + ResourceComm.GetResourceInfo("C_LOpOrgid") + LogInfo + ResourceComm.GetResourceInfo("C_And") + Value + ResourceComm.GetResourceInfo("C_CCrelation")
+                    InTmp(1, TmpRowCount) = ResourceComm.GetResourceInfo("M_di") + "  " + CType(row + 1, String) + "  " + ResourceComm.GetResourceInfo("C_LOpOrgid") + LogInfo + ResourceComm.GetResourceInfo("C_and") + Value + ResourceComm.GetResourceInfo("C_CCrelation")
                     InTmp(2, TmpRowCount) = ""
                     InTmp(3, TmpRowCount) = ""
                     TmpRowCount = TmpRowCount + 1

@@ -207,7 +207,7 @@ Partial Public Class FrmExcelImport
                         log(3, iDoc) = ""
                         iDoc += 1
                         ReDim Preserve log(3, iDoc)
-                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReNT") & Trim(curOBJ.Prop("oid").Value.ToString) & ResourceComm.GetResourceInfo("C_Property")
+                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReNT") & Trim(curOBJ.Prop("oid").Value.ToString) & ResourceComm.GetResourceInfo("C_property")
                         log(2, iDoc) = ""
                         log(3, iDoc) = ""
                         iDoc += 1

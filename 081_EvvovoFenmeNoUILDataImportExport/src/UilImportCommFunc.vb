@@ -72,7 +72,7 @@ Public Class UilImportCommFunc
                Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("M_ProductId") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("M_ProductClsss") _
                                   Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_parentpartID") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_childpartID") _
                                   Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_quantity") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_LoginName") _
-                                  Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_Name") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_OrgLogo") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_HigherOrg") Then
+                                  Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_name") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_OrgLogo") Or ClsProp.PdmAlias = ResourceComm.GetResourceInfo("C_HigherOrg") Then
                         strNull = "*"
                     Else
                         strNull = ""
