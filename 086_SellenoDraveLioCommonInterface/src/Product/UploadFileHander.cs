@@ -11,7 +11,5 @@ namespace Selleno.DraveLio.Common.Interface.Product
 		IterBased = 3
 	}
 
-    //定义委托
-    public delegate void UploadFileHandler(int position, int count, string filename);    
 #endregion
 }

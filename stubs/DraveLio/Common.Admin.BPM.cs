@@ -1,0 +1,11 @@
+// Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.Common.Admin.BPM), which the tree does not hold:
+// only the types and members that 086 and 087 call; the server-side objects come from RemoteProxy.
+using System;
+using System.Collections;
+using System.Data;
+
+namespace Selleno.DraveLio.Common.Admin.BPM
+{
+    public enum BPMEntityType {  }
+    public class ProcessDefinitionDS { }
+}

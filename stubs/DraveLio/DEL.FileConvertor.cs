@@ -1,0 +1,12 @@
+// Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.DEL.FileConvertor), which the tree does not hold:
+// only the types and members that 086 and 087 call; the server-side objects come from RemoteProxy.
+using System;
+using System.Collections;
+using System.Data;
+
+namespace Selleno.DraveLio.DEL.FileConvertor
+{
+    public class DEFileConvert { }
+    public class DEFileConvertTask { }
+    public enum FileConvertTaskStatus {  }
+}

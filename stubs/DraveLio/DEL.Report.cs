@@ -1,0 +1,12 @@
+// Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.DEL.Report), which the tree does not hold:
+// only the types and members that 086 and 087 call; the server-side objects come from RemoteProxy.
+using System;
+using System.Collections;
+using System.Data;
+
+namespace Selleno.DraveLio.DEL.Report
+{
+    public class DEChartTempArg { }
+    public class DEChartTemplate { }
+    public class DERptTemplate { }
+}

@@ -1,0 +1,15 @@
+// Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.DEL.Utility), which the tree does not hold:
+// only the types and members that 086 and 087 call; the server-side objects come from RemoteProxy.
+using System;
+using System.Collections;
+using System.Data;
+
+namespace Selleno.DraveLio.DEL.Utility
+{
+    public class ConstUtility
+    {
+        public enum RuleDefType {  }
+    }
+    public class DEExtendedModel { }
+    public class DERuleDefUtil { }
+}
