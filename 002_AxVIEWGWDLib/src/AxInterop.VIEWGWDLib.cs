@@ -44,7 +44,7 @@ namespace AxVIEWGWDLib
     [DefaultEvent("SRCChange")]
     [DesignTimeVisible(true)]
     [AxHost.Clsid("{ddc2b9a5-f981-11d3-8830-52544cba783b}")]
-    public class AxViewGwd : AxHost
+    public class AxViewGwd : AxHostStub.AxHost
     {
         /// <summary>
         /// Hooks the control's event interface up to the multicaster so that COM events reach the

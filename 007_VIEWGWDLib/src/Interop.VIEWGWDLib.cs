@@ -24,7 +24,7 @@ namespace VIEWGWDLib
     [Guid("C8ACF863-FA6B-11D3-8830-52544CBA783B")]
     [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FHidden)]
     [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
-    public interface _DViewGwd
+    public partial interface _DViewGwd
     {
         /// <summary>
         /// PreserveSig with a void or bool return means no HRESULT is turned into an exception by
@@ -184,7 +184,7 @@ namespace VIEWGWDLib
     /// names.
     /// </summary>
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("VIEWGWDLib._DViewGwdEvents\0\0"), Guid("DDC2B9A5-F981-11D3-8830-52544CBA783B")]
-    public class ViewGwdClass : _DViewGwd, ViewGwd, _DViewGwdEvents_Event
+    public partial class ViewGwdClass : _DViewGwd, ViewGwd, _DViewGwdEvents_Event
     {
         /// <summary>
         /// The extern virtual members have no managed body. The runtime sends each call to the COM

@@ -109,7 +109,7 @@ namespace OfficeControlLIB {
         /// Notification only, with no cancel flag. It reports the same command type that
         /// OnFileCommand reports, after the command has run.
         /// </summary>
-        public void AfterFileCommand(calnonoFileCommandType command) {
+        public void AfterFileCommand(ntkoFileCommandType command) {
             if ((this.m_AfterFileCommandDelegate != null)) {
                 this.m_AfterFileCommandDelegate(command);
                 return;
@@ -120,7 +120,7 @@ namespace OfficeControlLIB {
         /// Runs before the file command and can veto it through cancel. When no handler is
         /// attached, the flag is never touched, so the control's own value decides.
         /// </summary>
-        public void OnFileCommand(calnonoFileCommandType command, ref bool cancel) {
+        public void OnFileCommand(ntkoFileCommandType command, ref bool cancel) {
             if ((this.m_OnFileCommandDelegate != null)) {
                 this.m_OnFileCommandDelegate(command, ref cancel);
                 return;
