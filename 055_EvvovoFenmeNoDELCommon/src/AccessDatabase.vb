@@ -181,9 +181,12 @@ Public Class AccessDatabase
     ''' <returns> Common.DbCommandBuilder构建器. </returns>
     ''' <remarks></remarks>
     Public Shared Function GetDbCommandBuilder(ByVal dbDataAdapter As System.Data.Common.DbDataAdapter) As System.Data.Common.DbCommandBuilder
-        ' OleDbCommandBuilder takes an OleDbDataAdapter, so the adapter passed in must be one. The
-        ' builder derives the insert, update and delete commands from the adapter's SelectCommand.
-        Return New System.Data.OleDb.OleDbCommandBuilder(dbDataAdapter)
+        ' The builder comes from the provider of the SelectCommand's connection, so the adapter
+        ' passed in must have its SelectCommand set. The builder derives the insert, update and
+        ' delete commands from that SelectCommand.
+        Dim cb As System.Data.Common.DbCommandBuilder = DbProviderFactories.GetFactory(dbDataAdapter.SelectCommand.Connection).CreateCommandBuilder()
+        cb.DataAdapter = dbDataAdapter
+        Return cb
     End Function
 
     ''' <summary>

@@ -93,15 +93,15 @@ Public Class FileLoadFromDB
                 Else
                     tmpVer = strVer
                 End If
-                Dim conn As OleDb.OleDbConnection
-                Dim transaction As OleDb.OleDbTransaction
+                Dim conn As System.Data.Common.DbConnection
+                Dim transaction As System.Data.Common.DbTransaction
                 ' When a global transaction exists, the insert joins it. Commit, rollback and
                 ' closing are then left to that transaction's owner.
                 If DEL.Common.AccessDatabase.IsExistGlobalTransaction Then
-                    conn = CType(DEL.Common.AccessDatabase.g_transaction.Connection, OleDb.OleDbConnection)
-                    transaction = CType(DEL.Common.AccessDatabase.g_transaction, OleDb.OleDbTransaction)
+                    conn = DEL.Common.AccessDatabase.g_transaction.Connection
+                    transaction = DEL.Common.AccessDatabase.g_transaction
                 Else
-                    conn = CType(DEL.Common.AccessDatabase.CreateConnection(), OleDb.OleDbConnection)
+                    conn = DEL.Common.AccessDatabase.CreateConnection()
                     conn.Open()
                     transaction = conn.BeginTransaction
                 End If
@@ -128,21 +128,21 @@ Public Class FileLoadFromDB
                 Dim arrByte() As Byte = br.ReadBytes(fs.Length)
                 Dim nCommand As String = "insert into binaryfiles(filename,orgname,content,docrevision,filesize) values (@filename,@orgname,@content,@docrevision,@filesize)"
 
-                Dim myCmd As New OleDb.OleDbCommand()
+                Dim myCmd As System.Data.Common.DbCommand = conn.CreateCommand()
                 myCmd.CommandText = nCommand
-                myCmd.Parameters.Add("@filename", OleDb.OleDbType.VarChar).Value = Trim(oid)
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@filename", DbType.String, Trim(oid))
                 ' With no backslash (i = 0), the whole localFile string is used as the original
                 ' name.
-                myCmd.Parameters.Add("@orgname", OleDb.OleDbType.VarChar).Value = Trim((IIf(i = 0, localFile, Mid(localFile, i + 1))))
-                myCmd.Parameters.Add("@content", OleDb.OleDbType.Binary).Value = arrByte
-                myCmd.Parameters.Add("@docrevision", OleDb.OleDbType.VarChar).Value = tmpVer
-                myCmd.Parameters.Add("@filesize", OleDb.OleDbType.VarChar).Value = intFileSize
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@orgname", DbType.String, Trim((IIf(i = 0, localFile, Mid(localFile, i + 1)))))
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@content", DbType.Binary, arrByte)
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@docrevision", DbType.String, tmpVer)
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@filesize", DbType.String, intFileSize)
                 fs.Close()
                 br.Close()
 
                 Try
                     myCmd.Connection = conn
-                    myCmd.Transaction = CType(transaction, OleDb.OleDbTransaction)
+                    myCmd.Transaction = transaction
                     myCmd.ExecuteNonQuery()
                     If Not DEL.Common.AccessDatabase.IsExistGlobalTransaction Then
                         transaction.Commit()

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.String
 Imports Evvovo.FenmeNo.Common.Declare.PDMGlobal
 Imports Evvovo.FenmeNo.DEL.Common
 

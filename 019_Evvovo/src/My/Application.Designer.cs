@@ -31,7 +31,6 @@ namespace My {
             }
         }
         
-        [global::System.Diagnostics.DebuggerHidden()]
         [global::System.Diagnostics.DebuggerNonUserCode()]
         [global::System.Runtime.InteropServices.ComVisibleAttribute(false)]
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Never)]
@@ -59,7 +58,6 @@ namespace My {
             }
         }
 
-        [global::System.Diagnostics.DebuggerHidden()]
         [global::System.Diagnostics.DebuggerNonUserCode()]
         [global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Never)]
         [global::Microsoft.VisualBasic.MyGroupCollectionAttribute("System.Web.Services.Protocols.SoapHttpClientProtocol", "Create__Instance__", "Dispose__Instance__", "")]
