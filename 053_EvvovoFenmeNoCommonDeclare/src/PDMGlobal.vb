@@ -7,6 +7,12 @@ Public Module PDMGlobal
         Excel = 1
         Xml = 2
         Table = 3
+        ''' <summary>
+        ''' The ERP choices of FrmIntegrateTypeSelect: K3 is written into tables (UilCommFunc tests
+        ''' IntegrateType "3"), U8 reads an XML file.
+        ''' </summary>
+        K3 = Table
+        U8 = Xml
     End Enum
 
     ''' <summary>
@@ -24,11 +30,70 @@ Public Module PDMGlobal
         isForm = 64              '纸质单据
     End Enum
 
+    ''' <summary>
+    ''' The callers name each operation in several spellings; every spelling has the value of the
+    ''' member it means (FrmDocCreateForm: 0 new, 1 modify, 2 save as, 3 read-only).
+    ''' </summary>
     Public Enum OpType
         AddNew = 0
         Modify = 1
         addcon = 2
         PDMReadOnly = 3
+        Add = AddNew
+        AddObj = AddNew
+        AddOp = AddNew
+        Create = AddNew
+        [New] = AddNew
+        isAdd = AddNew
+        oAdd = AddNew
+        OpAdd = AddNew
+        opaddDoc = AddNew
+        opnew = AddNew
+        OP_ADD = AddNew
+        NEW_OBJ = AddNew
+        nPLMAddNew = AddNew
+        pdmNew = AddNew
+        Edit = Modify
+        EditOBJ = Modify
+        EditType = Modify
+        child_edoc = Modify
+        isModify = Modify
+        OpModify = Modify
+        OpUpdate = Modify
+        opupdateDoc = Modify
+        opedit = Modify
+        OP_MODIFY = Modify
+        OP_EDIT = Modify
+        oUpdate = Modify
+        Update = Modify
+        UpdateOp = Modify
+        MOD_OBJ = Modify
+        nPLMModify = Modify
+        pdmUpdate = Modify
+        ''' <summary>
+        ''' FrmFolderManage opens a part it has just checked out with None, so it is editable.
+        ''' </summary>
+        None = Modify
+        Copy = addcon
+        CopyNew = addcon
+        CreateAs = addcon
+        View = PDMReadOnly
+        Browse = PDMReadOnly
+        isView = PDMReadOnly
+        oView = PDMReadOnly
+        oplook = PDMReadOnly
+        loking = PDMReadOnly
+        [ReadOnly] = PDMReadOnly
+        Read = PDMReadOnly
+        ReadType = PDMReadOnly
+        ''' <summary>
+        ''' FrmProperty: fields read-only and OK pressed on load.
+        ''' </summary>
+        Print = 4
+        ''' <summary>
+        ''' FrmDocCreateNormal: the dialog is read-only and saves nothing.
+        ''' </summary>
+        Remove = 5
     End Enum
 
     ''' <summary>
@@ -38,6 +103,8 @@ Public Module PDMGlobal
         nsrrok = 0
         nsrrNO = 1
         nsrrERR = 2
+        Ready = nsrrok
+        notReady = nsrrNO
     End Enum
 
     ''' <summary>
@@ -91,6 +158,38 @@ Public Module PDMGlobal
         CATIA = AUTOCAD + 13
         CAPPERP = AUTOCAD + 14
 
+        ''' <summary>
+        ''' Not set: FrmLogin refuses to start with it.
+        ''' </summary>
+        None = 0
+        LT_AsAdminToolSet = TiConfig
+        LT_AsSelect = TiAllCatch
+        ''' <summary>
+        ''' Message is the application server's message port (FrmIncept sends to 11002);
+        ''' MessageRecy is the message tool's receiving port.
+        ''' </summary>
+        Message = 11002
+        MessageRecy = TiMessage
+        ''' <summary>
+        ''' The names FenmeNoIface gives each CAD program; 11030 and 11031 are the full-text and
+        ''' open-file ports, so an unlisted program takes 11032.
+        ''' </summary>
+        LoginTypeAutoCAD = AUTOCAD
+        LoginTypeMDS = MDS
+        LoginTypeMechanical = MECHANICAL
+        LoginTypeMSWORD = MSWORD
+        LoginTypeMSEXCEL = MSEXCEL
+        LoginTypeProE = PROENGINEER
+        LoginTypeUnigraphics = UNIGRAPHICS
+        LoginTypeSolidWorks = SOLIDWORKS
+        LoginTypeCAXA = CAXA
+        LoginTypeSolidEdge = SOLIDEDGE
+        LoginTypeIdeas = IDEAS
+        LoginTypeProtel = PROTEL
+        LoginTypeInventor = INVENTOR
+        LoginTypeCatia = CATIA
+        LoginTypeOther = AUTOCAD + 17
+        OtherPDM = LoginTypeOther
     End Enum
 
 
@@ -112,6 +211,30 @@ Public Module PDMGlobal
         adEditInProgress = 1
         adEditAdd = 2
         adEditDelete = 4
+        ''' <summary>
+        ''' The callers' names for the same four states: unchanged (also the browser's read-only
+        ''' mode), modified, new, deleted.
+        ''' </summary>
+        None = adEditNone
+        Browse = adEditNone
+        em_none = adEditNone
+        emReadFromDB = adEditNone
+        ReadOnly_Renamed = adEditNone
+        Modify = adEditInProgress
+        Update = adEditInProgress
+        emModify = adEditInProgress
+        EditModeModified = adEditInProgress
+        ADDNEW = adEditAdd
+        Create = adEditAdd
+        Insert = adEditAdd
+        em_add = adEditAdd
+        emInit = adEditAdd
+        EditModeInsert = adEditAdd
+        Delete = adEditDelete
+        DEL = adEditDelete
+        emDeleted = adEditDelete
+        em_deleted = adEditDelete
+        EditModeDeleted = adEditDelete
     End Enum
 
     Public Enum EncryptType
@@ -188,6 +311,24 @@ Public Module PDMGlobal
         optNoMultiSelection = 4     '只能单选
         optShowModal = 8            '模式窗口
         optDblClose = 16
+        IsModal = optShowModal
+        IsDblClose = optDblClose
+        ''' <summary>
+        ''' The pickers of the workflow designer and of the submission read the chosen ids when
+        ''' SelectObjects returns, so both are modal; the designer may pick several.
+        ''' </summary>
+        WorkFlow = optShowModal
+        Ocloselist = optShowModal Or OpenObjOption.OOOmultipleSelect
+        ShowIDDESCRIPTION = 64
+        IsListViewShown = 128
+    End Enum
+
+    ''' <summary>
+    ''' Bits that FrmBrowser reads from the same options value as BrowserFormOptions.
+    ''' </summary>
+    Public Enum OpenObjOption
+        OOOdblEdit = BrowserFormOptions.optNoOKCancelButton
+        OOOmultipleSelect = 32
     End Enum
 
     '定义文件的属性
@@ -273,6 +414,11 @@ Public Module PDMGlobal
         inpdmwkfrelation = 1 '1:关联状态，即该文档是在设计过程中
         inpdmwkfdesign = 2  '2:在goingflow状态,即该文档已经在工作流中了，如发布中、审批中等
         inpdmwkfReaded = 4  '4:已审签
+        ''' <summary>
+        ''' pdmworkspace.status of an object added to the workspace: checked out (frmworkspace:
+        ''' 1 checked in, 2 checked out, 3 submitted).
+        ''' </summary>
+        InWorkspace = 2
     End Enum
     Public Enum pdmDocMetaStatus
         Inpdmdesign = 1 '1:还在设计状态，一般指已经关联到工作流，但是还没有分发
@@ -280,6 +426,14 @@ Public Module PDMGlobal
         inpdmwkfReaded = 4 '审卷：正在对该文档处理（与工作流file中工作流状态相一致），读过后直到该对象能够对外生效，  
         inpdmeffected = 8 ' 定义:当一个文档对象定义为生效状态时，可以进入到nopdmeffectread状态 '
         inpdmforbiduse = 16 '作废
+        pdmStatusCheckOut = Inpdmdesign
+        pdmStatusInWork = Inpdmdesign
+        Edit = Inpdmdesign
+        Working = Inpdmdesign
+        pdmIn = inpdmeffected
+        STATUS_TYPE_CHECKIN = inpdmeffected
+        pdmStatusTransfer = inpdmeffected
+        pdmStatusForbid = inpdmforbiduse
     End Enum
 
     Public Structure WkfSigPsn
@@ -323,6 +477,13 @@ Public Module PDMGlobal
         objCopyOrder = 65536
         objDeleteOrder = 131072
         objLockOrder = 262144
+        '其他模块对同一权限位的叫法 (FrmFolderSetRight, FrmObjectAccessRight)
+        objcheckout = objchange
+        objnoice = objbroadcast
+        objfromhistory = objwebaccess
+        objdwnload = objdownload
+        objupgradecheckout = objOutVer
+        objderictcheckin = objnowkf
     End Enum
     Public Structure pdmCouterType
         Dim counterId As String
@@ -343,6 +504,19 @@ Public Module PDMGlobal
         Dim Value As Short '值
         Dim Name As String '权限名称
         Dim tag As Object   '保存权限对应的"权限(值number)"
+        '权限位 (FrmComponentAccessRight)
+        Public Const Create As Integer = 1
+        Public Const View As Integer = 2
+        Public Const Update As Integer = 4
+        Public Const CheckOut As Integer = 4
+        Public Const Delete As Integer = 8
+        Public Const Copy As Integer = 16
+        Public Const Notify As Integer = 32
+        Public Const SetStar As Integer = 64
+        Public Const Fetch As Integer = 256
+        Public Const Disuse As Integer = 512
+        Public Const UpdateBaseLine As Integer = 1024
+        Public Const DerictEffect As Integer = 2048
     End Structure
     '权限  ; 
     Public Structure AccessRepower
@@ -375,5 +549,178 @@ Public Module PDMGlobal
         Dim PropOperate As String
         Dim PropRight As Integer
     End Structure
+
+    '----权限位：1 新建对象, 2 查看对象, 4 检出, 8 删除对象, 16 关联, 32 删除文件夹/通知, 64 新建文件夹/收藏,
+    '128 查看文件夹, 256 下载, 512 修改文件夹/作废, 1024 升级检出, 2048 直接入库, 4096 权限设定, 8192 打印
+    '(FrmFolderSetRight.GetRightName, FrmObjectAccessRight)
+    Public Enum objPower
+        create = 1
+        view = 2
+        del = 8
+        broadcast = 32
+        webaccess = 64
+        download = 256
+        nowkf = 2048
+    End Enum
+    Public Enum PDMRight
+        Insert = 1
+        View = 2
+        DelFromRight = 8
+        Relate = 16
+        DownLoadFile = 256
+    End Enum
+    ''' <summary>
+    ''' Approval guards viewing and CheckOutObj the integration's open, which answers with the
+    ''' download message like PDMRightDefine.Open256.
+    ''' </summary>
+    Public Enum PermModel
+        New1 = 1
+        Approval = 2
+        CheckOutObj = 256
+    End Enum
+    Public Enum LightConstant
+        FOLDER_BROWSE = 128
+    End Enum
+    Public Enum efsRightType
+        efsDocumentType = 2
+    End Enum
+    Public Enum EnumObjectRight
+        READ = 2
+        USER3 = 8192
+    End Enum
+    Public Enum PDMRightDefine
+        Open256 = 256
+    End Enum
+    Public Enum PDMRightObject
+        pdm_R_View = 2
+    End Enum
+    Public Enum EPDMObjectRight
+        epdmView = 2
+    End Enum
+    Public Enum RigsterEum
+        DOWNLOAD = 256
+    End Enum
+    Public Enum RightType
+        DownLoadFiles = 256
+    End Enum
+    Public Enum EnumRight
+        canRead = 2
+        删除 = 8
+        权限设定 = 4096
+    End Enum
+    Public Enum RightItem
+        NewObject = 1
+    End Enum
+    ''' <summary>
+    ''' Property rights are stored as one number each (FrmSetRight): 0 batch edit, 1 edit in a
+    ''' workflow, 2 view.
+    ''' </summary>
+    Public Enum RoleRight
+        ReadRight = 0
+        Modify = 1
+        Browse = 2
+    End Enum
+    Public Enum RightFlag
+        CREATE_RIGHT = 0
+        WRITE_RIGHT = 1
+        DOWNLOAD_RIGHT = 256
+    End Enum
+
+    ''' <summary>
+    ''' pdmworkspace.status in a workflow: 1 signed (no check-in), 3 active step (editable).
+    ''' </summary>
+    Public Enum CheckStates
+        Unlocked = 1
+        Committed = 2
+        ToBeCheckIn = 3
+    End Enum
+    ''' <summary>
+    ''' Bit of the pdmworkspace status that marks an object submitted to a workflow.
+    ''' </summary>
+    Public Enum PDM_CONST
+        PDM_REVISE_CHECKOUT = 1
+    End Enum
+
+    ''' <summary>
+    ''' Bits of a document type's attr, as DocDataType: 4 system/package, 32 external, 64 form
+    ''' (its file is in the database).
+    ''' </summary>
+    Public Enum DocTypeAttr
+        IsSystemDocType = DocDataType.isSysObj
+        IsLibDocType = DocDataType.IsPutoutDoc
+        CadOnly = DocDataType.isForm
+        DataInDb = DocDataType.isForm
+    End Enum
+    Public Enum DocTypeTreePower
+        SysDoc = DocDataType.isSysObj
+        DocType = DocDataType.isForm
+    End Enum
+    ''' <summary>
+    ''' Property attribute bits, as AttrEnum.
+    ''' </summary>
+    Public Enum EvvovoEnumAttribute
+        IsPassword = AttrEnum.attrPassword
+        IsOption = AttrEnum.attrCombox
+        EcmsCode = AttrEnum.attrgeneratecode
+        IsDateTime = AttrEnum.attrgeneratetime
+        YesOrNo = AttrEnum.attrgeneratechk
+        ExistSubTable = AttrEnum.attrMultiCombox
+    End Enum
+    Public Enum GermanAttribute
+        IsSystem = AttrEnum.attrpredefined
+        IsAlways = AttrEnum.attrFrozen
+        IsPartMaterial = AttrEnum.attrKey
+    End Enum
+
+    ''' <summary>
+    ''' Callers pass these where PDMFolder.InsertObj takes the version: a new part is version 1.
+    ''' </summary>
+    Public Enum OBJECT_TYPE
+        OBJ_PART = 1
+    End Enum
+    Public Enum ObjectType
+        Part = 1
+    End Enum
+    ''' <summary>
+    ''' Area and Func are the group types of parttogroup (0 group, 1 function); general is used as
+    ''' the version 1 of a new part.
+    ''' </summary>
+    Public Enum PartType
+        Area = 0
+        Func = 1
+        general = 1
+    End Enum
+    Public Enum PDMObjectLevel
+        Master = 0
+    End Enum
+
+    ''' <summary>
+    ''' FrmFolderManage.FolderType: 0 data folders, 1 product, 2 personal, 3 project.
+    ''' </summary>
+    Public Enum PDMFolderType
+        PersonFolder = 2
+    End Enum
+    ''' <summary>
+    ''' FolderTree.FolderType 0 lists every folder.
+    ''' </summary>
+    Public Enum pdmProductFolderType
+        All = 0
+    End Enum
+    ''' <summary>
+    ''' Dictionary type of title-block names (FrmCreatePart: 3 title block, 2 BOM).
+    ''' </summary>
+    Public Enum DictType
+        NonCls = 3
+    End Enum
+    ''' <summary>
+    ''' Where the main window docks a content; the values are those of the docking State
+    ''' (Floating, DockTop, DockBottom, ...).
+    ''' </summary>
+    Public Enum ContentZone
+        ContentZoneDown = 2
+    End Enum
+    Public Enum WorkflowStepStatusEnum
+        eitWaitCommence = 0
+    End Enum
 
 End Module
