@@ -135,9 +135,9 @@ Public Class BrlCommFunc
         Dim sSql As String
 
         If objType = "PartMaster" Then
-            sSql = "select name from PMaster  where thitobjectid = '" & Replace(objectId, "'", "''") & "'"
+            sSql = "select name from PMaster  where EvvovoObjectId = '" & Replace(objectId, "'", "''") & "'"
         Else
-            sSql = "select name from " & objType & " where thitobjectid = '" & Replace(objectId, "'", "''") & "' and version = " & ver
+            sSql = "select name from " & objType & " where EvvovoObjectId = '" & Replace(objectId, "'", "''") & "' and version = " & ver
         End If
         Dim MyDar As New DEL.Common.Data.BaseDataReader(sSql)
         MyDar.Read()

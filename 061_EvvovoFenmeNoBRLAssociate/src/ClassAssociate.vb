@@ -250,7 +250,7 @@ Public Class ClassAssociate
     Public Sub DeleteAssociateProp(ByVal assId As String)
         Dim strSql As String
 
-            strSql = "delete from tipdmassociateprop where pdmassid='" & SqlText(assId) & "'"
+            strSql = "delete from FenmeNoAssociateProp where pdmassid='" & SqlText(assId) & "'"
             AccessDatabase.ExecuteNonQuery(strSql)
 
      End Sub
@@ -258,7 +258,7 @@ Public Class ClassAssociate
     Public Sub CreateAssociateProp(ByVal assId As String, ByVal lProp As String, ByVal rProp As String)
         Dim strSql As String
 
-            strSql = "insert into tipdmassociateprop(pdmassid,pdmlclassprop,pdmrclassprop,pdmremark)  values('" & SqlText(assId) & "','" & SqlText(lProp) & "','" & SqlText(rProp) & "','')"
+            strSql = "insert into FenmeNoAssociateProp(pdmassid,pdmlclassprop,pdmrclassprop,pdmremark)  values('" & SqlText(assId) & "','" & SqlText(lProp) & "','" & SqlText(rProp) & "','')"
             AccessDatabase.ExecuteNonQuery(strSql)
 
     End Sub
