@@ -1,6 +1,6 @@
 Imports Evvovo.FenmeNo.Common.Function.HandleErrors
 Imports Evvovo.FenmeNo.DEL.Common.Data
-Imports WfMgr = Evvovo.FenmeNo.DEL.WorkFlow.Workflow
+Imports WfMgr = Evvovo.FenmeNo.BRL.WorkFlow.WfMgr
 Imports Evvovo.FenmeNo.Common.Function
 ''' <summary>
 ''' Typed view over the "StepInstanceConnections" table. Every property reads or writes the row

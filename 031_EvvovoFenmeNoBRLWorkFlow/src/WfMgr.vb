@@ -34,6 +34,8 @@ Public Class WfMgr
         opSendObjectMessage ' 发送消息
         opAssignAtRunTime ' 运行时指定负责人
         opMax = 6
+        [Nothing] = opNone ' 入口、成功、失败步骤
+        replica = opassignactortask ' 新建的普通步骤
     End Enum
     Enum RouterLocationEnum
         ''' <summary>
@@ -45,10 +47,24 @@ Public Class WfMgr
         OnEntry = 0
         onsuccess
         onFailure
+        none = onNone
+        Entry = OnEntry
+        location_enter = OnEntry
+        location_success = onsuccess
+        location_failure = onFailure
+        ' 步骤图上的三个路由口：上为入口，右为成功，下为失败
+        rlTop = OnEntry
+        rlRight = onsuccess
+        rlBottom = onFailure
+        RouterOnEntry = OnEntry
+        RouterOnSuccess = onsuccess
+        RouterOnFailure = onFailure
     End Enum
     Enum RouterTriggerModeEnum
         rtOR = 0
         rtAND
+        [Or] = rtOR
+        [And] = rtAND
     End Enum
 
     ''' <summary>

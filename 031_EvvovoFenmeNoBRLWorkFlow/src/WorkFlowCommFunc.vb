@@ -53,7 +53,7 @@ Public Class WorkFlowCommFunc
     End Function
     Public Shared Function WfRequester_WorkflowInstances(ByVal Oid As String) As WorkFlowInstance
         Dim wkfIns As New WorkFlowInstance
-        wkfIns.DbSelect("WHERE requester='" & Oid & "')")
+        wkfIns.DbSelect("WHERE requester='" & Oid & "'")
         Return wkfIns
     End Function
     Public Shared Sub SaveWorkFlowInstance(ByVal wkfIns As WorkFlowInstance, ByVal untreadSelect As Integer)

@@ -514,7 +514,7 @@ Public Class WorkFlowInstance
 
         ExecuteNonQuery(CommandType.Text, sql)
     End Sub
-    Public Property SecurityLevel() As Integer Implements Evvovo.FenmeNo.DEL.InterFace.IPdmObject.SecurityLevel
+    Public Property SecurityLevel() As Integer Implements Evvovo.FenmeNo.DEL.InterFace.IManageable.SecurityLevel
         Get
             ' A null securityLevel reads as 0.
             SecurityLevel = IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow).Item("securityLevel")), 0, Me.Tables(defDB).Rows(CurrentRow).Item("securityLevel"))
@@ -525,7 +525,7 @@ Public Class WorkFlowInstance
     End Property
 
 #End Region
-    Public Property EndTime() As String
+    Public Property EndTime() As String Implements Evvovo.FenmeNo.DEL.InterFace.IStateable.EndTime
         Get
             EndTime = Me.Tables(defDB).Rows(CurrentRow).Item("EndTime")
         End Get

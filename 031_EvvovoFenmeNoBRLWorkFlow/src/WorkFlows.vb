@@ -222,7 +222,7 @@ Public Class WorkFlows
     ''' <history>
     ''' 	2010-01-08	Created
     ''' </history>
-    Property EndTime() As String
+    Property EndTime() As String Implements IStateable.EndTime
         Get
             ' CStr throws on a null EndTime instead of returning an empty string.
             Return CStr(Tables(defDB).Rows(CurrentRow).Item("EndTime"))
@@ -238,7 +238,7 @@ Public Class WorkFlows
     ''' <history>
     ''' 	2008-1-8	Created
     ''' </history>
-    Property EstEndTime() As String
+    Property EstEndTime() As String Implements IStateable.EstEndTime
         Get
             ' CStr throws on a null EstEndTime.
             Return CStr(Tables(defDB).Rows(CurrentRow).Item("EstEndTime"))
@@ -254,7 +254,7 @@ Public Class WorkFlows
     ''' <history>
     ''' 	2008-1-8	Created
     ''' </history>
-    Property StartTime() As Date
+    Property StartTime() As Date Implements IStateable.StartTime
         Get
             ' CDate throws on a null startTime.
             Return CDate(Tables(defDB).Rows(CurrentRow).Item("startTime"))

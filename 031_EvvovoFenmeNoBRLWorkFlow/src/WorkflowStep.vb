@@ -1,6 +1,6 @@
 Imports Evvovo.FenmeNo.DEL.Common.Data
 Imports Evvovo.FenmeNo.DEL.InterFace
-Imports WfMgr = Evvovo.FenmeNo.DEL.WorkFlow.Workflow
+Imports WfMgr = Evvovo.FenmeNo.BRL.WorkFlow.WfMgr
 Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.DEL.Rule
 Imports Evvovo.FenmeNo.DEL.Message

@@ -35,8 +35,22 @@ Public Class ClassDesign
     End Sub
 
 
+    ''' <summary>
+    ''' 按对象标识 @类@编号 读出对象所在表的那一行；不是对象标识的值（如空格）或未定义的类返回 Nothing。
+    ''' </summary>
     Public Shared Function ObjectFactoryFromOID(ByVal oid As String) As BaseDataSet
-
+        Dim clsId As String = "", id As String = ""
+        If Not Left(oid, 1) = "@" Or InStrRev(oid, "@") <= 2 Or InStrRev(oid, "@") >= Len(oid) Then Return Nothing
+        SplitOid(oid, clsId, id)
+        Dim clsProps As New ColProperties
+        clsProps.ClsId = clsId
+        clsProps.ClassprosInitialize()
+        If clsProps.ObjsTable = "" Then Return Nothing
+        Dim cmd As System.Data.Common.DbCommand = AccessDatabase.GetSqlStringCommand("SELECT * FROM " & clsProps.ObjsTable & " WHERE " & IIf(clsProps.ClsIdField = "", "id", clsProps.ClsIdField) & "=@id")
+        AccessDatabase.AddInParameter(cmd, "@id", DbType.String, CObj(id))
+        Dim obj As DataSet = New BaseDataSet(clsProps.ObjsTable)
+        AccessDatabase.LoadDataSet(cmd, obj, clsProps.ObjsTable)
+        Return obj
     End Function
 
     '设置缺省值
@@ -132,11 +146,33 @@ Public Class ClassDesign
         End With
     End Sub
 
+    ''' <summary>
+    ''' 按 StateTransform（类、当前状态、消息）转换状态：没有对应的转换返回 False；否则改为目标状态、记历史并写库。
+    ''' </summary>
     Public Shared Function Stateable_TransformState(ByVal stateable As IStateable, ByVal msg As String) As Boolean
+        Dim stateTrans As DataSet = New StateTransform
+        Dim cmd As System.Data.Common.DbCommand = AccessDatabase.GetSqlStringCommand("SELECT * FROM StateTransform WHERE class=@class AND state=@state AND message=@message")
+        AccessDatabase.AddInParameter(cmd, "@class", DbType.String, CObj(CType(stateable, IPdmObject).ClsId))
+        AccessDatabase.AddInParameter(cmd, "@state", DbType.String, CObj(stateable.State))
+        AccessDatabase.AddInParameter(cmd, "@message", DbType.String, CObj(msg))
+        AccessDatabase.LoadDataSet(cmd, stateTrans, "StateTransform")
+        If CType(stateTrans, StateTransform).RecordCount <= 0 Then Return False
+        stateable.State = CType(stateTrans, StateTransform).StateDest
+        Stateable_TransformHistory(stateable, stateTrans)
+        CType(stateable, BaseDataSet).Update()
+        Return True
     End Function
 
+    ''' <summary>
+    ''' 在 StateableStates 记下对象（按 Oid）进入的新状态、时间和操作人。
+    ''' </summary>
     Public Shared Sub Stateable_TransformHistory(ByVal stateable As IStateable, ByVal stateTrans As StateTransform)
-
+        Dim cmd As System.Data.Common.DbCommand = AccessDatabase.GetSqlStringCommand("INSERT INTO StateableStates (stateable,state,[time],person) VALUES (@stateable,@state,@time,@person)")
+        AccessDatabase.AddInParameter(cmd, "@stateable", DbType.String, CObj(CType(stateable, IPdmObject).Oid))
+        AccessDatabase.AddInParameter(cmd, "@state", DbType.String, CObj(stateable.State))
+        AccessDatabase.AddInParameter(cmd, "@time", DbType.DateTime, CObj(DelCommFunc.GetServerTime()))
+        AccessDatabase.AddInParameter(cmd, "@person", DbType.String, CObj(Define.g_PdmSystem.CurUser))
+        AccessDatabase.ExecuteNonQuery(cmd)
     End Sub
 
 

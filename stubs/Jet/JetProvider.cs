@@ -121,13 +121,74 @@ namespace Jet
         public override void Prepare() { _inner.Prepare(); }
         public override int ExecuteNonQuery() { return _inner.ExecuteNonQuery(); }
         public override object ExecuteScalar() { return _inner.ExecuteScalar(); }
-        protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior) { return _inner.ExecuteReader(behavior); }
+        protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior) { return new JetDataReader(_inner.ExecuteReader(behavior)); }
 
         protected override void Dispose(bool disposing)
         {
             if (disposing) _inner.Dispose();
             base.Dispose(disposing);
         }
+    }
+
+    // Jet kept dates as dates: a date column holds whatever date text the code wrote (its culture's form, or '' for
+    // none), which SQLite keeps as text and Mono.Data.Sqlite can read back only in ISO form. Such a cell is read the
+    // way Jet read the literal when it was written: a date in the culture's form, or Null when it is empty.
+    public sealed class JetDataReader : DbDataReader
+    {
+        private readonly SqliteDataReader _inner;
+
+        internal JetDataReader(SqliteDataReader inner) { _inner = inner; }
+
+        public override object GetValue(int ordinal)
+        {
+            try { return _inner.GetValue(ordinal); }
+            catch (FormatException)
+            {
+                DateTime d;
+                string text = _inner.GetString(ordinal);
+                if (DateTime.TryParse(text, System.Globalization.CultureInfo.CurrentCulture, System.Globalization.DateTimeStyles.None, out d)) return d;
+                return DBNull.Value;
+            }
+        }
+
+        public override int GetValues(object[] values)
+        {
+            int n = Math.Min(values.Length, FieldCount);
+            for (int i = 0; i < n; i++) values[i] = GetValue(i);
+            return n;
+        }
+
+        public override DateTime GetDateTime(int ordinal) { return (DateTime)GetValue(ordinal); }
+        public override object this[int ordinal] { get { return GetValue(ordinal); } }
+        public override object this[string name] { get { return GetValue(GetOrdinal(name)); } }
+        public override bool IsDBNull(int ordinal) { return GetValue(ordinal) is DBNull; }
+        public override int Depth { get { return _inner.Depth; } }
+        public override int FieldCount { get { return _inner.FieldCount; } }
+        public override bool HasRows { get { return _inner.HasRows; } }
+        public override bool IsClosed { get { return _inner.IsClosed; } }
+        public override int RecordsAffected { get { return _inner.RecordsAffected; } }
+        public override bool GetBoolean(int ordinal) { return _inner.GetBoolean(ordinal); }
+        public override byte GetByte(int ordinal) { return _inner.GetByte(ordinal); }
+        public override long GetBytes(int ordinal, long dataOffset, byte[] buffer, int bufferOffset, int length) { return _inner.GetBytes(ordinal, dataOffset, buffer, bufferOffset, length); }
+        public override char GetChar(int ordinal) { return _inner.GetChar(ordinal); }
+        public override long GetChars(int ordinal, long dataOffset, char[] buffer, int bufferOffset, int length) { return _inner.GetChars(ordinal, dataOffset, buffer, bufferOffset, length); }
+        public override string GetDataTypeName(int ordinal) { return _inner.GetDataTypeName(ordinal); }
+        public override decimal GetDecimal(int ordinal) { return _inner.GetDecimal(ordinal); }
+        public override double GetDouble(int ordinal) { return _inner.GetDouble(ordinal); }
+        public override Type GetFieldType(int ordinal) { return _inner.GetFieldType(ordinal); }
+        public override float GetFloat(int ordinal) { return _inner.GetFloat(ordinal); }
+        public override Guid GetGuid(int ordinal) { return _inner.GetGuid(ordinal); }
+        public override short GetInt16(int ordinal) { return _inner.GetInt16(ordinal); }
+        public override int GetInt32(int ordinal) { return _inner.GetInt32(ordinal); }
+        public override long GetInt64(int ordinal) { return _inner.GetInt64(ordinal); }
+        public override string GetName(int ordinal) { return _inner.GetName(ordinal); }
+        public override int GetOrdinal(string name) { return _inner.GetOrdinal(name); }
+        public override string GetString(int ordinal) { return _inner.GetString(ordinal); }
+        public override DataTable GetSchemaTable() { return _inner.GetSchemaTable(); }
+        public override bool NextResult() { return _inner.NextResult(); }
+        public override bool Read() { return _inner.Read(); }
+        public override void Close() { _inner.Close(); }
+        public override System.Collections.IEnumerator GetEnumerator() { return new DbEnumerator(this); }
     }
 
     public sealed class JetDataAdapter : DbDataAdapter

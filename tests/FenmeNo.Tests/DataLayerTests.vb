@@ -98,6 +98,20 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
+    Public Sub DateTextWrittenByTheCodeReadsBackAsADateOrNull()
+        ' SaveStepInstance's form: the date in the culture's text, and '' for none.
+        Dim written As New Date(2026, 12, 14, 9, 30, 0)
+        AccessDatabase.ExecuteNonQuery("create table dated (id integer primary key, d datetime)")
+        AccessDatabase.ExecuteNonQuery("insert into dated values (1, '" & written & "')")
+        AccessDatabase.ExecuteNonQuery("insert into dated values (2, '')")
+        Dim ds As New BaseDataSet("dated")
+        ds.DbSelect("ORDER BY id")
+        Assert.Equal(written, ds.CurrentDataRow.Item("d"))
+        ds.MoveNext()
+        Assert.True(IsDBNull(ds.CurrentDataRow.Item("d")))
+    End Sub
+
+    <Fact>
     Public Sub AccessFunctionsAndSelectTopRunAsTheCodeWritesThem()
         AccessDatabase.ExecuteNonQuery("create table pdmDocmaster (EvvovoObjectId varchar(50), name varchar(50))")
         AccessDatabase.ExecuteNonQuery("insert into pdmDocmaster values ('DC0005', null)")
