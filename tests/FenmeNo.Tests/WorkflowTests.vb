@@ -14,16 +14,6 @@ Public Class WorkflowTests
         Define.InitPdmSystem()
         Define.g_PdmSystem.CurUser = "sa"
         Define.g_PdmSystem.AppServer = "127.0.0.1"
-        ' Rows the engine needs beyond seed.sql (reported to the lead): the initial state and signing a ready step.
-        AccessDatabase.ExecuteNonQuery("UPDATE States SET attr=1 WHERE class IN ('wkfIns','stpIns') AND state='已初始化'")
-        ' SaveStepInstance writes Date text in the culture's form and '' for an empty EndTime, which Jet took and
-        ' Mono.Data.Sqlite can't read back from a DATETIME column (reported): this copy keeps the columns as text.
-        Dim ddl As String = AccessDatabase.ExecuteScalar("SELECT sql FROM sqlite_master WHERE name='StepInstances'").ToString()
-        If ddl.Contains("DATETIME") Then
-            AccessDatabase.ExecuteNonQuery("DROP TABLE StepInstances")
-            AccessDatabase.ExecuteNonQuery(ddl.Replace("DATETIME", "TEXT"))
-        End If
-        AccessDatabase.ExecuteNonQuery("INSERT OR IGNORE INTO StateTransform (class,state,message,stateDest,attr) VALUES ('stpIns','就绪','完成','完成',0)")
     End Sub
 
     Private Shared Function NewInstance() As WorkFlowInstance
