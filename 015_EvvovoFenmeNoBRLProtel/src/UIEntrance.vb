@@ -110,7 +110,7 @@ Partial Public Class UIEntrance
             End If
 
 
-            pdmCatchInfo = UIEntrance.CatchInfo(catchItem)
+            pdmCatchInfo = UIEntrance.CatchInfo(If(tempCatchItems Is Nothing, catchItem, tempCatchItems(0)))
         Catch ex As Exception
             MsgBox("提取二维文件提示：" & ex.Message)
             Return

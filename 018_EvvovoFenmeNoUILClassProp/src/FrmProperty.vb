@@ -507,7 +507,7 @@ Public Class FrmProperty
         Index = txt_x.TabIndex
 
         Try
-            PpsA = InObj.PropertyItem(proIndex(Index))
+            PpsA = InObj.Item(proIndex(Index))
 
             ' An empty numeric field is stored as 0. Text that cannot convert lands in the Catch,
             ' which shows a message and returns focus.
@@ -575,7 +575,7 @@ Public Class FrmProperty
             cmdOrg.Visible = False
         End If
 
-        PpsA = InObj.PropertyItem(proIndex(Index))
+        PpsA = InObj.Item(proIndex(Index))
         With PpsA
             ' A Nothing value is normalized to a trimmed empty string before anything reads it.
             .Value = Microsoft.VisualBasic.Trim(IIf(IsNothing(.Value), "", .Value).ToString)
@@ -738,7 +738,7 @@ Public Class FrmProperty
                 txt_x.Focus()
             End If
         Else '限制数值输入
-            PpsA = InObj.PropertyItem(proIndex(index))
+            PpsA = InObj.Item(proIndex(index))
             If PpsA.IsSingle Then
                 ' Fields converted to Single on leave reject letters typed into them.
                 If (i >= Microsoft.VisualBasic.Asc("A") And i <= Microsoft.VisualBasic.Asc("Z")) Or (i >= Microsoft.VisualBasic.Asc("a") And i <= Microsoft.VisualBasic.Asc("z")) Or (i >= Microsoft.VisualBasic.Asc("j") And i <= Microsoft.VisualBasic.Asc("m")) Or i = Microsoft.VisualBasic.Asc("o") Then
@@ -803,11 +803,11 @@ Public Class FrmProperty
         ' " " becomes empty.
         If oneFrm.Tag.ToString = "ok" Then
             txtSign.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_have")
-            PpsA = InObj.PropertyItem(proIndex(Index))
+            PpsA = InObj.Item(proIndex(Index))
             PpsA.Value = Trim(txtSign.Text)
         ElseIf oneFrm.Tag.ToString = "no" Then
             txtSign.Text = " "
-            PpsA = InObj.PropertyItem(proIndex(Index))
+            PpsA = InObj.Item(proIndex(Index))
             PpsA.Value = Trim(txtSign.Text)
         End If
 
@@ -890,8 +890,8 @@ Public Class FrmProperty
         If InObj.ClsId = "org" Then
             ' An org whose manager and deputy are equal, including both being empty, needs
             ' confirmation before saving.
-            If InObj.PropertyItem("manager").Value.ToString = InObj.PropertyItem("viceManager").Value.ToString Then
-                If InObj.PropertyItem("manager").Value.ToString = "" Then
+            If InObj.Item("manager").Value.ToString = InObj.Item("viceManager").Value.ToString Then
+                If InObj.Item("manager").Value.ToString = "" Then
                     If MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_OrgLeaderAndDeputyNoSele"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                         Return
                     End If
@@ -905,8 +905,8 @@ Public Class FrmProperty
         If Me.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_newproduct") Then '新建零件所选的标准零件，可能重复
             ' A standard part picked for a new product may reuse an inner code, so a fresh one is
             ' generated.
-            If Evvovo.FenmeNo.BRL.Product.ProductCommFunc.InnercodeExist(InObj.PropertyItem("innercode").Value.ToString) Then
-                InObj.PropertyItem("innercode").Value = Evvovo.FenmeNo.BRL.Product.ProductCommFunc.NewInnercode
+            If Evvovo.FenmeNo.BRL.Product.ProductCommFunc.InnercodeExist(InObj.Item("innercode").Value.ToString) Then
+                InObj.Item("innercode").Value = Evvovo.FenmeNo.BRL.Product.ProductCommFunc.NewInnercode
             End If
         End If
         If Me.txtPassword.Visible Then
@@ -959,7 +959,7 @@ Public Class FrmProperty
         ' cmdOrg.Tag is only set when the user enters the organization field and is allowed to
         ' edit it. Memberships are rewritten only in that case.
         If InObj.ClsId = "psn" And Not IIf(IsNothing(cmdOrg.Tag), "", cmdOrg.Tag).ToString = "" Then
-            oneObjRel.ObjectTwo = InObj.PropertyItem("id").Value.ToString
+            oneObjRel.ObjectTwo = InObj.Item("id").Value.ToString
             Select Case Operation
                 Case Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.[New]
                     tt1 = orginfo.Text
@@ -1058,7 +1058,7 @@ label1:
         txt.Visible = True
 
         ' contltxtIndex is the ordinal saved when the combo was opened.
-        p = InObj.PropertyItem(proIndex(contltxtIndex))
+        p = InObj.Item(proIndex(contltxtIndex))
         If p.Name = "manager" Or p.Name = "vicemanager" Then
             If InStr(txt.Text, "(") > 0 Then
                 p.Value = Microsoft.VisualBasic.Left(Trim(txt.Text), InStr(Trim(txt.Text), "(") - 1)
@@ -1081,7 +1081,7 @@ label1:
         ' field is entered.
         txt.Text = DtpX.Value.ToString
         txt.Visible = True
-        p = InObj.PropertyItem(proIndex(contltxtIndex))
+        p = InObj.Item(proIndex(contltxtIndex))
         p.Value = Trim(txt.Text)
     End Sub
 

@@ -10,6 +10,7 @@ Public Class Define
     Public Shared g_PdmSystem As DEL.SystemParameter.DELSystem        '参数
     Public Shared g_GetPartProp As Collection                '零件所有的属性
     Public Shared g_View As DEL.Viewtype.PDMViewtype       '视图
+    Public Const g_objSelect As Integer = Common.Declare.PDMGlobal.objAccessEnum.objview   '查询权限
     Public Shared g_PartTypeProcess As DEL.Part.PDMPartType
     Public Shared g_Dictionary As DEL.Dictionary.DELDictionary
     Public Shared g_FileType As DEL.Document.FileType    '文件类型的

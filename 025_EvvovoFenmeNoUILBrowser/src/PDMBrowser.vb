@@ -18,6 +18,10 @@ Public Class PDMBrowser
         SWBrowser = 9
         JTBrowser = 10
         Ti3DView = 11
+        '调用方使用的别名: 未指定(控件的缺省浏览器), 文档模板(Office), 其它模板(PDF)
+        None = DefaultBrowser
+        PDM_DOC = OffBrowser
+        PDM_PDF = PdfBrowser
     End Enum
 #End Region
     '文件加载完毕事件

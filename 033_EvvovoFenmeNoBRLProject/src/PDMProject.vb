@@ -47,7 +47,7 @@ Public Class PDMProject
     End Function
 
 
-    Public Sub Stateable_TransformHistory(ByVal stateable As IStateable, ByVal stateTrans As StateTransform) Implements IStateable.Stateable_TransformHistory
+    Public Sub Stateable_TransformHistory(ByVal stateable As IStateable, ByVal stateTrans As StateTransform)
 
         Try
             Dim sqlStr As String
@@ -80,7 +80,7 @@ Public Class PDMProject
         End Set
     End Property
 
-    Public Property [EndTime]() As String
+    Public Property [EndTime]() As String Implements IStateable.EndTime
         Get
             Return CType(IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("EndTime")), "", Me.Tables(defDB).Rows(CurrentRow)("EndTime")), String)
         End Get
@@ -89,7 +89,7 @@ Public Class PDMProject
         End Set
     End Property
 
-    Public Property [StartTime]() As Date
+    Public Property [StartTime]() As Date Implements IStateable.StartTime
         Get
             ' A null start time reads as 1900-01-01 instead of raising an error.
             Return CType(IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("startTime")), "1900-01-01", Me.Tables(defDB).Rows(CurrentRow)("startTime")), Date)
@@ -99,7 +99,7 @@ Public Class PDMProject
         End Set
     End Property
 
-    Public Property [EstEndTime]() As String
+    Public Property [EstEndTime]() As String Implements IStateable.EstEndTime
         Get
             Return CType(IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("EstEndTime")), "", Me.Tables(defDB).Rows(CurrentRow)("EstEndTime")), String)
         End Get
@@ -209,7 +209,7 @@ Public Class PDMProject
     End Function
 
 
-    Public ReadOnly Property [ClsId]() As String Implements IStateable.ClsId
+    Public ReadOnly Property [ClsId]() As String Implements IPdmObject.ClsId
         Get
             Return classId
         End Get
@@ -217,7 +217,7 @@ Public Class PDMProject
 
 #End Region
 
-    Public Property [CreateTime]() As Date Implements IStateable.CreateTime
+    Public Property [CreateTime]() As Date Implements IPdmObject.CreateTime
         Get
             ' A null createTime makes CDate raise an error.
             Return CDate(Me.Tables(defDB).Rows(CurrentRow)("createTime"))
@@ -227,7 +227,7 @@ Public Class PDMProject
         End Set
     End Property
 
-    Public Property [Creator]() As String Implements IStateable.Creator
+    Public Property [Creator]() As String Implements IPdmObject.Creator
         Get
             Return CStr(Me.Tables(defDB).Rows(CurrentRow)("creator").ToString())
         End Get
@@ -240,7 +240,7 @@ Public Class PDMProject
     ''' Deletes the project's tasks, sends the notice, writes the log and removes the project row in
     ''' one global transaction.
     ''' </summary>
-    Public Sub Delete()
+    Public Sub Delete() Implements IPdmObject.Delete
         Dim task As PDMTask = New PDMTask()
         StartGlobalTransaction()
         Try
@@ -267,7 +267,7 @@ Public Class PDMProject
         End Try
     End Sub
 
-    Public Property [Name]() As String Implements IStateable.Name
+    Public Property [Name]() As String Implements IPdmObject.Name
         Get
             Return CStr(Me.Tables(defDB).Rows(CurrentRow)("name").ToString())
         End Get
@@ -276,14 +276,14 @@ Public Class PDMProject
         End Set
     End Property
 
-    Public ReadOnly Property [Oid]() As String Implements IStateable.Oid
+    Public ReadOnly Property [Oid]() As String Implements IPdmObject.Oid
         Get
             ' The Oid joins the fixed class id "prj" with this project's Id.
             Return ClassDesign.MakeOid(classId, Me.Id)
         End Get
     End Property
 
-    Public Property [Remark]() As String Implements IStateable.Remark
+    Public Property [Remark]() As String Implements IPdmObject.Remark
         Get
             Return CStr(Me.Tables(defDB).Rows(CurrentRow)("remark").ToString())
         End Get
@@ -291,7 +291,7 @@ Public Class PDMProject
             Me.Tables(defDB).Rows(CurrentRow)("remark") = Value
         End Set
     End Property
-    Public Property MsgReceiver() As String Implements IStateable.MsgReceiver
+    Public Property MsgReceiver() As String
         Get
             Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("msgreceiver")), "", Me.Tables(defDB).Rows(CurrentRow)("msgreceiver"))).ToString())
         End Get
@@ -299,7 +299,7 @@ Public Class PDMProject
             Me.Tables(defDB).Rows(CurrentRow)("msgreceiver") = Value
         End Set
     End Property
-    Public Property BeforeDays() As String Implements IStateable.BeforeDays
+    Public Property BeforeDays() As String
         Get
             Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("beforedays")), "", Me.Tables(defDB).Rows(CurrentRow)("beforedays"))).ToString())
         End Get
@@ -312,7 +312,7 @@ Public Class PDMProject
         ClassDesign.PdmObject_SetDefaultValue(Me)
     End Sub
 
-    Public Property [Status]() As String Implements IManageable.Status
+    Public Property [Status]() As String Implements IPdmObject.Status
         Get
             Return CStr(Me.Tables(defDB).Rows(CurrentRow)("status").ToString())
         End Get
@@ -358,7 +358,7 @@ Public Class PDMProject
             Validate = True
         End If
     End Function
-    Public Overloads Property [SecurityLevel]() As Integer Implements IStateable.SecurityLevel
+    Public Overloads Property [SecurityLevel]() As Integer Implements IManageable.SecurityLevel
         Get
             ' A null securityLevel makes the conversion raise an error.
             Return CType(Me.Tables(defDB).Rows(CurrentRow)("securityLevel"), Integer)

@@ -10,7 +10,7 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 
 ''' <summary>
 ''' One Tasks row, addressed through CurrentRow. Holds state transitions with schedule and
-''' parent checks, notifications, and the tipdmtaskrelation rows that list what a task must
+''' parent checks, notifications, and the FenmeNoTaskRelation rows that list what a task must
 ''' submit.
 ''' </summary>
 Public Class PDMTask
@@ -59,7 +59,7 @@ Public Class PDMTask
             Tables(defDB).Rows(CurrentRow)("completePercent") = value
         End Set
     End Property
-    Public Property EndTime() As String
+    Public Property EndTime() As String Implements IStateable.EndTime
         Get
             Return IIf(IsDBNull(Tables(defDB).Rows(CurrentRow)("EndTime")), "", Tables(defDB).Rows(CurrentRow)("EndTime"))
         End Get
@@ -88,7 +88,7 @@ Public Class PDMTask
             End If
         End Get
     End Property
-    Public Property EstEndTime() As String
+    Public Property EstEndTime() As String Implements IStateable.EstEndTime
         Get
             Return Tables(defDB).Rows(CurrentRow)("EstEndTime")
         End Get
@@ -96,7 +96,7 @@ Public Class PDMTask
             Tables(defDB).Rows(CurrentRow)("EstEndTime") = value
         End Set
     End Property
-    Public Property StartTime() As DateTime
+    Public Property StartTime() As DateTime Implements IStateable.StartTime
         Get
             ' An unset start reads as 1900-01-01 rather than failing, so callers must treat
             ' that date as not started.
@@ -280,13 +280,13 @@ Public Class PDMTask
 
 #Region "IManageable"
 
-    Public ReadOnly Property ClsId() As String Implements IManageable.ClsId
+    Public ReadOnly Property ClsId() As String Implements IPdmObject.ClsId
         Get
             Return classId
         End Get
     End Property
 
-    Public Property CreateTime() As DateTime Implements IManageable.CreateTime
+    Public Property CreateTime() As DateTime Implements IPdmObject.CreateTime
         Get
             Return Tables(defDB).Rows(CurrentRow)("createTime")
         End Get
@@ -295,7 +295,7 @@ Public Class PDMTask
         End Set
     End Property
 
-    Public Property Creator() As String Implements IManageable.Creator
+    Public Property Creator() As String Implements IPdmObject.Creator
         Get
             Return Tables(defDB).Rows(CurrentRow)("creator").ToString()
         End Get
@@ -309,13 +309,13 @@ Public Class PDMTask
     ''' this task is parent or child are both deleted, so its children are unlinked but kept.
     ''' The row removal reaches the database only through Update.
     ''' </summary>
-    Public Sub Delete() Implements IManageable.Delete
+    Public Sub Delete() Implements IPdmObject.Delete
         Dim sql As String
         Dim taskbkDB As New PDMTaskBreakdown  '子任务关系数据库
 
         '删除Tasks数据库中的记录
         Try
-            sql = "delete from tipdmtaskrelation where pdmtaskid='" + SqlText(Id) + "'"
+            sql = "delete from FenmeNoTaskRelation where pdmtaskid='" + SqlText(Id) + "'"
             AccessDatabase.ExecuteNonQuery(sql)
             taskbkDB.DbDelete("WHERE task='" & SqlText(Id) & "' OR taskchild='" & SqlText(Id) & "'")
 
@@ -327,7 +327,7 @@ Public Class PDMTask
         End Try
     End Sub
 
-    Public Property Name() As String Implements IManageable.Name
+    Public Property Name() As String Implements IPdmObject.Name
         Get
             Return Tables(defDB).Rows(CurrentRow)("name").ToString()
         End Get
@@ -336,7 +336,7 @@ Public Class PDMTask
         End Set
     End Property
 
-    Public ReadOnly Property Oid() As String Implements IManageable.Oid
+    Public ReadOnly Property Oid() As String Implements IPdmObject.Oid
         Get
             Return ClassDesign.MakeOid(classId, Id)
         End Get
@@ -346,7 +346,7 @@ Public Class PDMTask
 
 #Region "IPdmObject"
 
-    Public Property MsgReceiver() As String Implements IPdmObject.MsgReceiver
+    Public Property MsgReceiver() As String
         Get
             Return IIf(IsDBNull(Tables(defDB).Rows(CurrentRow)("msgreceiver")), "", Tables(defDB).Rows(CurrentRow)("msgreceiver")).ToString()
         End Get
@@ -355,7 +355,7 @@ Public Class PDMTask
         End Set
     End Property
 
-    Public Property BeforeDays() As String Implements IPdmObject.BeforeDays
+    Public Property BeforeDays() As String
         Get
             Return IIf(IsDBNull(Tables(defDB).Rows(CurrentRow)("beforedays")), "", Tables(defDB).Rows(CurrentRow)("beforedays")).ToString()
         End Get
@@ -390,7 +390,7 @@ Public Class PDMTask
         Return ClassDesign.PdmObject_Validate(Me)
     End Function
 
-    Public Property SecurityLevel() As Integer Implements IPdmObject.SecurityLevel
+    Public Property SecurityLevel() As Integer Implements IManageable.SecurityLevel
         Get
             Return Tables(defDB).Rows(CurrentRow)("securityLevel")
         End Get
@@ -500,7 +500,7 @@ Public Class PDMTask
         Dim tmp As String = ""
         Dim sqlString As String
 
-        sqlString = "select * from  tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
+        sqlString = "select * from  FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
         Dim dreader As New BaseDataReader(sqlString)
         If dreader.HasRows Then
             tmp = Id
@@ -508,15 +508,15 @@ Public Class PDMTask
         dreader.Close()
         '存在则删除
         If tmp <> "" Then
-            sqlString = "delete from tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
+            sqlString = "delete from FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
             AccessDatabase.ExecuteNonQuery(sqlString)
         End If
 
         If ismust = True Then
-            sqlString = "insert into tipdmtaskrelation(pdmtaskid, pdmindex,pdmdescription,pdmobjcls,pdmwkf,pdmobjid,pdmmust) " & _
+            sqlString = "insert into FenmeNoTaskRelation(pdmtaskid, pdmindex,pdmdescription,pdmobjcls,pdmwkf,pdmobjid,pdmmust) " & _
                           " values('" & SqlText(Id) & "'," & Index & ",'" & SqlText(des) & "','" & SqlText(objCls) & "','" & SqlText(objWkf) & "','" & SqlText(objID) & "',1)"
         Else
-            sqlString = "insert into tipdmtaskrelation(pdmtaskid, pdmindex,pdmdescription,pdmobjcls,pdmwkf,pdmobjid,pdmmust) " & _
+            sqlString = "insert into FenmeNoTaskRelation(pdmtaskid, pdmindex,pdmdescription,pdmobjcls,pdmwkf,pdmobjid,pdmmust) " & _
                           " values('" & SqlText(Id) & "'," & Index & ",'" & SqlText(des) & "','" & SqlText(objCls) & "','" & SqlText(objWkf) & "','" & SqlText(objID) & "',0)"
         End If
 
@@ -534,7 +534,7 @@ Public Class PDMTask
         Try
 
 
-            Dim sqlCmd As String = "select pdmtaskid from tipdmtaskrelation " & _
+            Dim sqlCmd As String = "select pdmtaskid from FenmeNoTaskRelation " & _
                                     "where pdmtaskid = '" & SqlText(Me.Id) & "' and pdmobjcls = '" & SqlText(objType) & _
                                     "' and pdmwkf = '" & SqlText(id) & "'"
 
@@ -549,7 +549,7 @@ Public Class PDMTask
 
             ' ver is written to pdmmust, the column CheckTaskRelation reads as the required
             ' flag, so a submit object with ver 1 counts as required there.
-            sqlCmd = "insert into tipdmtaskrelation" & _
+            sqlCmd = "insert into FenmeNoTaskRelation" & _
                                   "(pdmtaskid, pdmindex,pdmwkf,pdmdescription,pdmobjcls,pdmcreator,pdmcreatetime,pdmobjid,pdmmust,pdmremark) " & _
                                   " values('" & SqlText(Me.Id) & "',0,'" & SqlText(id) & "','" & SqlText(name) & "','" & SqlText(objType) & "','" & SqlText(creator) & "','" & DatNow() & _
                                   "','" & SqlText(objId) & "', " & ver & ",'" & SqlText(objTypeName) & "')"
@@ -575,7 +575,7 @@ Public Class PDMTask
         Try
 
 
-            Dim sqlCmd As String = "delete from tipdmtaskrelation where pdmtaskid='" & SqlText(Me.Id) & _
+            Dim sqlCmd As String = "delete from FenmeNoTaskRelation where pdmtaskid='" & SqlText(Me.Id) & _
                                     "' and pdmwkf= '" & SqlText(id) & "' and pdmobjcls = '" & SqlText(objType) & "'"
 
 
@@ -599,7 +599,7 @@ Public Class PDMTask
 
         Dim sqlString As String
 
-        sqlString = "delete from tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
+        sqlString = "delete from FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & Index
         AccessDatabase.ExecuteNonQuery(sqlString)
 
         Return True
@@ -627,7 +627,7 @@ Public Class PDMTask
 
         ' Removes this index and every higher one for the task; Index 3 removes 3, 4, 5 and so
         ' on.
-        sqlString = "delete from tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex>=" & Index
+        sqlString = "delete from FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "' and pdmindex>=" & Index
         AccessDatabase.ExecuteNonQuery(sqlString)
 
         Return True
@@ -642,7 +642,7 @@ Public Class PDMTask
         Dim RelationColl As Collection = New Collection
         Dim sqlString As String
 
-        sqlString = "select * from  tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "'"
+        sqlString = "select * from  FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "'"
         Dim dr As New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(sqlString)
         While dr.Read
             Dim coll As Collection = New Collection
@@ -671,7 +671,7 @@ Public Class PDMTask
         Dim sqlString As String
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
 
-        sqlString = "select * from  tipdmtaskrelation  " & AndClause
+        sqlString = "select * from  FenmeNoTaskRelation  " & AndClause
 
         dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(sqlString)
         If dr.HasRows = True Then
@@ -832,11 +832,11 @@ Public Class PDMTask
 
         If objID <> "" Then
 
-            sqlString = "update tipdmtaskrelation set pdmobjId='" & SqlText(objID) & "',pdmcreator='" & _
+            sqlString = "update FenmeNoTaskRelation set pdmobjId='" & SqlText(objID) & "',pdmcreator='" & _
                         SqlText(Define.g_PdmSystem.CurUser) & "',pdmcreateTime='" & DatNow() & "' where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & serial
         ElseIf objWkfIns <> "" Then
 
-            sqlString = "update tipdmtaskrelation set pdmwkfins='" & SqlText(objWkfIns) & "' where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & serial
+            sqlString = "update FenmeNoTaskRelation set pdmwkfins='" & SqlText(objWkfIns) & "' where pdmtaskid='" & SqlText(Id) & "' and pdmindex=" & serial
         End If
 
         AccessDatabase.ExecuteNonQuery(sqlString)
@@ -858,7 +858,7 @@ Public Class PDMTask
         Dim objWkf As String
         Dim flagRet As Boolean = False
 
-        sqlString = "select * from  tipdmtaskrelation where pdmtaskid='" & SqlText(Id) & "' order by pdmindex"
+        sqlString = "select * from  FenmeNoTaskRelation where pdmtaskid='" & SqlText(Id) & "' order by pdmindex"
         dr = New BaseDataReader(sqlString)
         While dr.Read
             objWkf = Trim(IIf(IsDBNull(dr("pdmwkf")), "", dr("pdmwkf")).ToString)

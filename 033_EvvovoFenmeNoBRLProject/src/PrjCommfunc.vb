@@ -517,7 +517,7 @@ Public Class PrjCommfunc
     Public Shared Function GetTaskRelation(ByVal queryCondition As String) As Collection
         Dim sql As String
         Dim taskRelationColl As New Collection
-        sql = "select * from  tipdmtaskrelation " & queryCondition
+        sql = "select * from  FenmeNoTaskRelation " & queryCondition
         Dim temReader As New BaseDataReader(sql)
         While temReader.Read()
             Dim taskTem As New Collection
@@ -558,7 +558,7 @@ Public Class PrjCommfunc
     Public Shared Function GetTaskName(ByVal objectTypeId As String, ByVal id As String, ByVal ver As String) As String
         GetTaskName = ""
         Dim temSql As String
-        temSql = "select t.id,t.name from tipdmtaskrelation r,tasks t where r.pdmtaskid = t.id and r.pdmobjcls='" & Replace(objectTypeId, "'", "''") & "' and r.pdmwkf = '" & Replace(id, "'", "''") & "' and pdmmust = " & Val(ver).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        temSql = "select t.id,t.name from FenmeNoTaskRelation r,tasks t where r.pdmtaskid = t.id and r.pdmobjcls='" & Replace(objectTypeId, "'", "''") & "' and r.pdmwkf = '" & Replace(id, "'", "''") & "' and pdmmust = " & Val(ver).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim temReader As New BaseDataReader(temSql)
         If temReader.Read() Then
             GetTaskName = temReader(1).ToString & "(" & temReader(0).ToString & ")"
@@ -955,7 +955,7 @@ Public Class PrjCommfunc
         Dim sql As String
         Dim taskRelationColl As New Collection
         sql = "select t.*,p.status as partstatus,p.supplier,d.status as docstatus " & _
-        "from (tipdmtaskrelation t  " & _
+        "from (FenmeNoTaskRelation t  " & _
         "left join partrevision p  " & _
         "on t.pdmWkf=p.id and t.pdmMust=p.version)  " & _
         "left join pdmDocmaster d  " & _
@@ -988,7 +988,7 @@ Public Class PrjCommfunc
         Dim taskRelationColl As New Collection '二维数组
         '增加部件的状态来过滤
         sql = "select t.*,p.status as partstatus,p.supplier,d.status as docstatus " & _
-                "from (tipdmtaskrelation t  " & _
+                "from (FenmeNoTaskRelation t  " & _
                 "left join partrevision p  " & _
                 "on t.pdmWkf=p.id and t.pdmMust=p.version)  " & _
                 "left join pdmDocmaster d  " & _

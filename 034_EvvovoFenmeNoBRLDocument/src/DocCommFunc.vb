@@ -43,7 +43,7 @@ Public Class DocCommFunc
 #End Region
 
 #Region "  更新文档 "
-  Public Shared Function UpdateDoc(ByVal objMain As Evvovo.FenmeNo.DEL.Document.PdmDocFactories, ByVal isShowMessage As Boolean) As Boolean
+  Public Shared Function UpdateDoc(ByVal objMain As PdmDocFactories, ByVal isShowMessage As Boolean) As Boolean
     Dim objPdmDoc As New PdmDocMaster
     Dim objPdmDocVer As New PdmDocVersion
     Dim isOK As Boolean
@@ -118,7 +118,7 @@ Public Class DocCommFunc
     If strDisk = "pdmBinVault" Then
       ret = Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(strFileName, localfilename, strDir, verion)
     Else
-      If Not Define.g_PdmSystem.IsFTPAutomaticSynchronization Then Exit Function
+      If Define.g_PdmSystem.IsFTPAutomaticSynchronization Then Exit Function
       ret = Brl.FileService.FtpCommfunc.DownLoadTran(strDisk, docTypeId, strFileName, verion, strDir, localfilename)
     End If
 
@@ -957,7 +957,7 @@ Public Class DocCommFunc
     Dim IloopRepeat, IloopCol, k, iLoopOld As Integer
     Dim gridname As String
     Dim strGridValue As String
-    Dim objPdmDocs As Evvovo.FenmeNo.DEL.Document.PdmDocFactories
+    Dim objPdmDocs As PdmDocFactories
     Dim Value As String
     Dim strPDMObjRev, strSensitive As String
     Dim strSql As String
@@ -1306,7 +1306,7 @@ NextAttr:
     Dim sql As String
     Dim strObject() As String
     Dim objReader As BaseDataReader
-    sql = "select subdocid,subdocver,name,doctype,creater,subdoctype,EvvovoObjectId  from tipdmdoctodoc,pdmdocmaster  where subdocid=oid and superdocid='" & superOid & "' and superdocver=" & superVer & " and superdoctype='" & superTypeId & "'"
+    sql = "select subdocid,subdocver,name,doctype,creater,subdoctype,EvvovoObjectId  from FenmeNoDocToDoc,pdmdocmaster  where subdocid=oid and superdocid='" & superOid & "' and superdocver=" & superVer & " and superdoctype='" & superTypeId & "'"
     objReader = New BaseDataReader(sql)
     Dim colObject As New Collection
     Do While objReader.Read
@@ -1336,8 +1336,8 @@ NextAttr:
     Dim i As Integer
     Dim objReader As BaseDataReader
 
-    sql = "select superdocid,superdocver,superdoctype from tipdmdoctodoc where subdocid='" & subOid & "' and subdocver=" & subVer & " and subdoctype='" & subTypeId & "'"
-    bds = New BaseDataSet("tipdmdoctodoc")
+    sql = "select superdocid,superdocver,superdoctype from FenmeNoDocToDoc where subdocid='" & subOid & "' and subdocver=" & subVer & " and subdoctype='" & subTypeId & "'"
+    bds = New BaseDataSet("FenmeNoDocToDoc")
     bds.DbSelectFullSql(sql, BaseDataSet.SelectType.Search)
 
     For i = 0 To bds.RecordCount - 1
@@ -1369,7 +1369,7 @@ NextAttr:
   Public Shared Function IsDocUsed(ByVal docId As String, ByVal docTypeId As String, ByRef superDoc As String) As Boolean
     Dim strSql As String
     Dim dbrConn As BaseDataReader
-    strSql = "select distinct superdocid  from tipdmdoctodoc  where " & " subdocid='" & docId & "' and subdoctype='" & docTypeId & "'"
+    strSql = "select distinct superdocid  from FenmeNoDocToDoc  where " & " subdocid='" & docId & "' and subdoctype='" & docTypeId & "'"
 
     dbrConn = New BaseDataReader(strSql)
 

@@ -948,11 +948,11 @@ err_exec:
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         If g_ClientConfig.CdfjVer Then
-            sSQL = "update r set r.pdm_report_jth=p.jth from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & SqlStr(sWhere) & "'"
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.jth where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & SqlStr(sWhere) & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         If BrlCommFunc.PropIsExists("PartRevision", "tuhao") Then
-            sSQL = "update r set r.pdm_report_jth=p.tuhao from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver" & _
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.tuhao where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver" & _
                    " and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & SqlStr(sWhere) & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
@@ -1442,11 +1442,11 @@ err_end:
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         If g_ClientConfig.CdfjVer Then
-            sSQL = "update r set r.pdm_report_jth=p.jth from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.jth where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         If BrlCommFunc.PropIsExists("PartRevision", "tuhao") Then
-            sSQL = "update r set r.pdm_report_jth=p.tuhao from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.tuhao where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & SqlStr(user) & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         Return ""
@@ -1870,12 +1870,12 @@ err_exec:
         Next i
 
         If g_ClientConfig.CdfjVer Then
-            sSQL = "update r set r.pdm_report_jth=p.jth from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & g_PdmSystem.CurUser & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.jth where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & g_PdmSystem.CurUser & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
 
         If BrlCommFunc.PropIsExists("PartRevision", "tuhao") Then
-            sSQL = "update r set r.pdm_report_jth=p.tuhao from pdm_bom_report r,partrevision p where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & g_PdmSystem.CurUser & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
+            sSQL = "update pdm_bom_report r,partrevision p set r.pdm_report_jth=p.tuhao where p.id=r.pdm_report_superid and p.version=r.pdm_report_superver and r.pdm_report_user='" & g_PdmSystem.CurUser & "' and r.pdm_report_host='" & g_PdmSystem.Host & "'"
             AccessDatabase.ExecuteNonQuery(sSQL)
         End If
         Return ""

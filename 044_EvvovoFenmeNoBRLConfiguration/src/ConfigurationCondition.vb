@@ -433,13 +433,13 @@ Public Class ConfigurationCondition
                     ' The values are listed by position with no column names, so their order
                     ' must match the table's column order. ListNo is written as the array
                     ' index, so rows are renumbered 0..count-1 on every save.
-                    strSQL = "insert " & m_strtable & " values('" & SqlStr(m_PartId) & "'," & CStr(m_SuperVer) & ",'" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strOperator(i)) & "','" & SqlStr(m_strValue(i)) & "','" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
+                    strSQL = "insert into " & m_strtable & " values('" & SqlStr(m_PartId) & "'," & CStr(m_SuperVer) & ",'" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strOperator(i)) & "','" & SqlStr(m_strValue(i)) & "','" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
                 ElseIf m_type = 2 Then
-                    strSQL = "insert " & m_strtable & " values('" & SqlStr(m_PartId) & "'," & CStr(m_SuperVer) & ",'" & SqlStr(m_GroupName) & "','" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
+                    strSQL = "insert into " & m_strtable & " values('" & SqlStr(m_PartId) & "'," & CStr(m_SuperVer) & ",'" & SqlStr(m_GroupName) & "','" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
                 ElseIf m_type = 3 Then
                     ' The product-code table has no superver column, so this type ignores
                     ' SuperVer on both load and save.
-                    strSQL = "insert " & m_strtable & " values('" & SqlStr(m_PartId) & "','" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
+                    strSQL = "insert into " & m_strtable & " values('" & SqlStr(m_PartId) & "','" & SqlStr(m_SubPartId) & "'," & CStr(i) & ",'" & SqlStr(m_strArray(i)) & "'," & CStr(m_Viewtype) & ")"
                 End If
 
                 AccessDatabase.ExecuteNonQuery(strSQL, dbTransaction)

@@ -124,13 +124,13 @@ Public Class ConfigurationUserCode
             If innerCode = "" Then
                 If Not usedCode Is Nothing Then
                     For Each aRow In usedCode
-                        strSQL = "delete UserCfgCode where statusid='" & SqlText(statusID) & "' and specificationid='" & SqlText(aRow(1).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(2).ToString.Trim) & "'"
+                        strSQL = "delete from UserCfgCode where statusid='" & SqlText(statusID) & "' and specificationid='" & SqlText(aRow(1).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(2).ToString.Trim) & "'"
                         AccessDatabase.ExecuteNonQuery(strSQL)
                     Next
                 End If
                 If Not unusedCode Is Nothing Then
                     For Each aRow In unusedCode
-                        strSQL = "delete UserCfgCode where statusid='" & SqlText(statusID) & "' and specificationid='" & SqlText(aRow(0).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(1).ToString.Trim) & "'"
+                        strSQL = "delete from UserCfgCode where statusid='" & SqlText(statusID) & "' and specificationid='" & SqlText(aRow(0).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(1).ToString.Trim) & "'"
                         AccessDatabase.ExecuteNonQuery(strSQL)
                     Next
                 End If
@@ -317,14 +317,14 @@ Public Class ConfigurationUserCode
             '保存配置状态设置值
             If Not arrUnusedCode Is Nothing Then
                 For Each aRow In arrUnusedCode
-                    strSQL = "delete UserCfgCode where statusId='" & SqlText(statusID) & "'and InnerCode='" & SqlText(innerCode) & "' and specificationid='" & SqlText(aRow(0).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(1).ToString.Trim) & "'"
+                    strSQL = "delete from UserCfgCode where statusId='" & SqlText(statusID) & "'and InnerCode='" & SqlText(innerCode) & "' and specificationid='" & SqlText(aRow(0).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(1).ToString.Trim) & "'"
                     AccessDatabase.ExecuteNonQuery(strSQL)
                 Next
             End If
 
             If Not userCode Is Nothing Then
                 For Each aRow In userCode
-                    strSQL = "delete UserCfgCode where statusId='" & SqlText(statusID) & "'and InnerCode='" & SqlText(innerCode) & "' and specificationid='" & SqlText(aRow(1).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(2).ToString.Trim) & "'"
+                    strSQL = "delete from UserCfgCode where statusId='" & SqlText(statusID) & "'and InnerCode='" & SqlText(innerCode) & "' and specificationid='" & SqlText(aRow(1).ToString.Trim) & "' and specificationcode='" & SqlText(aRow(2).ToString.Trim) & "'"
                     AccessDatabase.ExecuteNonQuery(strSQL)
 
                 Next

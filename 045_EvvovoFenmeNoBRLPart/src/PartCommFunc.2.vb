@@ -321,7 +321,7 @@ Partial Public Class PartCommFunc
             numb = 1
 
             '取原零件的子零件
-            For Each p1 In p.Group("")
+            For Each p1 In p.SubPart("")
                 p2.AddSub(0, p1.PartID, 0, p1.Number, p1.Remark, CShort(numb), p1.ViewType)
                 numb = numb + 1
             Next

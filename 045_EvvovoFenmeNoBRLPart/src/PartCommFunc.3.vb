@@ -16,11 +16,6 @@ Imports Evvovo.FenmeNo.BRL.Document
 Imports Evvovo.FenmeNo.DEL.Document
 Partial Public Class PartCommFunc
 
-    '把值中的单引号加倍，以便放入SQL字符串
-    Private Shared Function SqlText(ByVal value As String) As String
-        Return Replace(value, "'", "''")
-    End Function
-
     '判断零件是否可以不增加版本，通过编号和版本直接获得当前状态，不再要传入状态
     Public Shared Sub PartChkOutNoIncreateVer(ByVal id As String, ByVal ver As String, ByRef noIncreateVer As Boolean, ByRef inWkfIns As Boolean, Optional ByVal clsName As String = "", Optional ByRef intsta As Integer = 0)
         Dim reader As BaseDataReader

@@ -257,11 +257,9 @@ Partial Public Class PartCommFunc
     Public Shared Function PartQuery(ByVal sqlSelect As String, ByVal sqlWhere As String) As DataTable
         Dim sqlstr As String
         Dim dt As DataTable
-        If AccessDatabase.DatabaseType = "sql" Then
-            sqlstr = sqlSelect & " FROM PartRevision INNER JOIN PMaster ON upper(PartRevision.id) = upper(PMaster.id) " & _
-              " WHERE (((PMaster.attr band 1) = 0) AND (PartRevision.status = 1) OR " & _
-              "((PMaster.attr band 1) = 1) AND (PartRevision.status = 2)) and " & sqlWhere
-        End If
+        sqlstr = sqlSelect & " FROM PartRevision INNER JOIN PMaster ON upper(PartRevision.id) = upper(PMaster.id) " & _
+          " WHERE (((PMaster.attr band 1) = 0) AND (PartRevision.status = 1) OR " & _
+          "((PMaster.attr band 1) = 1) AND (PartRevision.status = 2)) and " & sqlWhere
         If sqlWhere = "" Then
             sqlstr = Left(sqlstr, Len(sqlstr) - 4)
         End If

@@ -9,7 +9,7 @@ Partial Public Class PartCommFunc
 
     Public Shared Sub SavePartPropDisplayOrder(ByVal userId As String, ByVal propId As String, ByVal propOrder As Integer, ByVal isDisplay As Integer)
 
-        Dim sSql As String = "select pdmuserid from tipdmproporder " & _
+        Dim sSql As String = "select pdmuserid from FenmeNoPropOrder " & _
                              "where lower(pdmuserid)='" & Replace(LCase(Define.g_PdmSystem.CurUser), "'", "''") & "' " & _
                              " and lower(pdmpropid)='" & Replace(LCase(propId), "'", "''") & "'"
         Dim reader As BaseDataReader
@@ -24,8 +24,8 @@ Partial Public Class PartCommFunc
                 AccessDatabase.ExecuteNonQuery(sSql)
             End If
         Else
-            sSql = "insert into tipdmproporder (pdmuserid,pdmtypeid,pdmpropid,pdmpropname,pdmserial,pdmisshow,pdmremark) select '" & Replace(Define.g_PdmSystem.CurUser, "'", "''") & "', pdmtypeid, pdmpropid, pdmpropname," & propOrder & "," & isDisplay & ",' ' " & _
-                    "from tipdmproporder where pdmuserid='sa' and pdmpropid='" & Replace(propId, "'", "''") & "'"
+            sSql = "insert into FenmeNoPropOrder (pdmuserid,pdmtypeid,pdmpropid,pdmpropname,pdmserial,pdmisshow,pdmremark) select '" & Replace(Define.g_PdmSystem.CurUser, "'", "''") & "', pdmtypeid, pdmpropid, pdmpropname," & propOrder & "," & isDisplay & ",' ' " & _
+                    "from FenmeNoPropOrder where pdmuserid='sa' and pdmpropid='" & Replace(propId, "'", "''") & "'"
             AccessDatabase.ExecuteNonQuery(sSql)
         End If
         reader.Close()

@@ -142,6 +142,7 @@ Public Class UserCommFunc
         Else
             ExistPdmWorkspace = False
         End If
+        brDataReader.Close()
     End Function
 
     ''' <summary>
@@ -169,6 +170,7 @@ Public Class UserCommFunc
         Else
             ExistTask = False
         End If
+        brDataReader.Close()
     End Function
 
     Public Shared Function ExistWorkFlow(ByVal userId As String) As Boolean
@@ -204,6 +206,7 @@ Public Class UserCommFunc
         Else
             ExistWorkFlow = False
         End If
+        brDataReader.Close()
     End Function
 
     Public Shared Function ExistWorkFlowModel(ByVal id As String, ByVal value As String) As Boolean
@@ -243,6 +246,7 @@ Public Class UserCommFunc
         Else
             ExistWorkFlowModel = False
         End If
+        brDataReader.Close()
     End Function
 
     ''' <summary>
@@ -266,6 +270,7 @@ Public Class UserCommFunc
         Else
             IsOrgManager = False
         End If
+        brDataReader.Close()
     End Function
 
     '改为得到用户是否checkout的过程
@@ -310,6 +315,7 @@ Public Class UserCommFunc
         Else
             HasTaskOrHasProject = False
         End If
+        brDataReader.Close()
     End Function
 
     Public Shared Function HasWorkFlow(ByVal userId As String) As Boolean

@@ -39,4 +39,8 @@ Public Module PDMDeclare
     Public Declare Sub SetOutput Lib "GWDCATCH.DLL" (ByVal titleFile As String, ByVal bomFile As String)
     Public Declare Sub OutPut Lib "GWDCATCH.DLL" (ByRef bomRowCount As Integer, ByRef titleRowCount As Integer)
 
+    Public Enum ShowWindowStyle
+        Normal = SW_SHOWNORMAL
+    End Enum
+
 End Module

@@ -85,6 +85,7 @@ Public Module PDMGlobal
         loking = PDMReadOnly
         [ReadOnly] = PDMReadOnly
         Read = PDMReadOnly
+        其它 = PDMReadOnly
         ReadType = PDMReadOnly
         ''' <summary>
         ''' FrmProperty: fields read-only and OK pressed on load.

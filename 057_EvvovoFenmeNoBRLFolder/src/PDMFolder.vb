@@ -189,8 +189,8 @@ Public Class PDMFolder
         End If
 
         '创建文件夹时，根据上级文件夹选项自动添加一条上级文件夹所对应的角色权限
-        strSQL = "insert into tipdmfolderpower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
-         & " select pdmroleid," & iRet & ",pdmpower,pdmroles from tipdmfolderpower where pdmfolderid=" & superId
+        strSQL = "insert into FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+         & " select pdmroleid," & iRet & ",pdmpower,pdmroles from FenmeNoFolderPower where pdmfolderid=" & superId
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL, nestedTran)
         '根据系统配置信息，决定是否需要把上级对象分类的权限加入到新增的文件夹中
         If isInheritObjectClassRight = True Then
@@ -268,15 +268,15 @@ Public Class PDMFolder
 
             If createType = "1" Then
                 '创建文件夹时，根据上级文件夹选项自动添加一条上级文件夹所对应的角色权限
-                strSQL = "insert into tipdmfolderpower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
-                 & " select pdmroleid," & objId & ",pdmpower,pdmroles from tipdmfolderpower where pdmfolderid=" & superId
+                strSQL = "insert into FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+                 & " select pdmroleid," & objId & ",pdmpower,pdmroles from FenmeNoFolderPower where pdmfolderid=" & superId
                 DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
 
             ElseIf createType = "2" Then
 
                 '根据复制的文件夹选项自动添加一条复制文件夹所对应的角色权限
-                strSQL = "insert into tipdmfolderpower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
-                 & " select pdmroleid," & objId & ",pdmpower,pdmroles from tipdmfolderpower where pdmfolderid=" & copyFolderId
+                strSQL = "insert into FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+                 & " select pdmroleid," & objId & ",pdmpower,pdmroles from FenmeNoFolderPower where pdmfolderid=" & copyFolderId
                 DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
 
             End If
@@ -493,10 +493,10 @@ Public Class PDMFolder
         strSQL = "delete from prdfolder where folder_id=" & folderId
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         '删除此文件夹的权限
-        strSQL = "delete from tipdmfolderpower where pdmfolderid=" & folderId
+        strSQL = "delete from FenmeNoFolderPower where pdmfolderid=" & folderId
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         '删除此文件夹下挂接的对象分类
-        strSQL = "delete from tipdmfolderdoctype where folderid=" & folderId
+        strSQL = "delete from FenmeNoFolderDocType where folderid=" & folderId
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         Return True
     End Function
@@ -508,11 +508,11 @@ Public Class PDMFolder
         Dim sdr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
         Dim strSQL As String
 
-        strSQL = "select * from tipdmfolderpower where pdmroleid='" & SqlText(roleId) & "' and pdmfolderid=" & folderId
+        strSQL = "select * from FenmeNoFolderPower where pdmroleid='" & SqlText(roleId) & "' and pdmfolderid=" & folderId
         sdr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         If sdr.HasRows = False Then
             sdr.Close()
-            strSQL = "insert into tipdmfolderpower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+            strSQL = "insert into FenmeNoFolderPower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
                     & " values('" & SqlText(roleId) & "'," _
                     & folderId & "," _
                     & intPower & ",'" _
@@ -520,7 +520,7 @@ Public Class PDMFolder
             DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         Else
             sdr.Close()
-            strSQL = "update tipdmfolderpower set pdmpower=" & intPower _
+            strSQL = "update FenmeNoFolderPower set pdmpower=" & intPower _
                         & ",pdmroles='" & SqlText(controlRoles) _
                         & "' where pdmroleid='" & SqlText(roleId) & "'" _
                         & " and pdmfolderid=" & folderId
@@ -541,17 +541,17 @@ Public Class PDMFolder
                 ElseIf rightType = "2" Then '人员权限
                     strRole = "user___" & roleArray(i)
                 End If
-                strSQL = "select * from tipdmfolderpower " _
+                strSQL = "select * from FenmeNoFolderPower " _
                                 & "where pdmroleid='" & SqlText(strRole) & "'" _
                                 & " and pdmfolderid=" & folderId
                 sdr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
                 If sdr.HasRows = False Then
-                    strSQL = " insert into tipdmfolderpower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+                    strSQL = " insert into FenmeNoFolderPower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
                                     & " values('" & SqlText(strRole) & "'," _
                                     & folderId & "," _
                                     & intPower & ",'')"
                 Else
-                    strSQL = " update tipdmfolderpower set pdmpower=" & intPower _
+                    strSQL = " update FenmeNoFolderPower set pdmpower=" & intPower _
                                     & ",pdmroles=''" _
                                     & " where pdmroleid='" & SqlText(strRole) & "'" _
                                      & " and pdmfolderid=" & folderId
@@ -572,12 +572,12 @@ Public Class PDMFolder
         If superFolder = CStr(GetRootFolderId(ResourceComm.GetResourceInfo("d"), False)) Then
             Exit Sub
         End If
-        strSQL = "select pdmpower from tipdmfolderpower where pdmroleid='" & SqlText(roleId) & "'" _
+        strSQL = "select pdmpower from FenmeNoFolderPower where pdmroleid='" & SqlText(roleId) & "'" _
                   & " and pdmfolderid=" & superFolder
         sdr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         If sdr.HasRows = False Then
             sdr.Close()
-            strSQL = "insert into tipdmfolderpower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
+            strSQL = "insert into FenmeNoFolderPower(pdmroleid,pdmfolderid,pdmpower,pdmroles) " _
                            & " values('" & SqlText(roleId) & "'," _
                            & superFolder & "," _
                            & power & ",'')"
@@ -587,7 +587,7 @@ Public Class PDMFolder
             existPower = sdr.Item("pdmpower")
             sdr.Close()
             If (existPower And power) <> power Then
-                strSQL = "update tipdmfolderpower set pdmpower=" & (power Or existPower) _
+                strSQL = "update FenmeNoFolderPower set pdmpower=" & (power Or existPower) _
                               & ",pdmroles='' where pdmroleid='" & SqlText(roleId) & "'" _
                               & " and pdmfolderid=" & superFolder
                 DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
@@ -600,7 +600,7 @@ Public Class PDMFolder
         Dim strSQL As String
 
         CancelFolderRight = False
-        strSQL = "delete from tipdmfolderpower where pdmroleid='" & SqlText(roleId) & "' and pdmfolderid=" & folderId
+        strSQL = "delete from FenmeNoFolderPower where pdmroleid='" & SqlText(roleId) & "' and pdmfolderid=" & folderId
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         Return True
     End Function
@@ -1229,7 +1229,7 @@ L0:
         Dim myString(1) As String
         Dim retCol As New Collection
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
-        Dim strSQL As String = "select * from tipdmfolderpower where pdmfolderid=" & folderId
+        Dim strSQL As String = "select * from FenmeNoFolderPower where pdmfolderid=" & folderId
         dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         While dr.Read()
             ReDim myString(1)
@@ -1247,7 +1247,7 @@ L0:
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
         Dim retPower As Integer = 0
 
-        strSQL = "select * from tipdmfolderpower where pdmfolderid=" & folderId _
+        strSQL = "select * from FenmeNoFolderPower where pdmfolderid=" & folderId _
                       & " and pdmroleid='" & SqlText(roleId) & "'"
         dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         If dr.Read Then
@@ -1262,7 +1262,7 @@ L0:
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
         Dim retPower As Integer = 0
 
-        strSQL = "select * from tipdmfolderpower where pdmfolderid=" & folderId _
+        strSQL = "select * from FenmeNoFolderPower where pdmfolderid=" & folderId _
                       & " and pdmroleid='user___" & SqlText(userId) & "'"
         dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         If dr.Read Then
@@ -1303,7 +1303,7 @@ L0:
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
 
         IsDefaultFolderExist = False
-        strSQL = "select pdmid from tipdmdefaultfolder where pdmname='" & SqlText(folderName) _
+        strSQL = "select pdmid from FenmeNoDefaultFolder where pdmname='" & SqlText(folderName) _
                     & "' and pdmsuperid=" & superId & " and pdmstatus=" & Me.FolderType
         dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
         If dr.HasRows Then
@@ -1317,17 +1317,17 @@ L0:
         Dim folderId As Integer
         Dim objRet As Object
         If DEL.Common.AccessDatabase.DatabaseType = "sql" Then
-            strSQL = "insert into tipdmdefaultfolder (pdmname,pdmsuperid,pdmstatus) values ('" _
+            strSQL = "insert into FenmeNoDefaultFolder (pdmname,pdmsuperid,pdmstatus) values ('" _
                      & SqlText(folderName) & "'," _
                      & superId & "," _
                      & Me.FolderType & ")"
 
         Else
-            strSQL = "select max(pdmid) from tipdmdefaultfolder"
+            strSQL = "select max(pdmid) from FenmeNoDefaultFolder"
             objRet = DEL.Common.AccessDatabase.ExecuteScalar(CommandType.Text, strSQL)
             If IsNothing(objRet) = False Then
                 folderId = CInt(objRet) + 1
-                strSQL = "insert into tipdmdefaultfolder (pdmid,pdmname,pdmsuperid,pdmstatus) values (" _
+                strSQL = "insert into FenmeNoDefaultFolder (pdmid,pdmname,pdmsuperid,pdmstatus) values (" _
                              & folderId & ",'" _
                              & SqlText(folderName) & "'," _
                              & superId & "," _
@@ -1337,7 +1337,7 @@ L0:
         End If
         DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
         If DEL.Common.AccessDatabase.DatabaseType = "sql" Then
-            strSQL = "select pdmid from tipdmdefaultfolder where pdmname='" & SqlText(folderName) & "' and pdmsuperid = " & superId
+            strSQL = "select pdmid from FenmeNoDefaultFolder where pdmname='" & SqlText(folderName) & "' and pdmsuperid = " & superId
             objRet = DEL.Common.AccessDatabase.ExecuteScalar(CommandType.Text, strSQL)
             CreateDefaultFolder = CInt(objRet)
         Else
@@ -1349,7 +1349,7 @@ L0:
         Dim retCol As New Collection
         Dim dr As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
         Dim strSql As String
-        strSql = "select pdmid,pdmname from tipdmdefaultfolder where " _
+        strSql = "select pdmid,pdmname from FenmeNoDefaultFolder where " _
                  & " pdmsuperid=" & superId _
                  & " And pdmstatus = " & m_folderType _
                  & " order by pdmname"

@@ -263,7 +263,7 @@ Partial Friend Class FrmQuery
             If pos = 0 Then
                 datatypeTmp = LCase(Trim(readStr))
             Else
-                datatypeTmp = LCase(Trim(Left(readStr, pos - 1)))
+                datatypeTmp = LCase(Trim(Microsoft.VisualBasic.Left(readStr, pos - 1)))
             End If
         End With
         CmbCompare.Items.Clear()
@@ -953,7 +953,7 @@ Partial Friend Class FrmQuery
                                 End If
                             End If
                         ElseIf queryText(7, counter) = "i" Then
-                            strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + queryText(8, counter) + " " + queryText(5, counter) + " " & CType(IIf(Left(queryText(3, counter), 1) = "%", Mid(queryText(3, counter), 2), queryText(3, counter)), Integer) & " "
+                            strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + queryText(8, counter) + " " + queryText(5, counter) + " " & CType(IIf(Microsoft.VisualBasic.Left(queryText(3, counter), 1) = "%", Mid(queryText(3, counter), 2), queryText(3, counter)), Integer) & " "
                         ElseIf queryText(7, counter) = "d" Then
                             strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + queryText(8, counter) + queryText(5, counter) + "'" + queryText(3, counter).ToString.Replace("'", "''") + "'"
                         End If
@@ -979,7 +979,7 @@ Partial Friend Class FrmQuery
                                 End If
                             End If
                         ElseIf queryText(7, counter) = "i" Then
-                            strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + tableName + "." + Trim(queryText(8, counter)) + " " + queryText(5, counter) + " " & CType(IIf(Left(queryText(3, counter), 1) = "%", Mid(queryText(3, counter), 2), queryText(3, counter)), Integer) & " "
+                            strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + tableName + "." + Trim(queryText(8, counter)) + " " + queryText(5, counter) + " " & CType(IIf(Microsoft.VisualBasic.Left(queryText(3, counter), 1) = "%", Mid(queryText(3, counter), 2), queryText(3, counter)), Integer) & " "
                         ElseIf queryText(7, counter) = "d" Then
                             strCheckOutInfo = strCheckOutInfo + queryText(6, counter) + " " + tableName + "." + Trim(queryText(8, counter)) + queryText(5, counter) + "'" + RTrim(queryText(3, counter).ToString).Replace("'", "''") + "'"
                             If Not strCheckOutInfo.EndsWith("'") Then
@@ -1104,7 +1104,7 @@ ErrHandler:
                 If pos = 0 Then
                     datatypeTmp = LCase(Trim(readStr))
                 Else
-                    datatypeTmp = LCase(Trim(Left(readStr, pos - 1)))
+                    datatypeTmp = LCase(Trim(Microsoft.VisualBasic.Left(readStr, pos - 1)))
                 End If
             End With
 
@@ -1402,7 +1402,7 @@ ErrHandler:
         Try
             If lvwSelectedItem.ToLower = "creator" Or lvwSelectedItem.ToLower = "actor" Or lvwSelectedItem.ToLower = "holder" Or lvwSelectedItem.ToLower = "manager" Or lvwSelectedItem = "creater" Or lvwSelectedItem = "who" Then
                 If InStr(CmbValue.Text, "(") > 0 Then
-                    TxtValue.Text = Left(CmbValue.Text, InStr(CmbValue.Text, "(") - 1)
+                    TxtValue.Text = Microsoft.VisualBasic.Left(CmbValue.Text, InStr(CmbValue.Text, "(") - 1)
                 Else
                     TxtValue.Text = CmbValue.Text
                 End If

@@ -92,7 +92,7 @@ Public Class StandardPartIntegrationCommFunc
     End Function
 
     Public Shared Sub DeleteCatalog(ByVal pdmsubcatalog As String)
-        Dim str As String = "delete from tipdmstandardcatalog where pdmsubcatalog='" & SqlText(pdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
+        Dim str As String = "delete from FenmeNoStandardCatalog where pdmsubcatalog='" & SqlText(pdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
         AccessDatabase.ExecuteNonQuery(str)
     End Sub
 
@@ -116,9 +116,9 @@ Public Class StandardPartIntegrationCommFunc
     ''' </summary>
     Public Shared Sub ModifyCatalog(ByVal pdmsubcatalog As String, ByVal oldPdmsubcatalog As String)
         Dim str As String
-        str = "update tipdmstandardcatalog set pdmsubcatalog='" & SqlText(pdmsubcatalog) & "' where pdmsubcatalog='" & SqlText(oldPdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
+        str = "update FenmeNoStandardCatalog set pdmsubcatalog='" & SqlText(pdmsubcatalog) & "' where pdmsubcatalog='" & SqlText(oldPdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
         AccessDatabase.ExecuteNonQuery(str)
-        str = "update tipdmstandardcatalog set pdmcatalog='" & SqlText(pdmsubcatalog) & "' where pdmcatalog='" & SqlText(oldPdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
+        str = "update FenmeNoStandardCatalog set pdmcatalog='" & SqlText(pdmsubcatalog) & "' where pdmcatalog='" & SqlText(oldPdmsubcatalog) & "' and pdmsoftwaretype='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
         AccessDatabase.ExecuteNonQuery(str)
         str = "update pdmstandard set parttype='" & SqlText(pdmsubcatalog) & "' where parttype='" & SqlText(oldPdmsubcatalog) & "' and softwarename='" & IntegrationCommFunc.SoftUseStyle.Soft & "'"
         AccessDatabase.ExecuteNonQuery(str)

@@ -208,7 +208,7 @@ Public Class FrmLogin
             BRL.GlobalDefine.Define.InitPdmSystem()
 
             BRL.GlobalDefine.Define.g_PdmSystem.CurUser = userId
-            BRL.GlobalDefine.Define.g_PdmSystem.AppServer = appServer
+            BRL.GlobalDefine.Define.g_PdmSystem.AppServer = If(System.Configuration.ConfigurationManager.AppSettings("AppServer"), "127.0.0.1") '应用服务器主机(App.config的AppServer)
 
             BRL.GlobalDefine.Define.g_PdmSystem.DbPassword = ""
             BRL.GlobalDefine.Define.g_PdmSystem.DbServer = dbserver

@@ -360,7 +360,7 @@ Public Class ConfigCommFunc
             AccessDatabase.ExecuteNonQuery(sSql)
 
 
-            sSql = "select distinct gridname from classprops where class = '" & classId & "' and gridname <> ' '"
+            sSql = "select distinct gridname from classprops where class = '" & classId & "' and trim(gridname) <> ''"
             sm = New BaseDataReader(sSql)
             Do While sm.Read
                 sSql = "drop table " & classId & sm.Item("gridname").ToString
@@ -372,8 +372,8 @@ Public Class ConfigCommFunc
             AccessDatabase.ExecuteNonQuery(sSql)
 
             sSql = "update workflows set classapplicable  =iif(instr(classapplicable, '" & classId & "@')=1,'', " & _
-                "left(classapplicable, instr(classapplicable, '" & classId & "@'))) + '' + " & _
-                "right(classapplicable, len(classapplicable) - instr(classapplicable, '" & classId & "@') - len('" & classId & "@')) "
+                "left(classapplicable, instr(classapplicable, '" & classId & "@') - 1)) + '' + " & _
+                "right(classapplicable, len(classapplicable) - instr(classapplicable, '" & classId & "@') - len('" & classId & "@') + 1) where instr(classapplicable, '" & classId & "@') > 0"
             AccessDatabase.ExecuteNonQuery(sSql)
 
             strResult = AccessDatabase.ExecuteTransTasks
@@ -590,35 +590,35 @@ Public Class ConfigCommFunc
                 AccessDatabase.ExecuteNonQuery(sSql)
 
                 If bCopy = False Then
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                             classId & "','productid','" & ResourceComm.GetResourceInfo("M_ProductId") & "','varchar',64,' ',4101,' ',1,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','innercode','" & ResourceComm.GetResourceInfo("C_PdcSCode") & "','varchar',4,' ',2,' ',2,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','Status','" & ResourceComm.GetResourceInfo("C_status") & "','int',4,' ',33,' ',4,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','SecurityLevel','" & ResourceComm.GetResourceInfo("M_seculevel") & " ','int',4,'3',33,' ',5,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','Typename','" & ResourceComm.GetResourceInfo("M_ProductClsss") & "','varchar',64,' ',1,' ',3,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','remark','" & ResourceComm.GetResourceInfo("C_note") & "','varchar',256,' ',1,' ',6,' ',1)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','Createtime','" & ResourceComm.GetResourceInfo("C_createDate") & "','datetime',8,' ',33,' ',7,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & _
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) values('" & _
                     classId & "','Creator','" & ResourceComm.GetResourceInfo("C_founder") & "','varchar',32,' ',33,' ',8,' ',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
@@ -627,7 +627,7 @@ Public Class ConfigCommFunc
 
 
                 Else
-                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) select '" & classId & "', prop,name, datatype,length,defaultvalue,attr,remark,dispindex,inputparam,pdmnull  From classprops where class='" & copyId & "'"
+                    sSql = "insert into classprops(Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull) select '" & classId & "', prop,name, datatype,length,defaultvalue,attr,remark,dispindex,inputparam,pdmnull  From classprops where class='" & copyId & "'"
 
                     AccessDatabase.ExecuteNonQuery(sSql)
 
@@ -939,12 +939,12 @@ Public Class ConfigCommFunc
                     AccessDatabase.ExecuteNonQuery(sSubSql)
 
 
-                    sSql = "insert into FenmeNoPropOrder(pdmuserid, pdmtypeid, pdmpropid, pdmpropname,pdmserial,pdmisshow,pdmremark) select distinct pdmuserid, 'partrevision','" & propId & "','" & propName & "'," & dispIndex & ",1,' ' from tipdmproporder"
+                    sSql = "insert into FenmeNoPropOrder(pdmuserid, pdmtypeid, pdmpropid, pdmpropname,pdmserial,pdmisshow,pdmremark) select distinct pdmuserid, 'partrevision','" & propId & "','" & propName & "'," & dispIndex & ",1,' ' from FenmeNoPropOrder"
                     AccessDatabase.ExecuteNonQuery(sSql)
                 End If
 
                 If classType = "ass" And classId = "parttopart" Then
-                    sSql = "insert into FenmeNoPropOrder(pdmuserid, pdmtypeid, pdmpropid, pdmpropname,pdmserial,pdmisshow,pdmremark) select distinct pdmuserid, 'parttopart','" & propId & "','" & propName & "'," & dispIndex & ",1,' ' from tipdmproporder"
+                    sSql = "insert into FenmeNoPropOrder(pdmuserid, pdmtypeid, pdmpropid, pdmpropname,pdmserial,pdmisshow,pdmremark) select distinct pdmuserid, 'parttopart','" & propId & "','" & propName & "'," & dispIndex & ",1,' ' from FenmeNoPropOrder"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
                 End If

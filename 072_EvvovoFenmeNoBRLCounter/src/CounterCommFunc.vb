@@ -380,10 +380,7 @@ Public Class CounterCommFunc
 			partPrefix = Replace(partPrefix, "_", "[_]")
 			partPrefix = Replace(partPrefix, "'", "''")
 			'新方法取id最大值
-			sql = "select top 1 id = case when charindex('.',id) > 0 then convert(BIGINT,replace(id,left(id," & prefixLength & "),'')) " _
-			& "when isnumeric(left(id," & prefixLength & "))=1 then convert(BIGINT,id) " _
-				& "when isnumeric(left(id," & prefixLength & "))=0 then convert(BIGINT,replace(id,left(id," & prefixLength & "),'')) " _
-				& "End from pmaster where id like '" & partPrefix & "%' and isnumeric(right(id," & numberLength & "))=1 and len(id) = " & idLength & " order by id Desc"
+			sql = "select top 1 val(right(id," & numberLength & ")) from pmaster where id like '" & partPrefix & "%' and isnumeric(right(id," & numberLength & "))=1 and len(id) = " & idLength & " order by id Desc"
 			Dim reader As New FenmeNo.DEL.Common.Data.BaseDataReader(sql)
 			While reader.Read()
 				GetPartMax = CLng(reader.Item(0)) + 1

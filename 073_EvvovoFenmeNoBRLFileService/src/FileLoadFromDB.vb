@@ -130,12 +130,12 @@ Public Class FileLoadFromDB
 
                 Dim myCmd As System.Data.Common.DbCommand = conn.CreateCommand()
                 myCmd.CommandText = nCommand
-                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@filename", DbType.String, Trim(oid))
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@filename", DbType.String, CObj(Trim(oid)))
                 ' With no backslash (i = 0), the whole localFile string is used as the original
                 ' name.
-                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@orgname", DbType.String, Trim((IIf(i = 0, localFile, Mid(localFile, i + 1)))))
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@orgname", DbType.String, CObj(Trim((IIf(i = 0, localFile, Mid(localFile, i + 1))))))
                 DEL.Common.AccessDatabase.AddInParameter(myCmd, "@content", DbType.Binary, arrByte)
-                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@docrevision", DbType.String, tmpVer)
+                DEL.Common.AccessDatabase.AddInParameter(myCmd, "@docrevision", DbType.String, CObj(tmpVer))
                 DEL.Common.AccessDatabase.AddInParameter(myCmd, "@filesize", DbType.String, intFileSize)
                 fs.Close()
                 br.Close()

@@ -19,10 +19,19 @@ namespace Jet
         public override DbCommandBuilder CreateCommandBuilder() { return new JetCommandBuilder(); }
     }
 
+    // One SQLite connection per file serves every JetConnection of the program, as the one Jet engine of a program
+    // served all its connections: a statement may then write while a reader of another connection is still open,
+    // which Jet's page locks allowed and SQLite's file lock would refuse. A transaction begun while another is
+    // open becomes a savepoint inside it.
     public sealed class JetConnection : DbConnection
     {
-        internal readonly SqliteConnection Inner = new SqliteConnection();
+        private static readonly System.Collections.Generic.Dictionary<string, SqliteConnection> Files =
+            new System.Collections.Generic.Dictionary<string, SqliteConnection>();
+        internal static readonly System.Collections.Generic.Dictionary<SqliteConnection, int> Depth =
+            new System.Collections.Generic.Dictionary<SqliteConnection, int>();
+        internal SqliteConnection Inner;
         private string _jetString = "";
+        private bool _open;
 
         static JetConnection() { JetFunctions.Register(); }
 
@@ -37,30 +46,59 @@ namespace Jet
                 var jet = new DbConnectionStringBuilder { ConnectionString = _jetString };
                 object source;
                 jet.TryGetValue("Data Source", out source);
-                var lite = new SqliteConnectionStringBuilder { DataSource = Convert.ToString(source).Replace('\\', '/'), Version = 3 };
-                Inner.ConnectionString = lite.ConnectionString;
+                string file = Convert.ToString(source).Replace('\\', '/');
+                if (file.StartsWith("|DataDirectory|", StringComparison.OrdinalIgnoreCase))
+                    file = (AppDomain.CurrentDomain.GetData("DataDirectory") as string ?? AppDomain.CurrentDomain.BaseDirectory).TrimEnd('/') + "/" + file.Substring(15).TrimStart('/');
+                var lite = new SqliteConnectionStringBuilder { DataSource = file, Version = 3 };
+                lock (Files)
+                {
+                    if (!Files.TryGetValue(lite.ConnectionString, out Inner))
+                    {
+                        Inner = new SqliteConnection(lite.ConnectionString);
+                        Files.Add(lite.ConnectionString, Inner);
+                        Depth.Add(Inner, 0);
+                    }
+                }
             }
         }
 
         public override string Database { get { return Inner.Database; } }
         public override string DataSource { get { return Inner.DataSource; } }
         public override string ServerVersion { get { return Inner.ServerVersion; } }
-        public override ConnectionState State { get { return Inner.State; } }
+        public override ConnectionState State { get { return _open ? ConnectionState.Open : ConnectionState.Closed; } }
         public override void ChangeDatabase(string databaseName) { Inner.ChangeDatabase(databaseName); }
-        public override void Open() { Inner.Open(); }
-        public override void Close() { Inner.Close(); }
+
+        public override void Open()
+        {
+            lock (Files) if (Inner.State != ConnectionState.Open) Inner.Open();
+            _open = true;
+        }
+
+        public override void Close() { _open = false; }
         protected override DbProviderFactory DbProviderFactory { get { return JetProviderFactory.Instance; } }
 
         protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel)
         {
-            return new JetTransaction(this, Inner.BeginTransaction());
+            lock (Files)
+            {
+                int depth = Depth[Inner];
+                Depth[Inner] = depth + 1;
+                if (depth == 0) return new JetTransaction(this, Inner.BeginTransaction(), 0);
+                Run("SAVEPOINT jet" + depth);
+                return new JetTransaction(this, null, depth);
+            }
+        }
+
+        internal void Run(string sql)
+        {
+            using (var cmd = Inner.CreateCommand()) { cmd.CommandText = sql; cmd.ExecuteNonQuery(); }
         }
 
         protected override DbCommand CreateDbCommand() { return new JetCommand { Connection = this }; }
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) Inner.Dispose();
+            if (disposing) Close();
             base.Dispose(disposing);
         }
     }
@@ -69,17 +107,29 @@ namespace Jet
     {
         private readonly JetConnection _connection;
         internal readonly SqliteTransaction Inner;
+        private readonly int _savepoint;
+        private bool _done;
 
-        internal JetTransaction(JetConnection connection, SqliteTransaction inner) { _connection = connection; Inner = inner; }
+        internal JetTransaction(JetConnection connection, SqliteTransaction inner, int savepoint)
+        { _connection = connection; Inner = inner; _savepoint = savepoint; }
 
         protected override DbConnection DbConnection { get { return _connection; } }
-        public override IsolationLevel IsolationLevel { get { return Inner.IsolationLevel; } }
-        public override void Commit() { Inner.Commit(); }
-        public override void Rollback() { Inner.Rollback(); }
+        public override IsolationLevel IsolationLevel { get { return IsolationLevel.Serializable; } }
+        public override void Commit() { End(true); }
+        public override void Rollback() { End(false); }
+
+        private void End(bool commit)
+        {
+            if (_done) return;
+            _done = true;
+            JetConnection.Depth[_connection.Inner] = _savepoint;
+            if (Inner != null) { if (commit) Inner.Commit(); else Inner.Rollback(); }
+            else _connection.Run((commit ? "" : "ROLLBACK TO jet" + _savepoint + "; ") + "RELEASE jet" + _savepoint);
+        }
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) Inner.Dispose();
+            if (disposing && !_done) Rollback();
             base.Dispose(disposing);
         }
     }
@@ -106,22 +156,34 @@ namespace Jet
         protected override DbConnection DbConnection
         {
             get { return _connection; }
-            set { _connection = (JetConnection)value; _inner.Connection = _connection == null ? null : _connection.Inner; }
+            set { _connection = (JetConnection)value; }
         }
 
         protected override DbTransaction DbTransaction
         {
             get { return _transaction; }
-            set { _transaction = (JetTransaction)value; _inner.Transaction = _transaction == null ? null : _transaction.Inner; }
+            set { _transaction = (JetTransaction)value; }
         }
 
         protected override DbParameterCollection DbParameterCollection { get { return _inner.Parameters; } }
         protected override DbParameter CreateDbParameter() { return _inner.CreateParameter(); }
         public override void Cancel() { _inner.Cancel(); }
         public override void Prepare() { _inner.Prepare(); }
-        public override int ExecuteNonQuery() { return _inner.ExecuteNonQuery(); }
-        public override object ExecuteScalar() { return _inner.ExecuteScalar(); }
-        protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior) { return new JetDataReader(_inner.ExecuteReader(behavior)); }
+        public override int ExecuteNonQuery() { return Bound().ExecuteNonQuery(); }
+        public override object ExecuteScalar() { return Bound().ExecuteScalar(); }
+
+        protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
+        {
+            var reader = Bound().ExecuteReader(behavior & ~CommandBehavior.CloseConnection);
+            return new JetDataReader(reader, (behavior & CommandBehavior.CloseConnection) != 0 ? _connection : null);
+        }
+
+        private SqliteCommand Bound()
+        {
+            _inner.Connection = _connection == null ? null : _connection.Inner;
+            _inner.Transaction = _transaction == null ? null : _transaction.Inner;
+            return _inner;
+        }
 
         protected override void Dispose(bool disposing)
         {
@@ -136,8 +198,9 @@ namespace Jet
     public sealed class JetDataReader : DbDataReader
     {
         private readonly SqliteDataReader _inner;
+        private readonly JetConnection _closes;
 
-        internal JetDataReader(SqliteDataReader inner) { _inner = inner; }
+        internal JetDataReader(SqliteDataReader inner, JetConnection closes) { _inner = inner; _closes = closes; }
 
         public override object GetValue(int ordinal)
         {
@@ -187,7 +250,7 @@ namespace Jet
         public override DataTable GetSchemaTable() { return _inner.GetSchemaTable(); }
         public override bool NextResult() { return _inner.NextResult(); }
         public override bool Read() { return _inner.Read(); }
-        public override void Close() { _inner.Close(); }
+        public override void Close() { _inner.Close(); if (_closes != null) _closes.Close(); }
         public override System.Collections.IEnumerator GetEnumerator() { return new DbEnumerator(this); }
     }
 

@@ -1,5 +1,5 @@
 // Stands in for the Jet SQL dialect: turns into SQLite's form only what SQLite can't parse or reads otherwise in the
-// code's SQL: "select top N" (to "limit N"), "+" between strings (to "||"), the bitwise operator "band" (to "&"),
+// code's SQL: "select top N" (to "limit N"), the multi-table "update T1 a, T2 b set a.c=..." (to "update .. from"), "+" between strings (to "||"), the operators "band" (to "&") and "mod" (to "%"),
 // and the Access functions whose names SQLite keeps as keywords (isnull, left, right, renamed to jet_*).
 using System;
 using System.Collections.Generic;
@@ -16,7 +16,7 @@ namespace Jet
 
         public static string Rewrite(string sql)
         {
-            List<string> t = Tokenize(sql);
+            List<string> t = MultiTableUpdate(Tokenize(sql));
             var limits = new List<KeyValuePair<int, string>>(); // paren depth of a "select top N", and N
             var sb = new StringBuilder();
             int depth = 0;
@@ -41,12 +41,51 @@ namespace Jet
                     }
                 }
                 else if (Is(s, "band")) s = "&";
+                else if (Is(s, "mod")) s = "%";
                 else if (KeywordFunctions.Contains(s) && Next(t, i) < t.Count && t[Next(t, i)] == "(") s = "jet_" + s.ToLowerInvariant();
                 else if (s == "+" && IsConcat(t, i)) s = "||";
                 sb.Append(s);
             }
             CloseLimit(limits, depth, sb);
             return sb.ToString();
+        }
+
+        // Jet's "update T1 a, T2 b set a.c=e where w" becomes SQLite's "update T1 as a set c=e from T2 b where w"; the
+        // table updated is the one whose alias qualifies the first column set.
+        private static List<string> MultiTableUpdate(List<string> t)
+        {
+            int u = Next(t, -1);
+            if (u >= t.Count || !Is(t[u], "update")) return t;
+            int set = u;
+            var refs = new List<List<string>> { new List<string>() };
+            for (set = Next(t, u); set < t.Count && !Is(t[set], "set"); set = Next(t, set))
+            {
+                if (t[set] == ",") refs.Add(new List<string>());
+                else refs[refs.Count - 1].Add(t[set]);
+            }
+            int a = Next(t, set);
+            if (refs.Count < 2 || Next(t, a) >= t.Count || t[Next(t, a)] != ".") return t;
+            string alias = t[a];
+            var target = refs.Find(r => r.Count == 2 && Is(r[1], alias));
+            if (target == null) return t;
+            refs.Remove(target);
+            var r2 = new List<string> { t[u], " ", target[0], " as ", alias, " ", t[set] };
+            int depth = 0, i = set + 1;
+            for (; i < t.Count && !(depth == 0 && Is(t[i], "where")); i++)
+            {
+                if (t[i] == "(") depth++;
+                else if (t[i] == ")") depth--;
+                // a column set is written without its table's alias
+                bool lhs = depth == 0 && Is(t[i], alias) && Next(t, i) < t.Count && t[Next(t, i)] == "." && t[Prev(t, i)] != "="
+                    && (Is(t[Prev(t, i)], "set") || t[Prev(t, i)] == ",");
+                if (lhs) { i = Next(t, i); continue; }
+                r2.Add(t[i]);
+            }
+            r2.Add(" from ");
+            for (int k = 0; k < refs.Count; k++) r2.Add((k > 0 ? ", " : "") + string.Join(" ", refs[k]));
+            r2.Add(" ");
+            for (; i < t.Count; i++) r2.Add(t[i]);
+            return r2;
         }
 
         private static void CloseLimit(List<KeyValuePair<int, string>> limits, int depth, StringBuilder sb)

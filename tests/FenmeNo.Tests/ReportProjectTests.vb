@@ -1,0 +1,50 @@
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.BRL.Project
+Imports Evvovo.FenmeNo.BRL.Report
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' 041 BRLReport/ReportCommfunc and 033 PDMTask on the seeded PDM.mdb.
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ReportProjectTests
+
+    Public Sub New()
+        Define.g_PdmSystem = New Evvovo.FenmeNo.DEL.SystemParameter.DELSystem With {.CurUser = "sa", .Host = "testhost"}
+        Define.g_ClientConfig = New Evvovo.FenmeNo.DEL.SystemParameter.ClientConfig
+    End Sub
+
+    <Fact>
+    Public Sub BomReportSumsQuantitiesOverTheLevelsWithOneRowPerPart()
+        ' A has 2 B, B has 3 C: the report holds A, B and C once each, C counted 2*3.
+        For Each p As String In {"RA", "RB", "RC"}
+            AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,attr) values ('" & p & "','" & p & "',0)")
+            AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,name,status) values ('" & p & "',1,'" & p & "',1)")
+        Next
+        AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('RA',1,'RB',1,2,1,0)")
+        AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('RB',1,'RC',1,3,1,0)")
+        Assert.Equal("", New BRLReport().ExecPartReport("RA", "", "", True, 0, 99, False, False))
+        Dim where As String = " from pdm_bom_report where pdm_report_user='sa' and pdm_report_host='testhost'"
+        Assert.Equal(3, CInt(AccessDatabase.ExecuteScalar("select count(*)" & where)))
+        Assert.Equal(6.0, CDbl(AccessDatabase.ExecuteScalar("select pdm_report_sum" & where & " and pdm_report_subid='RC'")))
+        ReportCommfunc.DeleteReportData("sa")
+        Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*)" & where)))
+    End Sub
+
+    <Fact>
+    Public Sub ExcelEndMarkerAddressGivesItsRow()
+        Assert.Equal(12, ReportCommfunc.FindRowNO("$A$12"))
+    End Sub
+
+    <Fact>
+    Public Sub TaskStateFollowsStateTransformAndIsRecorded()
+        AccessDatabase.ExecuteNonQuery("insert into Tasks (id,project,name,actor,state) values ('T1','P1','t','sa','提交')")
+        Dim task As New PDMTask
+        task.DbSelect("where id='T1'")
+        Assert.True(task.TransformState("完成"))
+        Assert.Equal("完成", AccessDatabase.ExecuteScalar("select state from Tasks where id='T1'").ToString)
+        Assert.NotEqual("", AccessDatabase.ExecuteScalar("select endtime from Tasks where id='T1'").ToString)
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from StateableStates where stateable like '%T1' and state='完成' and person='sa'")))
+    End Sub
+
+End Class
