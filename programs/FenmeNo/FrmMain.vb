@@ -1,0 +1,40 @@
+''' <summary>
+''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)
+''' </summary>
+Public Class FrmMain
+    Inherits Form
+
+    Public Sub New()
+        IsMdiContainer = True
+        Name = "FrmMain"
+        Text = ResourceComm.GetResourceInfo("T_main")
+        WindowState = FormWindowState.Maximized
+        MainMenuStrip = New MenuStrip
+        Controls.Add(MainMenuStrip)
+        BuildMenu()
+    End Sub
+
+    Private Sub BuildMenu()
+        Dim isSa As Boolean = BRL.User.UserCommFunc.IsAdminRole(Define.g_PdmSystem.CurUser)
+        Dim rights As New DEL.RightClass.UserRights With {.UserId = Define.g_PdmSystem.CurUser}
+        rights.GetUserRight()
+        Dim reader As New BaseDataReader("select mainmenuid,mainmenuname,submenuid,submenuname from pdm_function where attribute>0 order by attribute,mainmenuid,submenuid")
+        Dim menus As New Dictionary(Of String, ToolStripMenuItem)
+        While reader.Read
+            Dim subId As String = reader("submenuid").ToString
+            If Not isSa AndAlso Not rights.Contains(subId) Then Continue While
+            Dim mainId As String = reader("mainmenuid").ToString
+            If Not menus.ContainsKey(mainId) Then
+                menus.Add(mainId, New ToolStripMenuItem(reader("mainmenuname").ToString) With {.Name = mainId})
+                MainMenuStrip.Items.Add(menus(mainId))
+            End If
+            menus(mainId).DropDownItems.Add(New ToolStripMenuItem(reader("submenuname").ToString, Nothing, AddressOf MenuClick) With {.Name = subId})
+        End While
+        reader.Close()
+    End Sub
+
+    Private Sub MenuClick(ByVal sender As Object, ByVal e As EventArgs)
+        Select Case CType(sender, ToolStripMenuItem).Name
+        End Select
+    End Sub
+End Class
