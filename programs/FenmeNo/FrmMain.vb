@@ -1,8 +1,11 @@
 ''' <summary>
-''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)
+''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)，每项打开一个客户端画面
 ''' </summary>
 Public Class FrmMain
     Inherits Form
+
+    ' 菜单项 id → 打开的画面
+    Private ReadOnly screens As New Dictionary(Of String, Action)
 
     Public Sub New()
         IsMdiContainer = True
@@ -11,6 +14,7 @@ Public Class FrmMain
         WindowState = FormWindowState.Maximized
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
+        screens.Add("mnuAbout", Sub() Call New UIL.Common.FrmAbout().ShowDialog(Me))
         BuildMenu()
     End Sub
 
@@ -22,7 +26,7 @@ Public Class FrmMain
         Dim menus As New Dictionary(Of String, ToolStripMenuItem)
         While reader.Read
             Dim subId As String = reader("submenuid").ToString
-            If Not isSa AndAlso Not rights.Contains(subId) Then Continue While
+            If Not screens.ContainsKey(subId) OrElse Not (isSa OrElse rights.Contains(subId)) Then Continue While
             Dim mainId As String = reader("mainmenuid").ToString
             If Not menus.ContainsKey(mainId) Then
                 menus.Add(mainId, New ToolStripMenuItem(reader("mainmenuname").ToString) With {.Name = mainId})
@@ -34,7 +38,12 @@ Public Class FrmMain
     End Sub
 
     Private Sub MenuClick(ByVal sender As Object, ByVal e As EventArgs)
-        Select Case CType(sender, ToolStripMenuItem).Name
-        End Select
+        screens(CType(sender, ToolStripMenuItem).Name).Invoke()
+    End Sub
+
+    ' 画面作为 MDI 子窗口打开
+    Private Sub ShowChild(ByVal frm As Form)
+        frm.MdiParent = Me
+        frm.Show()
     End Sub
 End Class

@@ -1,13 +1,20 @@
 ''' <summary>
 ''' 客户端启动：登录，初始化全局定义，打开主窗口
 ''' </summary>
-Module Program
+Public Module Program
 
     <STAThread>
     Sub Main()
         Application.EnableVisualStyles()
         If Not UIL.PDMLogin.PDMLoginCommFunc.LoginOn(PDMGlobal.LoginType.FenmeNo, False) Then Return
-        ' 登录留给调用者的初始化，与 IntegrationCommFunc.PDMSystemInit 相同
+        StartUp()
+        Application.Run(New FrmMain)
+    End Sub
+
+    ''' <summary>
+    ''' 登录留给调用者的初始化，与 IntegrationCommFunc.PDMSystemInit 相同
+    ''' </summary>
+    Public Sub StartUp()
         Define.InitPartType()
         Define.InitFileType()
         Define.InitPerson()
@@ -16,6 +23,5 @@ Module Program
         Define.InitPartProp()
         Define.InitDocType()
         Define.InitDictionary()
-        Application.Run(New FrmMain)
     End Sub
 End Module

@@ -42,7 +42,7 @@ Public Class LoginTests
     End Function
 
     <Fact>
-    Public Sub SaLogsInWithAnEmptyPassword()
+    Public Sub SaLogsInWithAnEmptyPasswordAndGetsTheMainWindowWithItsMenu()
         Dim boxes As Integer
         Dim form As FrmLogin = Login("sa", "", boxes)
         Assert.Equal(0, boxes)
@@ -52,6 +52,11 @@ Public Class LoginTests
         Assert.Equal("127.0.0.1", Define.g_PdmSystem.AppServer)
         Assert.Equal("示例科创集团", Define.g_PdmSystem.CompanyName)
         form.Dispose()
+        Evvovo.FenmeNo.Program.StartUp()
+        Using main As New Evvovo.FenmeNo.FrmMain
+            Assert.True(main.IsMdiContainer)
+            Assert.True(CType(main.MainMenuStrip.Items("mnuTools"), ToolStripMenuItem).DropDownItems.ContainsKey("mnuAbout"))
+        End Using
     End Sub
 
     <Fact>
