@@ -37,7 +37,7 @@ CREATE TABLE partproright (roleid VARCHAR(64) COLLATE NOCASE, partproid VARCHAR(
 CREATE TABLE tipdmpropright (pdmactor VARCHAR(64) COLLATE NOCASE, pdmobjtype VARCHAR(64) COLLATE NOCASE, pdmobjpropid VARCHAR(64) COLLATE NOCASE, pdmobjpropvalue VARCHAR(255) COLLATE NOCASE, pdmobjpropoperate VARCHAR(32) COLLATE NOCASE, PRIMARY KEY(pdmactor,pdmobjtype,pdmobjpropid,pdmobjpropvalue,pdmobjpropoperate));
 CREATE TABLE tipdmrepower (pdmuserid VARCHAR(32) COLLATE NOCASE, pdmroleid VARCHAR(64) COLLATE NOCASE, pdmclsid VARCHAR(64) COLLATE NOCASE, pdmrights INT);
 CREATE TABLE FenmeNoFolderPower (pdmroleid VARCHAR(64) COLLATE NOCASE, pdmfolderid INT, pdmpower INT, pdmroles VARCHAR(255) COLLATE NOCASE, PRIMARY KEY(pdmroleid,pdmfolderid));
-CREATE TABLE syslog (id INTEGER PRIMARY KEY AUTOINCREMENT, who VARCHAR(32) COLLATE NOCASE, atwhere VARCHAR(64) COLLATE NOCASE, atwhen DATETIME, opname VARCHAR(64) COLLATE NOCASE, opobjtype VARCHAR(64) COLLATE NOCASE, opobjid VARCHAR(255) COLLATE NOCASE, opobjname VARCHAR(255) COLLATE NOCASE, result INT);
+CREATE TABLE syslog (id INTEGER PRIMARY KEY AUTOINCREMENT, who VARCHAR(32) COLLATE NOCASE, atwhere VARCHAR(64) COLLATE NOCASE, atwhen DATETIME, opname VARCHAR(64) COLLATE NOCASE, opobjtype VARCHAR(64) COLLATE NOCASE, opobjid VARCHAR(255) COLLATE NOCASE, opobjname VARCHAR(255) COLLATE NOCASE, result VARCHAR(64) COLLATE NOCASE);
 CREATE TABLE TiFP_Template (name VARCHAR(64) COLLATE NOCASE, contents TEXT COLLATE NOCASE, PRIMARY KEY(name));
 CREATE TABLE TiFP_Process (name VARCHAR(64) COLLATE NOCASE);
 -- folders
@@ -153,3 +153,4 @@ CREATE TRIGGER V_TempP_2_delete INSTEAD OF DELETE ON V_TempP_2 BEGIN SELECT 1; E
 CREATE TRIGGER V_TempP_2_insert INSTEAD OF INSERT ON V_TempP_2 BEGIN SELECT 1; END;
 -- class inheritance as ColProperties reads it (class = superclass, classChild = subclass), kept in FenmeNoClassHierachy
 CREATE VIEW ClassHierarchy AS SELECT pdmsuperclassid AS class, pdmclassid AS classChild FROM FenmeNoClassHierachy WHERE pdmsuperclassid <> '';
+CREATE VIEW sysobjects AS SELECT name, type FROM sqlite_master;

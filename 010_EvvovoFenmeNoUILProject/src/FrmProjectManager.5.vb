@@ -499,7 +499,7 @@ Partial Public Class FrmProjectManager
 #End Region
 
     ' 复制
-    Private Sub ToolStripMenuItemCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemCopy.Click
+    Private Sub ToolStripMenuItemCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemCopy.Click, ToolStripButtonCopy.Click
         Dim holdItem As ListViewItem
         holdItem = Me.ListViewProject.FocusedItem
         copyId = holdItem.Text
@@ -568,7 +568,7 @@ Partial Public Class FrmProjectManager
     End Sub
 
     ' 不同的项目、任务是否可以相互建立上下级关系
-    Private Sub ToolStripMenuItemPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemPaste.Click
+    Private Sub ToolStripMenuItemPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemPaste.Click, ToolStripButtonPaste.Click
         Dim holdCurSelectNode As TreeNode = Me.TreeViewProject.SelectedNode
         Dim holdClearActor As Boolean
         Dim holdClearPreStartTime As Boolean

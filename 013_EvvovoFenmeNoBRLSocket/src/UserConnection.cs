@@ -14,7 +14,23 @@ namespace Evvovo.FenmeNo.BRL.Socket
 	{
 		public delegate void LineReceivedEventHandler(UserConnection sender, string Data);
 		//声明类型为LineReceivedEventHandler的事件
-        public event LineReceivedEventHandler LineReceived;
+        private LineReceivedEventHandler lineReceived;
+        private bool reading;
+        /// <summary>
+        /// Reading starts when the first handler is attached, so no chunk arrives before it.
+        /// </summary>
+        public event LineReceivedEventHandler LineReceived
+        {
+            add
+            {
+                lineReceived += value;
+                if (reading || client == null || !client.Connected) return;
+                reading = true;
+                //开始TCP异步连接，使用流STREAM异步接收数据
+                this.client.GetStream().BeginRead(readBuffer, 0, READ_BUFFER_SIZE, new AsyncCallback(this.StreamReceiver), null);
+            }
+            remove { lineReceived -= value; }
+        }
 
 		/// <summary>
 		/// Each read asks for at most 255 bytes; the extra slot in readBuffer is never filled.
@@ -29,15 +45,13 @@ namespace Evvovo.FenmeNo.BRL.Socket
 
 		/// <summary>
 		/// The client must already be connected, because RemoteEndPoint is read here. Reading
-		/// starts at once, so a handler attached after construction can miss the first chunk.
+		/// starts when a LineReceived handler is attached.
 		/// </summary>
 		public UserConnection(TcpClient client)
 		{
 			this.client = client;
 			this.RemoteIP = ((IPEndPoint)client.Client.RemoteEndPoint).Address.ToString();
 			this.RemotePort = ((IPEndPoint)client.Client.RemoteEndPoint).Port;
-			//开始TCP异步连接，使用流STREAM异步接收数据
-			this.client.GetStream().BeginRead(readBuffer, 0, READ_BUFFER_SIZE, new AsyncCallback(this.StreamReceiver), null);
 		}
 
 		/// <summary>
@@ -150,7 +164,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
 				//通过事件返回数据
 				strMessage = System.Text.Encoding.GetEncoding("gb2312").GetString(readBuffer, 0, BytesRead);
 				//隐含事件LineRecieved判断
-				LineReceivedEventHandler handler = LineReceived;
+				LineReceivedEventHandler handler = lineReceived;
 				if ((handler != null))
 				{
 					// The handler runs on the I/O callback thread, and the next read starts only

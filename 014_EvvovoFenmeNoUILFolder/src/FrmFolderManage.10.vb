@@ -534,7 +534,7 @@ Partial Public Class FrmFolderManage
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItemFolderExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFolderExport.Click
+    Private Sub ToolStripMenuItemFolderExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFolderExport.Click, ToolStripMenuItemSearchExport.Click
         DataExport()
     End Sub
 

@@ -56,15 +56,15 @@ Partial Public Class FrmFolderManage
         ' Permission checks run only when the current user differs from the user in column 7; the
         ' comparison ignores case.
         If LCase(Define.g_PdmSystem.CurUser) <> LCase(checkUser) Then
-            ' Attachment rows are checked as "PartMaster" against column 0 of their parent node,
+            ' Attachment rows are checked as "PartMaster" against the id of their parent node,
             ' so an attachment node must have a parent.
             If currentTreeList.FocusedNode.Tag.ToString = AttachmentTag Then
-                If Not Define.g_RightClass.IfHasObjRight2("PartMaster", currentTreeList.FocusedNode.ParentNode(0).ToString, PermModel.Approval, Me.curFolderId, fileName) Then
+                If Not Define.g_RightClass.IfHasObjRight2("PartMaster", currentTreeList.FocusedNode.ParentNode(keyId).ToString, PermModel.Approval, Me.curFolderId, fileName) Then
                     MsgBox(ResourceComm.GetResourceInfo("M_noviewpermis"), MsgBoxStyle.Information)
                     Exit Sub
                 End If
             Else
-                If Not Define.g_RightClass.IfHasObjRight2(classId, fileId, PermModel.Approval, Me.curFolderId, fileName) Then
+                If Not Define.g_RightClass.IfHasObjRight2(classId, objectId, PermModel.Approval, Me.curFolderId, fileName) Then
                     MsgBox(ResourceComm.GetResourceInfo("M_noviewpermis"), MsgBoxStyle.Information)
                     Exit Sub
                 End If

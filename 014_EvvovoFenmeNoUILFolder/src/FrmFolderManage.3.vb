@@ -233,9 +233,9 @@ Partial Public Class FrmFolderManage
 			If (xNode.Name = tvFolder.Nodes.Item(0).Name) Then
 				ToolStripMenuItemRenameFolder.Visible = False
 				ToolStripMenuItemDeleteFolder.Visible = False
-				ToolStripMenuItemSaveFolder.Visible = m_IsManager And (m_FolderType = FolderType.Approve)
+				ToolStripMenuItemSaveFolder.Visible = m_IsManager And (m_FolderType = PDMFolderType.Approve)
 				ToolStripMenuItemStructure.Visible = False
-				ToolStripMenuItemSep5.Visible = m_IsManager And (m_FolderType = FolderType.Approve)
+				ToolStripMenuItemSep5.Visible = m_IsManager And (m_FolderType = PDMFolderType.Approve)
 				ToolStripMenuItemCopyFolder.Visible = False
 			Else
 				'此节点为产品目录

@@ -5,16 +5,6 @@ Partial Public Class FrmFolderManage
 
 #Region "定义变量"
 
-    '文档显示图标(节点上的图标号和改字段在数据库中的顺序一致)
-    Private Const imageIndexPartNoDoc As Int32 = 14
-    Private Const imageIndexPartWithDoc As Int32 = 12
-    Private Const imageIndexPartNoDocCheck As Int32 = 15
-    Private Const imageIndexPartWithDocCheck As Int32 = 16
-    Private Const imageIndexDoc As Int32 = 13
-    Private Const imageIndexDocCheck As Int32 = 17
-    Private Const imageIndexPartWithDocST As Int32 = 18
-    Private Const imageIndexDocCheckST As Int32 = 23
-    Private Const imageIndexProductFolder As Int32 = 11
 #End Region
 
 #Region "菜单-按钮"

@@ -439,7 +439,7 @@ Partial Public Class FrmFolderManage
 		id = nd.Item(keyId).ToString
 		clsId = nd.Item(keyClsId).ToString
 		ver = nd.Item(1).ToString
-		objName = nd.Item(0).ToString
+		objName = nd.Item(keyId).ToString
 		creator = nd.Item(7).ToString
 		Dim strFoldercomClsid As String
 		' The creator skips the right check. For an attachment, the right is checked against
@@ -447,7 +447,7 @@ Partial Public Class FrmFolderManage
 		If LCase(Define.g_PdmSystem.CurUser) <> LCase(creator) Then
 			If nd.Tag.ToString = AttachmentTag Then
 				strFoldercomClsid = "PartMaster"
-				objName = nd.ParentNode.Item(0).ToString
+				objName = nd.ParentNode.Item(keyId).ToString
 			Else
 				strFoldercomClsid = clsId
 			End If

@@ -24,6 +24,10 @@ Public Class FrmFulTxtSearch
         SendFulSearch(txtSearch.Text)
     End Sub
 
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Me.Close()
+    End Sub
+
     Private Function SendFulSearch(ByVal encryptString As String)
         Dim tempSocket As Socket
         Dim recBuffer(10240) As Byte

@@ -31,7 +31,7 @@ Public Class UilFolderCommFunc
         objFolderManage = CType(frmFolderInstance, FrmFolderManage)
         If objFolderManage Is Nothing Then
             objFolderManage = New FrmFolderManage
-            objFolderManage.FolderName = ResourceComm.GetResourceInfo("Folder")
+            objFolderManage.FolderName = ResourceComm.GetResourceInfo(IIf(Define.g_FunctionConfig.HasSecurity, "C_workmenu", "d"))
             objFolderManage.FolderType = PDMFolderType.PersonFolder
             ' These single delegates are replaced, so they always point to the newest instance.
             UilCommFunc.delegateRefreshFolder = AddressOf objFolderManage.FillTvl
@@ -60,7 +60,7 @@ Public Class UilFolderCommFunc
     ''' Modal use returns the selection and disposes the form. Non-modal use docks it and returns
     ''' Nothing.
     ''' </summary>
-    Public Shared Function QueryFolder(ByVal queryObjectType As String, ByVal showModel As Boolean, ByVal additiveTitle As String) As Collection
+    Public Shared Function QueryFolder(ByVal queryObjectType As String, ByVal showModel As Boolean, Optional ByVal additiveTitle As String = "") As Collection
         Dim objFolderManage As New FrmFolderManage
         If Define.g_FunctionConfig.HasSecurity Then
             objFolderManage.FolderName = ResourceComm.GetResourceInfo("C_workmenu")

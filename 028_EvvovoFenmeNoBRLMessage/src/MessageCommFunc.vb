@@ -32,7 +32,7 @@ Public Class MessageCommFunc
         Set(ByVal value As Integer)
             ' The value is stored as a string, so reads rely on converting that string back to
             ' Integer.
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgDays", value, Microsoft.Win32.RegistryValueKind.String)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgDays", CStr(value), Microsoft.Win32.RegistryValueKind.String)
         End Set
     End Property
 
@@ -52,7 +52,7 @@ Public Class MessageCommFunc
             End Try
         End Get
         Set(ByVal value As Integer)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgBox", value, Microsoft.Win32.RegistryValueKind.String)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgBox", CStr(value), Microsoft.Win32.RegistryValueKind.String)
         End Set
     End Property
 
@@ -72,7 +72,7 @@ Public Class MessageCommFunc
 
         End Get
         Set(ByVal value As Integer)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgVoice", value, Microsoft.Win32.RegistryValueKind.String)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgVoice", CStr(value), Microsoft.Win32.RegistryValueKind.String)
         End Set
     End Property
 

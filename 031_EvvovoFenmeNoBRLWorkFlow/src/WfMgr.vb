@@ -225,6 +225,7 @@ Public Class WfMgr
                 End If
 
             End While
+            rsTmp.Close()
 
             ' Closes the OR group opened for the person.
             WorkListSql += ")"

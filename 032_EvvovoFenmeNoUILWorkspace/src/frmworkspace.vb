@@ -78,9 +78,9 @@ Public Class FrmWorkSpace
                 .Columns.Add("pdmtype", ResourceComm.GetResourceInfo("C_oidStyle"), 130)
                 ' The width is the list width divided by 4 and rounded to an integer. A 682-pixel
                 ' list gives 170.5, which rounds to 170.
-                .Columns.Add("name", ResourceComm.GetResourceInfo("C_oidName"), .Width / 4)
-                .Columns.Add("createtime", ResourceComm.GetResourceInfo("C_createDate"), .Width / 4)
-                .Columns.Add("pdmstatus", ResourceComm.GetResourceInfo("C_status"), .Width / 4)
+                .Columns.Add("name", ResourceComm.GetResourceInfo("C_oidName"), CInt(.Width / 4))
+                .Columns.Add("createtime", ResourceComm.GetResourceInfo("C_createDate"), CInt(.Width / 4))
+                .Columns.Add("pdmstatus", ResourceComm.GetResourceInfo("C_status"), CInt(.Width / 4))
             Else
 
                 Dim colProp As New ColProperties
@@ -378,7 +378,7 @@ Public Class FrmWorkSpace
         Dim id, ver As String
         GetObjectInfo(LvWorkspace.FocusedItem.Name, , id, ver)
         Dim parentFolder As New PDMFolder
-        parentFolder.FolderType = FolderType.Workspace
+        parentFolder.FolderType = PDMFolderType.Workspace
         ' SubItems(2) is the third column, which is pdmtype in the workspace column layout.
         UilDataObjectCommFunc.CreateSimilarityPart(id, CType(ver, Integer), LvWorkspace.FocusedItem.SubItems.Item(2).Text, parentFolder.GetFolderId(id, "PartMaster"), True, Me, parentFolder.GetAbsolutePath(id, "PartMaster"))
 

@@ -1495,7 +1495,7 @@ NextAttr:
         & "(oid,name,doctype,currevision,remark,createtime," _
         & "lastmodifytime,status,holder,securitylevel,filename,creater,AllCustomProp,EvvovoObjectId) " _
         & "select '" & newDocId & "',name,doctype,1,remark,getdate(),lastmodifytime,status," _
-        & "holder,securitylevel,filename,creater,allcustomprop,thitobjectid from pdmdocmaster " _
+        & "holder,securitylevel,filename,creater,allcustomprop,EvvovoObjectId from pdmdocmaster " _
         & "where oid = '" & docId & "'"
 
     AccessDatabase.ExecuteNonQuery(strSql)
@@ -1519,7 +1519,7 @@ NextAttr:
     customProperty.SetNull()
 
     k = 1
-    whereCommand = "insert into " & docTypeId & "(oid,version,name,filename,securitylevel,status,filetype,thitobjectid,"
+    whereCommand = "insert into " & docTypeId & "(oid,version,name,filename,securitylevel,status,filetype,EvvovoObjectId,"
     For Each oClsProp In colCustomProperty
       whereCommand = whereCommand & oClsProp.Name & ","
     Next
@@ -1531,7 +1531,7 @@ NextAttr:
         & Trim(IIf(IsDBNull(bds.CurrentDataRow.Item("securitylevel")), "", bds.CurrentDataRow.Item("securitylevel")).ToString) & "','" _
         & Trim(IIf(IsDBNull(bds.CurrentDataRow.Item("status")), "", bds.CurrentDataRow.Item("status")).ToString) & "','" _
         & Trim(IIf(IsDBNull(bds.CurrentDataRow.Item("filetype")), "", bds.CurrentDataRow.Item("filetype")).ToString) & "','" _
-        & Trim(IIf(IsDBNull(bds.CurrentDataRow.Item("thitobjectid")), "", bds.CurrentDataRow.Item("thitobjectid")).ToString) & "'"
+        & Trim(IIf(IsDBNull(bds.CurrentDataRow.Item("EvvovoObjectId")), "", bds.CurrentDataRow.Item("EvvovoObjectId")).ToString) & "'"
 
     For i = 1 To colCustomProperty.Count
       oClsProp = colCustomProperty(i)

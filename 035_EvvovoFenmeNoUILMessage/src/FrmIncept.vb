@@ -63,10 +63,10 @@ Friend Class FrmIncept
 			For intLoop = 0 To UBound(arrMsg)
 
 				' The format is CurUser@@recipient@@topic@@sendtime, and it is sent to the
-				' application server with code 11002. The sender is the current user, not the
+				' application server with code LoginType.Message (11002). The sender is the current user, not the
 				' original sender.
 				strMsg = Define.g_PdmSystem.CurUser & "@@" & arrMsg(intLoop) & "@@" & strTopic & "@@" & strSendtime
-				SocketCommFunc.SendMessage(Define.g_PdmSystem.AppServer, 11002, strMsg) 'send message
+				SocketCommFunc.SendMessage(Define.g_PdmSystem.AppServer, LoginType.Message, strMsg) 'send message
 			Next intLoop
 		End If
 		fSend.Close()
@@ -136,7 +136,7 @@ Friend Class FrmIncept
 			For intLoop = 0 To UBound(arrMsg)
 				strMsg = Define.g_PdmSystem.CurUser & "@@" & arrMsg(intLoop) & "@@" & strTopic & "@@" & strSendtime
 
-				SocketCommFunc.SendMessage(Define.g_PdmSystem.AppServer, 11002, strMsg) 'send Message
+				SocketCommFunc.SendMessage(Define.g_PdmSystem.AppServer, LoginType.Message, strMsg) 'send Message
 			Next intLoop
 		End If
 		fSend.Close()

@@ -117,7 +117,7 @@ Public Class FrmMain
     End Sub
     Private Sub StartSendMessageTimer()
         Dim info As New System.Threading.TimerCallback(AddressOf UilCommFunc.SendOnlineMessage)
-        sendMessageTimer = New System.Threading.Timer(info, LoginType.MessageRecy.ToString, 5 * 60 * 1000, 5 * 60 * 1000)
+        sendMessageTimer = New System.Threading.Timer(info, LoginType.TiMessage.ToString, 0, 5 * 60 * 1000) '登录后即报在线，服务器只向在线用户推送
     End Sub
 #Region "显示消息提示"
     Private Delegate Sub ShowMsgPropmtDelegate(ByVal msgSendor As String, ByVal msgTopic As String, ByVal msgSendTime As String)
@@ -158,7 +158,7 @@ Public Class FrmMain
                 NotifyIcon1.Visible = False
                 listener.Stop()
                 If trueClose Then
-                    Call UilCommFunc.UnLogin(LoginType.MessageRecy)
+                    Call UilCommFunc.UnLogin(LoginType.TiMessage)
                     '结束发送超时循环
                     sendMessageTimer.Dispose()
                 End If
@@ -306,7 +306,7 @@ Public Class FrmMain
         If oHitInfo.HitInfoType = DevExpress.XtraTreeList.HitInfoType.Cell Then
             Dim oNode As DevExpress.XtraTreeList.Nodes.TreeListNode
             oNode = LstIncept.FocusedNode
-            If oNode Is Nothing Or oNode.Tag = "系统消息" Or oNode.Tag = "一般消息" Then Exit Sub
+            If oNode Is Nothing OrElse oNode.Tag = "系统消息" OrElse oNode.Tag = "一般消息" Then Exit Sub
             Call ReceiveMsgOpen(oNode)
         End If
     End Sub
@@ -314,7 +314,7 @@ Public Class FrmMain
         Dim oNod As DevExpress.XtraTreeList.Nodes.TreeListNode
 
         oNod = Me.LstIncept.FocusedNode
-        If oNod Is Nothing Or oNod.Tag = "系统消息" Or oNod.Tag = "一般消息" Then
+        If oNod Is Nothing OrElse oNod.Tag = "系统消息" OrElse oNod.Tag = "一般消息" Then
             Me.LstIncept.ContextMenuStrip = Nothing
         Else
             Me.ToolStripMenuItemNew.Visible = False
@@ -435,7 +435,11 @@ Public Class FrmMain
     Private Sub MusicPlay()
         Dim wavFile As String
         wavFile = My.Application.Info.DirectoryPath() & "\notify.wav"
-        PlaySound(wavFile, 0, &H20000)
+        Try
+            PlaySound(wavFile, 0, &H20000)
+        Catch ex As TypeLoadException
+            Beep() '没有 winmm.dll 时（如 Mono）用提示音
+        End Try
     End Sub
 #End Region
 

@@ -23,6 +23,9 @@ Public Class FrmMsgPrompt
     Private Const AW_SLIDE As Integer = &H40000           '使用滑动类型。缺省则为滚动动画类型。
     '当使用AW_CENTER时，该标志被忽略。
     Private Const AW_BLEND As Integer = &H80000           '使用淡入效果
+    Public MsgSendor As String '消息发送者代号，显示前由 TiMessage 的 FrmMain 设置
+    Public MsgSendtime As String
+    Public MsgTopic As String
     
     Private Sub LblSendor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LblSendor.Click
         UnloadForm()
@@ -35,7 +38,10 @@ Public Class FrmMsgPrompt
         Me.Top = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height - Me.Height - 35
         ' Slides the window up from the bottom over 200 ms and activates it; the position must be
         ' set first.
-        AnimateWindow(Me.Handle, 200, AW_SLIDE Or AW_ACTIVATE Or AW_VER_NEGATIVE)
+        Try
+            AnimateWindow(Me.Handle, 200, AW_SLIDE Or AW_ACTIVATE Or AW_VER_NEGATIVE)
+        Catch ex As TypeLoadException '没有 user32 的 AnimateWindow 时（如 Mono）不滑入，直接显示
+        End Try
         Timer1.Interval = 5000
         Timer1.Enabled = True
         ' This runs after the animation, so the form slides in before these texts and images are
@@ -44,10 +50,10 @@ Public Class FrmMsgPrompt
     End Sub
     '加载资源文字
     Private Sub InitText()
-        LblSendor.Text = Common.Resource.ResourceComm.GetResourceInfo("C_pageload")
-        Me.Text = Common.Resource.ResourceComm.GetResourceInfo("T_mesTip")
-        Me.Icon = Common.Resource.ResourceComm.GetResourceICO("ICO_SYSTEM")
-        Me.Picture1.BackgroundImage = Common.Resource.ResourceComm.GetResourceImage("IMA_MESSAGEBOX")
+        LblSendor.Text = Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_Person.GetPsnName(MsgSendor) & ": " & MsgTopic & vbCrLf & MsgSendtime
+        Me.Text = Global.Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("T_mesTip")
+        Me.Icon = Global.Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceICO("ICO_SYSTEM")
+        Me.Picture1.BackgroundImage = Global.Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceImage("IMA_MESSAGEBOX")
     End Sub
     Private Sub UnloadForm()
         Dim Y As Short

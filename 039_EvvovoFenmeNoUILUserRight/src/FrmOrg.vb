@@ -491,6 +491,36 @@ Public Class FrmOrg
 
 
     End Sub
+    ''' <summary>
+    ''' 列出所选组织的成员，每列取人员类(psn)的同名属性；根节点不列
+    ''' </summary>
+    Private Sub ShowPersons()
+        Dim members(,) As String = Nothing
+        Dim orgPerRel As New OrgPerRel
+        Dim person As ColProperties
+        Dim item As ListViewItem
+        lvperson.Items.Clear()
+        If tvOrg.SelectedNode Is Nothing OrElse tvOrg.SelectedNode.Name = VROOT Then Exit Sub
+        orgPerRel.ObjectOne = Mid(tvOrg.SelectedNode.Name, 2)
+        If Not orgPerRel.GetTwoObject(members) Then Exit Sub
+        For i As Integer = 1 To UBound(members, 2)
+            person = New ColProperties
+            person.ClsId = "psn"
+            person.ClassprosInitialize()
+            person = person.GetObj(members(1, i))
+            If person Is Nothing Then Continue For
+            item = Nothing
+            For Each column As ColumnHeader In lvperson.Columns
+                Dim text As String = person.Item(column.Name).Value & ""
+                If item Is Nothing Then
+                    item = lvperson.Items.Add(text)
+                Else
+                    item.SubItems.Add(text)
+                End If
+            Next
+        Next
+    End Sub
+
     Private Sub InitLvPerson()
         Dim ribvn As ClassProperty
         Dim blh As New ColProperties

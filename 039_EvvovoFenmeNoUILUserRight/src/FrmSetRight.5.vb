@@ -63,8 +63,8 @@ Partial Public Class FrmSetRight
         If isRepower = True And UBound(objRight) <> 0 Then
             ' TwipsToPixelsX converts twips at 1440 per inch. At 96 DPI, 1600 twips is about 107
             ' pixels and 1000 twips about 67.
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
 
             ' objRight is read from index 1; element 0 is skipped. A column appears once any entry
             ' carries its bit, so the set of columns is the union over all entries. Their order
@@ -72,59 +72,59 @@ Partial Public Class FrmSetRight
             For i = 1 To UBound(objRight)
                 If (objRight(i).objrights And PDMGlobal.objPower.create) = PDMGlobal.objPower.create Then
                     If Me.IfColObjExist(Me.lvDocForm, "objcreate") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.create & ",objcreate", ResourceComm.GetResourceInfo("C_create"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.create & ",objcreate", ResourceComm.GetResourceInfo("C_create"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.view) = PDMGlobal.objPower.view Then
                     If Me.IfColObjExist(Me.lvDocForm, "objview") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.view & ",objview", ResourceComm.GetResourceInfo("C_view"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.view & ",objview", ResourceComm.GetResourceInfo("C_view"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.del) = PDMGlobal.objPower.del Then
                     If Me.IfColObjExist(Me.lvDocForm, "objdelete") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.del & ",objdelete", ResourceComm.GetResourceInfo("C_delete"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.del & ",objdelete", ResourceComm.GetResourceInfo("C_delete"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.broadcast) = PDMGlobal.objPower.broadcast Then
                     If Me.IfColObjExist(Me.lvDocForm, "objbroadcast") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.broadcast & ",objbroadcast ", ResourceComm.GetResourceInfo("C_notice"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.broadcast & ",objbroadcast ", ResourceComm.GetResourceInfo("C_notice"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.webaccess) = PDMGlobal.objPower.webaccess Then
                     If Me.IfColObjExist(Me.lvDocForm, "objwebaccess") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.webaccess & ",objwebaccess", ResourceComm.GetResourceInfo("C_favorites"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.webaccess & ",objwebaccess", ResourceComm.GetResourceInfo("C_favorites"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.nowkf) = PDMGlobal.objPower.nowkf Then
                     If Me.IfColObjExist(Me.lvDocForm, "objnowkf ") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.download) = PDMGlobal.objPower.download Then
                     If Me.IfColObjExist(Me.lvDocForm, "objdownload") = False Then
-                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.download & ",objdownload", ResourceComm.GetResourceInfo("C_download"), TwipsToPixelsX(1000))
+                        Me.lvDocForm.Columns.Add(PDMGlobal.objPower.download & ",objdownload", ResourceComm.GetResourceInfo("C_download"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
             Next
         ElseIf isRepower = False Then
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_create"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_view"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_delete"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_notice"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_favorites"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_derictcheckin"), TwipsToPixelsX(1000))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_download"), TwipsToPixelsX(1000))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_create"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_view"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_delete"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_notice"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_favorites"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_download"), CInt(TwipsToPixelsX(1000)))
         Else
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvDocForm.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
         End If
 
         Me.lvDocForm.Items.Clear()
@@ -267,65 +267,65 @@ Partial Public Class FrmSetRight
         End If
 
         If isRepower = True And UBound(objRight) <> 0 Then
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
 
             For i = 1 To UBound(objRight)
                 If (objRight(i).objrights And PDMGlobal.objPower.create) = PDMGlobal.objPower.create Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objcreate") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.create & ",objcreate", ResourceComm.GetResourceInfo("C_create"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.create & ",objcreate", ResourceComm.GetResourceInfo("C_create"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.view) = PDMGlobal.objPower.view Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objview") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.view & ",objview", ResourceComm.GetResourceInfo("C_view"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.view & ",objview", ResourceComm.GetResourceInfo("C_view"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.del) = PDMGlobal.objPower.del Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objdelete") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.del & ",objdelete", ResourceComm.GetResourceInfo("C_delete"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.del & ",objdelete", ResourceComm.GetResourceInfo("C_delete"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.broadcast) = PDMGlobal.objPower.broadcast Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objbroadcast") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.broadcast & ",objbroadcast ", ResourceComm.GetResourceInfo("C_notice"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.broadcast & ",objbroadcast ", ResourceComm.GetResourceInfo("C_notice"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.webaccess) = PDMGlobal.objPower.webaccess Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objwebaccess") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.webaccess & ",objwebaccess", ResourceComm.GetResourceInfo("C_favorites"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.webaccess & ",objwebaccess", ResourceComm.GetResourceInfo("C_favorites"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.nowkf) = PDMGlobal.objPower.nowkf Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objnowkf ") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.download) = PDMGlobal.objPower.download Then
                     If Me.IfColObjExist(Me.lvChangeDoc, "objdownload") = False Then
-                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.download & ",objdownload", ResourceComm.GetResourceInfo("C_download"), TwipsToPixelsX(1000))
+                        Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.download & ",objdownload", ResourceComm.GetResourceInfo("C_download"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
             Next
         ElseIf isRepower = False Then
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_create"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_view"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_delete"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_notice"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_favorites"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_derictcheckin"), TwipsToPixelsX(1000))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_download"), TwipsToPixelsX(1000))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_create"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_view"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_delete"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_notice"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_favorites"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_download"), CInt(TwipsToPixelsX(1000)))
         Else
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), TwipsToPixelsX(1600))
-            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), TwipsToPixelsX(1400))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidStyle"), CInt(TwipsToPixelsX(1600)))
+            Me.lvChangeDoc.Columns.Add(ResourceComm.GetResourceInfo("C_oidName"), CInt(TwipsToPixelsX(1400)))
         End If
 
         Me.lvChangeDoc.Items.Clear()

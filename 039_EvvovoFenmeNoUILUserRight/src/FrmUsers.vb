@@ -247,7 +247,7 @@ Public Class FrmUsers
         frmProperty.Show()
     End Sub
 
-    Private Sub lvPerson_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub lvPerson_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lvPerson.DoubleClick
         mnuEdit_Click()
     End Sub
 
@@ -352,7 +352,7 @@ Public Class FrmUsers
                 ' The column Name is the field name and the header text is its alias. The 950-twip
                 ' width is only a starting value before LvGetColumnWidth, which is given the form
                 ' name.
-                lvColumn = lvPerson.Columns.Add(objPsn.Name, objPsn.PdmAlias, VB6.TwipsToPixelsX(950), System.Windows.Forms.HorizontalAlignment.Left, "")
+                lvColumn = lvPerson.Columns.Add(objPsn.Name, objPsn.PdmAlias, CInt(VB6.TwipsToPixelsX(950)), System.Windows.Forms.HorizontalAlignment.Left, "")
             End If
         Next
 

@@ -53,7 +53,7 @@ Public Class FrmSystemLog
         m_objectView.ClassprosInitialize()
         '取出符合条件的记录集
         obj = m_objectView.GetObjColWhere("")
-        If obj.Count > 0 Then
+        If Not obj Is Nothing AndAlso obj.Count > 0 Then
             '记录条数
             logCount = obj.Count
         End If
@@ -218,10 +218,11 @@ Public Class FrmSystemLog
         If Me.LvLog.Items.Count <> Me.logCount Then
             TsbClear.Enabled = False
         End If
-        If (GetFilePath(ResourceComm.GetResourceInfo("C_save") + ResourceComm.GetResourceInfo("M_file"), ResourceComm.GetResourceInfo("C_sysLog") + Format(Now, "yyyy_MM_dd") + ".xls", ResourceComm.GetResourceInfo("M_excel"), SaveFile, True) = "") Then
+        Dim sFileName As String = GetFilePath(ResourceComm.GetResourceInfo("C_save") + ResourceComm.GetResourceInfo("M_file"), ResourceComm.GetResourceInfo("C_sysLog") + Format(Now, "yyyy_MM_dd") + ".xls", ResourceComm.GetResourceInfo("M_excel"), SaveFile, True)
+        If sFileName = "" Then
             Exit Sub
         End If
-        InputToExcel(g_PdmSystem.WorkFolder + "\" + ResourceComm.GetResourceInfo("C_sysLog") + Format(Now, "yyyy_MM_dd") + ".xls", Me.LvLog, True)
+        InputToExcel(sFileName, Me.LvLog, True)
 
         MsgBox("     " & ResourceComm.GetResourceInfo("M_exportComplete"), MsgBoxStyle.Information)
         If Me.LvLog.Items.Count = Me.logCount Then
@@ -304,7 +305,7 @@ Public Class FrmSystemLog
 
     Private Sub TsbToTxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsbToTxt.Click
         Dim sFileName As String                                                    '目标文档的文件名称
-        Dim iLine As Long
+        Dim iLine As Integer
         Dim strWrite As String                                                     '每次写入的内容
         Dim sw As IO.StreamWriter = Nothing
         '将Listview中的内容另存为txt文件

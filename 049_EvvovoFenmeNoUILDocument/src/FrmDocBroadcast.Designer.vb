@@ -110,6 +110,7 @@
         '
         Me.LvBroadcast.AllowColumnReorder = True
         Me.LvBroadcast.BackColor = System.Drawing.SystemColors.Window
+        Me.LvBroadcast.ContextMenuStrip = Me.ContextMenuStrip1
         Me.LvBroadcast.Dock = System.Windows.Forms.DockStyle.Fill
         Me.LvBroadcast.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LvBroadcast.ForeColor = System.Drawing.SystemColors.WindowText

@@ -154,6 +154,12 @@ Public Class FrmDocBroadcast
 	''' Reads the id, version and type name by column key and resolves the type id from the type
 	''' name.
 	''' </summary>
+	'复制对象代号
+	Private Sub menuItemCopyPartId_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItemCopyPartId.Click
+		If LvBroadcast.FocusedItem Is Nothing Then Exit Sub
+		My.Computer.Clipboard.SetText(LvBroadcast.FocusedItem.Text)
+	End Sub
+
 	Private Sub GetItemInformation(ByVal item As ListViewItem, ByRef docId As String, ByRef docVer As String, ByRef typeName As String, ByRef typeId As String)
 		docId = item.Text
 		docVer = item.SubItems(LvBroadcast.Columns("version").Index).Text

@@ -576,8 +576,8 @@ Public Class FrmDocCreateForm
         lvFile.Dock = DockStyle.Fill
         AddHandler lvFile.MouseUp, AddressOf lvFile_MouseUp
         lvFile.View = System.Windows.Forms.View.Details
-        lvFile.Columns.Add(ResourceComm.GetResourceInfo("C_TId"), lvFile.Width / 3)     '文档编码   
-        lvFile.Columns.Add(ResourceComm.GetResourceInfo("M_SubordinateFile"), lvFile.Width / 2)     '附件清单  
+        lvFile.Columns.Add(ResourceComm.GetResourceInfo("C_TId"), lvFile.Width \ 3)     '文档编码   
+        lvFile.Columns.Add(ResourceComm.GetResourceInfo("M_SubordinateFile"), lvFile.Width \ 2)     '附件清单  
 
 
         If Me.operate <> PDMGlobal.OpType.Create Then

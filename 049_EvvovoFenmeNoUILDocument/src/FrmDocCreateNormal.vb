@@ -249,6 +249,24 @@ Public Class FrmDocCreateNormal
         isFileDirty = True
     End Sub
 
+    ''' <summary>
+    ''' 按strFileName刷新源文件行（文件名、大小KB、本地路径），主文件还按扩展名设置文件名和文件类型
+    ''' </summary>
+    Private Sub UpdateSourceFile(ByVal isMainFile As Boolean)
+        Dim fInfo As New IO.FileInfo(strFileName)
+        Dim item As ListViewItem
+        If isMainFile And LvFile.Items.Count > 0 Then LvFile.Items.RemoveAt(0)
+        item = LvFile.Items.Insert(IIf(isMainFile, 0, LvFile.Items.Count), fInfo.Name)
+        item.SubItems.Add(CStr((fInfo.Length + 1023) \ 1024))
+        item.SubItems.Add(strFileName)
+        If Not isMainFile Then Exit Sub
+        item.Name = curOBJ.Item("oid").Value.ToString()
+        fType = g_FileType.GetFileType(Mid(fInfo.Extension, 2), "ext")
+        curOBJ.Item("filename").Value = fInfo.Name
+        curOBJ.Item("filetype").Value = fType.fileId
+        DocumentControl1.TextBox("filetype") = fType.fileId
+    End Sub
+
     Private Sub ToolStripButtonSoftEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonSoftEdit.Click
         Dim pdmDictArr() As Evvovo.FenmeNo.Common.Declare.PDMGlobal.pdmDict
         Dim haveSign As Boolean

@@ -109,6 +109,7 @@ Partial Class FrmDocFavorite
         '
         Me.LvFavorite.AllowColumnReorder = True
         Me.LvFavorite.BackColor = System.Drawing.SystemColors.Window
+        Me.LvFavorite.ContextMenuStrip = Me.ContextMenuStrip1
         Me.LvFavorite.Dock = System.Windows.Forms.DockStyle.Fill
         Me.LvFavorite.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LvFavorite.ForeColor = System.Drawing.SystemColors.WindowText

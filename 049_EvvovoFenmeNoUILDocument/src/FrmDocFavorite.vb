@@ -79,11 +79,17 @@ Public Class FrmDocFavorite
         Next
     End Sub
 
-    Private Sub ToolStripButtonDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButtonDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDelete.Click
         If LvFavorite.FocusedItem Is Nothing Then Return
         If 6 = MsgBox(ResourceComm.GetResourceInfoReplace("M_DelSlctTOr"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) Then
-            LvFavorite.Items.Remove(LvFavorite.FocusedItem)
+            ToolStripButtonDelete_Click(sender, e)
         End If
+    End Sub
+
+    '复制对象代号
+    Private Sub menuItemCopyPartId_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItemCopyPartId.Click
+        If LvFavorite.FocusedItem Is Nothing Then Return
+        My.Computer.Clipboard.SetText(LvFavorite.FocusedItem.Text)
     End Sub
     '查看收藏
     Private Sub ToolStripButtonView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonView.Click
@@ -107,7 +113,7 @@ Public Class FrmDocFavorite
         Me.Close()
     End Sub
 
-    Private Sub ToolStripButtonDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDelete.Click
+    Private Sub ToolStripButtonDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Acts on the focused row only, and does nothing when no row has focus.
         If LvFavorite.FocusedItem Is Nothing Then Return
 

@@ -591,7 +591,7 @@ Public Class UilDocCommFunc
     ''' 保存或者更新文档对象
     ''' 如果添加文档是系统关联类型，则不添加文档信息
     ''' </summary>
-    Public Shared Function SaveDocObject(ByVal operate As PDMGlobal.OpType, ByVal curOBJ As PdmDocFactories, ByVal isSysDoc As Boolean, ByVal targetCol As Collection) As Boolean
+    Public Shared Function SaveDocObject(ByVal operate As PDMGlobal.OpType, ByVal curOBJ As PdmDocFactories, ByVal isSysDoc As Boolean, Optional ByVal targetCol As Collection = Nothing) As Boolean
         ' No save happens and False is returned when isSysDoc is set or when operate is any
         ' other value.
         Select Case operate
@@ -607,7 +607,7 @@ Public Class UilDocCommFunc
 
     End Function
 
-    Public Shared Function SaveDocObject(ByVal operate As PDMGlobal.OpType, ByVal curOBJ As ColProperties, ByVal isSysDoc As Boolean, ByVal targetCol As Collection) As Boolean
+    Public Shared Function SaveDocObject(ByVal operate As PDMGlobal.OpType, ByVal curOBJ As ColProperties, ByVal isSysDoc As Boolean, Optional ByVal targetCol As Collection = Nothing) As Boolean
         Select Case operate
             Case PDMGlobal.OpType.AddNew, PDMGlobal.OpType.CopyNew
                 If Not isSysDoc Then

@@ -67,7 +67,7 @@ Public Class FullTxtSearchCommFunc
                 Else
                     ' The "%%%%" separator is required: CreatedIndex takes the second part after
                     ' splitting on it, and resultToDb takes the first part as the object ID.
-                    cdocid.Add(docID & "%%%%" & Trim(dr.Item("thitobjectid").ToString))
+                    cdocid.Add(docID & "%%%%" & Trim(dr.Item("EvvovoObjectId").ToString))
                     cdocid.Add(docVer)
                     cdocid.Add("0")
                     cdocid.Add(docID)

@@ -166,11 +166,9 @@ Public Module PDMGlobal
         LT_AsAdminToolSet = TiConfig
         LT_AsSelect = TiAllCatch
         ''' <summary>
-        ''' Message is the application server's message port (FrmIncept sends to 11002);
-        ''' MessageRecy is the message tool's receiving port.
+        ''' Message is the application server's message port (FrmIncept sends to 11002).
         ''' </summary>
         Message = 11002
-        MessageRecy = TiMessage
         ''' <summary>
         ''' The names FenmeNoIface gives each CAD program; 11030 and 11031 are the full-text and
         ''' open-file ports, so an unlisted program takes 11032.
@@ -700,6 +698,8 @@ Public Module PDMGlobal
     ''' </summary>
     Public Enum PDMFolderType
         PersonFolder = 2
+        Approve = PersonFolder
+        Workspace = PersonFolder
     End Enum
     ''' <summary>
     ''' FolderTree.FolderType 0 lists every folder.

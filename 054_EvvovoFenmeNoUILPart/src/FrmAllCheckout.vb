@@ -18,8 +18,8 @@ Partial Public Class FrmAllCheckout
 
     Public Sub InitCol()
 		' Each column takes half the form width less 200 twips, e.g. 5000 twips gives 2400 each.
-		LvPartList.Columns.Add("", GetResourceInfo("l") & GetResourceInfo("C_id"), (VB6.TwipsToPixelsX((VB6.PixelsToTwipsX(Width) - 200) / 2)))
-		LvPartList.Columns.Add("", GetResourceInfo("l") & GetResourceInfo("C_name"), (VB6.TwipsToPixelsX((VB6.PixelsToTwipsX(Width) - 200) / 2)))
+		LvPartList.Columns.Add("", GetResourceInfo("l") & GetResourceInfo("C_id"), CInt(VB6.TwipsToPixelsX((VB6.PixelsToTwipsX(Width) - 200) / 2)))
+		LvPartList.Columns.Add("", GetResourceInfo("l") & GetResourceInfo("C_name"), CInt(VB6.TwipsToPixelsX((VB6.PixelsToTwipsX(Width) - 200) / 2)))
     End Sub
 
 	Private Sub CmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click

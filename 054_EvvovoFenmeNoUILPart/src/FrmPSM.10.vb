@@ -222,7 +222,7 @@ Err:
         If objName = ResourceComm.GetResourceInfo("C_relateimgdoc") Or sParent = ResourceComm.GetResourceInfo("C_relateimgdoc") Then Exit Sub
 
         Dim ClsId As String
-        ClsId = Left(CStr(Me.tvPS.SelectedNode.Tag), 3)
+        ClsId = Strings.Left(CStr(Me.tvPS.SelectedNode.Tag), 3)
         ' The first three characters of a node Tag give its class. These classes are not parts.
         If ClsId = "prd" Or ClsId = "fun" Or ClsId = "grp" Then Exit Sub
 
@@ -232,7 +232,7 @@ Err:
         objName = Me.tvPS.SelectedNode.Tag.ToString
         objName = Mid(objName, InStr(objName, "__") + 2)
         Key = InStr(objName, "__")
-        strCurId = Left(objName, Key - 1)
+        strCurId = Strings.Left(objName, Key - 1)
         NodeId = Mid(objName, Key + 2)
 
         If g_ClientConfig.ZfjVer Then
@@ -394,7 +394,7 @@ Err:
         '添加N层BOM
         If newSubPart.Count > 0 Then
             For Each partitem In newSubPart
-                dwPartKey = PartCommFunc.GetPartID(partitem)
+                dwPartKey = partitem
                 If Not Me.objCurPart.AddSubWithViewType(dwPartKey, 1, 1, New Collection, New Collection, 0, False) Then
                     Exit Sub
                 End If

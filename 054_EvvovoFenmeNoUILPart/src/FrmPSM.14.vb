@@ -241,6 +241,23 @@ Partial Public Class FrmPSM
     End Sub
 #Region "帮助函数"
 
+    ''' <summary>快速报表：对所选零件或产品输出报表（菜单项 Tag 为报表编号）</summary>
+    Private Sub exportReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Report(CommonReport, e)
+    End Sub
+
+    ''' <summary>材料成本：统计所选零件结构的数量（pdm_bom_report），显示 Σ重量×数量 与 Σ价格×数量</summary>
+    Private Sub mnuSum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSum.Click
+        If objCurPart Is Nothing Then Exit Sub
+        Dim oReport As New Evvovo.FenmeNo.BRL.Report.BRLReport
+        Dim frm As New FrmMaterialSum
+        If oReport.ExecPartReport(objCurPart.PartID, "", VB6.Format(Now(), "yyyy-MM-dd HH:mm"), False, viewType, 10, False, False) = "" Then
+            frm.sumInfo = PartCommFunc.GetSumData(Define.g_PdmSystem.Host, True, True)
+        End If
+        frm.partName = objCurPart.EvvovoObjectId
+        frm.ShowDialog(Me)
+    End Sub
+
     Private Sub Report(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommonReport.Click, DocList.Click
 
         Dim nodeX As TreeNode = tvPS.SelectedNode

@@ -63,10 +63,10 @@ Partial Public Class FrmPSM
         strTemp = CType(tvPS.SelectedNode.Tag, String)
         strTemp = Mid(strTemp, InStr(strTemp, "__") + 2)
         nPos = InStr(strTemp, "__")
-        objPartGroup.SuperId = Left(strTemp, nPos - 1)
+        objPartGroup.SuperId = Strings.Left(strTemp, nPos - 1)
         strTemp = Mid(strTemp, InStr(strTemp, "__") + 2)
         nPos = InStr(strTemp, "__")
-        objPartGroup.SuperVer = CInt(Left(strTemp, nPos - 1))
+        objPartGroup.SuperVer = CInt(Strings.Left(strTemp, nPos - 1))
         objPartGroup.Name = CStr(Mid(strTemp, nPos + 2))
         ' partType 0 adds under a group node and 1 under a function node. Any other value
         ' still adds the part but skips the view sync below.
@@ -146,20 +146,20 @@ Partial Public Class FrmPSM
         Dim newObjSuperVer As Integer
         ' Only a part nested directly under another part can be edited here. A top part or a
         ' part under a non-part node gets the "not supported" message.
-        If Left(CType(tvPS.SelectedNode.Tag, String), 3) = "prt" Then
+        If Strings.Left(CType(tvPS.SelectedNode.Tag, String), 3) = "prt" Then
             If tvPS.SelectedNode.Parent Is Nothing Then '不允许零件顶节点下添加结构项
                 MsgBox(ResourceComm.GetResourceInfo("M_TheNodeNotSuppOP"), MsgBoxStyle.Information)
                 Exit Sub
             End If
-            If Left(CType(tvPS.SelectedNode.Parent.Tag, String), 3) = "prt" Then '零件下挂零件
+            If Strings.Left(CType(tvPS.SelectedNode.Parent.Tag, String), 3) = "prt" Then '零件下挂零件
                 strTmp = CStr(tvPS.SelectedNode.Tag)
                 strTmp = Mid(strTmp, InStr(strTmp, "__") + 2)
                 ' The sub id sits between the first and second "__" of the selected node's
                 ' tag.
-                newObjSubID = Left(strTmp, InStr(strTmp, "__") - 1)
+                newObjSubID = Strings.Left(strTmp, InStr(strTmp, "__") - 1)
                 strTmp = CType(tvPS.SelectedNode.Parent.Tag, String)
                 strTmp = Mid(strTmp, InStr(strTmp, "__") + 2)
-                newObjSuperId = Left(strTmp, InStr(strTmp, "__") - 1)
+                newObjSuperId = Strings.Left(strTmp, InStr(strTmp, "__") - 1)
                 ' In the parent tag, the version is the whole remainder after the second "__".
                 newObjSuperVer = CInt(Mid(strTmp, InStr(strTmp, "__") + 2))
                 ModifyStructureDesc(0, newObjSuperId, newObjSuperVer, newObjSubID, "", viewType)
@@ -283,7 +283,7 @@ Partial Public Class FrmPSM
         ' "A01" and Ver 3.
         strTemp = Mid(strTemp, InStr(strTemp, "__") + 2)
         nPos = InStr(strTemp, "__")
-        objPSMOld.PartID = Left(strTemp, nPos - 1)
+        objPSMOld.PartID = Strings.Left(strTemp, nPos - 1)
         objPSMOld.Ver = CInt(Mid(strTemp, nPos + 2))
 
         objPSMOld.PartProperty = colPartProperty
@@ -398,7 +398,7 @@ Partial Public Class FrmPSM
         firstPos = InStr(tempStr, "__")
         ' From the Tag, the text before the next "__" is the path name and the remainder is
         ' the version.
-        PathName = Left(tempStr, firstPos - 1)
+        PathName = Strings.Left(tempStr, firstPos - 1)
         Ver = Mid(tempStr, firstPos + 2)
         FileID = ""
         FilePath = ""

@@ -344,7 +344,7 @@ Partial Public Class FrmPSM
 
     End Sub
 
-    Public Sub RegisterDelegateForCallback(ByVal delegateInstance As QueryProductDelegate)
+    Public Sub RegisterDelegateForCallback(ByVal delegateInstance As FrmPartProAllEdit.QueryProductDelegate)
         delegateQueryPrd = delegateInstance
     End Sub
 

@@ -274,7 +274,7 @@ Partial Public Class FrmPSM
             Next i
             ' The list is refilled once after the whole batch, not per item.
             FillLv()
-            UilPartCommFunc.AddSubPartHandler = AddressOf delegateAddSubPart
+            UilPartCommFunc.AddSubPartHandler = delegateAddSubPart
         Else
             ' The document list root is built when the tree is empty or when its top node is
             ' not the image-document list. The check compares the displayed caption with the
@@ -474,6 +474,11 @@ Partial Public Class FrmPSM
     ''' straight on to RelateDocToPart.
     ''' </summary>
     Private Sub myDocCreateNormal_RelateDoc(ByVal colObj As Collection) Handles myDocCreateNormal.RelateDoc
+        RelateDocToPart(colObj)
+    End Sub
+
+    ''' <summary>表单类文档新建后同样关联到当前零件</summary>
+    Private Sub myDocCreateForm_RelateDoc(ByVal colObj As Collection) Handles myDocCreateForm.RelateDoc
         RelateDocToPart(colObj)
     End Sub
 

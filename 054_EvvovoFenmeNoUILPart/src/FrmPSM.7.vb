@@ -42,7 +42,7 @@ Partial Public Class FrmPSM
 		' 0 and Left gets -1.
 		strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 		intPos = InStr(strPartType, "__")
-		strPartNo = Left(strPartType, intPos - 1)
+		strPartNo = Strings.Left(strPartType, intPos - 1)
 		strVer = Mid(strPartType, intPos + 2)
 
 		Me.Cursor = Cursors.WaitCursor
@@ -135,7 +135,7 @@ Partial Public Class FrmPSM
 		strDocNo = tvPS.SelectedNode.Name
 		strDocNo = Mid(strDocNo, InStr(strDocNo, "__") + 2)
 		intVerPos = InStr(strDocNo, "__")
-		strDocNo = Left(strDocNo, intVerPos - 1)
+		strDocNo = Strings.Left(strDocNo, intVerPos - 1)
 		strDocType = g_DocType.GetTypeName(strDocNo)
 		' "1" opens the document in the PDM browser. Any other value opens it in the plug-in.
 		If viewType = "1" Then
@@ -194,7 +194,7 @@ Partial Public Class FrmPSM
 		End If
 
 		' The first three characters of the tag select the kind: "prt", "grp", "fun" or "doc".
-		strItemType = Left(tvPS.SelectedNode.Tag, 3)
+		strItemType = Strings.Left(tvPS.SelectedNode.Tag, 3)
 
 		Select Case strItemType
 			Case "prt"
@@ -224,10 +224,10 @@ Partial Public Class FrmPSM
 		' the third separator, so it may itself contain "__".
 		strPartInfo = Mid(strPartInfo, InStr(strPartInfo, "__") + 2)
 		pos = InStr(strPartInfo, "__")
-		subGroup.SuperId = Left(strPartInfo, pos - 1)
+		subGroup.SuperId = Strings.Left(strPartInfo, pos - 1)
 		strPartInfo = Mid(strPartInfo, InStr(strPartInfo, "__") + 2)
 		pos = InStr(strPartInfo, "__")
-		subGroup.SuperVer = CInt(Left(strPartInfo, pos - 1))
+		subGroup.SuperVer = CInt(Strings.Left(strPartInfo, pos - 1))
 		subGroup.Name = Mid(strPartInfo, pos + 2)
 		'  end of 剥离要删除的子组信息
 
@@ -265,7 +265,7 @@ Partial Public Class FrmPSM
 		strPartType = CType(tvPS.SelectedNode.Parent.Parent.Tag, String)
 		strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 		pos = InStr(strPartType, "__")
-		objPart.PartID = Left(strPartType, pos - 1)
+		objPart.PartID = Strings.Left(strPartType, pos - 1)
 		objPart.Ver = CInt(Mid(strPartType, pos + 2))
 
 		objPart.PartProperty = colPartProperty
@@ -289,7 +289,7 @@ Partial Public Class FrmPSM
 		strPartType = CType(tvPS.SelectedNode.Tag, String)
 		strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 		pos = InStr(strPartType, "__")
-		strDocNo = Left(strPartType, pos - 1)
+		strDocNo = Strings.Left(strPartType, pos - 1)
 		strDocVer = Mid(strPartType, pos + 2)
 		objPart.DelDoc(strDocNo, strDocVer)
 		MsgBox((ResourceComm.GetResourceInfo("M_delsuccess")), MsgBoxStyle.Information)
@@ -321,7 +321,7 @@ ErrHand:
 		strPartType = CType(tvPS.SelectedNode.Tag, String)
 		strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 		pos = InStr(strPartType, "__")
-		subPartID = Left(strPartType, pos - 1)
+		subPartID = Strings.Left(strPartType, pos - 1)
 		Dim subPartVer As Integer = CInt(Mid(strPartType, pos + 2))
 		subPart.PartID = subPartID
 		subPart.Ver = subPartVer
@@ -337,7 +337,7 @@ ErrHand:
 		' The parent node's tag prefix decides the case. Parts under a group or function group
 		' are removed from that group. Parts under a product go through the product relation.
 		' All others are removed from the parent part.
-		strParentType = Left(tvPS.SelectedNode.Parent.Tag, 3)
+		strParentType = Strings.Left(tvPS.SelectedNode.Parent.Tag, 3)
 		If strParentType = "grp" Or strParentType = "fun" Then  '(A) 如果子零件是成员件组或是功能件组的子件
 			'修改по子件点了删除键后会直接从属件组中删除.
 			strSuper = CType(tvPS.SelectedNode.Parent.Parent.Tag, String)
@@ -375,7 +375,7 @@ ErrHand:
 		strPartType = strSuper
 		strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 		pos = InStr(strPartType, "__")
-		superPart.PartID = Left(strPartType, pos - 1)
+		superPart.PartID = Strings.Left(strPartType, pos - 1)
 		' The version is narrowed to Short, so it must not exceed 32767.
 		superPart.Ver = CShort(Mid(strPartType, pos + 2))
 
@@ -437,10 +437,10 @@ ErrHand:
 			strPartType = subGroupStr
 			strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 			pos = InStr(strPartType, "__")
-			subGroup.SuperId = Left(strPartType, pos - 1)
+			subGroup.SuperId = Strings.Left(strPartType, pos - 1)
 			strPartType = Mid(strPartType, InStr(strPartType, "__") + 2)
 			pos = InStr(strPartType, "__")
-			subGroup.SuperVer = CShort(Left(strPartType, pos - 1))
+			subGroup.SuperVer = CShort(Strings.Left(strPartType, pos - 1))
 			subGroup.Name = Mid(strPartType, pos + 2)
 
 			subGroup.ViewType = viewType	'设置当前视图标记

@@ -158,7 +158,7 @@ Partial Public Class FrmPSM
                     ' The tree is blocked when the query time is at or before the root version's
                     ' effect time. effectTime is cut to minutes, so seconds do not count. rootVer
                     ' is set back to "0" so that no version applies.
-                    If DateDiff(DateInterval.Minute, effectTime, Me.setDate) <= 0 Then
+                    If DateDiff(DateInterval.Minute, effectTime, CDate(Me.setDate)) <= 0 Then
                         forbitExp = True
                         Toolbar1.Items("Toolbar1bom").Enabled = False
                         rootVer = "0"

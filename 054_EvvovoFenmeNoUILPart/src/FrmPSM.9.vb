@@ -81,7 +81,7 @@ Partial Public Class FrmPSM
             ' place.
             SplitStr = .Tag.ToString
             doubleSelectNodeTag = nodeSel.Tag.ToString
-            PType = Left(SplitStr, 3)
+            PType = Strings.Left(SplitStr, 3)
             ' From here any runtime error jumps to Err_Handle.
             On Error GoTo Err_Handle
             Select Case PType
@@ -147,7 +147,7 @@ Partial Public Class FrmPSM
                     ' "prt__A100__3" gives PartID "A100" and Ver 3. A tag without the second "__"
                     ' makes IPos 0, so Left gets a negative length and raises an error handled at
                     ' Err_Handle.
-                    objPDMPart.PartID = Left(SplitStr, IPos - 1)
+                    objPDMPart.PartID = Strings.Left(SplitStr, IPos - 1)
 
                     '版本
                     objPDMPart.Ver = CShort(Mid(SplitStr, IPos + 2))
@@ -438,11 +438,11 @@ Partial Public Class FrmPSM
                     ' separator, so it may itself contain "__".
                     SplitStr = Mid(SplitStr, InStr(SplitStr, "__") + 2)
                     IPos = InStr(SplitStr, "__")
-                    objPDMPartGroup.SuperId = Left(SplitStr, IPos - 1)
+                    objPDMPartGroup.SuperId = Strings.Left(SplitStr, IPos - 1)
 
                     SplitStr = Mid(SplitStr, InStr(SplitStr, "__") + 2)
                     IPos = InStr(SplitStr, "__")
-                    objPDMPartGroup.SuperVer = CShort(Left(SplitStr, IPos - 1))
+                    objPDMPartGroup.SuperVer = CShort(Strings.Left(SplitStr, IPos - 1))
                     objPDMPartGroup.Name = Mid(SplitStr, IPos + 2)
                     ' The "fun" branch below is the same apart from GroupType 1.
                     objPDMPartGroup.GroupType = 0
@@ -496,11 +496,11 @@ Partial Public Class FrmPSM
                     objPDMPartGroup = New PDMPartGroup
                     SplitStr = Mid(SplitStr, InStr(SplitStr, "__") + 2)
                     IPos = InStr(SplitStr, "__")
-                    objPDMPartGroup.SuperId = Left(SplitStr, IPos - 1)
+                    objPDMPartGroup.SuperId = Strings.Left(SplitStr, IPos - 1)
 
                     SplitStr = Mid(SplitStr, InStr(SplitStr, "__") + 2)
                     IPos = InStr(SplitStr, "__")
-                    objPDMPartGroup.SuperVer = CShort(Left(SplitStr, IPos - 1))
+                    objPDMPartGroup.SuperVer = CShort(Strings.Left(SplitStr, IPos - 1))
                     objPDMPartGroup.Name = Mid(SplitStr, IPos + 2)
                     ' Same parsing as "grp"; only GroupType differs.
                     objPDMPartGroup.GroupType = 1
@@ -568,13 +568,13 @@ Partial Public Class FrmPSM
                     '找到父节点的Tag值
                     nodeSel = .Parent
                     SplitStr = nodeSel.Tag.ToString
-                    PType = Left(SplitStr, 3)
+                    PType = Strings.Left(SplitStr, 3)
                     SplitStr = Mid(SplitStr, InStr(SplitStr, "__") + 2)
                     IPos = InStr(SplitStr, "__")
                     ' The parent tag is read in the "prt__id__ver" form. "prt__A100__3" asks for
                     ' the files of part A100 version 3. Without a second "__", Left gets a
                     ' negative length and the error goes to Err_Handle.
-                    Dim partdoclist1 As Collection = GetPartDocFile(Left(SplitStr, IPos - 1), CInt(Mid(SplitStr, IPos + 2)))
+                    Dim partdoclist1 As Collection = GetPartDocFile(Strings.Left(SplitStr, IPos - 1), CInt(Mid(SplitStr, IPos + 2)))
                     ' Each entry is a string array: 0 item name, 1 file name, 2 size in bytes, 3
                     ' version, 4 tag value, 5 holder, 6 creater.
                     For Each strArr In partdoclist1

@@ -99,7 +99,7 @@ Partial Public Class FrmPSM
     ''' This holds Nothing until a method is assigned, and invoking it while Nothing throws a
     ''' NullReferenceException.
     ''' </summary>
-    Private delegateQueryPrd As FrmPSM.QueryProductDelegate '查找产品的委托
+    Private delegateQueryPrd As FrmPartProAllEdit.QueryProductDelegate '查找产品的委托
 
     ''' <summary>
     ''' This also holds Nothing until assigned, so it must be set before it is invoked.

@@ -16,10 +16,10 @@ Friend Class FrmPartDocs
 
 		With ListView1
 
-            .Columns.Add("docid", Common.Resource.ResourceComm.GetResourceInfo("C_id"), CInt(.Width / 3))
+            .Columns.Add("docid", ResourceComm.GetResourceInfo("C_id"), CInt(.Width / 3))
             ' At 439 pixels wide, ID and type get 146 each and revision gets 46.
-            .Columns.Add("docversion", Common.Resource.ResourceComm.GetResourceInfo("C_rev"), CInt(.Width / 3 - 100))
-            .Columns.Add("doctypename", Common.Resource.ResourceComm.GetResourceInfo("C_type"), CInt(.Width / 3))
+            .Columns.Add("docversion", ResourceComm.GetResourceInfo("C_rev"), CInt(.Width / 3 - 100))
+            .Columns.Add("doctypename", ResourceComm.GetResourceInfo("C_type"), CInt(.Width / 3))
 		End With
 
 		'初始化已有的关联文档
@@ -72,15 +72,15 @@ Friend Class FrmPartDocs
 
     Private Sub InitText()
         '添加
-        Me.cmdAddNew.Text = Common.Resource.ResourceComm.GetResourceInfo("C_add") & "(&A)"
+        Me.cmdAddNew.Text = ResourceComm.GetResourceInfo("C_add") & "(&A)"
 
         '取消
-        Me.CancelButton_Renamed.Text = Common.Resource.ResourceComm.GetResourceInfo("C_cancel") & "(&C)"
+        Me.CancelButton_Renamed.Text = ResourceComm.GetResourceInfo("C_cancel") & "(&C)"
 
         '确认
-        Me.OKButton.Text = Common.Resource.ResourceComm.GetResourceInfo("C_confirm") & "(&O)"
+        Me.OKButton.Text = ResourceComm.GetResourceInfo("C_confirm") & "(&O)"
 
         '零件已有关联文档:
-        Me.Text = Common.Resource.ResourceComm.GetResourceInfoReplace("T_CurrPartRelDocumnet") & "："
+        Me.Text = ResourceComm.GetResourceInfoReplace("T_CurrPartRelDocumnet") & "："
     End Sub
 End Class

@@ -424,10 +424,10 @@ lerr:
 
             '确定版本号
             iWherepos = InStr(sTag, "__")
-            sWhere = Left(sTag, iWherepos - 1) 'part
+            sWhere = Strings.Left(sTag, iWherepos - 1) 'part
             sTag = Mid(sTag, iWherepos + 2)
             iWherepos = InStr(sTag, "__")
-            sPartId = Left(sTag, iWherepos - 1) 'partnoid
+            sPartId = Strings.Left(sTag, iWherepos - 1) 'partnoid
             sVeriNo = CInt(Mid(sTag, iWherepos + 2))
             '得到状态
             sStatus = lvPart.FocusedItem.SubItems(lvPart.Columns("status").Index).Text

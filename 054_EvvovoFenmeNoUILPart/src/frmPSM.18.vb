@@ -509,4 +509,12 @@ Partial Public Class FrmPSM
         Cursor = Cursors.Default
 
     End Sub
+
+    ''' <summary>转到上次代号搜索的下一个匹配节点，过了最后一个回到第一个</summary>
+    Private Sub ButtonSearchNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSearchNext.Click
+        searchPos = searchPos + 1
+        If searchPos > searchObject.Count Then searchPos = 1
+        tvPS.Select()
+        tvPS.SelectedNode = searchObject(searchPos)
+    End Sub
 End Class

@@ -957,7 +957,7 @@ Public Class PDMFolder
         Dim retCol As New Collection
         Try
             '获取查询标记表中所有属于当前用户的记录
-            Dim strSql As String = "select distinct id,version,type,name,creater,createtime,status,holder,allcustomprop,folderpath,classid,isshortcut,userid,folderid,thitobjectid,supplier,filename,createsoft from FenmeNoFullTextSearchResult where userId = '" & Define.g_PdmSystem.CurUser & "'"
+            Dim strSql As String = "select distinct id,version,type,name,creater,createtime,status,holder,allcustomprop,folderpath,classid,isshortcut,userid,folderid,EvvovoObjectId,supplier,filename,createsoft from FenmeNoFullTextSearchResult where userId = '" & Define.g_PdmSystem.CurUser & "'"
             Dim dr As New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSql)
             While dr.Read
                 ReDim fileField(16)
@@ -1029,7 +1029,7 @@ Public Class PDMFolder
     Public Function GetFolderObjForClass(ByVal folderId As Integer, ByVal objectType As String, ByVal objectClass As String) As Evvovo.FenmeNo.DEL.Common.Data.BaseDataSet
         Dim strSql As String = ""
         If objectType = "PartMaster" Then
-            strSql = "select p.goodsclsid,m.holder,p.isshortcut,r.thitobjectid as oid,r.version as rev,r.type as pdmtype," & _
+            strSql = "select p.goodsclsid,m.holder,p.isshortcut,r.EvvovoObjectId as oid,r.version as rev,r.type as pdmtype," & _
                          " iif(r.status = 2,'检出','生效') as pdmstatus ,'' as filename,'' as createsoft, r.* " & _
                          " from pdmfolder p, partrevision r,pmaster m" & _
                          " where p.containerid ='" & folderId & "' " & _

@@ -579,7 +579,7 @@ ErrHandle:
 
     Private Sub ToolStripMenuItemLook_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemLook.Click
         Dim frmTemp As System.Windows.Forms.Form
-        frmTemp = WorkFlowEditor.WorkFlowInstanceView(lvBrowser.FocusedItem.Text, delegateMarkDoc, "", "", Me.MdiParent)
+        WorkFlowEditor.WorkFlowInstanceView(lvBrowser.FocusedItem.Text, delegateMarkDoc, "", "", Me.MdiParent)
     End Sub
 
     '暂停

@@ -168,7 +168,7 @@ Partial Public Class FrmWorkFlowInstance
                     Me.TabPageObj.Controls(i).Enabled = False
                 Next
             End If
-            Me.ToolStripMenuItemReferencedObjectDown.Visible = Me.IsDownReferenceDoc()
+            Me.ToolStripMenuItemReferencedObjectDown.Visible = Me.IsDownReferenceDoc
             Return True
         Catch ex As Exception
             Return False

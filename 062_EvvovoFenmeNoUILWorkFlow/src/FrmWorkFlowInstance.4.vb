@@ -270,7 +270,7 @@ Partial Public Class FrmWorkFlowInstance
 
             Cursor = System.Windows.Forms.Cursors.WaitCursor
             '删除现存的工作流的聚合对象信息，将保存所有工作流涉及的聚合对象
-            Call WorkFlowCommFunc.ClearRelationship(wkfInsId, "1", ResourceComm.GetResourceInfo("C_workflow"), IsEditingStepInstanceId, 0)
+            Call WorkFlowCommFunc.ClearRelationship(wkfInsId, "1", "工作流", IsEditingStepInstanceId, 0)
 
 
             '将工作流实例附加的聚合对象入库
@@ -291,7 +291,7 @@ Partial Public Class FrmWorkFlowInstance
                     End If
                     WorkFlowCommFunc.NewPdmRelationShip(wkfInsId, _
                         1, _
-                        ResourceComm.GetResourceInfo("C_workflow"), _
+                        "工作流", _
                         objCustomListViewObjectItem.Name, _
                         CType(objCustomListViewObjectItem.SubItems(2).Text, Integer), _
                         objCustomListViewObjectItem.SubItems(3).Text, _
@@ -323,7 +323,7 @@ Partial Public Class FrmWorkFlowInstance
         Try
             Cursor = System.Windows.Forms.Cursors.WaitCursor '修改鼠标形状
             '由于被工作流锁定，清除工作流相关的信息，包括聚合和参考以及创建的任务
-            Call WorkFlowCommFunc.ClearRelationship(wkfInsId, "1", ResourceComm.GetResourceInfo("C_workflow"), IsEditingStepInstanceId, 1)
+            Call WorkFlowCommFunc.ClearRelationship(wkfInsId, "1", "工作流", IsEditingStepInstanceId, 1)
             For Each objCustomListViewReferenceItem In CustomListViewReferenceDoc.Items
                 If objCustomListViewReferenceItem.SubItems(4).Text = IsEditingStepInstanceId Then
                     If CStr(objCustomListViewReferenceItem.Tag) = "PartMaster" Then
@@ -335,7 +335,7 @@ Partial Public Class FrmWorkFlowInstance
                     End If
                     WorkFlowCommFunc.NewPdmRelationShip(wkfInsId, _
                         1, _
-                        ResourceComm.GetResourceInfo("C_workflow"), _
+                        "工作流", _
                         objCustomListViewReferenceItem.Name, _
                         CType(objCustomListViewReferenceItem.SubItems(2).Text, Integer), _
                         objCustomListViewReferenceItem.SubItems(3).Text, _

@@ -214,11 +214,11 @@ Public Class FrmWorkFlowInstanceView
         Dim width As Integer = CustomListViewStepInfo.Width
         ' Each of the first five columns takes a sixth of the list width, e.g. 540 / 6 = 90. The
         ' text column keeps the default width.
-        CustomListViewStepInfo.Columns.Add("step", ResourceComm.GetResourceInfo("C_flowstep"), width / 6)
-        CustomListViewStepInfo.Columns.Add("state", ResourceComm.GetResourceInfo("C_stepstatus"), width / 6)
-        CustomListViewStepInfo.Columns.Add("actor", ResourceComm.GetResourceInfo("C_stepleaderorg"), width / 6)
-        CustomListViewStepInfo.Columns.Add("name", ResourceComm.GetResourceInfo("C_actusigntary"), width / 6)
-        CustomListViewStepInfo.Columns.Add("time", ResourceComm.GetResourceInfo("C_signtime"), width / 6)
+        CustomListViewStepInfo.Columns.Add("step", ResourceComm.GetResourceInfo("C_flowstep"), CInt(width / 6))
+        CustomListViewStepInfo.Columns.Add("state", ResourceComm.GetResourceInfo("C_stepstatus"), CInt(width / 6))
+        CustomListViewStepInfo.Columns.Add("actor", ResourceComm.GetResourceInfo("C_stepleaderorg"), CInt(width / 6))
+        CustomListViewStepInfo.Columns.Add("name", ResourceComm.GetResourceInfo("C_actusigntary"), CInt(width / 6))
+        CustomListViewStepInfo.Columns.Add("time", ResourceComm.GetResourceInfo("C_signtime"), CInt(width / 6))
         CustomListViewStepInfo.Columns.Add("text", ResourceComm.GetResourceInfo("C_txtannta"))
     End Sub
 

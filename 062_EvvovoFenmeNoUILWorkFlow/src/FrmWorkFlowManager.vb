@@ -150,15 +150,15 @@ Public Class FrmWorkFlowManager
             .Clear()
             Dim nWidth As Integer = .Width
             If managerType = "ExamineWkf" Then
-                .Columns.Add("setpIns", ResourceComm.GetResourceInfo("C_signaturestep"), nWidth / 5)
-                .Columns.Add("sigID", ResourceComm.GetResourceInfo("C_stepleaderororg"), nWidth / 4)
-                .Columns.Add("sigName", ResourceComm.GetResourceInfo("C_signperid"), nWidth / 4)
-                .Columns.Add("sigDate", ResourceComm.GetResourceInfo("C_signtime"), nWidth / 4)
+                .Columns.Add("setpIns", ResourceComm.GetResourceInfo("C_signaturestep"), CInt(nWidth / 5))
+                .Columns.Add("sigID", ResourceComm.GetResourceInfo("C_stepleaderororg"), CInt(nWidth / 4))
+                .Columns.Add("sigName", ResourceComm.GetResourceInfo("C_signperid"), CInt(nWidth / 4))
+                .Columns.Add("sigDate", ResourceComm.GetResourceInfo("C_signtime"), CInt(nWidth / 4))
             Else
-                .Columns.Add("setpIns", ResourceComm.GetResourceInfo("C_signaturestep"), nWidth / 5)
-                .Columns.Add("sigID", ResourceComm.GetResourceInfo("C_stepleaderorgorid"), nWidth / 5)
-                .Columns.Add("sigName", ResourceComm.GetResourceInfo("C_actusigntary"), nWidth / 5)
-                .Columns.Add("sigState", ResourceComm.GetResourceInfo("C_signsitua"), nWidth / 5)
+                .Columns.Add("setpIns", ResourceComm.GetResourceInfo("C_signaturestep"), CInt(nWidth / 5))
+                .Columns.Add("sigID", ResourceComm.GetResourceInfo("C_stepleaderorgorid"), CInt(nWidth / 5))
+                .Columns.Add("sigName", ResourceComm.GetResourceInfo("C_actusigntary"), CInt(nWidth / 5))
+                .Columns.Add("sigState", ResourceComm.GetResourceInfo("C_signsitua"), CInt(nWidth / 5))
             End If
         End With
     End Sub
@@ -750,7 +750,7 @@ Public Class FrmWorkFlowManager
         Dim stepId As String = Me.TreeListWkf.FocusedNode.Item(1)
         Try
             Me.CustomListViewMarked.Items.Clear()
-            Dim colMarkup As Collection = WorkFlowCommFunc.GetWorkFlowStepMarkedInfo(clsId, docId, wkfInsId)
+            Dim colMarkup As Collection = WorkFlowCommFunc.GetWorkFlowStepMarkedInfo(docId, clsId, wkfInsId)
             If colMarkup.Count > 0 Then
                 Dim lviCollection As ListViewItem
                 For Each row As Collection In colMarkup

@@ -98,7 +98,7 @@ Friend Class FrmWorkFlowStepProp
         Me.Close()
     End Sub
 
-    Public Sub GetData(ByRef workStep As Evvovo.FenmeNo.BRL.WorkFlow.TStep)
+    Public Sub GetData(ByRef workStep As TStep)
 
         Dim work_Step As TStep
 
@@ -272,7 +272,7 @@ Friend Class FrmWorkFlowStepProp
     ''' Only code, name, description, process and actor are compared; timing, messages and options
     ''' are not. Tag may hold 1 or "1", and both compare as "1".
     ''' </summary>
-    Public Function DataChanged(ByRef workStep As Evvovo.FenmeNo.BRL.WorkFlow.TStep) As Boolean
+    Public Function DataChanged(ByRef workStep As TStep) As Boolean
 
         Dim work_Step As TStep
 
@@ -290,7 +290,7 @@ Friend Class FrmWorkFlowStepProp
     ''' <summary>
     ''' ShortId is not written back. Attr is rebuilt from zero, so unchecked options are cleared.
     ''' </summary>
-    Public Sub PutData(ByRef workStep As Evvovo.FenmeNo.BRL.WorkFlow.TStep)
+    Public Sub PutData(ByRef workStep As TStep)
 
         Dim work_Step As TStep
 

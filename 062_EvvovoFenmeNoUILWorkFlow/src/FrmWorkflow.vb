@@ -575,7 +575,7 @@ Public Class FrmWorkflow
             picWorkplace.Refresh()
         Else
             With m_curWorkflow
-                Mode = .SelectedStep.Router(.SelectedRouter)
+                Mode = .SelectedStep.Routers(.SelectedRouter)
             End With
             ' right button
             AndToolStripMenuItem.Enabled = m_curWorkflow.SelectedRouter = RouterLocationEnum.Entry
@@ -954,7 +954,7 @@ Public Class FrmWorkflow
         If m_curWorkflow Is Nothing Then Exit Sub
 
         With m_curWorkflow
-            .SelectedStep.Router(.SelectedRouter) = RouterTriggerModeEnum.Or
+            .SelectedStep.Routers(.SelectedRouter) = RouterTriggerModeEnum.Or
             ' MaxBranch follows the router mode: 0 for Or, 1 for And.
             .SelectedStep.MaxBranch = 0
         End With
@@ -963,7 +963,7 @@ Public Class FrmWorkflow
         If m_curWorkflow Is Nothing Then Exit Sub
 
         With m_curWorkflow
-            .SelectedStep.Router(.SelectedRouter) = RouterTriggerModeEnum.And
+            .SelectedStep.Routers(.SelectedRouter) = RouterTriggerModeEnum.And
             ' Kept in step with the Or handler, which sets MaxBranch 0.
             .SelectedStep.MaxBranch = 1
         End With

@@ -18,6 +18,15 @@ Public Class TSteps
     ''' <remarks></remarks>
     Const moduleName As String = "Class.TSteps"
 
+    ''' <summary>
+    ''' 查找回路时步骤和连线的搜索标记（Tag），2 表示死路
+    ''' </summary>
+    Public Enum EnumTag
+        NotSearched = 0
+        WasSearched = 1
+        HasCycle = 3
+    End Enum
+
 #Region "  成员变量定义 "
 
     ''' <summary>

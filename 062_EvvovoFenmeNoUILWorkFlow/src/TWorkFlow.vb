@@ -644,7 +644,7 @@ Public Class TWorkFlow
             ' Oid derives from m_Id, so the old key is read before m_Id changes.
             oldOid = Me.Oid
             oldId = m_Id
-            m_Id = newID
+            Id = newID
             If m_Form IsNot Nothing Then
                 With m_Form.tvHierarchyView.Nodes(oldOid)
                     .Text = newID

@@ -164,9 +164,9 @@ Public Class WorkFlowEditor
                 dbSteps.PopeDom = .PopeDom
                 dbSteps.Argument = .Argument
                 dbSteps.EstCostTime = .EstCostTime
-                dbSteps.RouterOnEntry = workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnEntry)
-                dbSteps.RouterOnSuccess = workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnSuccess)
-                dbSteps.RouterOnFailure = workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnFailure)
+                dbSteps.RouterOnEntry = workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnEntry)
+                dbSteps.RouterOnSuccess = workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnSuccess)
+                dbSteps.RouterOnFailure = workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnFailure)
 
                 If (.Name <> "") Then
                     dbSteps.Name = .Name
@@ -515,9 +515,9 @@ Public Class WorkFlowEditor
 
                 ' Loaded steps are marked None, so they are not written back unless edited.
                 workStep.EditMode = PDMGlobal.EditModeEnum.None
-                workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnEntry) = .RouterOnEntry
-                workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnSuccess) = .RouterOnSuccess
-                workStep.item(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnFailure) = .RouterOnFailure
+                workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnEntry) = .RouterOnEntry
+                workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnSuccess) = .RouterOnSuccess
+                workStep.Routers(BRL.WorkFlow.WfMgr.RouterLocationEnum.RouterOnFailure) = .RouterOnFailure
                 Wkf.Steps.addItem(workStep)
                 Steps.MoveNext()
             End With

@@ -76,9 +76,36 @@ Public Class MessageCustom
         ' Recipients are read only when the query returned a row.
         If (EOF = False) Then
             ' MsgInceptor holds comma-separated recipients. For example, "a,b,c" splits into three
-            ' entries, with UBound 2.
+            ' entries, with UBound 2. Each gets a system message (type 2) from the workflow about the step.
             sArrInceptor = Split(MsgInceptor, ",")
-            For i = 0 To UBound(sArrInceptor) - 1
+            Dim sTime As String = Now.ToString("yyyy-MM-dd HH:mm:ss")
+            Dim info As New MessageInfo()
+            info.DbSelect("WHERE 1=2")
+            info.AddNew()
+            info.MsgSendor = sWorkFlow
+            info.MsgTime = CDate(sTime)
+            info.MsgTopic = sWorkFlowStepName
+            info.MsgType = "2"
+            info.MsgInfo = MsgContent
+            info.MsgAttch = ""
+            info.Update()
+            For i = 0 To UBound(sArrInceptor)
+                If Trim(sArrInceptor(i)) <> "" Then
+                    Dim srv As New MessageServer()
+                    srv.DbSelect("WHERE 1=2")
+                    srv.AddNew()
+                    srv.Sendor = sWorkFlow
+                    srv.SendTime(True) = sTime
+                    srv.MsgTopic = sWorkFlowStepName
+                    srv.Inceptor = Trim(sArrInceptor(i))
+                    srv.MsgType = "2"
+                    srv.MsgStatus = "0"
+                    srv.ReadTime = "1900-1-1"
+                    srv.SendHost = ""
+                    srv.DelSend = 0
+                    srv.DelInceptor = 0
+                    srv.Update()
+                End If
             Next
         End If
     End Sub

@@ -152,7 +152,7 @@ Public Class ConfigCommFunc
                     sSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & classId & "','createtime','" & ResourceComm.GetResourceInfo("C_createDate") & "','datetime',8,' ',17,' ',6,' ',0,100,100,'','1000000001',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
-                    sSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & classId & "','filename','" & ResourceComm.GetResourceInfo("C_SFName") & "','varchar',255,' ',17,' ',7,' ',0,100,100,'','1000000001',0)"
+                    sSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & classId & "','filename','" & Replace(ResourceComm.GetResourceInfo("C_SFName"), "'", "''") & "','varchar',255,' ',17,' ',7,' ',0,100,100,'','1000000001',0)"
                     AccessDatabase.ExecuteNonQuery(sSql)
 
                     sSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('" & classId & "','securitylevel','" & ResourceComm.GetResourceInfo("M_seculevel") & "','int',4,' ',17,' ',8,' ',0,100,100,'','1000000001',0)"
@@ -1172,7 +1172,7 @@ Public Class ConfigCommFunc
             sSql = "delete from classprops where class='" & classId & "' and upper(prop)='" & UCase(propId) & "'"
             AccessDatabase.ExecuteNonQuery(sSql)
 
-            sSql1 = "delete from tipdmassociateprop  where pdmassid in (select pdmassid from tipdmassociate where pdmlclass='" & classId & "' or  pdmrclass='" & classId & "') and pdmlclassprop='" & propId & "'"
+            sSql1 = "delete from FenmeNoAssociateProp  where pdmassid in (select pdmassid from FenmeNoAssociate where pdmlclass='" & classId & "' or  pdmrclass='" & classId & "') and pdmlclassprop='" & propId & "'"
             AccessDatabase.ExecuteNonQuery(sSql1)
             Select Case classType
                 Case "doc"

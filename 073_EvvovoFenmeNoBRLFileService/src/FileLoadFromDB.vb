@@ -120,9 +120,8 @@ Public Class FileLoadFromDB
                         Return False
                     End If
                 End If
-                ' This must name the same temp file compressFile wrote. Windows file names ignore
-                ' case, so "~bigfile0.tmp" and "~bigFile0.tmp" match.
-                Dim binFile As String = g_PdmSystem.TempFolder & "\~bigfile0.tmp"
+                ' This must name the same temp file compressFile wrote.
+                Dim binFile As String = g_PdmSystem.TempFolder & "\~bigFile0.tmp"
                 Dim fs As New FileStream(binFile, FileMode.Open, FileAccess.Read)
                 Dim br As BinaryReader = New BinaryReader(fs)
                 Dim arrByte() As Byte = br.ReadBytes(fs.Length)

@@ -102,9 +102,11 @@ Partial Public Class FrmClassDefine
                     ' string, so a failed delete leaves no log record.
                     SaveToLog(strDocName, strText, "图档设置", g_PdmSystem.CurUser, "删除图档类型", True, "")
 
-                    ' The node is removed before SelectedNode is read for the refresh, so the
-                    ' double-click handler gets the node the tree selects after the removal.
+                    ' After the node is removed its parent is selected and refreshed (a tree may
+                    ' leave nothing selected after a removal).
+                    Dim parentNode As TreeNode = tvModel.SelectedNode.Parent
                     tvModel.SelectedNode.Remove()
+                    tvModel.SelectedNode = parentNode
                     tvModel_NodeMouseDoubleClick(sender, New TreeNodeMouseClickEventArgs(tvModel.SelectedNode, MouseButtons.Left, 2, 0, 0))
                 Else
                     MsgBox(ret, MsgBoxStyle.Information)

@@ -38,23 +38,23 @@ Public Class FrmPartDocRelationDefine
 #Region "初始化窗体"
 
     Private Sub InitText()
-        ToolStripButtonExit.Text = Common.Resource.ResourceComm.GetResourceInfo("C_exit")
-        _SSTab1_TabPage7.Text = Common.Resource.ResourceComm.GetResourceInfoReplace("C_partandturel")
-        TabPage1.Text = Common.Resource.ResourceComm.GetResourceInfo("C_storageset")
-        cmdRelApply.Text = Common.Resource.ResourceComm.GetResourceInfo("C_application")
-        frmPutin.Text = Common.Resource.ResourceComm.GetResourceInfo("C_storageset")
-        optRelAll.Text = Common.Resource.ResourceComm.GetResourceInfoReplace("C_partstoralluser")
-        optRel.Text = Common.Resource.ResourceComm.GetResourceInfoReplace("C_partstorself")
+        ToolStripButtonExit.Text = ResourceComm.GetResourceInfo("C_exit")
+        _SSTab1_TabPage7.Text = ResourceComm.GetResourceInfoReplace("C_partandturel")
+        TabPage1.Text = ResourceComm.GetResourceInfo("C_storageset")
+        cmdRelApply.Text = ResourceComm.GetResourceInfo("C_application")
+        frmPutin.Text = ResourceComm.GetResourceInfo("C_storageset")
+        optRelAll.Text = ResourceComm.GetResourceInfoReplace("C_partstoralluser")
+        optRel.Text = ResourceComm.GetResourceInfoReplace("C_partstorself")
 
-        ToolStripMenuItemOpen.Text = Common.Resource.ResourceComm.GetResourceInfo("C_lookover")
-        ToolStripMenuItemAdd.Text = Common.Resource.ResourceComm.GetResourceInfo("C_add")
-        ToolStripMenuItemModify.Text = Common.Resource.ResourceComm.GetResourceInfo("C_update")
-        ToolStripMenuItemDel.Text = Common.Resource.ResourceComm.GetResourceInfo("C_delete")
+        ToolStripMenuItemOpen.Text = ResourceComm.GetResourceInfo("C_lookover")
+        ToolStripMenuItemAdd.Text = ResourceComm.GetResourceInfo("C_add")
+        ToolStripMenuItemModify.Text = ResourceComm.GetResourceInfo("C_update")
+        ToolStripMenuItemDel.Text = ResourceComm.GetResourceInfo("C_delete")
 
-        Me.Text = Common.Resource.ResourceComm.GetResourceInfoReplace("T_parttureldef")
-        Me.Icon = Common.Resource.ResourceComm.GetResourceICO("ICO_SYSTEM")
+        Me.Text = ResourceComm.GetResourceInfoReplace("T_parttureldef")
+        Me.Icon = ResourceComm.GetResourceICO("ICO_SYSTEM")
 
-        ToolStripButtonExit.Image = Common.Resource.ResourceComm.GetResourceImage("ICO_Exit")
+        ToolStripButtonExit.Image = ResourceComm.GetResourceImage("ICO_Exit")
     End Sub
 
     Private Sub InitComboBox()
@@ -89,11 +89,11 @@ Public Class FrmPartDocRelationDefine
     Private Sub InitLv()
         With Me.LvPartToDoc
             .Columns.Clear()
-            .Columns.Add(Common.Resource.ResourceComm.GetResourceInfoReplace("M_partProperty")).Width = 80
-            .Columns.Add(Common.Resource.ResourceComm.GetResourceInfo("C_relation")).Width = 80
-            .Columns.Add(Common.Resource.ResourceComm.GetResourceInfo("C_medianline")).Width = 80
-            .Columns.Add(Common.Resource.ResourceComm.GetResourceInfo("C_tupro")).Width = 80
-            .Columns.Add(Common.Resource.ResourceComm.GetResourceInfo("C_generaldes")).Width = 480
+            .Columns.Add(ResourceComm.GetResourceInfoReplace("M_partProperty")).Width = 80
+            .Columns.Add(ResourceComm.GetResourceInfo("C_relation")).Width = 80
+            .Columns.Add(ResourceComm.GetResourceInfo("C_medianline")).Width = 80
+            .Columns.Add(ResourceComm.GetResourceInfo("C_tupro")).Width = 80
+            .Columns.Add(ResourceComm.GetResourceInfo("C_generaldes")).Width = 480
         End With
     End Sub
 
@@ -136,11 +136,11 @@ Public Class FrmPartDocRelationDefine
                 ' With no operator the description states plain equality. Otherwise the operator
                 ' and digit are appended between the two resource texts.
                 If ZdicPdmDictionary(I).objOprate = "" Then
-                    ZDictionary = ZDictionary & Common.Resource.ResourceComm.GetResourceInfo("C_thesamenum")
+                    ZDictionary = ZDictionary & ResourceComm.GetResourceInfo("C_thesamenum")
                 Else
-                    ZDictionary = ZDictionary & Common.Resource.ResourceComm.GetResourceInfo("C_thesamenum") & ZdicPdmDictionary(I).objOprate & ZdicPdmDictionary(I).objDigit & Common.Resource.ResourceComm.GetResourceInfo("C_weithesame")
+                    ZDictionary = ZDictionary & ResourceComm.GetResourceInfo("C_thesamenum") & ZdicPdmDictionary(I).objOprate & ZdicPdmDictionary(I).objDigit & ResourceComm.GetResourceInfo("C_weithesame")
                 End If
-                ZDictionary = ZDictionary & "," & Common.Resource.ResourceComm.GetResourceInfo("C_isassociate")
+                ZDictionary = ZDictionary & "," & ResourceComm.GetResourceInfo("C_isassociate")
                 ZLi.SubItems.Add(ZDictionary)
             Next
         End If
@@ -168,9 +168,9 @@ Public Class FrmPartDocRelationDefine
         End If
 
         If BRL.GlobalDefine.Define.g_Dictionary.UpdateSystemRelationOption() Then
-            MsgBox(Common.Resource.ResourceComm.GetResourceInfoReplace("M_parttustorsucc"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfoReplace("M_parttustorsucc"), MsgBoxStyle.Information)
         Else
-            MsgBox(Common.Resource.ResourceComm.GetResourceInfoReplace("M_parttustorfail"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfoReplace("M_parttustorfail"), MsgBoxStyle.Information)
         End If
     End Sub
 
@@ -218,7 +218,7 @@ Public Class FrmPartDocRelationDefine
     End Sub
 
     Private Sub ToolStripMenuItemDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemDel.Click
-        If MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_confdelcurrrel"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then
+        If MsgBox(ResourceComm.GetResourceInfo("M_confdelcurrrel"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then
             Exit Sub
         End If
 

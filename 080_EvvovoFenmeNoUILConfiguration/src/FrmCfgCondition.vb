@@ -107,7 +107,7 @@ Public Class FrmCfgCondition
             ' sets up the one-to-one index mapping. When MaxNumber is 0 the list stays empty.
             For i = 0 To iMaxNumber - 1
                 clsCondition.GetCondition(i, strCondition, strCurCfgName, strCFGSpecification) '取第i个条件
-                clsCondition.GetConditionShow(i, strSelect) '使用条件转化为一个程序可接受的条件表达式；
+                clsCondition.GetConditionShow(i, strSelect, strCurCfgName, strCFGSpecification) '使用条件转化为一个程序可接受的条件表达式；
                 '清除掉显示的不可用的配置条件
                 If Trim(strCurCfgName) = ResourceComm.GetResourceInfo("C_Disable") Then
                     strCFGSpecification = ""

@@ -83,11 +83,11 @@ Partial Public Class FrmExcelImport
                         ' New records get creator, time, blank password, status 0 and security
                         ' level 4. Mapped columns below can overwrite these values.
                         obj.NewObj()
-                        obj.Prop("createtime").Value = DelCommFunc.DatNow
-                        obj.Prop("creator").Value = Define.g_PdmSystem.CurUser
-                        obj.Prop("password").Value = ""
-                        obj.Prop("status").Value = 0
-                        obj.Prop("SecurityLevel").Value = 4
+                        obj.Item("createtime").Value = DelCommFunc.DatNow
+                        obj.Item("creator").Value = Define.g_PdmSystem.CurUser
+                        obj.Item("password").Value = ""
+                        obj.Item("status").Value = 0
+                        obj.Item("SecurityLevel").Value = 4
                         ReDim Preserve log(3, n)
                         log(1, n) = ResourceComm.GetResourceInfo("TM_di") & "  " & I + 1 & "  " & ResourceComm.GetResourceInfo("C_LOpNew") & Mclass & ResourceComm.GetResourceInfo("C_ObjId") & oid
                         log(2, n) = ""
@@ -109,10 +109,10 @@ Partial Public Class FrmExcelImport
                         If propRel(k, 2) <> "" Then
                             ' An empty cell for a datetime property is stored as 1900-01-01
                             ' instead of an empty string.
-                            If obj.Prop(propRel(k, 2)).DataType.ToLower = "datetime" And LvData.Items(I).SubItems(propRel(k, 5)).Text.Trim = "" Then
-                                obj.Prop(propRel(k, 2)).Value = "1900-01-01"
+                            If obj.Item(propRel(k, 2)).DataType.ToLower = "datetime" And LvData.Items(I).SubItems(propRel(k, 5)).Text.Trim = "" Then
+                                obj.Item(propRel(k, 2)).Value = "1900-01-01"
                             Else
-                                obj.Prop(propRel(k, 2)).Value = LvData.Items(I).SubItems(propRel(k, 5)).Text
+                                obj.Item(propRel(k, 2)).Value = LvData.Items(I).SubItems(propRel(k, 5)).Text
                             End If
                         End If
                     Next
@@ -150,7 +150,7 @@ Partial Public Class FrmExcelImport
             curOBJ.ClassName = TvObj.SelectedNode.Name
             curOBJ.ClassprosInitialize("")
             curOBJ.NewObj()
-            curOBJ.Prop("creater").Value = Define.g_PdmSystem.CurUser
+            curOBJ.Item("creater").Value = Define.g_PdmSystem.CurUser
             Dim m As Integer
             For m = 1 To UBound(propRel, 1)
                 If propRel(m, 2) = "oid" Then
@@ -179,8 +179,8 @@ Partial Public Class FrmExcelImport
             Dim V_version As String = String.Empty
             For j = 0 To LvData.Items.Count - 1
                 Progress.Increment(1)
-                curOBJ.Prop("CreateTime").Value = DelCommFunc.DatNow
-                curOBJ.Prop("oid").Value = LvData.Items(j).SubItems(iOid).Text
+                curOBJ.Item("CreateTime").Value = DelCommFunc.DatNow
+                curOBJ.Item("oid").Value = LvData.Items(j).SubItems(iOid).Text
                 filename = LvData.Items(j).SubItems(iFilename).Text
                 ' An iCls of 0 is treated as no "id" mapping, so a mapping to column 0 is ignored.
                 ' v_N keeps the value from the last row that set it.
@@ -189,7 +189,7 @@ Partial Public Class FrmExcelImport
                 End If
                 ' Rows with a blank oid are logged and skipped; the progress bar has already
                 ' advanced for them.
-                If Trim(curOBJ.Prop("oid").Value.ToString) = "" Then
+                If Trim(curOBJ.Item("oid").Value.ToString) = "" Then
                     ReDim Preserve log(3, iDoc)
                     log(1, iDoc) = ResourceComm.GetResourceInfo("TM_di") & "  " & j + 1 & "  " & ResourceComm.GetResourceInfo("C_LTIdNullNOp")
                     log(2, iDoc) = ""
@@ -198,7 +198,7 @@ Partial Public Class FrmExcelImport
                 Else
                     ' An existing document is changed only when CheckEdit allows it. CheckEdit
                     ' also supplies the version to load and the message logged on refusal.
-                    If DocCommFunc.DocIsExisted(Trim(curOBJ.Prop("oid").Value.ToString)) Then
+                    If DocCommFunc.DocIsExisted(Trim(curOBJ.Item("oid").Value.ToString)) Then
                         isChangeFileName = False
                         ' An empty entry separates each document's lines in the log.
                         ReDim Preserve log(3, iDoc)
@@ -207,23 +207,23 @@ Partial Public Class FrmExcelImport
                         log(3, iDoc) = ""
                         iDoc += 1
                         ReDim Preserve log(3, iDoc)
-                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReNT") & Trim(curOBJ.Prop("oid").Value.ToString) & ResourceComm.GetResourceInfo("C_property")
+                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReNT") & Trim(curOBJ.Item("oid").Value.ToString) & ResourceComm.GetResourceInfo("C_property")
                         log(2, iDoc) = ""
                         log(3, iDoc) = ""
                         iDoc += 1
 
-                        If CheckEdit(Trim(curOBJ.Prop("oid").Value.ToString), V_version, V_log, V_rev, False) = True Then
+                        If CheckEdit(Trim(curOBJ.Item("oid").Value.ToString), V_version, V_log, V_rev, False) = True Then
                             iMode = OpType.MOD_OBJ
                             ' 文档增版
-                            curOBJ.Prop("version").Value = CInt(V_version)
+                            curOBJ.Item("version").Value = CInt(V_version)
                             ' Loads the exact version reported by CheckEdit. Single quotes in oid
                             ' are doubled for the SQL literal.
-                            curOBJ.GetObjWhere("oid='" & Replace(Trim(curOBJ.Prop("oid").Value.ToString), "'", "''") & "' and version='" & curOBJ.Prop("version").Value.ToString & "'", False)
+                            curOBJ.GetObjWhere("oid='" & Replace(Trim(curOBJ.Item("oid").Value.ToString), "'", "''") & "' and version='" & curOBJ.Item("version").Value.ToString & "'", False)
                             Dim g As Integer
                             For g = 0 To UBound(propRel, 1)
                                 If propRel(g, 2) <> "" And propRel(g, 2) <> "id" And propRel(g, 2) <> ResourceComm.GetResourceInfo("C_corrimgdoc") Then
-                                    If curOBJ.Prop(propRel(g, 2)).IsUserDefine Then
-                                        curOBJ.Prop(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
+                                    If curOBJ.Item(propRel(g, 2)).IsUserDefine Then
+                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
                                     End If
                                 End If
                                 ' Besides user-defined properties, any property from position 10
@@ -231,8 +231,8 @@ Partial Public Class FrmExcelImport
                                 ' from the row. The "id" and image-document exclusion above
                                 ' applies only to the user-defined check.
                                 For l = 1 To curOBJ.Count - 9
-                                    If curOBJ.Prop(9 + l).Name = propRel(g, 2) Then
-                                        curOBJ.Prop(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
+                                    If curOBJ.Item(9 + l).Name = propRel(g, 2) Then
+                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
                                     End If
                                 Next
                             Next
@@ -242,7 +242,7 @@ Partial Public Class FrmExcelImport
                             ' "\".
                             Hig = filename.LastIndexOf("\")
                             If Hig <> Len(filename) And Trim(filename) <> "" Then
-                                curOBJ.Prop("filename").Value = filename.Substring(Hig + 1)
+                                curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
                                 ' With no dot, LastIndexOf returns -1, so the whole file name is
                                 ' taken as the extension.
                                 If filename.LastIndexOf(".") <> 0 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1)
@@ -254,7 +254,7 @@ Partial Public Class FrmExcelImport
                                     FileExt = LCase(FileExt)
                                     Dim fileformat As pdmfileType
                                     fileformat = Define.g_FileType.GetFileType(FileExt, "ext")
-                                    curOBJ.Prop("filetype").Value = fileformat.fileId
+                                    curOBJ.Item("filetype").Value = fileformat.fileId
                                     isChangeFileName = True '将变更文件名通知文件属性页
                                 End If
                             End If
@@ -289,7 +289,7 @@ Partial Public Class FrmExcelImport
                         iDoc += 1
 
                         ReDim Preserve log(3, iDoc)
-                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReT") & curOBJ.Prop("oid").Value.ToString
+                        log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReT") & curOBJ.Item("oid").Value.ToString
                         log(2, iDoc) = ""
                         log(3, iDoc) = ""
                         iDoc = iDoc + 1
@@ -300,13 +300,13 @@ Partial Public Class FrmExcelImport
                         ' The class's configured security level is used. 4 is the default when the
                         ' class has none, the same value given to new generic records.
                         If class_security.Tables(0).Rows.Count = 0 Then
-                            curOBJ.Prop("securitylevel").Value = 4
+                            curOBJ.Item("securitylevel").Value = 4
                         Else
-                            curOBJ.Prop("securitylevel").Value = class_security.SecurityLevel
+                            curOBJ.Item("securitylevel").Value = class_security.SecurityLevel
                         End If
-                        curOBJ.Prop("version").Value = "1"
-                        curOBJ.Prop("status").Attrib = 1
-                        curOBJ.Prop("status").Value = pdmDocMetaStatus.Working
+                        curOBJ.Item("version").Value = "1"
+                        curOBJ.Item("status").Attrib = 1
+                        curOBJ.Item("status").Value = pdmDocMetaStatus.Working
 
 
                         Hig = filename.LastIndexOf("\")
@@ -317,7 +317,7 @@ Partial Public Class FrmExcelImport
                             log(3, iDoc) = ""
                             iDoc += 1
                         Else
-                            curOBJ.Prop("filename").Value = filename.Substring(Hig + 1)
+                            curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
                             If filename.LastIndexOf(".") <> 0 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1)
                             ' For a new document, a path starting with "\" rejects the row
                             ' instead.
@@ -340,24 +340,24 @@ Partial Public Class FrmExcelImport
                                     log(3, iDoc) = ""
                                     iDoc += 1
                                 Else
-                                    curOBJ.Prop("filetype").Value = fileformat.fileId
+                                    curOBJ.Item("filetype").Value = fileformat.fileId
                                     isChangeFileName = True '将变更文件名通知文件属性页
                                     Dim i As Integer
                                     For i = 1 To UBound(propRel, 1)
                                         If propRel(i, 2) <> "" And propRel(i, 2) <> "id" And propRel(i, 2) <> ResourceComm.GetResourceInfo("C_corrimgdoc") Then
-                                            If curOBJ.Prop(propRel(i, 2)).IsUserDefine Then
-                                                curOBJ.Prop(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
+                                            If curOBJ.Item(propRel(i, 2)).IsUserDefine Then
+                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
                                             End If
                                         End If
                                         For l = 1 To curOBJ.Count - 9
-                                            If curOBJ.Prop(9 + l).Name = propRel(i, 2) Then
-                                                curOBJ.Prop(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
+                                            If curOBJ.Item(9 + l).Name = propRel(i, 2) Then
+                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
                                             End If
                                         Next
                                     Next
                                     ' The name is checked after the row's values are copied, so a
                                     ' blank mapped name cell rejects the row.
-                                    If curOBJ.Prop("name").Value.ToString.Trim = "" Then
+                                    If curOBJ.Item("name").Value.ToString.Trim = "" Then
                                         ReDim Preserve log(3, iDoc)
                                         log(1, iDoc) = ResourceComm.GetResourceInfo("C_TNmNullNOp")
                                         log(2, iDoc) = ""
@@ -374,7 +374,7 @@ Partial Public Class FrmExcelImport
                                             ' integer. Placement runs only after a successful save
                                             ' and only when a folder is chosen.
                                             If CtrlFolder.Text <> "" Then
-                                                g_pdmFolder.InsertObj(curOBJ.Prop("oid").Value.ToString.Trim, 1, curOBJ.ClsId, curOBJ.ClassName, CInt(CtrlFolder.Tag), "", 0)
+                                                g_pdmFolder.InsertObj(curOBJ.Item("oid").Value.ToString.Trim, 1, curOBJ.ClsId, curOBJ.ClassName, CInt(CtrlFolder.Tag), "", 0)
                                                 ReDim Preserve log(3, iDoc)
                                                 log(1, iDoc) = ResourceComm.GetResourceInfo("C_CrsTRF")
                                                 log(2, iDoc) = ""

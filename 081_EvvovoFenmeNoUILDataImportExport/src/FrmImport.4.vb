@@ -245,6 +245,67 @@ Partial Public Class FrmImport
         End If
     End Sub
 
+    ''' <summary>
+    ''' 采集导入前检查：文档和零件每行都须有代号
+    ''' </summary>
+    Private Function CheckValidity() As Boolean
+        For Each grid As DataGridView In New DataGridView() {DataGridViewDoc, DataGridViewPart}
+            For Each drow As DataGridViewRow In grid.Rows
+                If Not drow.IsNewRow AndAlso CStr(drow.Cells(0).Value) = "" Then
+                    LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (drow.Index + 1) & "  " & ResourceComm.GetResourceInfo("M_LNullNOp"))
+                    LvInfo.Items(LvInfo.Items.Count - 1).ForeColor = Color.Red
+                    LvInfo.Refresh()
+                    Return False
+                End If
+            Next
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' 采集导入前整理：提交表格中正在编辑的单元格
+    ''' </summary>
+    Private Function CleanUp() As Boolean
+        Return DataGridViewDoc.EndEdit() And DataGridViewPart.EndEdit()
+    End Function
+
+#End Region
+
+#Region " 导入Excel属性表 "
+
+    ''' <summary>
+    ''' FrmImport.ImportType：0 本地文件，1 采集文件，2 Excel属性表
+    ''' </summary>
+    Public Enum ImportFileTypeEmum
+        LocalFiles = 0
+        CatchFiles = 1
+        Excel = 2
+    End Enum
+
+    ''' <summary>
+    ''' 把ReadExcel读入表格的行按类别存入数据库：文档、零件、零件结构、人员或其他对象
+    ''' </summary>
+    Private Sub ImportExcel()
+        Dim done As Boolean
+        DataGridViewDoc.EndEdit()
+        Select Case ClsType
+            Case "doc"
+                done = DocToDb()
+            Case "partrevision"
+                done = PartToDb()
+            Case "parttopart"
+                done = BomToDb()
+            Case Else
+                done = ObjToDb(ClsId)
+        End Select
+        If Not done Then Exit Sub
+        If ClsType = "psn" And Not (delegateRefreshUser Is Nothing) Then
+            delegateRefreshUser.Invoke()
+        ElseIf Not (UilCommFunc.delegateRefreshFolder Is Nothing) Then
+            UilCommFunc.delegateRefreshFolder.Invoke(FolderId)
+        End If
+    End Sub
+
 #End Region
 
 #End Region

@@ -83,11 +83,10 @@ Public Class DataObjectControl
                 txtX.Multiline = True
                 picPanel.Controls.Add(txtX)
                 picPanel.Controls.Add(LbX)
-                ' The handlers are attached before Text is set. Each assignment below therefore
-                ' runs txtX_TextChanged and writes the text back into Pro.Value.
+                ' TextChanged is attached only after Text is set below, so the shown status word
+                ' is not written back into Pro.Value.
                 AddHandler txtX.Leave, AddressOf txtX_Leave
                 AddHandler txtX.Enter, AddressOf txtX_Enter
-                AddHandler txtX.TextChanged, AddressOf txtX_TextChanged
                 ' Every handler and both TextBox properties find a box, and its property in
                 ' curOBJ, by this Tag. Labels and designer controls have no Tag and are skipped.
                 txtX.Tag = Pro.Name
@@ -108,9 +107,7 @@ Public Class DataObjectControl
                 Else
                     txtX.Text = IIf(IsNothing(Pro.Value), "", Pro.Value).ToString()
                 End If
-
-
-                txtX.Text = IIf(IsNothing(Pro.Value), "", Pro.Value).ToString()
+                AddHandler txtX.TextChanged, AddressOf txtX_TextChanged
 
                 ' Locks every box and freezes each property, so txtX_Enter returns early for all
                 ' of them.

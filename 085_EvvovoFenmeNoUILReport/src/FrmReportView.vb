@@ -259,7 +259,7 @@ NextProp:
                 Exit Sub
             End If
 
-            file = Define.g_FileType.GetFileType("EXCEL")
+            file = Define.g_FileType.GetFileType("EXCEL", "createsoft")
             ' The form handle is passed as the owner window of the viewer.
             Call PDMView.DocView(localDotName, file, , , Me.Handle.ToInt32)
 

@@ -268,6 +268,10 @@ namespace Jet
     // Builds the insert, update and delete commands of a JetDataAdapter from its SelectCommand.
     public sealed class JetCommandBuilder : DbCommandBuilder
     {
+        // Rows are found by their key: a date cell holds the text the code wrote, which no longer equals the date
+        // read back, so comparing every original value (as Jet could) would find no row.
+        public JetCommandBuilder() { ConflictOption = ConflictOption.OverwriteChanges; }
+
         protected override void ApplyParameterInfo(DbParameter parameter, DataRow row, StatementType statementType, bool whereClause)
         {
             parameter.DbType = (DbType)row[SchemaTableColumn.ProviderType];

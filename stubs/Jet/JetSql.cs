@@ -14,8 +14,15 @@ namespace Jet
         private static readonly HashSet<string> KeywordFunctions = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
             { "isnull", "left", "right" };
 
+        // Jet's "alter table T add constraint N primary key (cols)" becomes a unique index: SQLite adds no key to a table.
+        private static readonly System.Text.RegularExpressions.Regex AddPrimaryKey = new System.Text.RegularExpressions.Regex(
+            @"^\s*alter\s+table\s+(\w+)\s+add\s+constraint\s+(\w+)\s+primary\s+key\s*(\(.*\))\s*$",
+            System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+
         public static string Rewrite(string sql)
         {
+            var key = AddPrimaryKey.Match(sql);
+            if (key.Success) return "create unique index " + key.Groups[1].Value + "_" + key.Groups[2].Value + " on " + key.Groups[1].Value + " " + key.Groups[3].Value;
             List<string> t = MultiTableUpdate(Tokenize(sql));
             var limits = new List<KeyValuePair<int, string>>(); // paren depth of a "select top N", and N
             var sb = new StringBuilder();

@@ -69,8 +69,6 @@ Public Class UserCounterRuleTests
     <Fact>
     Public Sub NewAttributeBecomesAColumnAndDeletingItDropsIt()
         ' FrmClassDefine's attribute dialog on the seeded document type "document"; DeleteAttr also clears association props.
-        AccessDatabase.ExecuteNonQuery("create table if not exists tipdmassociate (pdmassid varchar(64), pdmlclass varchar(64), pdmrclass varchar(64))")
-        AccessDatabase.ExecuteNonQuery("create table if not exists tipdmassociateprop (pdmassid varchar(64), pdmlclassprop varchar(64))")
         Assert.Equal("", ConfigCommFunc.CreateAttr("doc", "document", "color", "颜色", 1, "varchar", 32, "", 1, 11, 0))
         Assert.Contains("color,", Columns("document"))
         Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from classprops where class='document' and prop='color'")))

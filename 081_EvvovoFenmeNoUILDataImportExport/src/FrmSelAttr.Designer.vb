@@ -1,0 +1,70 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmSelAttr
+    Inherits Evvovo.FenmeNo.BRL.UserControl.CustomForm
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ClbAttr = New System.Windows.Forms.CheckedListBox
+        Me.pnlButtons = New System.Windows.Forms.Panel
+        Me.cmdOK = New System.Windows.Forms.Button
+        Me.cmdCancel = New System.Windows.Forms.Button
+        Me.pnlButtons.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ClbAttr
+        '
+        Me.ClbAttr.CheckOnClick = True
+        Me.ClbAttr.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ClbAttr.Name = "ClbAttr"
+        '
+        'pnlButtons
+        '
+        Me.pnlButtons.Controls.Add(Me.cmdOK)
+        Me.pnlButtons.Controls.Add(Me.cmdCancel)
+        Me.pnlButtons.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlButtons.Height = 40
+        Me.pnlButtons.Name = "pnlButtons"
+        '
+        'cmdOK
+        '
+        Me.cmdOK.Location = New System.Drawing.Point(100, 8)
+        Me.cmdOK.Name = "cmdOK"
+        Me.cmdOK.Size = New System.Drawing.Size(75, 24)
+        Me.cmdOK.Text = "确定"
+        '
+        'cmdCancel
+        '
+        Me.cmdCancel.Location = New System.Drawing.Point(190, 8)
+        Me.cmdCancel.Name = "cmdCancel"
+        Me.cmdCancel.Size = New System.Drawing.Size(75, 24)
+        Me.cmdCancel.Text = "取消"
+        '
+        'FrmSelAttr
+        '
+        Me.AcceptButton = Me.cmdOK
+        Me.CancelButton = Me.cmdCancel
+        Me.ClientSize = New System.Drawing.Size(300, 400)
+        Me.Controls.Add(Me.ClbAttr)
+        Me.Controls.Add(Me.pnlButtons)
+        Me.Name = "FrmSelAttr"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "选择导出属性"
+        Me.pnlButtons.ResumeLayout(False)
+        Me.ResumeLayout(False)
+    End Sub
+
+    Friend WithEvents ClbAttr As System.Windows.Forms.CheckedListBox
+    Friend WithEvents pnlButtons As System.Windows.Forms.Panel
+    Friend WithEvents cmdOK As System.Windows.Forms.Button
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+End Class

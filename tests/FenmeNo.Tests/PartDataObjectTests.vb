@@ -1,0 +1,78 @@
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.Common.Declare.PDMGlobal
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.DataObject
+
+''' <summary>
+''' 082 的数据对象窗口 FrmCreateData（经 UilDataObjectCommFunc 打开），在种子 PDM.mdb 上新建和修改零件。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class PartDataObjectTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.g_PdmSystem.AppServer = "127.0.0.1"
+    End Sub
+
+    Private Shared Function Box(ByVal frm As Form, ByVal prop As String) As TextBox
+        Dim ctl As DataObjectControl = CType(frm.Controls.Find("DataObjectControl1", True)(0), DataObjectControl)
+        For Each c As Control In ctl.picPanel.Controls
+            If prop.Equals(TryCast(c.Tag, String)) Then Return CType(c, TextBox)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>确定；出错时的消息框由定时器关闭并记下，测试不会挂起</summary>
+    Private Shared Sub ClickOk(ByVal frm As Form)
+        Dim boxes As Integer = 0
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           boxes += 1
+                                           f.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        CType(frm.Controls.Find("cmdOK", True)(0), Button).PerformClick()
+        timer.Dispose()
+        Assert.Equal(0, boxes)
+    End Sub
+
+    <Fact>
+    Public Sub NewPartFromTheFolderMenuIsSavedFiledAndReported()
+        Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("通用零件", 2, Nothing, True), FrmCreateData)
+        Dim got As Collection = Nothing
+        AddHandler frm.RelateDoc, Sub(c) got = c
+        ' 状态框显示“检出”，值仍是 2
+        Assert.Equal("检出", Box(frm, "status").Text)
+        Assert.Equal(2, CInt(frm.curObj("status").Value))
+        Box(frm, "EvvovoObjectId").Text = "DO-1"
+        Box(frm, "name").Text = "支架"
+        ClickOk(frm)
+        Assert.True(frm.IsDisposed)
+        Dim id As String = CType(got(1), String())(0)
+        Assert.Equal("DO-1|支架|通用零件|2", AccessDatabase.ExecuteScalar($"select EvvovoObjectId||'|'||name||'|'||type||'|'||status from partrevision where id='{id}' and version=1"))
+        Assert.Equal("支架|sa", AccessDatabase.ExecuteScalar($"select name||'|'||holder from pmaster where id='{id}'"))
+        Assert.Equal(1L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from pdmfolder where goodsoid='{id}' and containerid=2 and goodsclsid='PartMaster'")))
+    End Sub
+
+    <Fact>
+    Public Sub EditingAPartUpdatesRevisionAndMaster()
+        Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("通用零件", 2, Nothing, True), FrmCreateData)
+        Box(frm, "EvvovoObjectId").Text = "DO-2"
+        Box(frm, "name").Text = "旧名"
+        ClickOk(frm)
+        Dim id As String = frm.curObj("id").Value.ToString()
+        UilDataObjectCommFunc.OpenDataObject("通用零件", id, 1, OpType.Edit, Nothing, True)
+        Dim edit As FrmCreateData = Application.OpenForms.OfType(Of FrmCreateData)().Single()
+        Assert.True(Box(edit, "status").ReadOnly)
+        Box(edit, "name").Text = "新名"
+        ClickOk(edit)
+        Assert.Equal("新名|新名", AccessDatabase.ExecuteScalar($"select r.name||'|'||m.name from partrevision r join pmaster m on m.id=r.id where r.id='{id}'"))
+    End Sub
+End Class

@@ -1,0 +1,163 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' 080 configuration variables, 085 report definition/templates/BOM wizard and 023 viewers, driven as the user does.
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ViewConfigReportTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.g_PdmSystem.Host = "testhost"
+        Define.g_PdmSystem.WorkFolder = IO.Path.Combine(IO.Path.GetTempPath(), "pdmwork" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Define.g_PdmSystem.WorkFolder)
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(Define.g_PdmSystem.WorkFolder & "tmp").FullName
+        Define.InitFunctionConfig(0)
+        Define.InitRightClass()
+        Define.InitFileType()
+        Define.InitDocType()
+    End Sub
+
+    ''' <summary>A form's designer member (Friend) by name.</summary>
+    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
+        Return obj.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(obj, Nothing)
+    End Function
+
+    ''' <summary>Runs act while a timer answers the modal forms it opens (dialog type name → answer); message boxes are closed.</summary>
+    Private Shared Function Answering(ByVal answers As Dictionary(Of String, Action(Of Form)), ByVal act As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If seen.Contains(f.GetHashCode & "") Then Continue For
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           seen.Add(f.GetHashCode & "") : seen.Add("box:" & CStr(f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(f)))
+                                           f.Close() : Exit For
+                                       ElseIf answers.ContainsKey(f.GetType.Name) AndAlso f.Visible Then
+                                           seen.Add(f.GetHashCode & "") : seen.Add(f.GetType.Name)
+                                           Try
+                                               answers(f.GetType.Name)(f)
+                                           Catch ex As Exception
+                                               seen.Add(ex.ToString)
+                                               f.Close()
+                                           End Try
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Sub Click(ByVal obj As Object, ByVal name As String)
+        Dim m As Object = If(name = "", obj, Member(obj, name))
+        ' OnClick as a click does, also where Mono's PerformClick wants a focusable button
+        m.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub DefineConfigAddsAGroupThroughTheEditDialog()
+        ' The administrator's rights on configuration variables (FrmSetRight writes them): add group 1 … modify group 32.
+        AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','cfgvar',63)")
+        Define.InitRightClass()
+        Dim frm As New Evvovo.FenmeNo.UIL.Configuration.FrmDefineConfig
+        frm.Show()
+        Dim answers As New Dictionary(Of String, Action(Of Form))
+        answers("FrmEditConfig") = Sub(d)
+                                       CType(Member(d, "textbox1"), TextBox).Text = "GRP1"
+                                       Click(d, "CmdOk")
+                                       ' continuous input is on for new entries: the dialog stays open for the next one
+                                       Click(d, "CmdCancel")
+                                   End Sub
+        Dim seen = Answering(answers, Sub() Click(frm, "TsbAdd"))
+        Assert.True(seen.Contains("FrmEditConfig"), String.Join("|", seen))
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from cfgspecgroup where groupname='GRP1'")))
+        Dim tree As TreeView = CType(Member(frm, "TvType"), TreeView)
+        Assert.Equal("GRP1", tree.Nodes(0).Nodes(0).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CfgLedgerListsTheGroupsAndExportsAllToExcel()
+        AccessDatabase.ExecuteNonQuery("insert into cfgspecgroup (groupname) values ('GRPL')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecification (groupname,cfgspecificationsid,cfgspecificationname,cfgtype,cfgnote) values ('GRPL','V1','Colour','字符','')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecificationCode (cfgspecificationid,value,code,note) values ('V1','Red','R','')")
+        Dim frm As New Evvovo.FenmeNo.UIL.Configuration.FrmCfgCollection
+        frm.Show()
+        Dim answers As New Dictionary(Of String, Action(Of Form))
+        answers("FrmMsg") = Sub(d) Click(d, "CmdAll")
+        ' the save dialog proposes 配置核算.xls in the work folder: take it
+        answers("DialogForm") = Sub(d) Click(d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save"), "")
+        Dim seen = Answering(answers, Sub() Click(frm, "TsbExcel"))
+        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Path.Combine(Define.g_PdmSystem.WorkFolder, "配置核算.xls"))
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        Assert.Equal("V1", CType(sheet.Cells(2, 1), Microsoft.Office.Interop.Excel.Range).Text)
+        Assert.Equal("Colour", CType(sheet.Cells(2, 2), Microsoft.Office.Interop.Excel.Range).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReportDefinitionAndTemplateScreensListTheirRows()
+        ' rows as FrmReportDotAdd (SaveReportDot) and FrmReportView (SaveReport) write them
+        AccessDatabase.ExecuteNonQuery("insert into pdmreportdot (oid,name,creater,filename,status,securitylevel,version) values ('BOMT','BOM template','sa','bom.xls','4',4,1)")
+        AccessDatabase.ExecuteNonQuery("insert into reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) values ('R1','BOM','BOMT','PartRevision','零件',0,1)")
+        Dim report As New Evvovo.FenmeNo.UIL.Report.PDMStdReport
+        report.DefineReportDot()
+        Dim dots As Form = Application.OpenForms.Cast(Of Form).Last()
+        Assert.Equal("BOMT", CType(Member(dots, "LvDot"), ListView).Items(0).Text)
+        report.DefineReport()
+        Dim reports As Form = Application.OpenForms.Cast(Of Form).Last()
+        Dim item As ListViewItem = CType(Member(reports, "LvReport"), ListView).Items(0)
+        Assert.Equal({"R1", "BOM", "BOMT"}, item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text).ToArray())
+        dots.Close()
+        reports.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BomReportRowsAreWrittenAtTheTemplatesEndMarker()
+        Dim app As New Microsoft.Office.Interop.Excel.Application
+        Dim book = app.Workbooks.Add()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        sheet.Cells(1, 1) = "编号"
+        sheet.Cells(2, 1) = "pdmend"
+        Dim template As String = Define.g_PdmSystem.WorkFolder & "\bom.xls"
+        book.SaveAs(template)
+        book.Close()
+        Dim lv As New ListView
+        lv.Columns.Add("id") : lv.Columns.Add("sum")
+        lv.Items.Add("P1").SubItems.Add("2")
+        lv.Items.Add("P2").SubItems.Add("6")
+        ' ClsOffice.RunExcel as FrmReportOutPut.OutputToExcel calls it with the downloaded template
+        Dim office As Type = GetType(Evvovo.FenmeNo.UIL.Report.PDMStdReport).Assembly.GetType("Evvovo.FenmeNo.UIL.Report.ClsOffice")
+        office.GetMethod("RunExcel").Invoke(Nothing, {lv, "", False, template, "P0", New Collection, "prt", "", ""})
+        sheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(template).Worksheets(1)
+        Assert.Equal("编号", CType(sheet.Cells(1, 1), Microsoft.Office.Interop.Excel.Range).Text)
+        Assert.Equal("P1", CType(sheet.Cells(2, 1), Microsoft.Office.Interop.Excel.Range).Text)
+        Assert.Equal("6", CType(sheet.Cells(3, 2), Microsoft.Office.Interop.Excel.Range).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ViewingADocumentShowsItInTheViewerAndClosingRemovesTheLocalCopy()
+        Dim dir As String = IO.Directory.CreateDirectory(Define.g_PdmSystem.TempFolder & "/view").FullName
+        Dim file As String = dir & "\a.txt"
+        IO.File.WriteAllText(file, "x")
+        ' txt has neither viewer control nor viewer program: the built-in viewer
+        Evvovo.FenmeNo.UIL.View.PDMView.DocView(file, Define.g_FileType.GetFileType("txt", "ext"))
+        Dim frm As Form = Application.OpenForms.Cast(Of Form).Last()
+        Assert.Equal("FrmViewDoc", frm.GetType.Name)
+        Assert.Equal(file, CType(Member(frm, "CtrlView"), Evvovo.FenmeNo.UIL.Browser.PDMBrowser).BrowserFileName)
+        frm.Close()
+        Assert.False(IO.File.Exists(file))
+    End Sub
+
+End Class
