@@ -247,6 +247,36 @@ Public Class PDMPartType
     End Function
 
     ''' <summary>
+    ''' 按特征项判断零件类型：按优先级取第一个编号特征(ClassID)与 firstChar 相符、或说明特征(PartRemark)与 secondChar 相符的类型
+    ''' </summary>
+    ''' <returns>零件类型，hasName 时形如 "A(螺栓)"；都不相符时返回空字符串</returns>
+    Public Function GetPartType(ByVal firstChar As String, ByVal secondChar As String, ByVal hasName As Boolean) As String
+        Dim classValue() As String = Nothing
+        Dim partRemark() As String = Nothing
+        GetPartType = ""
+        For i As Integer = 0 To UBound(m_PartType, 2) - 1
+            GetClassValue(m_PartType(2, i), classValue)
+            GetPartRemark(m_PartType(4, i), partRemark)
+            If IsLike(firstChar, classValue) OrElse IsLike(secondChar, partRemark) Then
+                If hasName = True Then
+                    GetPartType = m_PartType(0, i) & "(" & m_PartType(1, i) & ")"
+                Else
+                    GetPartType = m_PartType(0, i)
+                End If
+                Exit Function
+            End If
+        Next
+    End Function
+
+    Private Shared Function IsLike(ByVal value As String, ByVal patterns() As String) As Boolean
+        If value = "" Then Return False
+        For Each pattern As String In patterns
+            If pattern <> "" AndAlso value Like pattern Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
     ''' 校验字符串输入正确性。
     ''' </summary>
     ''' <param name="strInput">需要带校验字符串</param>

@@ -541,11 +541,11 @@ Public Class FrmOrg
     End Sub
 
     Private Sub TubiaoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TubiaoToolStripMenuItem.Click
-        lvperson.View = View.SmallIcon
+        lvperson.View = System.Windows.Forms.View.SmallIcon
     End Sub
 
     Private Sub ListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListToolStripMenuItem.Click
-        lvperson.View = View.Details
+        lvperson.View = System.Windows.Forms.View.Details
     End Sub
 
     Private Sub tvOrg_AfterExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvOrg.AfterExpand

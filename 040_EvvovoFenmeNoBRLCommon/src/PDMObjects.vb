@@ -1,5 +1,10 @@
 Imports Evvovo.FenmeNo.DEL.Common.Data
 Public Class PDMObjects
+    ' 文档类型数组的列: 0 类型id, 1 类型名称
+    Public Enum DocType
+        TypeId = 0
+        TypeName = 1
+    End Enum
     Private m_Rst As BaseDataSet
     Private m_CurPage As Integer
     ''' <summary>

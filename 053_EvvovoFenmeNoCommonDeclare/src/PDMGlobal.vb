@@ -3,6 +3,13 @@ Public Module PDMGlobal
     ''' <summary>
     ''' Values start at 1, so the default 0 is not a member.
     ''' </summary>
+    ''' <summary>
+    ''' 签名的数据样式: 3 为文档(有签名图片用图片, 否则用名字)
+    ''' </summary>
+    Public Enum WorkFlowDataType
+        WKF_DOCUMENT = 3
+    End Enum
+
     Public Enum IntegrateType
         Excel = 1
         Xml = 2

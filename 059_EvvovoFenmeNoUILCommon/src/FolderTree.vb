@@ -7,6 +7,9 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 ''' <remarks></remarks>
 Public Class FolderTree
     Inherits DevExpress.XtraEditors.PopupContainerEdit
+    Public Enum em_FolderType
+        em_NullType = 0
+    End Enum
 
 #Region "定义变量"
     ''' <summary>标志是否已经初始化</summary>

@@ -14,6 +14,11 @@ Public Class FrmMain
         WindowState = FormWindowState.Maximized
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
+        screens.Add("mnuDocManage", Sub() ShowChild(New UIL.Document.FrmDocManage))
+        screens.Add("mnuDocFavorite", Sub() ShowChild(New UIL.Document.FrmDocFavorite))
+        screens.Add("mnuDocBroadcast", Sub() ShowChild(New UIL.Document.FrmDocBroadcast))
+        screens.Add("mnuExcelImport", Sub() ShowChild(New UIL.DataImportExport.FrmExcelImport))
+        screens.Add("mnuExcelExport", Sub() ShowChild(New UIL.DataImportExport.FrmExcelExport))
         screens.Add("mnuWorkflowDesk", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}))
         screens.Add("mnuWorkflowMine", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "ManagerWkf"}))
         screens.Add("mnuWorkflowFuture", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "FutureStep"}))

@@ -57,6 +57,16 @@ Public Class FrmMain
     ''' </summary>
     Public Function CreateScreen(ByVal menuId As String) As Form
         Select Case menuId
+            Case "mnuSecurityUser"
+                Return New UIL.UserRight.FrmUsers
+            Case "mnuSecurityOrg"
+                Return New UIL.UserRight.FrmOrg
+            Case "mnuSecurityRoleDefine"
+                Return New UIL.UserRight.FrmRoleDef
+            Case "mnuSecurityRoleAssign"
+                Return New UIL.UserRight.FrmRoleAssign
+            Case "mnuSecurityAccess"
+                Return New UIL.UserRight.FrmAccessRight
             Case "mnuSecurityLog"
                 Return New UIL.SystemLog.FrmSystemLog
             Case "mnuSecuritySet"
