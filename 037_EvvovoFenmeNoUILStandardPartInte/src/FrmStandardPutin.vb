@@ -723,7 +723,7 @@ L0:
         iCount = InStr(FileNameString, "\")
         Do While iCount > 0
             temp = Strings.Right(FileNameString, Len(FileNameString) - iCount)
-            iCount = InStr(iCount + 1, FileNameString, "\")
+            iCount = InStr(CInt(iCount + 1), FileNameString, "\")
         Loop
         iCount = InStr(1, temp, "asm.", CompareMethod.Text)
         If iCount > 0 Then
