@@ -19,14 +19,18 @@ namespace Jet
         public override DbCommandBuilder CreateCommandBuilder() { return new JetCommandBuilder(); }
     }
 
-    // One SQLite connection per file serves every JetConnection of the program, as the one Jet engine of a program
+    // One SQLite connection per file (and thread) serves every JetConnection of the program, as the one Jet engine of a program
     // served all its connections: a statement may then write while a reader of another connection is still open,
     // which Jet's page locks allowed and SQLite's file lock would refuse. A transaction begun while another is
     // open becomes a savepoint inside it.
     public sealed class JetConnection : DbConnection
     {
-        private static readonly System.Collections.Generic.Dictionary<string, SqliteConnection> Files =
-            new System.Collections.Generic.Dictionary<string, SqliteConnection>();
+        // per thread: one SqliteConnection must not be used by two threads at once (the message listener's thread reads too)
+        [ThreadStatic] private static System.Collections.Generic.Dictionary<string, SqliteConnection> _files;
+        private static System.Collections.Generic.Dictionary<string, SqliteConnection> Files
+        {
+            get { return _files ?? (_files = new System.Collections.Generic.Dictionary<string, SqliteConnection>()); }
+        }
         internal static readonly System.Collections.Generic.Dictionary<SqliteConnection, int> Depth =
             new System.Collections.Generic.Dictionary<SqliteConnection, int>();
         internal SqliteConnection Inner;
@@ -50,14 +54,11 @@ namespace Jet
                 if (file.StartsWith("|DataDirectory|", StringComparison.OrdinalIgnoreCase))
                     file = (AppDomain.CurrentDomain.GetData("DataDirectory") as string ?? AppDomain.CurrentDomain.BaseDirectory).TrimEnd('/') + "/" + file.Substring(15).TrimStart('/');
                 var lite = new SqliteConnectionStringBuilder { DataSource = file, Version = 3 };
-                lock (Files)
+                if (!Files.TryGetValue(lite.ConnectionString, out Inner))
                 {
-                    if (!Files.TryGetValue(lite.ConnectionString, out Inner))
-                    {
-                        Inner = new SqliteConnection(lite.ConnectionString);
-                        Files.Add(lite.ConnectionString, Inner);
-                        Depth.Add(Inner, 0);
-                    }
+                    Inner = new SqliteConnection(lite.ConnectionString);
+                    Files.Add(lite.ConnectionString, Inner);
+                    lock (Depth) Depth.Add(Inner, 0);
                 }
             }
         }
@@ -70,7 +71,7 @@ namespace Jet
 
         public override void Open()
         {
-            lock (Files) if (Inner.State != ConnectionState.Open) Inner.Open();
+            if (Inner.State != ConnectionState.Open) Inner.Open();
             _open = true;
         }
 
@@ -79,7 +80,7 @@ namespace Jet
 
         protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel)
         {
-            lock (Files)
+            lock (Depth)
             {
                 int depth = Depth[Inner];
                 Depth[Inner] = depth + 1;
@@ -122,7 +123,7 @@ namespace Jet
         {
             if (_done) return;
             _done = true;
-            JetConnection.Depth[_connection.Inner] = _savepoint;
+            lock (JetConnection.Depth) JetConnection.Depth[_connection.Inner] = _savepoint;
             if (Inner != null) { if (commit) Inner.Commit(); else Inner.Rollback(); }
             else _connection.Run((commit ? "" : "ROLLBACK TO jet" + _savepoint + "; ") + "RELEASE jet" + _savepoint);
         }
