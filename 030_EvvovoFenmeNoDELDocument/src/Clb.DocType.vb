@@ -6,6 +6,8 @@ Public Class DocType
 
     Private Const moduleName As String = "Class.pdmDocType"
     Private Const defDB As String = "pdmDocType"
+    ''' <summary>CustomProductTreeView.DocType: 文档列表树，不展开子节点</summary>
+    Public Const DocGrid As Integer = 3
     Private m_colDocType As String(,)
 
     ''' <summary>

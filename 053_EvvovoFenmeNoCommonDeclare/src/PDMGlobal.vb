@@ -41,6 +41,34 @@ Public Module PDMGlobal
     ''' The callers name each operation in several spellings; every spelling has the value of the
     ''' member it means (FrmDocCreateForm: 0 new, 1 modify, 2 save as, 3 read-only).
     ''' </summary>
+    ''' <summary>
+    ''' 打开已有文档进行编辑(UilDocCommFunc.OpenDoc)
+    ''' </summary>
+    Public Const DOC_EXIST As OpType = OpType.Modify
+    ''' <summary>
+    ''' FrmPSM 的窗口类型(intType)与 CustomProductTreeView.DocType: 0 零件, 1 图档, 2 文档, 3 文档列表
+    ''' </summary>
+    Public Enum vbDocType
+        Part = 0
+        Drawing = 1
+        Document = 2
+        DocGrid = 3
+        WFDoc = 4
+    End Enum
+    ''' <summary>
+    ''' PDMPart.PartClass: 0 零件, 1 文档
+    ''' </summary>
+    Public Enum vbPartClass
+        Part = 0
+        Document = 1
+    End Enum
+    ''' <summary>
+    ''' 视图上的版本权限位: 4 检出, 1024 升级检出
+    ''' </summary>
+    Public Enum FenmeNoRightEnum
+        FenmeNoVerCHECKOUT = 4
+        FenmeNoVerCREATE = 1024
+    End Enum
     Public Enum OpType
         AddNew = 0
         Modify = 1

@@ -242,7 +242,9 @@ Partial Public Class FrmPSM
 #Region "帮助函数"
 
     ''' <summary>快速报表：对所选零件或产品输出报表（菜单项 Tag 为报表编号）</summary>
-    Private Sub exportReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub exportReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPartReport.Click
+        ' 有子菜单时点本菜单只展开子菜单
+        If sender Is mnuPartReport AndAlso mnuPartReport.HasDropDownItems Then Exit Sub
         Report(CommonReport, e)
     End Sub
 

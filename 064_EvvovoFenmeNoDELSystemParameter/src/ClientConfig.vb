@@ -11,6 +11,24 @@ Public Class ClientConfig
     Private m_eqVer As Boolean
     Private m_nfljVer As Boolean
 
+    ''' <summary>
+    ''' Customer editions with no bit in the client value: they read False.
+    ''' </summary>
+    Private m_jalnemexVer As Boolean
+    Private m_pelravelVer As Boolean
+
+    Public ReadOnly Property JalnemexVer() As Boolean
+        Get
+            Return m_jalnemexVer
+        End Get
+    End Property
+
+    Public ReadOnly Property PelravelVer() As Boolean
+        Get
+            Return m_pelravelVer
+        End Get
+    End Property
+
     Public ReadOnly Property SjVer() As Boolean
         Get
             Return m_sjVer

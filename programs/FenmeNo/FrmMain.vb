@@ -14,6 +14,17 @@ Public Class FrmMain
         WindowState = FormWindowState.Maximized
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
+        UilCommFunc.delegateOpenFolder = AddressOf UIL.Folder.UilFolderCommFunc.OpenFolder
+        UilCommFunc.delegateQueryFolder = AddressOf UIL.Folder.UilFolderCommFunc.QueryFolder
+        UilCommFunc.delegateOpenPsm = Sub(id As String, ver As Integer) UIL.Part.UilPartCommFunc.ViewPS(0, id, ver, True, Me, False)
+        UilCommFunc.delegateAddContentInMainDockingManager = AddressOf AddContent
+        UilCommFunc.delegateRemoveContentInMainDockingManager = AddressOf RemoveContent
+        screens.Add("mnuFolderManage", Sub() UIL.Folder.UilFolderCommFunc.OpenFolder("", ""))
+        screens.Add("mnuWorkSpace", AddressOf ShowWorkSpace)
+        screens.Add("mnuPartList", Sub() UIL.Part.UilPartCommFunc.QueryPart(Me, 0, False))
+        screens.Add("mnuProjectManage", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsProjectManage = True}))
+        screens.Add("mnuMyProject", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyProject = True}))
+        screens.Add("mnuMyTask", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyTask = True}))
         screens.Add("mnuDocManage", Sub() ShowChild(New UIL.Document.FrmDocManage))
         screens.Add("mnuDocFavorite", Sub() ShowChild(New UIL.Document.FrmDocFavorite))
         screens.Add("mnuDocBroadcast", Sub() ShowChild(New UIL.Document.FrmDocBroadcast))
@@ -52,6 +63,32 @@ Public Class FrmMain
 
     Private Sub MenuClick(ByVal sender As Object, ByVal e As EventArgs)
         screens(CType(sender, ToolStripMenuItem).Name).Invoke()
+    End Sub
+
+    ' 我的工作区：打开后接收检出、删除和状态变化的通知
+    Private Sub ShowWorkSpace()
+        Dim frm As New UIL.WorkSpace.FrmWorkSpace With {.clsId = "workspace", .clsName = ResourceComm.GetResourceInfo("C_PWorkplace")}
+        UilCommFunc.delegateAddObjectToWorkspace = AddressOf frm.AddObjToWorkspace
+        UilCommFunc.delegateDeleteObject = AddressOf frm.DeleteObjFromWorkspace
+        UilCommFunc.delegateUpdateStatus = AddressOf frm.UpdateObjStatusInWorkspace
+        ShowChild(frm)
+    End Sub
+
+    ' 停靠窗格(如选择零件或图档的目录窗口)：按标题停靠在主窗口下方
+    Private Sub AddContent(ByVal control As Control, ByVal title As String, ByVal state As Integer)
+        If TypeOf control Is Form Then
+            CType(control, Form).TopLevel = False
+            CType(control, Form).FormBorderStyle = FormBorderStyle.None
+        End If
+        Dim pane As New GroupBox With {.Text = title, .Name = title, .Dock = DockStyle.Bottom, .Height = 320}
+        control.Dock = DockStyle.Fill
+        pane.Controls.Add(control)
+        Controls.Add(pane)
+        control.Show()
+    End Sub
+
+    Private Sub RemoveContent(ByVal title As String)
+        If Controls.ContainsKey(title) Then Controls(title).Dispose()
     End Sub
 
     ' 画面作为 MDI 子窗口打开
