@@ -10,7 +10,7 @@ Public Class FrmMain
     Public Sub New()
         IsMdiContainer = True
         Name = "FrmMain"
-        Text = ResourceComm.GetResourceInfo("T_main")
+        Text = ResourceComm.GetResourceInfo("C_pdm")
         WindowState = FormWindowState.Maximized
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
