@@ -196,6 +196,7 @@ Friend Class FrmIncept
 		Else
 			CmdBack.Visible = False
 		End If
+		Call FrmIncept_Resize(Me, eventArgs) '字体缩放（Mono）在 Resize 之后又放大了各控件，按缩放后的大小再排一次
 	End Sub
 
 	Private Sub InitText()

@@ -13,6 +13,7 @@ Public Class MsgUilCommFunc
         Dim targetPath As String
         Dim sourceFileName As String
         Dim retPath As String = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("C_DownLoadAnnex"), attchFileName, ResourceComm.GetResourceInfo("M_allfile"), saveDialog, True)
+        retPath = Replace(retPath, "/", "\") '下面按 Windows 路径分目录与文件名（Mono 的对话框给出 "/" 路径，MONO_IOMAP 认 "\"）
 
         ' A blank or all-space path skips the download and shows no message.
         If Not Trim(retPath) = "" Then

@@ -72,6 +72,6 @@ Public Class FrmMsgPrompt
 
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         UnloadForm()
-        Me.Close()
+        Me.DialogResult = DialogResult.Cancel '由 ShowDialog 显示；几条提示相叠时 Mono 丢掉外层对话框的 Close
     End Sub
 End Class
