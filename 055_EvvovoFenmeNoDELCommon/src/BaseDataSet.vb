@@ -126,9 +126,10 @@ Namespace Data
             End Get
         End Property
 
+        ''' <summary>An empty set is at its end wherever the cursor stands, as in ADO.</summary>
         Public ReadOnly Property EOF() As Boolean
             Get
-                Return m_CurrentRow >= RecordCount
+                Return m_CurrentRow >= RecordCount OrElse RecordCount = 0
             End Get
         End Property
 

@@ -1,4 +1,4 @@
-' 文件说明：建立一对象浏览器，显示类型对象，用户可以浏览类型数据
+﻿' 文件说明：建立一对象浏览器，显示类型对象，用户可以浏览类型数据
 '
 Imports Evvovo.FenmeNo
 Imports Evvovo.FenmeNo.BRL
@@ -285,9 +285,9 @@ Public Class FrmBrowser
 
     Private Sub frmBrowser_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         InitText()
-        ' Computed before GetData, which divides the record count by it.
-        PageSize = GetDisplayLineNum(lvBrowser)
         InitLvBrowser()
+        ' Computed before GetData, which divides the record count by it; after the columns, as Mono measures no rows in a list without them.
+        PageSize = GetDisplayLineNum(lvBrowser)
         GetData()
         ShowData()
     End Sub

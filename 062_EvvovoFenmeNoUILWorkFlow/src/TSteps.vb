@@ -59,7 +59,7 @@ Public Class TSteps
     ''' <param name="vntIndexKey">序号或关键值</param>
     ''' <value>操作步骤类</value>
     ''' <remarks></remarks>
-    Public ReadOnly Property Item(ByVal vntIndexKey As String) As TStep
+    Default Public ReadOnly Property Item(ByVal vntIndexKey As String) As TStep
         Get
             ' Returns Nothing for a missing key instead of letting Collection throw. Keys are
             ' strings, so a numeric-looking key is looked up as a key, never as a position.
