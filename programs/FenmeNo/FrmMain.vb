@@ -34,7 +34,7 @@ Public Class FrmMain
         screens.Add("mnuWorkflowMine", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "ManagerWkf"}))
         screens.Add("mnuWorkflowFuture", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "FutureStep"}))
         screens.Add("mnuWorkflowDesign", Sub() ShowChild(New UIL.WorkFlow.FrmWorkflow))
-        screens.Add("mnuWorkflowBrowser", Sub() UIL.WorkFlow.WorkFlowEditor.SelectObjects("WHERE id='wkf'", mdiParent:=Me))
+        screens.Add("mnuWorkflowBrowser", Sub() UIL.WorkFlow.WorkFlowEditor.SelectObjects("WHERE id IN ('wkf','wkfIns','stpIns')", popMenu:=True, mdiParent:=Me))
         screens.Add("mnuReportDefine", Sub() Call New UIL.Report.PDMStdReport().DefineReport())
         screens.Add("mnuReportDot", Sub() Call New UIL.Report.PDMStdReport().DefineReportDot())
         screens.Add("mnuEnvironmentSet", Sub() Call New UIL.SystemLog.FrmEnvironmentSet().ShowDialog(Me))
