@@ -1,4 +1,4 @@
-''' <summary>
+﻿''' <summary>
 ''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)，每项打开一个客户端画面
 ''' </summary>
 Public Class FrmMain
@@ -30,9 +30,9 @@ Public Class FrmMain
         screens.Add("mnuDocBroadcast", Sub() ShowChild(New UIL.Document.FrmDocBroadcast))
         screens.Add("mnuExcelImport", Sub() ShowChild(New UIL.DataImportExport.FrmExcelImport))
         screens.Add("mnuExcelExport", Sub() ShowChild(New UIL.DataImportExport.FrmExcelExport))
-        screens.Add("mnuWorkflowDesk", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}))
-        screens.Add("mnuWorkflowMine", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "ManagerWkf"}))
-        screens.Add("mnuWorkflowFuture", Sub() ShowChild(New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = "FutureStep"}))
+        screens.Add("mnuWorkflowDesk", Sub() ShowDesk("ExamineWkf"))
+        screens.Add("mnuWorkflowMine", Sub() ShowDesk("ManagerWkf"))
+        screens.Add("mnuWorkflowFuture", Sub() ShowDesk("FutureStep"))
         screens.Add("mnuWorkflowDesign", Sub() ShowChild(New UIL.WorkFlow.FrmWorkflow))
         screens.Add("mnuWorkflowBrowser", Sub() UIL.WorkFlow.WorkFlowEditor.SelectObjects("WHERE id IN ('wkf','wkfIns','stpIns')", popMenu:=True, mdiParent:=Me))
         screens.Add("mnuReportDefine", Sub() Call New UIL.Report.PDMStdReport().DefineReport())
@@ -71,6 +71,13 @@ Public Class FrmMain
         UilCommFunc.delegateAddObjectToWorkspace = AddressOf frm.AddObjToWorkspace
         UilCommFunc.delegateDeleteObject = AddressOf frm.DeleteObjFromWorkspace
         UilCommFunc.delegateUpdateStatus = AddressOf frm.UpdateObjStatusInWorkspace
+        ShowChild(frm)
+    End Sub
+
+    ' 审批桌面(三种方式)：审批对象时打开图档的批注画面
+    Private Sub ShowDesk(ByVal managerType As String)
+        Dim frm As New UIL.WorkFlow.FrmWorkFlowManager With {.ManagerType = managerType}
+        frm.RegisterDelegateForCallback(New UIL.WorkFlow.FrmWorkFlowManager.MarkDocDelegate(AddressOf UIL.Document.UilDocCommFunc.MarkDoc))
         ShowChild(frm)
     End Sub
 
