@@ -54,7 +54,7 @@ Friend Class FrmPostilOut
             End If
             objListItem.SubItems.Add(ObjectRevision)
             ' The revision must be numeric, or CInt throws.
-            objListItem.SubItems.Add(BrlCommFunc.GetNameFromObjectId(ObjectId, CInt(ObjectRevision), ClassName))
+            objListItem.SubItems.Add(BrlCommFunc.GetNameFromId(ObjectId, CInt(ObjectRevision), ClassName))
             objListItem.SubItems.Add(BrlCommFunc.GetClassName(ClassName))
             objListItem.SubItems.Add(Statename)
             objListItem.SubItems.Add(ObjPostil.Content)
