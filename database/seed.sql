@@ -237,6 +237,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('stpIns','createTime','创建时间','datetime',8,' ',513,' ',14,' ',1,100,100,'','1000000001',0),
 ('stpIns','remark','备注','varchar',255,' ',17,' ',15,' ',1,100,100,'','1000000001',0),
 ('stpIns','stepback','退回步骤','varchar',64,' ',17,' ',16,' ',1,100,100,'','1000000001',0),
+('stpIns','attr','步骤属性','int',4,' ',17,' ',17,' ',1,100,100,'','1000000001',0),
 ('pdmDocmaster','oid','图档内部流水号','varchar',64,' ',4101,' ',1,' ',0,100,100,'','1000000001',0),
 ('pdmDocmaster','EvvovoObjectId','图档代号','varchar',64,' ',4097,' ',2,' ',1,100,100,'','1000000001',0),
 ('pdmDocmaster','name','名称','varchar',255,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
