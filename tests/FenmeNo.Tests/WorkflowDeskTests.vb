@@ -21,7 +21,7 @@ Public Class WorkflowDeskTests
         Define.InitPerson()
     End Sub
 
-    Private Shared Function NewInstance(ByVal untreadSel As Integer) As String
+    Friend Shared Function NewInstance(ByVal untreadSel As Integer) As String
         Dim wkf As String = "D" & Guid.NewGuid().ToString("N").Substring(0, 8)
         For Each s As String In {"Entry,0,0", "S1,-1,1", "S2,-1,1", "Success,1,0", "Failure,2,0"}
             Dim p() As String = s.Split(","c)
