@@ -121,10 +121,10 @@ Public Class WorkflowJobTests
         Using desk As New FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}
             WorkflowDeskTests.Click(desk, done & "/S2", "ToolStripMenuItemMark")
         End Using
-        ' 列表要预计结束时间（提交时总会填；其它测试直接插的实例没有）
+        ' 列表要预计结束时间（提交时总会填；其它测试直接插的实例没有）；按创建时间倒序分页，本测试的两个排在首页
         AccessDatabase.ExecuteNonQuery("UPDATE WorkflowInstances SET EstEndTime='2030-01-01' WHERE EstEndTime IS NULL")
         AccessDatabase.ExecuteNonQuery("UPDATE StepInstances SET EstEndTime='2030-01-01' WHERE EstEndTime IS NULL")
-        AccessDatabase.ExecuteNonQuery($"UPDATE WorkflowInstances SET creator='sa' WHERE id IN ('{running}','{done}')")
+        AccessDatabase.ExecuteNonQuery($"UPDATE WorkflowInstances SET creator='sa',createTime='2099-01-01' WHERE id IN ('{running}','{done}')")
         Using main As New Evvovo.FenmeNo.FrmMain
             main.Show()
             WorkflowDeskTests.Answering(AddressOf MenuItem(main, "mnuWorkflowBrowser").PerformClick)
