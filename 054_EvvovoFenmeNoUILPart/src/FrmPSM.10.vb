@@ -260,7 +260,7 @@ Err:
 
         Me.stBom.Visible = True
         Me.lvInfo.Visible = False
-        Me.Toolbar1.Items("toolbar1bom").Enabled = False
+        Me.Toolbar1.Items("Toolbar1bom").Enabled = False
         isChangeSize = True
         bViewPic = False
         bViewinfo = True

@@ -123,7 +123,7 @@ Partial Class FrmPartList
         Me.View.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.View.ImageIndex = 1
         Me.View.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.View.Name = "View"
+        Me.View.Name = "view"
         Me.View.Size = New System.Drawing.Size(23, 22)
         Me.View.Text = ""
         Me.View.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -140,7 +140,7 @@ Partial Class FrmPartList
         Me.Copy.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Copy.ImageIndex = 3
         Me.Copy.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Copy.Name = "Copy"
+        Me.Copy.Name = "copy"
         Me.Copy.Size = New System.Drawing.Size(23, 22)
         Me.Copy.Text = ""
         Me.Copy.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -151,7 +151,7 @@ Partial Class FrmPartList
         Me.Check.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Check.ImageIndex = 2
         Me.Check.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Check.Name = "Check"
+        Me.Check.Name = "check"
         Me.Check.Size = New System.Drawing.Size(23, 22)
         Me.Check.Text = ""
         Me.Check.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -162,7 +162,7 @@ Partial Class FrmPartList
         Me.Del.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Del.ImageIndex = 4
         Me.Del.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Del.Name = "Del"
+        Me.Del.Name = "del"
         Me.Del.Size = New System.Drawing.Size(23, 22)
         Me.Del.Text = ""
         Me.Del.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -173,7 +173,7 @@ Partial Class FrmPartList
         Me.Disuse.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Disuse.ImageIndex = 16
         Me.Disuse.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Disuse.Name = "Disuse"
+        Me.Disuse.Name = "disuse"
         Me.Disuse.Size = New System.Drawing.Size(23, 22)
         Me.Disuse.Text = ""
         Me.Disuse.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -191,7 +191,7 @@ Partial Class FrmPartList
         Me.Use.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AllSingle, Me.AllMulti, Me.NewSingle, Me.NewMulti})
         Me.Use.ImageIndex = 6
         Me.Use.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Use.Name = "Use"
+        Me.Use.Name = "use"
         Me.Use.Size = New System.Drawing.Size(30, 22)
         Me.Use.Text = ""
         Me.Use.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -226,7 +226,7 @@ Partial Class FrmPartList
         Me.ViewMark.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ViewMark.ImageIndex = 7
         Me.ViewMark.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.ViewMark.Name = "ViewMark"
+        Me.ViewMark.Name = "viewmark"
         Me.ViewMark.Size = New System.Drawing.Size(23, 22)
         Me.ViewMark.Text = ""
         Me.ViewMark.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -237,7 +237,7 @@ Partial Class FrmPartList
         Me.VersionShow.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.VersionShow.ImageIndex = 8
         Me.VersionShow.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.VersionShow.Name = "VersionShow"
+        Me.VersionShow.Name = "versionshow"
         Me.VersionShow.Size = New System.Drawing.Size(23, 22)
         Me.VersionShow.Text = ""
         Me.VersionShow.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -248,7 +248,7 @@ Partial Class FrmPartList
         Me.Compare.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Compare.ImageIndex = 9
         Me.Compare.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Compare.Name = "Compare"
+        Me.Compare.Name = "compare"
         Me.Compare.Size = New System.Drawing.Size(23, 22)
         Me.Compare.Text = ""
         Me.Compare.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText

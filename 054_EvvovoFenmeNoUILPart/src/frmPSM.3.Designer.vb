@@ -472,7 +472,7 @@ Partial Public Class FrmPSM
         Me.Toolbar2Print.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar2Print.ImageKey = "baobiao"
         Me.Toolbar2Print.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar2Print.Name = "Toolbar2Print"
+        Me.Toolbar2Print.Name = "Toolbar2print"
         Me.Toolbar2Print.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar2Print.Text = "报表"
         Me.Toolbar2Print.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -496,7 +496,7 @@ Partial Public Class FrmPSM
         Me.Toolbar2Cost.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar2Cost.ImageKey = "cost"
         Me.Toolbar2Cost.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar2Cost.Name = "Toolbar2Cost"
+        Me.Toolbar2Cost.Name = "Toolbar2cost"
         Me.Toolbar2Cost.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar2Cost.Text = "成本核算"
         Me.Toolbar2Cost.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -600,7 +600,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Add.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Add.ImageKey = "zengjia"
         Me.Toolbar1Add.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Add.Name = "Toolbar1Add"
+        Me.Toolbar1Add.Name = "Toolbar1add"
         Me.Toolbar1Add.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Add.Text = "增加"
         Me.Toolbar1Add.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -612,7 +612,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Edit.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Edit.ImageKey = "modify"
         Me.Toolbar1Edit.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Edit.Name = "Toolbar1Edit"
+        Me.Toolbar1Edit.Name = "Toolbar1edit"
         Me.Toolbar1Edit.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Edit.Text = "修改"
         Me.Toolbar1Edit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -624,7 +624,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Del.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Del.ImageKey = "del"
         Me.Toolbar1Del.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Del.Name = "Toolbar1Del"
+        Me.Toolbar1Del.Name = "Toolbar1del"
         Me.Toolbar1Del.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Del.Text = "删除"
         Me.Toolbar1Del.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -636,7 +636,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Cfgrole.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Cfgrole.ImageKey = "peizhi"
         Me.Toolbar1Cfgrole.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Cfgrole.Name = "Toolbar1Cfgrole"
+        Me.Toolbar1Cfgrole.Name = "Toolbar1cfgrole"
         Me.Toolbar1Cfgrole.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Cfgrole.Text = "配置"
         Me.Toolbar1Cfgrole.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -648,7 +648,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Relatedoc.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Relatedoc.ImageKey = "guanliantudang"
         Me.Toolbar1Relatedoc.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Relatedoc.Name = "Toolbar1Relatedoc"
+        Me.Toolbar1Relatedoc.Name = "Toolbar1relatedoc"
         Me.Toolbar1Relatedoc.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Relatedoc.Text = "关联"
         Me.Toolbar1Relatedoc.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -660,7 +660,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Viewdoc.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Viewdoc.ImageKey = "view"
         Me.Toolbar1Viewdoc.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Viewdoc.Name = "Toolbar1Viewdoc"
+        Me.Toolbar1Viewdoc.Name = "Toolbar1viewdoc"
         Me.Toolbar1Viewdoc.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Viewdoc.Text = "通用浏览器浏览"
         Me.Toolbar1Viewdoc.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -681,7 +681,7 @@ Partial Public Class FrmPSM
         'Toolbar1Sep2
         '
         Me.Toolbar1Sep2.AutoSize = False
-        Me.Toolbar1Sep2.Name = "Toolbar1Sep2"
+        Me.Toolbar1Sep2.Name = "Toolbar1sep2"
         Me.Toolbar1Sep2.Size = New System.Drawing.Size(6, 25)
         '
         'Toolbar1Bom
@@ -690,7 +690,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Bom.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Bom.ImageKey = "bom"
         Me.Toolbar1Bom.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Bom.Name = "Toolbar1Bom"
+        Me.Toolbar1Bom.Name = "Toolbar1bom"
         Me.Toolbar1Bom.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Bom.Text = "BOM"
         Me.Toolbar1Bom.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -702,7 +702,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Km.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Km.ImageKey = "km"
         Me.Toolbar1Km.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Km.Name = "Toolbar1Km"
+        Me.Toolbar1Km.Name = "Toolbar1km"
         Me.Toolbar1Km.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Km.Text = "开目资源"
         Me.Toolbar1Km.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -733,7 +733,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Print.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CommonReport, Me.DocList, Me._Toolbar1_Button15_ButtonMenu3, Me.DocCheck})
         Me.Toolbar1Print.ImageKey = "baobiao"
         Me.Toolbar1Print.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Print.Name = "Toolbar1Print"
+        Me.Toolbar1Print.Name = "Toolbar1print"
         Me.Toolbar1Print.Size = New System.Drawing.Size(30, 22)
         Me.Toolbar1Print.Text = "报表"
         Me.Toolbar1Print.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -770,7 +770,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Cfghz.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Cfghz.ImageKey = "peizhihuizong"
         Me.Toolbar1Cfghz.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Cfghz.Name = "Toolbar1Cfghz"
+        Me.Toolbar1Cfghz.Name = "Toolbar1cfghz"
         Me.Toolbar1Cfghz.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Cfghz.Text = "配置汇总"
         Me.Toolbar1Cfghz.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -781,7 +781,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Cfgcheck.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Cfgcheck.ImageKey = "shujujiancha"
         Me.Toolbar1Cfgcheck.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Cfgcheck.Name = "Toolbar1Cfgcheck"
+        Me.Toolbar1Cfgcheck.Name = "Toolbar1cfgcheck"
         Me.Toolbar1Cfgcheck.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Cfgcheck.Text = "结构检查"
         Me.Toolbar1Cfgcheck.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -789,7 +789,7 @@ Partial Public Class FrmPSM
         'Toolbar1Sep4
         '
         Me.Toolbar1Sep4.AutoSize = False
-        Me.Toolbar1Sep4.Name = "Toolbar1Sep4"
+        Me.Toolbar1Sep4.Name = "Toolbar1sep4"
         Me.Toolbar1Sep4.Size = New System.Drawing.Size(6, 25)
         '
         'Toolbar1Prdphoto
@@ -798,7 +798,7 @@ Partial Public Class FrmPSM
         Me.Toolbar1Prdphoto.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.Toolbar1Prdphoto.ImageKey = "dingdan"
         Me.Toolbar1Prdphoto.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.Toolbar1Prdphoto.Name = "Toolbar1Prdphoto"
+        Me.Toolbar1Prdphoto.Name = "Toolbar1prdphoto"
         Me.Toolbar1Prdphoto.Size = New System.Drawing.Size(23, 22)
         Me.Toolbar1Prdphoto.Text = "创建订单"
         Me.Toolbar1Prdphoto.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
@@ -806,7 +806,7 @@ Partial Public Class FrmPSM
         'Toolbar1Sep5
         '
         Me.Toolbar1Sep5.AutoSize = False
-        Me.Toolbar1Sep5.Name = "Toolbar1Sep5"
+        Me.Toolbar1Sep5.Name = "Toolbar1sep5"
         Me.Toolbar1Sep5.Size = New System.Drawing.Size(6, 25)
         '
         'Toolbar1Exit
