@@ -18,6 +18,13 @@ Public Class PartProperty
                 If Not colProperty.Contains(prop.Name) Then colProperty.Add(prop, prop.Name)
             Next
         Next
+        ' 检出者在零件主记录(pmaster)中，零件的查询都把它连同 partrevision 取出，调用者按 partrevision 的属性 holder 读取
+        ' (PDMPart.IsEditable、零件列表的 holder 列)
+        Dim master As New ColProperties
+        master.ClsId = "partmaster"
+        master.ClassprosInitialize()
+        master("holder").ClsId = "partrevision"
+        If Not colProperty.Contains("holder") Then colProperty.Add(master("holder"), "holder")
         Return colProperty
     End Function
 End Class
