@@ -304,10 +304,12 @@ Public Class CustomProductTreeView
         keyOrder = keyOrder + 1
         newNode = newNode.Nodes.Add("tt" & keyOrder, "")
         keyOrder = keyOrder + 1
-        ' EnsureVisible expands the root to show its placeholder. That raises AfterExpand and
-        ' loads the first level at once. Without AllowExpand the root stays collapsed.
+        ' Expanding the root shows its placeholder. That raises AfterExpand and loads the first
+        ' level at once, which removes the placeholder (so it is the root that is expanded: Mono's
+        ' EnsureVisible on the placeholder throws once it is gone). Without AllowExpand the root
+        ' stays collapsed.
         If AllowExpand Then
-            newNode.EnsureVisible()
+            newNode.Parent.Expand()
         End If
 
     End Sub
