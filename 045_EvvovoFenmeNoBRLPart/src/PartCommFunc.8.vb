@@ -363,7 +363,7 @@ Partial Public Class PartCommFunc
                 collItem.Add(reader("pdm_report_subid"), "pdm_report_subid")
                 sTemp = reader("pdm_report_subid").ToString
                 collItem.Add(reader("pdm_report_sum"), "pdm_report_sum")
-                collItem.Add(reader("thitobjectId"), "thitobjectId")
+                collItem.Add(reader("EvvovoObjectId"), "thitobjectId")
                 If outWeight Then
                     collItem.Add(reader("weight"), "weight")
                 Else
