@@ -1072,23 +1072,27 @@ lb_err:
         ' The first compare, or one after the compare window was closed, opens a new window with
         ' this part as the first side. While it stays open, later clicks supply the second part
         ' and add "id__version" to its list.
+        Dim sObjectId As String = lvPart.FocusedItem.SubItems(lvPart.Columns("EvvovoObjectId").Index).Text
         If frmPsmCompare Is Nothing Then
             frmPsmCompare = New FrmProductStructureCompare
             frmPsmCompare.PartId1 = sPartId
+            frmPsmCompare.PartObjectId1 = sObjectId
             frmPsmCompare.PartVer1 = CShort(sPartVer)
             frmPsmCompare.MdiParent = Me.MdiParent
             frmPsmCompare.Show()
         ElseIf frmPsmCompare.IsDisposed Then
             frmPsmCompare = New FrmProductStructureCompare
             frmPsmCompare.PartId1 = sPartId
+            frmPsmCompare.PartObjectId1 = sObjectId
             frmPsmCompare.PartVer1 = CShort(sPartVer)
             frmPsmCompare.MdiParent = Me.MdiParent
             frmPsmCompare.Show()
         Else
             frmPsmCompare.PartId2 = sPartId
+            frmPsmCompare.PartObjectId2 = sObjectId
             frmPsmCompare.PartVer2 = CShort(sPartVer)
-            frmPsmCompare.cboCompareOrder.Items.Add(sPartId & "__" & CShort(sPartVer))
-            frmPsmCompare.cboCompareOrder.Text = sPartId & "__" & CShort(sPartVer)
+            frmPsmCompare.cboCompareOrder.Items.Add(sObjectId & "__" & CShort(sPartVer))
+            frmPsmCompare.cboCompareOrder.Text = sObjectId & "__" & CShort(sPartVer)
             frmPsmCompare.Activate()
         End If
     End Sub

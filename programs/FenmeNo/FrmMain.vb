@@ -22,6 +22,8 @@ Public Class FrmMain
         screens.Add("mnuFolderManage", Sub() UIL.Folder.UilFolderCommFunc.OpenFolder("", ""))
         screens.Add("mnuWorkSpace", AddressOf ShowWorkSpace)
         screens.Add("mnuPartList", Sub() UIL.Part.UilPartCommFunc.QueryPart(Me, 0, False))
+        screens.Add("mnuPartBatchEdit", Sub() ShowChild(New UIL.Part.FrmPartProAllEdit))
+        screens.Add("mnuERPIntegrate", Sub() Call New UIL.Part.FrmERPIntegrate().ShowDialog(Me))
         screens.Add("mnuProjectManage", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsProjectManage = True}))
         screens.Add("mnuMyProject", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyProject = True}))
         screens.Add("mnuMyTask", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyTask = True}))
