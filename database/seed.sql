@@ -554,3 +554,9 @@ INSERT INTO FenmeNoFolderDocType (FolderID,DocTypeID,pdmRemark) VALUES
 (3,'通用零件','PartMaster');
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','cfgvar',63);
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','drawing',8191),('sa','document',8191);
+-- part property rights of role sa (2: edit in the batch edit of part properties)
+INSERT INTO partproright (roleid,partproid,partproname,isalledit,pdmobjpropid,pdmobjpropvalue,pdmobjpropoperate,pdmtype) VALUES
+('sa','name','零件名称',2,'','','','part'),
+('sa','supplier','供应商',2,'','','','part'),
+('sa','weight','重量',2,'','','','part'),
+('sa','price','价格',2,'','','','part');
