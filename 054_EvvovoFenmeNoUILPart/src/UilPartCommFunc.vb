@@ -73,13 +73,13 @@ Public Class UilPartCommFunc
         Return False
     End Function
 
-    ''' <summary>打开零件创建窗口（FrmCreatePart）：新建、编辑或复制（isCopyPart，标题为“复制零件”）</summary>
-    Public Shared Sub CopyPart(ByVal partId As String, ByVal partVer As Integer, ByVal bNew As Boolean, ByVal bEdit As Boolean, ByVal isCopyPart As Boolean, ByVal copyPartCatalog As String)
+    ''' <summary>打开零件创建窗口（FrmCreatePart）：新建、编辑、查看（bReadOnly）或复制（isCopyPart，标题为“复制零件”）</summary>
+    Public Shared Sub CopyPart(ByVal partId As String, ByVal partVer As Integer, ByVal bNew As Boolean, ByVal bReadOnly As Boolean, ByVal isCopyPart As Boolean, ByVal copyPartCatalog As String)
         Dim frm As New FrmCreatePart
         frm.partId = partId
         frm.partVersion = partVer
         frm.bNew = bNew
-        frm.bEdit = bEdit
+        frm.bEdit = Not bReadOnly
         frm.IsCopyPart = isCopyPart
         frm.CopyPartCatalog = copyPartCatalog
         frm.FolderId = CInt(Val((New PDMFolder).GetFolderId(partId, "PartMaster")))
