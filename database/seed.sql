@@ -400,6 +400,8 @@ INSERT INTO pdm_function (mainmenuid,mainmenuname,submenuid,submenuname,attribut
 ('mnuDocument','文档','mnuDocFavorite','收藏夹',2),
 ('mnuDocument','文档','mnuDocBroadcast','电子公告板',2),
 ('mnuPart','零件','mnuPartList','零件查询',3),
+('mnuPart','零件','mnuPartBatchEdit','批量修改零件属性',3),
+('mnuPart','零件','mnuERPIntegrate','ERP集成批量导出',3),
 ('mnuReport','报表','mnuReportDefine','报表定义',4),
 ('mnuReport','报表','mnuReportDot','报表模板',4),
 ('mnuWorkflow','流程','mnuWorkflowDesk','审批桌面',5),
@@ -436,6 +438,8 @@ INSERT INTO funrolbind (funroleid,mainsubid) VALUES
 ('sa','mnuDocument,mnuDocFavorite'),
 ('sa','mnuDocument,mnuDocBroadcast'),
 ('sa','mnuPart,mnuPartList'),
+('sa','mnuPart,mnuPartBatchEdit'),
+('sa','mnuPart,mnuERPIntegrate'),
 ('sa','mnuReport,mnuReportDefine'),
 ('sa','mnuWorkflow,mnuWorkflowDesk'),
 ('sa','mnuWorkflow,mnuWorkflowDesign'),
@@ -552,3 +556,9 @@ INSERT INTO FenmeNoFolderDocType (FolderID,DocTypeID,pdmRemark) VALUES
 (3,'通用零件','PartMaster');
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','cfgvar',63);
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','drawing',8191),('sa','document',8191);
+-- part property rights of role sa (2: edit in the batch edit of part properties)
+INSERT INTO partproright (roleid,partproid,partproname,isalledit,pdmobjpropid,pdmobjpropvalue,pdmobjpropoperate,pdmtype) VALUES
+('sa','name','零件名称',2,'','','','part'),
+('sa','supplier','供应商',2,'','','','part'),
+('sa','weight','重量',2,'','','','part'),
+('sa','price','价格',2,'','','','part');

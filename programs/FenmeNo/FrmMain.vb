@@ -22,6 +22,8 @@ Public Class FrmMain
         screens.Add("mnuFolderManage", Sub() UIL.Folder.UilFolderCommFunc.OpenFolder("", ""))
         screens.Add("mnuWorkSpace", AddressOf ShowWorkSpace)
         screens.Add("mnuPartList", Sub() UIL.Part.UilPartCommFunc.QueryPart(Me, 0, False))
+        screens.Add("mnuPartBatchEdit", Sub() ShowChild(New UIL.Part.FrmPartProAllEdit))
+        screens.Add("mnuERPIntegrate", Sub() Call New UIL.Part.FrmERPIntegrate().ShowDialog(Me))
         screens.Add("mnuProjectManage", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsProjectManage = True}))
         screens.Add("mnuMyProject", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyProject = True}))
         screens.Add("mnuMyTask", Sub() ShowChild(New UIL.Project.FrmProjectManager With {.IsMyTask = True}))
@@ -40,6 +42,26 @@ Public Class FrmMain
         screens.Add("mnuEnvironmentSet", Sub() Call New UIL.SystemLog.FrmEnvironmentSet().ShowDialog(Me))
         screens.Add("mnuAbout", Sub() Call New UIL.Common.FrmAbout().ShowDialog(Me))
         BuildMenu()
+        AddHandler Application.Idle, AddressOf EnableAfterDialog
+    End Sub
+
+    ''' <summary>
+    ''' Mono enables the forms a dialog disabled only when the dialog closes; a dialog that ends by Hide leaves them disabled
+    ''' </summary>
+    Private Sub EnableAfterDialog(ByVal sender As Object, ByVal e As EventArgs)
+        If Enabled Then Return
+        For Each f As Form In Application.OpenForms
+            If f.Modal Then Return
+        Next
+        Enabled = True
+        For Each f As Form In MdiChildren
+            f.Enabled = True
+        Next
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        RemoveHandler Application.Idle, AddressOf EnableAfterDialog
+        MyBase.Dispose(disposing)
     End Sub
 
     Private Sub BuildMenu()
