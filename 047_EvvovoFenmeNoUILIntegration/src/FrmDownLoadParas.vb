@@ -125,11 +125,11 @@ Public Class FrmDownLoadParas
             strStart = "("
             strEnd = ")"
             If InStr(strText, strStart) > 0 Then
-                docTypeSelName = Left(strText, InStr(strText, strStart) - 1)
+                docTypeSelName = Strings.Left(strText, InStr(strText, strStart) - 1)
 
-                tempStr = Right(strText, Len(strText) - InStr(strText, strStart))
+                tempStr = Strings.Right(strText, Len(strText) - InStr(strText, strStart))
                 If InStr(tempStr, strEnd) > 0 Then
-                    docTypeSelId = Left(tempStr, InStr(tempStr, strEnd) - 1)
+                    docTypeSelId = Strings.Left(tempStr, InStr(tempStr, strEnd) - 1)
                 End If
             End If
         Catch ex As Exception

@@ -181,6 +181,103 @@ Err_Handle:
         AccessDatabase.RollbackGlobalTransaction()
     End Sub
 
+    ''' <summary>
+    ''' The submit button's work. A three-dimensional check-in (the lists InitLv2 fills) goes to the
+    ''' routine for its kind. A two-dimensional drawing stores what the four boxes ask (SaveStyle):
+    ''' the title-block document with its file, the title-block part and the BOM parts, the link
+    ''' between that part and the document, and the BOM parts as its sub-parts, in one transaction.
+    ''' </summary>
+    Private Sub PutInPDM()
+        If Not SoftUseStyle.IsTwoDimension Then
+            If isPartAttachment Then
+                SWcheckInForAttachment()
+            ElseIf g_FunctionConfig.HasPart Then
+                SWcheckIn()
+            Else
+                SWcheckInForDoc()
+            End If
+            Exit Sub
+        End If
+        If lvDoc.Items.Count = 0 OrElse Trim(lvDoc.Items(0).Text) = "" Then
+            MsgBox(ResourceComm.GetResourceInfo("M_PEditTidThenSubm"), MsgBoxStyle.Information)
+            Exit Sub
+        End If
+
+        Dim nStyle As Integer = SaveStyle()
+        Dim docItem As ListViewItem = lvDoc.Items(0)
+        Dim docVer As Integer, docExist As Boolean
+        Dim partItem As ListViewItem, partVer As Integer, partExist As Boolean
+        Dim colValues As Collection, prop As ClassProperty
+        Dim i As Integer, typeCol As Integer = LvPart.Columns("type").Index
+        docTypeName = Trim(docTypeSelName)
+        docTypeId = g_DocType.GetTypeId(docTypeName)
+        If docItem.Name = "" Then docItem.Name = BRL.Counter.OrdinalCode.GetCode("2")
+
+        On Error GoTo Err_Handle
+        Me.Cursor = Cursors.WaitCursor
+        AccessDatabase.StartGlobalTransaction()
+        docVer = DocCommFunc.GetDocNewVer(docItem.Name, docExist)
+        If (nStyle And createdoc) <> 0 Then
+            If Not docExist Then
+                If Not CreateNewDoc(1) Then GoTo Err_Handle
+                If FolderTree1.Text <> "" Then m_pdmFolder.InsertObj(docItem.Name, 1, docTypeId, docTypeName, CInt(FolderTree1.Tag), "", 0)
+            ElseIf docItem.ForeColor <> Color.Red Then
+                If Not ModifyDoc(docItem.Name, docVer, 1) Then GoTo Err_Handle
+                If Not DocCommFunc.UpLoadFile(strDocfilename, docItem.Name, docVer, docTypeId) Then GoTo Err_Handle
+            End If
+        End If
+
+        For i = 0 To LvPart.Items.Count - 1
+            partItem = LvPart.Items(i)
+            If partItem.Name = "" Then Continue For
+            PartCommFunc.GetPartVer(partItem.Name, partExist, "")
+            If (nStyle And createpart) <> 0 And Not partExist Then
+                colValues = New Collection
+                For Each prop In allClassAttrs(partItem.SubItems(typeCol).Text)
+                    If LvPart.Columns.ContainsKey(prop.Name) Then
+                        colValues.Add(partItem.SubItems(LvPart.Columns(prop.Name).Index).Text)
+                    Else
+                        colValues.Add("")
+                    End If
+                Next
+                If Not CreateNewPart(partItem.Name, partItem.Text, partItem.SubItems(LvPart.Columns("name").Index).Text, partItem.SubItems(typeCol).Text, allClassAttrs(partItem.SubItems(typeCol).Text), colValues) Then GoTo Err_Handle
+                If FolderTree1.Text <> "" Then m_pdmFolder.InsertObj(partItem.Name, 1, "PartMaster", ResourceComm.GetResourceInfo("l"), CInt(FolderTree1.Tag), "", 0)
+            End If
+        Next
+
+        If LvPart.Items.Count > 0 AndAlso LvPart.Items(0).Name <> "" Then
+            partItem = LvPart.Items(0)
+            partVer = PartCommFunc.GetPartVer(partItem.Name, partExist, "")
+            If (nStyle And createpartdoc) <> 0 And partExist And DocCommFunc.DocIsExisted(docItem.Name) Then
+                CreatePartToDoc(partItem.Name, partVer, docItem.Name, docVer, docTypeName, Define.g_PdmSystem.CurUser, docItem.Text)
+            End If
+            If (nStyle And createsubpart) <> 0 And partExist Then
+                Dim objPart As New PDMPart
+                objPart.PartID = partItem.Name
+                objPart.Ver = partVer
+                objPart.PartProperty = Define.g_GetPartProp
+                For i = 1 To LvPart.Items.Count - 1
+                    With LvPart.Items(i)
+                        If .Name <> "" Then
+                            If Not CreateSubParts(.Name, .Text, .SubItems(LvPart.Columns("name").Index).Text, .SubItems(typeCol).Text, IIf(LvPart.Columns.ContainsKey("num"), Val(.SubItems(LvPart.Columns("num").Index).Text), 1), "", allClassAttrs(.SubItems(typeCol).Text), New Collection, objPart, Nothing, Nothing, i) Then GoTo Err_Handle
+                        End If
+                    End With
+                Next
+            End If
+        End If
+        AccessDatabase.CommitGlobalTransaction()
+        Me.Cursor = Cursors.Default
+        MsgBox(ResourceComm.GetResourceInfo("M_SubmitFnsh"), MsgBoxStyle.Information)
+        CheckInSuccess = True
+        Me.Close()
+        Exit Sub
+Err_Handle:
+        AccessDatabase.RollbackGlobalTransaction()
+        Me.Cursor = Cursors.Default
+        MsgBox(ResourceComm.GetResourceInfo("M_SubmitFailRsn") & Err.Description, MsgBoxStyle.Information)
+        CheckInSuccess = False
+    End Sub
+
     Private Sub DeleteSubPart(ByVal SuperID As String, ByVal superVer As Integer, ByVal Viewtype As Integer, Optional ByVal bSW As Boolean = False)
         Dim arr As Collection = PartCommFunc.GetPartSub(SuperID, superVer, Viewtype)
         Dim strDelete As String

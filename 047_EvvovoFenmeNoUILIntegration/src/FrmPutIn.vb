@@ -79,7 +79,7 @@ Partial Public Class FrmPutIn
     Dim IsUseDefaultModal As Boolean
 
     Dim lastRow As Integer
-    Private m_pdmFolder As PDMFolder
+    Private m_pdmFolder As New PDMFolder
     Private docTypeName As String, docTypeId As String
     Private isPartAttachment As Boolean
 

@@ -1087,36 +1087,36 @@ listening:
             ' and timer are still stopped.
             Select Case strSoftName
                 Case "AUTOCAD"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeAutoCAD)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeAutoCAD)
                 Case "SOLIDWORKS"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeSolidWorks)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeSolidWorks)
                 Case "CATIA"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeCatia)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeCatia)
                 Case "CAXA"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeCAXA)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeCAXA)
                 Case "IDEAS"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeIdeas)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeIdeas)
                 Case "INVENTOR"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeInventor)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeInventor)
                 Case "MDS"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeMDS)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeMDS)
                 Case "MECHANICAL"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeMechanical)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeMechanical)
                 Case "MSEXCEL"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeMSEXCEL)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeMSEXCEL)
                 Case "MSWORD"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeMSWORD)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeMSWORD)
                 Case "PROENGINEER"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeProE)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeProE)
                 Case "SOLIDEDGE"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeSolidEdge)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeSolidEdge)
                 Case "UNIGRAPHICS"
-                    res = UnLogin(PDMGlobal.LoginType.LoginTypeUnigraphics)
+                    res = UilCommFunc.UnLogin(PDMGlobal.LoginType.LoginTypeUnigraphics)
 
             End Select
             ' Stopping the listener makes the blocked AcceptTcpClient in DoListen throw, which
             ' ends that thread.
-            listener.Stop()
+            listener?.Stop()
             sendMessageTimer.Dispose()
 
             result = res

@@ -16,6 +16,7 @@ Public Class ClientConfig
     ''' </summary>
     Private m_jalnemexVer As Boolean
     Private m_pelravelVer As Boolean
+    Private m_galdanixVer As Boolean
 
     Public ReadOnly Property JalnemexVer() As Boolean
         Get
@@ -26,6 +27,12 @@ Public Class ClientConfig
     Public ReadOnly Property PelravelVer() As Boolean
         Get
             Return m_pelravelVer
+        End Get
+    End Property
+
+    Public ReadOnly Property GaldanixVer() As Boolean
+        Get
+            Return m_galdanixVer
         End Get
     End Property
 
