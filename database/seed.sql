@@ -69,7 +69,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('partrevision','price','价格','float',8,' ',256,' ',12,' ',1,100,100,'','1000000001',0),
 ('通用零件','id','零件编号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
 ('通用零件','version','版本','int',4,' ',21,' ',2,' ',0,100,100,'','1000000001',0),
-('通用零件','EvvovoObjectId','零件代号','varchar',64,' ',4097,' ',3,' ',1,100,100,'','1000000001',0),
+('通用零件','EvvovoObjectId','零件代号','varchar',64,' ',4097,' ',3,' ',1,100,100,'','1000000001',1),
 ('通用零件','name','零件名称','varchar',255,' ',17,' ',4,' ',1,100,100,'','1000000001',0),
 ('通用零件','type','零件分类','varchar',64,'通用零件,',148,' ',5,' ',0,100,100,'','1000000001',0),
 ('通用零件','status','状态','int',4,' ',529,' ',6,' ',1,100,100,'','1000000001',0),
@@ -319,7 +319,7 @@ INSERT INTO manageobj (clsid,name) VALUES
 ('document','文档');
 -- document types (as ConfigCommFunc.CreateDocType makes them), part type, property team/page, counter, file and view types, rules, system options
 INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES
-('drawing','图纸',4,'1','none','none','none','none','pdmBinVault','DocCode',''),
+('drawing','图纸',4,'1','none','none','none','none','pdmBinVault','DocCode','PROENGINEER'),
 ('document','文档',4,'1','none','none','none','none','pdmBinVault','','');
 INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) VALUES
 ('drawing','','pdmdoctype',0,''),
@@ -353,7 +353,7 @@ INSERT INTO pdmdictionary (dictoid,customerName,systemname,remark,oper) VALUES
 ('PartTypeCharacter','SecondCharacter','remark','','');
 INSERT INTO useroption (userid,opttype,optid,optvalue) VALUES
 ('system','system','PartID','1'),
-('system','system','DocID','1'),
+('system','system','DocID','1000001'),
 ('system','system','PartObjectId','1'),
 ('system','system','Userinput','1'),
 ('system','system','StartIntegration','0'),
@@ -550,3 +550,9 @@ INSERT INTO FenmeNoFolderDocType (FolderID,DocTypeID,pdmRemark) VALUES
 (3,'通用零件','PartMaster');
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','cfgvar',63);
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','drawing',8191),('sa','document',8191);
+-- CAD integration (examples/CadHost plays Pro/ENGINEER drawing mode): the drawing type's title-block (1 document, 3 part) and BOM (2) names, and its capture template
+INSERT INTO newdictionary (username,sysname,doctype,type) VALUES
+('图号','EvvovoObjectId','@drawing@','1'),('名称','name','@drawing@','1'),
+('图号','EvvovoObjectId','@drawing@','2'),('名称','name','@drawing@','2'),('数量','num','@drawing@','2'),
+('图号','EvvovoObjectId','@drawing@','3'),('名称','name','@drawing@','3'),('零件类型','type','@drawing@','3');
+INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) VALUES ('drawing_structure','1111','structure.mod',X'504B030414000000080046868E5D263EC9170F0000000D0000000D0000007374727563747572652E6D6F648B2E2E292A4D2E292D4A8DE5E50200504B0102140314000000080046868E5D263EC9170F0000000D0000000D00000000000000000000008001000000007374727563747572652E6D6F64504B050600000000010001003B0000003A0000000000',139);

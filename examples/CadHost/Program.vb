@@ -1,0 +1,109 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports Evvovo.FenmeNo.APP.FenmeNoIntegration
+
+''' <summary>
+''' Plays the CAD program that hosts the integration API (060 FenmeNoIface): names itself, logs in,
+''' calls the API's jobs with a drawing, title block, BOM and attribute strings it writes into its
+''' work folder, and logs out. It listens on 11031 for the "&lt;OPEN&gt;@@path" the personal folder
+''' window sends when the user opens a file there. The arguments name the jobs to run, in order
+''' (all when none): putin docputin upload main attr folder insert standard docstruct docfiles partcode.
+''' </summary>
+Public Module Program
+
+    <STAThread>
+    Sub Main(ByVal args() As String)
+        Application.EnableVisualStyles()
+        ' The API takes Windows paths and writes its hand-over files to C:\. Off Windows that drive is a
+        ' folder beside the program: Mono reads "\" as "/" in absolute file paths only.
+        Directory.CreateDirectory("C:/")
+        StartOpenListener()
+        Dim api As New FenmeNoIface
+        api.UsedSoftName = SoftName.PROENGINEERDRW
+        If Not api.CallPDMLogin() Then Environment.Exit(1)
+        Dim work As String = api.GetWorkfolder()
+        If work = "" Then work = "C:\tiwork"
+        If Path.DirectorySeparatorChar = "/"c Then work = Environment.CurrentDirectory & "/" & work
+        Directory.CreateDirectory(work.Replace("\"c, "/"c))
+        Console.WriteLine("work folder: " & work)
+        Dim jobs() As String = If(args.Length > 0, args, Split("putin docputin upload main attr folder insert standard docstruct docfiles partcode"))
+        For Each job As String In jobs
+            Console.WriteLine(job & ": " & RunJob(api, job, work))
+        Next
+        Console.WriteLine("logout: " & api.CallQuit())
+        Environment.Exit(0)
+    End Sub
+
+    ''' <summary>
+    ''' One API job with the files and strings a CAD program would hand it; returns what the API
+    ''' answered.
+    ''' </summary>
+    Public Function RunJob(ByVal api As FenmeNoIface, ByVal job As String, ByVal work As String) As String
+        Dim drawing As String = work & "\EX-001.dwg"
+        Select Case job
+            Case "putin"
+                MakeDrawing(work)
+                Return api.PutInPDMInterface(drawing, work & "\EX-001.bom", work & "\EX-001.tle").ToString
+            Case "docputin"
+                File.WriteAllText(work & "\EX-NOTE.txt", "task file")
+                Return api.UploadFileToWkInterface(work & "\EX-NOTE.txt", True).ToString
+            Case "upload"
+                File.WriteAllText(work & "\EX-SKETCH.dwg", "sketch")
+                Return api.UploadFileToWkInterface(work & "\EX-SKETCH.dwg").ToString
+            Case "main"
+                Return api.CallIntegrateMain()
+            Case "attr"
+                Return api.CallFrmAttrEdit("图号<$@$>名称<$@$>零件类型", "EX-002<$@$>螺栓<$@$>通用零件")
+            Case "folder"
+                api.CallfolderQuery()
+                Do While Application.OpenForms.Count > 0
+                    Application.DoEvents()
+                    Thread.Sleep(50)
+                Loop
+                Return ""
+            Case "insert"
+                Return api.CallFrmInstpart("PartMaster", True)
+            Case "standard"
+                MakeDrawing(work)
+                Return api.CallFrmStandardPutin("图号<$@$>EX-STD-1<&&>名称<$@$>标准螺栓", drawing).ToString
+            Case "docstruct"
+                Return api.DealWithDocStructor("EX-001@->EX-002@->partId@->true").ToString
+            Case "docfiles"
+                MakeDrawing(work)
+                Return api.DealWithDocFiles("EX-001@->" & drawing).ToString
+            Case "partcode"
+                Return api.GetPartCode()
+        End Select
+        Return "unknown job"
+    End Function
+
+    ''' <summary>
+    ''' Writes the drawing with its title block (title, count, then label and value lines) and BOM
+    ''' (property count, the property names, a blank line, the part count, then "----&gt;" and the
+    ''' values of each part), as a CAD program's capture would.
+    ''' </summary>
+    Public Sub MakeDrawing(ByVal work As String)
+        File.WriteAllText(work & "\EX-001.dwg", "AC1015 example drawing")
+        File.WriteAllLines(work & "\EX-001.tle", {"标题栏", "", "3", "图号", "EX-001", "名称", "支架", "零件类型", "通用零件"}, New Text.UTF8Encoding(False))
+        File.WriteAllLines(work & "\EX-001.bom", {"4", "图号", "名称", "数量", "零件类型", "", "2", "---->1", "EX-002", "螺栓", "4", "通用零件", "---->2", "EX-003", "垫圈", "4", "通用零件"}, New Text.UTF8Encoding(False))
+    End Sub
+
+    ''' <summary>
+    ''' The CAD side of the personal folder's "open": prints each path that arrives on 11031.
+    ''' </summary>
+    Private Sub StartOpenListener()
+        Dim listener As New TcpListener(IPAddress.Any, 11031)
+        listener.Start()
+        Dim t As New Thread(Sub()
+                                Do
+                                    Using client As TcpClient = listener.AcceptTcpClient(), reader As New StreamReader(client.GetStream(), Text.Encoding.GetEncoding("gb2312"))
+                                        Console.WriteLine("CAD opens: " & reader.ReadToEnd())
+                                    End Using
+                                Loop
+                            End Sub)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+End Module
