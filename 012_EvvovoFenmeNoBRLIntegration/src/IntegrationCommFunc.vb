@@ -577,14 +577,14 @@ Public Class IntegrationCommFunc
         Dim nFileSize As Integer
         Dim i As Integer
         Dim strSQL As String
-        Dim cmd As SqlCommand
-        Dim sqlConnection As SqlConnection
-        Dim sqlTransaction As SqlTransaction
+        Dim cmd As System.Data.Common.DbCommand
+        Dim sqlConnection As System.Data.Common.DbConnection
+        Dim sqlTransaction As System.Data.Common.DbTransaction
         Dim dataset As BaseDataSet
         Dim para As SqlParameter
         Try
             BinFile_Upload = False
-            sqlConnection = CType(AccessDatabase.CreateConnection, SqlConnection)
+            sqlConnection = AccessDatabase.CreateConnection
             sqlConnection.Open()
             sqlTransaction = sqlConnection.BeginTransaction
             dataset = New BaseDataSet("cadpsnworkspace")
@@ -603,41 +603,29 @@ Public Class IntegrationCommFunc
                 End If
             End If
 
-            ' The stored content is read from ~bigfile0.tmp in the temp folder. LocalFile
+            ' The stored content is read from ~bigFile0.tmp in the temp folder. LocalFile
             ' itself is not opened here, so that temp file must already hold the content to
             ' store.
-            sBinFile = g_PdmSystem.TempFolder & "\~bigfile0.tmp"
-            ' The row is inserted with a one-byte 0x0 placeholder so cadcontent is not NULL
-            ' and TEXTPTR can return a pointer for UPDATETEXT. The SELECT finds the new row
-            ' through the same parameter values, including @cadcreatetime, so the lookup and
-            ' the insert carry the same timestamp.
+            sBinFile = g_PdmSystem.TempFolder & "\~bigFile0.tmp"
+            ' The row is inserted with its content in one statement.
             strSQL = "insert into cadpsnworkspace(caduserid,cadfilename,cadcontent,cadcreatetime,bSysfile,pdmpsnfolder,cadremark,pdmstatus,pdmmainfile) values " & _
-                     " (@caduserid,@cadfilename,0x0,@cadcreatetime,@bSysfile,@pdmpsnfolder,@cadremark,@pdmstatus,@pdmmainfile);" & _
-                     "SELECT @Pointer = TEXTPTR(cadcontent) FROM cadpsnworkspace WHERE " & _
-                     " cadfilename = @cadfilename and caduserid = @caduserid and cadcreatetime = @cadcreatetime and" & _
-                     " bSysfile = @bSysfile and pdmpsnfolder = @pdmpsnfolder "
-            cmd = New SqlCommand
+                     " (@caduserid,@cadfilename,@cadcontent,@cadcreatetime,@bSysfile,@pdmpsnfolder,@cadremark,@pdmstatus,@pdmmainfile)"
+            cmd = sqlConnection.CreateCommand
             cmd.CommandText = strSQL
-            cmd.Parameters.Add("@cadfilename", SqlDbType.NVarChar, 64).Value = Trim(tarFilename)
-            cmd.Parameters.Add("@caduserid", SqlDbType.NVarChar, 64).Value = g_PdmSystem.CurUser
-            cmd.Parameters.Add("@cadcreatetime", SqlDbType.DateTime, 64).Value = Date.Now
-            cmd.Parameters.Add("@bSysfile", SqlDbType.NVarChar, 16).Value = "n"
-            cmd.Parameters.Add("@cadremark", SqlDbType.NVarChar, 255).Value = strRemark
-            cmd.Parameters.Add("@pdmstatus", SqlDbType.Int).Value = status
-            cmd.Parameters.Add("@pdmpsnfolder", SqlDbType.Real).Value = rootId
-            cmd.Parameters.Add("@pdmmainfile", SqlDbType.NVarChar, 64).Value = mainFile
-            ' Receives the 16-byte text pointer of the new row's cadcontent.
-            para = cmd.Parameters.Add("@Pointer", SqlDbType.Binary, 16)
-            para.Direction = ParameterDirection.Output
+            AccessDatabase.AddInParameter(cmd, "@cadfilename", DbType.String, CObj(Trim(tarFilename)))
+            AccessDatabase.AddInParameter(cmd, "@caduserid", DbType.String, CObj(g_PdmSystem.CurUser))
+            AccessDatabase.AddInParameter(cmd, "@cadcreatetime", DbType.DateTime, Date.Now)
+            AccessDatabase.AddInParameter(cmd, "@bSysfile", DbType.String, CObj("n"))
+            AccessDatabase.AddInParameter(cmd, "@cadremark", DbType.String, CObj(strRemark))
+            AccessDatabase.AddInParameter(cmd, "@pdmstatus", DbType.Int32, status)
+            AccessDatabase.AddInParameter(cmd, "@pdmpsnfolder", DbType.Single, rootId)
+            AccessDatabase.AddInParameter(cmd, "@pdmmainfile", DbType.String, CObj(mainFile))
+            AccessDatabase.AddInParameter(cmd, "@cadcontent", DbType.Binary, File.ReadAllBytes(sBinFile))
 
             Try
                 cmd.Connection = sqlConnection
                 cmd.Transaction = sqlTransaction
                 cmd.ExecuteNonQuery()
-                ' StoreFile runs on the same transaction, because the text pointer and the
-                ' uncommitted row are only visible inside it. The commit must come after
-                ' StoreFile.
-                StoreFile(sBinFile, CType(para.Value, Byte()), sqlTransaction)
                 sqlTransaction.Commit()
                 sqlConnection.Close()
                 BinFile_Upload = True
