@@ -16,17 +16,16 @@ Public Module Program
     <STAThread>
     Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
-        ' The API takes Windows paths and writes its hand-over files to C:\. Off Windows that drive is a
-        ' folder beside the program: Mono reads "\" as "/" in absolute file paths only.
+        ' The API writes its hand-over files to C:\; off Windows that drive is a folder beside the program.
         Directory.CreateDirectory("C:/")
         StartOpenListener()
+        ' The work folder a CAD installation records for the PDM client; GetWorkfolder and the login read it.
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "WorkPath", Path.Combine(Environment.CurrentDirectory, "tiwork"))
         Dim api As New FenmeNoIface
         api.UsedSoftName = SoftName.PROENGINEERDRW
         If Not api.CallPDMLogin() Then Environment.Exit(1)
         Dim work As String = api.GetWorkfolder()
-        If work = "" Then work = "C:\tiwork"
-        If Path.DirectorySeparatorChar = "/"c Then work = Environment.CurrentDirectory & "/" & work
-        Directory.CreateDirectory(work.Replace("\"c, "/"c))
+        Directory.CreateDirectory(work)
         Console.WriteLine("work folder: " & work)
         Dim jobs() As String = If(args.Length > 0, args, Split("putin docputin upload main attr folder insert standard docstruct docfiles partcode"))
         For Each job As String In jobs
