@@ -1,0 +1,153 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.APP.FenmeNoIntegration
+Imports Evvovo.FenmeNo.BRL.Integration
+Imports Evvovo.FenmeNo.Common.Declare
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.Integration
+
+''' <summary>
+''' The CAD integration API (060) as examples/CadHost drives it, on the seeded PDM.mdb: the host names itself
+''' Pro/ENGINEER drawing mode, logs in as sa, then each job's form is opened without ShowDialog and driven.
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class IntegrationJobTests
+
+    ' Answers every message box with Yes (or OK) from a timer on this thread; counts them.
+    Private Shared Function Answering(Of T)(ByVal work As Func(Of T), ByRef boxes As Integer) As T
+        Dim count As Integer = 0
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           count += 1
+                                           Dim yes = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.DialogResult = DialogResult.OK)
+                                           If yes IsNot Nothing Then yes.PerformClick() Else f.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            Return work()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+            boxes = count
+        End Try
+    End Function
+
+    Private Shared Function Ctl(Of T)(ByVal form As Object, ByVal name As String) As T
+        Return CType(form.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), T)
+    End Function
+
+    Private Shared Function Scalar(ByVal sql As String) As String
+        Return CStr(AccessDatabase.ExecuteScalar(sql))
+    End Function
+
+    ' What CallPDMLogin does before its listener: the login as the host's program, then PDMSystemInit.
+    Private Shared Function LogIn() As FenmeNoIface
+        Dim api As New FenmeNoIface
+        api.UsedSoftName = SoftName.PROENGINEERDRW
+        Dim form As New Evvovo.FenmeNo.UIL.PDMLogin.FrmLogin
+        form.LoginType = PDMGlobal.LoginType.LoginTypeProE
+        form.userId = "sa"
+        form.userPassword = ""
+        Dim config As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Dim saved As Byte() = File.ReadAllBytes(config)
+        Try
+            form.CmdOkClick()
+        Finally
+            File.WriteAllBytes(config, saved)
+        End Try
+        Assert.Equal(DialogResult.Yes, form.DialogResult)
+        Assert.True(IntegrationCommFunc.PDMSystemInit())
+        Return api
+    End Function
+
+    Private Shared Function Work() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "tiwork-tests")
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    <Fact>
+    Public Sub CadProgramLogsInWithItsNameAndWorkFolderAndLogsOut()
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "WorkPath", Work())
+        Dim api As FenmeNoIface = LogIn()
+        Assert.Equal("PROENGINEER", IntegrationCommFunc.SoftUseStyle.Soft)
+        Assert.True(IntegrationCommFunc.SoftUseStyle.IsTwoDimension)
+        Assert.Equal(Work(), api.GetWorkfolder())
+        ' LoginOff before any listener was started (the listener is made on its own thread).
+        Dim boxes As Integer
+        Dim ex As Exception = Record.Exception(Sub() Answering(Function() api.CallQuit(), boxes))
+        Assert.IsNotType(Of NullReferenceException)(ex)
+        Assert.Equal(1, boxes)
+    End Sub
+
+    Private Shared Function WriteDrawing(ByVal name As String, ByVal bomParts As String()) As String
+        ' A Windows path, as a CAD program hands it over (Mono maps "\" in absolute paths).
+        Dim dwg As String = Work() & "\" & name & ".dwg"
+        File.WriteAllText(dwg, "AC1015")
+        File.WriteAllLines(Path.ChangeExtension(dwg, "tle"), {"title", "", "3", "图号", name, "名称", "支架", "零件类型", "通用零件"})
+        Dim bom As New List(Of String) From {"4", "图号", "名称", "数量", "零件类型", "", CStr(bomParts.Length)}
+        For i As Integer = 0 To bomParts.Length - 1
+            bom.AddRange({"---->" & (i + 1), bomParts(i), "件" & i, "4", "通用零件"})
+        Next
+        File.WriteAllLines(Path.ChangeExtension(dwg, "bom"), bom)
+        Return dwg
+    End Function
+
+    <Fact>
+    Public Sub DrawingWithTitleBlockAndBomIsCheckedInAsDocumentPartsAndStructure()
+        LogIn()
+        Dim dwg As String = WriteDrawing("T-100", {"T-101", "T-102"})
+        ' As PutInPDMInterface hands the files to FrmPutIn.
+        Dim form As New FrmPutIn With {.docTypeSelName = "图纸", .strDocfilename = dwg,
+            .strBomFileName = Path.ChangeExtension(dwg, "bom"), .strItemFilename = Path.ChangeExtension(dwg, "tle")}
+        Dim boxes As Integer
+        Answering(Function() form.Handle, boxes)
+        Answering(Function()
+                      form.Show()
+                      Return True
+                  End Function, boxes)
+        Assert.Equal(0, boxes)
+        Assert.Equal("T-100", Ctl(Of ListView)(form, "lvDoc").Items(0).Text)
+        Assert.Equal({"T-100", "T-101", "T-102"}, Ctl(Of ListView)(form, "LvPart").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        Assert.Equal(2, Ctl(Of TreeView)(form, "TvPSM").Nodes(0).Nodes.Count)
+        Answering(Function()
+                      Ctl(Of Button)(form, "cmdCatch").PerformClick()
+                      Return True
+                  End Function, boxes)
+        Assert.True(form.CheckInSuccess)
+        Dim partId As String = Scalar("select id from partrevision where EvvovoObjectId='T-100'")
+        Assert.Equal("2", Scalar("select count(*) from parttopart where superid='" & partId & "'"))
+        Assert.Equal("1", Scalar("select count(*) from drawing where EvvovoObjectId='T-100'"))
+        Assert.Equal("1", Scalar("select count(*) from parttodoc where partid='" & partId & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub ProtelCaptureOutputIsReadAsTitleBlockAndBom()
+        Dim item As New Selleno.DraveLio.PLL.Product2.CatchItem()
+        item.FileName = "sch1.sch"
+        item.AttrValues("DrawingNo") = "P-1"
+        Dim bom As New Selleno.DraveLio.PLL.Product2.CatchBomItem()
+        bom.AttrValues("PartNo") = "R1"
+        item.BomItems.Add(bom)
+        ' The capture writes c:\title123.tle and c:\bom123.bom, which FrmPutIn reads for a Protel schematic
+        ' (off Windows the drive is a folder in the working directory; Mono finds "\" paths when absolute).
+        Directory.CreateDirectory("c:")
+        Dim titleFile As String = Path.Combine(Environment.CurrentDirectory, "c:\title123.tle"), bomFile As String = Path.Combine(Environment.CurrentDirectory, "c:\bom123.bom")
+        File.Delete(titleFile) : File.Delete(bomFile)
+        Assert.Null(Evvovo.FenmeNo.BRL.Protel.UIEntrance.CatchInfo(item))
+        Dim title() As String = Nothing, count As Integer
+        FrmPutIn.TitleGet(titleFile, title, count)
+        Assert.Equal(2, count)
+        Assert.Equal({"DrawingNo", "P-1"}, {title(2), title(3)})
+        Dim content As DocContent = Nothing
+        Dim form As New FrmPutIn
+        form.BomGet(bomFile, content)
+        Assert.Equal(1L, content.DocContentProperties.count)
+    End Sub
+End Class
