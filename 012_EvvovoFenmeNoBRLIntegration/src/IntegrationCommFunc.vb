@@ -298,7 +298,7 @@ Public Class IntegrationCommFunc
         Dim downloadfile As String
         Dim lprdlc As String
         Try
-            sql = "select * from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
+            sql = "select *, cadcontent as content from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
             reader = New BaseDataReader(sql)
             If Not reader.Read Then
                 DealDownloadFromWk = ""
@@ -388,7 +388,7 @@ Public Class IntegrationCommFunc
         Dim sLName As String
         Dim downloadfile As String
         Try
-            sql = "select * from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
+            sql = "select *, cadcontent as content from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
             reader = New BaseDataReader(sql)
             If Not reader.Read Then
                 FileDownLoadFromPsnWk = ""

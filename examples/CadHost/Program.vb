@@ -19,8 +19,11 @@ Public Module Program
         ' The API writes its hand-over files to C:\; off Windows that drive is a folder beside the program.
         Directory.CreateDirectory("C:/")
         StartOpenListener()
-        ' The work folder a CAD installation records for the PDM client; GetWorkfolder and the login read it.
-        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "WorkPath", Path.Combine(Environment.CurrentDirectory, "tiwork"))
+        ' The work folder a CAD installation records for the PDM client: GetWorkfolder reads "WorkPath", the
+        ' login "workpath" (one value on Windows, two names in Mono's registry).
+        For Each name As String In {"WorkPath", "workpath"}
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", name, Path.Combine(Environment.CurrentDirectory, "tiwork"))
+        Next
         Dim api As New FenmeNoIface
         api.UsedSoftName = SoftName.PROENGINEERDRW
         If Not api.CallPDMLogin() Then Environment.Exit(1)
@@ -54,7 +57,7 @@ Public Module Program
             Case "main"
                 Return api.CallIntegrateMain()
             Case "attr"
-                Return api.CallFrmAttrEdit("图号<$@$>名称<$@$>零件类型", "EX-002<$@$>螺栓<$@$>通用零件")
+                Return api.CallFrmAttrEdit("<$@$>图号<$@$>名称<$@$>零件类型<$@$>", "<$@$>EX-004<$@$>螺母<$@$>通用零件<$@$>")
             Case "folder"
                 api.CallfolderQuery()
                 Do While Application.OpenForms.Count > 0
@@ -68,10 +71,10 @@ Public Module Program
                 MakeDrawing(work)
                 Return api.CallFrmStandardPutin("图号<$@$>EX-STD-1<&&>名称<$@$>标准螺栓", drawing).ToString
             Case "docstruct"
-                Return api.DealWithDocStructor("EX-001@->EX-002@->partId@->true").ToString
+                Return api.DealWithDocStructor("1000001@->EX-010@->partId@->true").ToString
             Case "docfiles"
                 MakeDrawing(work)
-                Return api.DealWithDocFiles("EX-001@->" & drawing).ToString
+                Return api.DealWithDocFiles("EX-010@->" & drawing).ToString
             Case "partcode"
                 Return api.GetPartCode()
         End Select

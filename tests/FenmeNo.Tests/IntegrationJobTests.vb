@@ -48,6 +48,10 @@ Public Class IntegrationJobTests
 
     ' What CallPDMLogin does before its listener: the login as the host's program, then PDMSystemInit.
     Private Shared Function LogIn() As FenmeNoIface
+        ' The login reads "workpath", GetWorkfolder "WorkPath": one value on Windows, two names in Mono's registry.
+        For Each name As String In {"WorkPath", "workpath"}
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", name, Work())
+        Next
         Dim api As New FenmeNoIface
         api.UsedSoftName = SoftName.PROENGINEERDRW
         Dim form As New Evvovo.FenmeNo.UIL.PDMLogin.FrmLogin
@@ -74,7 +78,6 @@ Public Class IntegrationJobTests
 
     <Fact>
     Public Sub CadProgramLogsInWithItsNameAndWorkFolderAndLogsOut()
-        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "WorkPath", Work())
         Dim api As FenmeNoIface = LogIn()
         Assert.Equal("PROENGINEER", IntegrationCommFunc.SoftUseStyle.Soft)
         Assert.True(IntegrationCommFunc.SoftUseStyle.IsTwoDimension)
@@ -149,5 +152,37 @@ Public Class IntegrationJobTests
         Dim form As New FrmPutIn
         form.BomGet(bomFile, content)
         Assert.Equal(1L, content.DocContentProperties.count)
+    End Sub
+
+    <Fact>
+    Public Sub SavedFileGoesToThePersonalWorkspaceAndOpensFromItsFolderWindow()
+        LogIn()
+        Dim file As String = Work() & "\W-1.dwg"
+        IO.File.WriteAllText(file, "sketch")
+        Dim root As Integer = IntegrationCommFunc.GetRootId()
+        ' What UploadFileToWkInterface does once FrmSelFolder has given the folder.
+        Assert.True(IntegrationCommFunc.FileUploadFileToWk(file, "W-1.dwg", 0, "", root, ""))
+        Assert.Equal("1", Scalar("select count(*) from cadpsnworkspace where cadfilename='W-1.dwg' and pdmpsnfolder=" & root & " and length(cadcontent)>0"))
+        IO.File.Delete(file)
+        Dim form As New FrmPrivateFolder
+        form.Show()
+        Dim tree As TreeView = Ctl(Of TreeView)(form, "tvPsn")
+        tree.SelectedNode = tree.Nodes.Find("folder_" & root, True).FirstOrDefault()
+        Dim list As ListView = Ctl(Of ListView)(form, "lvCadWks")
+        Assert.Contains("W-1.dwg", list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Dim opened As String = Nothing
+        AddHandler form.OpenPrivateFile, Sub(f) opened = f
+        list.FocusedItem = list.FindItemWithText("W-1.dwg")
+        Ctl(Of ToolStripMenuItem)(form, "mnuOpenCadPsnWks").PerformClick()
+        Assert.Equal("sketch", IO.File.ReadAllText(opened))
+    End Sub
+
+    <Fact>
+    Public Sub HostSendsDocumentStructure()
+        Dim api As FenmeNoIface = LogIn()
+        ' "sub@->super@->partId@->bom" pairs joined by <$@$>: the first id is the sub-document.
+        Assert.True(api.DealWithDocStructor("D-SUB@->D-SUP@->partId@->true<$@$>D-SUB2@->D-SUP@->partId@->false"))
+        Assert.Equal("2", Scalar("select count(*) from swdocassembly where superdocoid='D-SUP'"))
+        Assert.Equal("1", Scalar("select isreversed from swdocassembly where subdocoid='D-SUB'"))
     End Sub
 End Class
