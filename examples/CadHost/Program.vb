@@ -69,7 +69,7 @@ Public Module Program
                 Return api.CallFrmInstpart("PartMaster", True)
             Case "standard"
                 MakeDrawing(work)
-                Return api.CallFrmStandardPutin("图号<$@$>EX-STD-1<&&>名称<$@$>标准螺栓", drawing).ToString
+                Return api.CallFrmStandardPutin("图号@-><$@$>名称<$@$><&&>EX-STD-1@-><$@$>标准螺栓<$@$>", "1.-" & drawing & "<$@$>").ToString
             Case "docstruct"
                 Return api.DealWithDocStructor("1000001@->EX-010@->partId@->true").ToString
             Case "docfiles"
