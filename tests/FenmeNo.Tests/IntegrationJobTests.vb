@@ -185,4 +185,16 @@ Public Class IntegrationJobTests
         Assert.Equal("2", Scalar("select count(*) from swdocassembly where superdocoid='D-SUP'"))
         Assert.Equal("1", Scalar("select isreversed from swdocassembly where subdocoid='D-SUB'"))
     End Sub
+
+    ' A three-dimensional host hands parts as "key@->file<$@$>number<$@$>fields<$@$>" joined by <&&> and the BOM as
+    ' "<$@$>child@->parent@->quantity" entries: FrmPutIn builds the structure tree from the part numbers.
+    <Fact>
+    Public Sub ThreeDimensionalPartAndBomStringsBecomeTheStructureTree()
+        Dim form As New FrmPutIn With {.strItemFilename = "P1@->a.prt<$@$>100<$@$>x<$@$><&&>P2@->b.prt<$@$>200<$@$>y<$@$>",
+                                       .strBomFileName = "<$@$>P2@->P1@->3"}
+        form.GetType.GetMethod("InitTvPSM2", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing)
+        Dim root As TreeNode = Ctl(Of TreeView)(form, "TvPSM").Nodes(0)
+        Assert.Equal("100,1", root.Text)
+        Assert.Equal("200,3", root.Nodes(0).Text)
+    End Sub
 End Class
