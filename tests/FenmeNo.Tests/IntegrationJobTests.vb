@@ -13,6 +13,14 @@ Imports Evvovo.FenmeNo.UIL.Integration
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class IntegrationJobTests
+    Implements IDisposable
+
+    ' The work folder is the user's registry setting: it goes again after each test.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PDMS\PDM", True)
+            If key IsNot Nothing Then key.DeleteValue("WorkPath", False) : key.DeleteValue("workpath", False)
+        End Using
+    End Sub
 
     ' Answers every message box with Yes (or OK) from a timer on this thread; counts them.
     Private Shared Function Answering(Of T)(ByVal work As Func(Of T), ByRef boxes As Integer) As T
