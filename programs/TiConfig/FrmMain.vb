@@ -13,6 +13,26 @@ Public Class FrmMain
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
         BuildMenu()
+        AddHandler Application.Idle, AddressOf EnableAfterDialog
+    End Sub
+
+    ''' <summary>
+    ''' Mono enables the forms a dialog disabled only when the dialog closes; a dialog that ends by Hide leaves them disabled
+    ''' </summary>
+    Private Sub EnableAfterDialog(ByVal sender As Object, ByVal e As EventArgs)
+        If Enabled Then Return
+        For Each f As Form In Application.OpenForms
+            If f.Modal Then Return
+        Next
+        Enabled = True
+        For Each f As Form In MdiChildren
+            f.Enabled = True
+        Next
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        RemoveHandler Application.Idle, AddressOf EnableAfterDialog
+        MyBase.Dispose(disposing)
     End Sub
 
     Private Sub BuildMenu()
