@@ -239,7 +239,7 @@ Public Class FunRole
     End Function
     '创建关系
     Public Sub CreateRelation() Implements IResRelation.CreateRelation
-        Dim sql As String = "insert into funroleuser(personid,funroleid) values('" & m_objectOne & "','" & m_objectTwo & " ')"
+        Dim sql As String = "insert into funroleuser(personid,funroleid) values('" & m_objectOne & "','" & m_objectTwo & "')"
         AccessDatabase.ExecuteNonQuery(sql)
 
     End Sub

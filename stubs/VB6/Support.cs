@@ -88,8 +88,9 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
         /// <summary>Text of item index of a ListBox or ComboBox.</summary>
         public static string GetItemString(Control list, int index)
         {
-            if (list is ListBox lb) return lb.GetItemText(lb.Items[index]);
-            if (list is ComboBox cb) return cb.GetItemText(cb.Items[index]);
+            // As VB6's List(i): an index past the last item gives "" (callers loop to ListCount).
+            if (list is ListBox lb) return index < 0 || index >= lb.Items.Count ? "" : lb.GetItemText(lb.Items[index]);
+            if (list is ComboBox cb) return index < 0 || index >= cb.Items.Count ? "" : cb.GetItemText(cb.Items[index]);
             throw new ArgumentException("GetItemString needs a ListBox or ComboBox", nameof(list));
         }
 
