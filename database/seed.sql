@@ -378,8 +378,8 @@ INSERT INTO useroption (userid,opttype,optid,optvalue) VALUES
 ('system','system','tsk','id'),
 ('system','system','tsk','name');
 -- user sa (empty password: StringCryptography.JaMi("") is ""), role sa, organisation under rtEnterprise
-INSERT INTO persons (id,name,password,status,securitylevel,endlinetime) VALUES
-('sa','系统管理员',NULL,0,3,0);
+INSERT INTO persons (id,name,password,status,securitylevel,sign,usedhost,usedpdmver,endlinetime) VALUES
+('sa','系统管理员',NULL,0,3,'','','',0);
 INSERT INTO functionrole (id,name) VALUES
 ('sa','系统管理员');
 INSERT INTO funroleuser (personid,funroleid) VALUES
