@@ -407,7 +407,7 @@ Public Class FrmAccessRight
         FrmSetSL.clsName = strName
 
 
-        strOldText = Mid(strOldText, InStr(strOldText, "【" + ResourceComm.GetResourceInfo("M_seculevel") + ":") + 6)
+        strOldText = Mid(strOldText, InStr(strOldText, "【" + ResourceComm.GetResourceInfo("M_seculevel") + ":") + 4)
         FrmSetSL.securityLevel = CInt(Strings.Left(strOldText, Len(strOldText) - 1))            '类型的安全级别
 
         FrmSetSL.ShowDialog()
