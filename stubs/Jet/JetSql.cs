@@ -19,10 +19,17 @@ namespace Jet
             @"^\s*alter\s+table\s+(\w+)\s+add\s+constraint\s+(\w+)\s+primary\s+key\s*(\(.*\))\s*$",
             System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
 
+        // Jet's "alter table T alter column C type" (a new length) reads the column instead: SQLite keeps no length on a column.
+        private static readonly System.Text.RegularExpressions.Regex AlterColumn = new System.Text.RegularExpressions.Regex(
+            @"^\s*alter\s+table\s+(\w+)\s+alter\s+column\s+(\w+)\s",
+            System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+
         public static string Rewrite(string sql)
         {
             var key = AddPrimaryKey.Match(sql);
             if (key.Success) return "create unique index " + key.Groups[1].Value + "_" + key.Groups[2].Value + " on " + key.Groups[1].Value + " " + key.Groups[3].Value;
+            var alter = AlterColumn.Match(sql);
+            if (alter.Success) return "select " + alter.Groups[2].Value + " from " + alter.Groups[1].Value + " limit 0";
             List<string> t = MultiTableUpdate(Tokenize(sql));
             var limits = new List<KeyValuePair<int, string>>(); // paren depth of a "select top N", and N
             var sb = new StringBuilder();
