@@ -134,13 +134,13 @@
         Me.ToolStripButton1.Name = "ToolStripButton1"
         Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
         Me.ToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.ToolStripButton1.Visible = False
+        Me.ToolStripButton1.Visible = True
         '
         'ToolStripSeparator2
         '
         Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 25)
-        Me.ToolStripSeparator2.Visible = False
+        Me.ToolStripSeparator2.Visible = True
         '
         'ExitToolStripButton
         '
