@@ -195,6 +195,7 @@ Partial Class FrmPartConfig
         '
         'ListViewPartType
         '
+        Me.ListViewPartType.ContextMenuStrip = Me.ContextMenuStripEdit
         Me.ListViewPartType.AllowColumnReorder = True
         Me.ListViewPartType.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListViewPartType.FullRowSelect = True
