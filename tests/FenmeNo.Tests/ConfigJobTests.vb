@@ -1,0 +1,130 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.Common.Declare
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' TiConfig jobs not covered by AdminTests: role members (A4), a type's security level (A5), a document type made in
+''' class definition reaching the client's document manager, and an attribute's new length (A7).
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ConfigJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitFunctionConfig(0)
+        TiConfig.Program.StartUp()
+    End Sub
+
+    ''' <summary>A designer control (WithEvents property) or plain field of a form.</summary>
+    Private Shared Function Member(Of T)(ByVal form As Object, ByVal name As String) As T
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = form.GetType.GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(form, Nothing), T)
+        Return CType(form.GetType.GetField(name, flags).GetValue(form), T)
+    End Function
+
+    ''' <summary>Calls a form's event handler as the click does.</summary>
+    Private Shared Sub Handler(ByVal form As Object, ByVal name As String)
+        form.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs act while a timer answers message boxes with Yes and hands other dialogs of the named type to answer.</summary>
+    Private Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           f.DialogResult = DialogResult.Yes
+                                           f.Close()
+                                           Exit For
+                                       ElseIf f.GetType.Name = dialog AndAlso f.Visible Then
+                                           answer(f)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RoleMembersChosenInTheDialogAreSavedUnderTheRole()
+        AccessDatabase.ExecuteNonQuery("insert into persons (id,name,status) values ('m039','m',0)")
+        AccessDatabase.ExecuteNonQuery("insert into functionrole (id,name) values ('r039','r')")
+        Define.InitPerson()
+        Using dialog As New UIL.UserRight.FrmAddUserToRole With {.roleId = "r039", .roleName = "r"}
+            Handler(dialog, "FrmAddUserToRole_Load")
+            Dim index As Integer = dialog.lstSou.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.ToString.StartsWith("m039 "))
+            dialog.lstSou.SetSelected(index, True)
+            Handler(dialog, "cmdAdd_Click")
+            Handler(dialog, "cmdOk_Click")
+        End Using
+        ' The list is read to its count and one past it (VB6's List(ListCount) is ""); the role id is stored as shown.
+        Assert.Equal("m039", AccessDatabase.ExecuteScalar("select personid from funroleuser where funroleid='r039'"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangingATypesSecurityLevelStartsFromTheLevelItsNodeShows()
+        Dim seen As FrmSetSecurityLevelSeen = Nothing
+        Using screen As New UIL.UserRight.FrmAccessRight
+            screen.Show()
+            Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
+            tree.SelectedNode = tree.Nodes(0).Nodes("pdmdocmaster").Nodes("drawing")
+            Answering("FrmSetSecurityLevel", Sub(f)
+                                                 seen = New FrmSetSecurityLevelSeen With {.Name = Member(Of String)(f, "clsName"), .Level = Member(Of Integer)(f, "securityLevel")}
+                                                 f.DialogResult = DialogResult.Cancel
+                                             End Sub,
+                      Sub() Handler(screen, "ToolStripButtonSecurity_Click"))
+        End Using
+        Assert.Equal("图纸", seen.Name)
+        Assert.Equal(CInt(AccessDatabase.ExecuteScalar("select securitylevel from classsecuritylevels where class='drawing'")), seen.Level)
+    End Sub
+
+    Private Class FrmSetSecurityLevelSeen
+        Public Name As String
+        Public Level As Integer
+    End Class
+
+    <Fact>
+    Public Sub ADocumentTypeMadeInClassDefinitionIsListedByTheClientsDocumentManager()
+        Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
+            Handler(screen, "ToolStripButtonNewDoc_Click")
+            Member(Of TextBox)(screen, "txtId").Text = "t079"
+            Member(Of TextBox)(screen, "txtName").Text = "T079"
+            Answering("", Nothing, Sub() Handler(screen, "cmdApply_Click"))
+        End Using
+        Try
+            Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from pragma_table_info('t079') where name='EvvovoObjectId'")))
+            ' The role's rights on the new type, as the detailed-rights screen (FrmSetRight) grants them.
+            AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','t079',8191)")
+            Define.InitDocType()
+            Define.InitRightClass()
+            Using manager As New UIL.Document.FrmDocManage
+                manager.Show()
+                Assert.Equal("T079", manager.tvObj.Nodes("t079").Text)
+            End Using
+        Finally
+            BRL.Config.ConfigCommFunc.DeleteDocType("t079", "T079")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAttributesNewLengthIsSaved()
+        Assert.Equal("", BRL.Config.ConfigCommFunc.CreateAttr("doc", "document", "len079", "长", 1, "varchar", 20, "", 1, 13, 0))
+        Try
+            ' Jet's "alter table ... alter column" runs on the stand-in; the length lives in classprops.
+            Assert.Equal("", BRL.Config.ConfigCommFunc.UpdateAttr("doc", "document", "len079", "长", 1, "varchar", 40, "", 1, 13, 0))
+            Assert.Equal(40, CInt(AccessDatabase.ExecuteScalar("select length from classprops where class='document' and prop='len079'")))
+        Finally
+            BRL.Config.ConfigCommFunc.DeleteAttr("doc", "document", "len079")
+        End Try
+    End Sub
+End Class
