@@ -24,6 +24,8 @@ namespace OfficeControlStandIn
 
         public OfficeControl()
         {
+            // A colour of its own: the ambient one is the host's, which the host reads back from here.
+            BackColor = SystemColors.Control;
             Controls.Add(content);
             Controls.Add(info);
         }
