@@ -159,7 +159,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('tskviewprj','pristarttime','计划开始','datetime',8,' ',1,' ',5,' ',1,100,100,'','1000000001',0),
 ('tskviewprj','priendtime','计划结束','datetime',8,' ',1,' ',6,' ',1,100,100,'','1000000001',0),
 ('tskviewprj','completepercent','完成百分比','int',4,' ',1,' ',7,' ',1,100,100,'','1000000001',0),
-('Folder','folder_id','目录编号','int',4,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
+('Folder','folder_id','目录编号','int',4,' ',5,' ',1,' ',1,100,100,'','1000000001',0),
 ('Folder','folder_name','目录名称','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('Folder','creator','创建人','varchar',32,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
 ('Folder','create_time','创建时间','datetime',8,' ',8209,' ',4,' ',1,100,100,'','1000000001',0),
@@ -169,7 +169,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('Folder','productFolderId','产品目录','int',4,' ',513,' ',8,' ',1,100,100,'','1000000001',0),
 ('Folder','correlativepartid','相关零件','varchar',64,' ',513,' ',9,' ',1,100,100,'','1000000001',0),
 ('Folder','AllCustomProp','自定义属性','text',16,' ',513,' ',10,' ',1,100,100,'','1000000001',0),
-('ProductFolder','folder_id','目录编号','int',4,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
+('ProductFolder','folder_id','目录编号','int',4,' ',5,' ',1,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','folder_name','目录名称','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','creator','创建人','varchar',32,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','create_time','创建时间','datetime',8,' ',8209,' ',4,' ',1,100,100,'','1000000001',0),
@@ -532,7 +532,7 @@ INSERT INTO States (class,state,attr,remark) VALUES
 -- root folders that PDMFolder.GetRootFolderId looks up, sa's rights on them, the types offered in them
 INSERT INTO prdfolder (folder_id,folder_name,super_id,creator,create_time,pdmstatus,folderType) VALUES
 (1,'个人目录',0,'sa','2026-01-01 00:00:00',2,0),
-(2,'目录',0,'sa','2026-01-01 00:00:00',2,0),
+(2,'目录',0,'sa','2026-01-01 00:00:00',0,0),
 (3,'工作空间',0,'sa','2026-01-01 00:00:00',2,0);
 INSERT INTO FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) VALUES
 ('sa',1,255,''),
@@ -550,3 +550,7 @@ INSERT INTO FenmeNoFolderDocType (FolderID,DocTypeID,pdmRemark) VALUES
 (3,'通用零件','PartMaster');
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','cfgvar',63);
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','drawing',8191),('sa','document',8191);
+-- one product-folder category (as FrmFolderConfig saves it) for the folder manager's new-product menu
+INSERT INTO foldertype (id,name,type,remark) VALUES ('100002','产品',1,'');
+INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('ProductFolder__100002','产品',1,'prdfolder','pdm2010');
+INSERT INTO classprops SELECT 'ProductFolder__100002',prop,name,dataType,length,defaultValue,attr,remark,dispIndex,inputParam,pdmnull,width,height,gridname,attrgroup,IsOnly FROM classprops WHERE class='ProductFolder';

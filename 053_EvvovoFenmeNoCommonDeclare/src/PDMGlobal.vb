@@ -729,10 +729,11 @@ Public Module PDMGlobal
     End Enum
 
     ''' <summary>
-    ''' FrmFolderManage.FolderType: 0 data folders, 1 product, 2 personal, 3 project.
+    ''' FrmFolderManage.FolderType: 0 data folders, 1 product, 2 personal, 3 project. OpenFolder and QueryFolder open the data folders
+    ''' (root "d", titled TiTleKeyword) with PersonFolder.
     ''' </summary>
     Public Enum PDMFolderType
-        PersonFolder = 2
+        PersonFolder = 0
         Approve = PersonFolder
         Workspace = PersonFolder
     End Enum

@@ -66,8 +66,8 @@ Public Class FolderTree
         ''初始化根树节点
         Me.tvFolder.Sort()
         Dim nodeItem As TreeNode
-        Dim nRootID As Integer = pdmFolder.GetRootFolderId("数据目录", True)
-        nodeItem = Me.tvFolder.Nodes.Add("folder_" & nRootID, "数据目录")
+        Dim nRootID As Integer = pdmFolder.GetRootFolderId(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("d"), True)
+        nodeItem = Me.tvFolder.Nodes.Add("folder_" & nRootID, Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("d"))
 
         '初始化文件夹对象权限列
         UilCommFunc.colRight = Define.g_RightClass.ColFolderRight

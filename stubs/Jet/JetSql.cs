@@ -1,5 +1,5 @@
 // Stands in for the Jet SQL dialect: turns into SQLite's form only what SQLite can't parse or reads otherwise in the
-// code's SQL: "select top N" (to "limit N"), the multi-table "update T1 a, T2 b set a.c=..." (to "update .. from"), "+" between strings (to "||"), the operators "band" (to "&") and "mod" (to "%"),
+// code's SQL: "select top N" (to "limit N"), the multi-table "update T1 a, T2 b set a.c=..." (to "update .. from"), "+" between strings and "&" (to "||"), the operators "band" (to "&") and "mod" (to "%"),
 // and the Access functions whose names SQLite keeps as keywords (isnull, left, right, renamed to jet_*).
 using System;
 using System.Collections.Generic;
@@ -47,6 +47,7 @@ namespace Jet
                         t[k] = ""; t[n] = "";
                     }
                 }
+                else if (s == "&") s = "||";
                 else if (Is(s, "band")) s = "&";
                 else if (Is(s, "mod")) s = "%";
                 else if (KeywordFunctions.Contains(s) && Next(t, i) < t.Count && t[Next(t, i)] == "(") s = "jet_" + s.ToLowerInvariant();
