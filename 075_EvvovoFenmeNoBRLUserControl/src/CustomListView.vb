@@ -9,7 +9,8 @@ Public Class CustomListView
     Private m_items As ListViewItem()
 
     ''' <summary>
-    ''' True shows the rows in ascending order of their text.
+    ''' True puts the rows there are in ascending order of their text; rows added later keep their place (the
+    ''' folder rights report reads its rows back by index).
     ''' </summary>
     Public Property Sorted() As Boolean
         Get
@@ -17,7 +18,13 @@ Public Class CustomListView
         End Get
         Set(ByVal value As Boolean)
             m_sorted = value
-            Me.Sorting = IIf(value, SortOrder.Ascending, SortOrder.None)
+            If value Then
+                Dim rows(Me.Items.Count - 1) As ListViewItem
+                Me.Items.CopyTo(rows, 0)
+                Array.Sort(rows, New ColumnComparer(0, SortOrder.Ascending))
+                Me.Items.Clear()
+                Me.Items.AddRange(rows)
+            End If
         End Set
     End Property
 

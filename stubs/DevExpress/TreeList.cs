@@ -348,7 +348,7 @@ namespace DevExpress.XtraTreeList
             if (pt.Y < HeaderHeight) { hi.HitInfoType = hi.Column != null ? HitInfoType.Column : HitInfoType.Empty; return hi; }
             int i = topIndex + (pt.Y - HeaderHeight) / RowHeight;
             var r = Rows();
-            if (i >= r.Count || pt.X < IndicatorWidth) { hi.HitInfoType = HitInfoType.Empty; if (i < r.Count) hi.Node = r[i]; return hi; }
+            if (i >= r.Count || pt.X < IndicatorWidth) { hi.HitInfoType = HitInfoType.Empty; if (i < r.Count) hi.Node = r[i]; else hi.Column = null; return hi; }
             hi.Node = r[i];
             hi.HitInfoType = HitInfoType.Cell;
             if (hi.Column == null) { hi.HitInfoType = HitInfoType.Empty; return hi; }
