@@ -382,7 +382,7 @@ Next_:
         ' Collection indices start at 1. Each item is a string array forming one row of column
         ' values.
         For i = 1 To colObj.Count
-            arrObj = colObj.Item(i)
+            arrObj = FolderRow(colObj.Item(i))
             For j = 1 To needDealListView.Count
                 ' needDealListView holds control names. Find searches child controls recursively.
                 arrControl = Me.Controls.Find(CStr(needDealListView(j)), True)
@@ -426,6 +426,15 @@ Next_:
         Next
 
     End Sub
+
+    ''' <summary>
+    ''' The create and edit screens hand over id, version, type, class, name, time, state, user and, from some,
+    ''' custom properties and code; the lists hold code, version, type, name, creator, time, state, holder, custom
+    ''' properties, class, shortcut, id, has-documents, icon file, creating program.
+    ''' </summary>
+    Private Shared Function FolderRow(ByVal r As String()) As String()
+        Return New String() {IIf(r.Length > 9, r(9), r(0)), r(1), r(2), r(4), r(7), r(5), r(6), r(7), IIf(r.Length > 8, r(8), ""), r(3), "0", r(0), "", "", ""}
+    End Function
 
 #End Region
 

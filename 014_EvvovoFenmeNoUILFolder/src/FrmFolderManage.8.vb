@@ -90,7 +90,7 @@ Partial Public Class FrmFolderManage
 	Public Sub ModifyObjInFolder(ByVal colObj As Collection)
 		' Collection is 1-based. Controls.Find searches nested controls too.
 		For n As Integer = 1 To colObj.Count
-			Dim tmp As String() = CType(colObj(n), String())
+			Dim tmp As String() = FolderRow(CType(colObj(n), String()))
 			For k As Integer = 1 To needDealListView.Count
 				Dim ctlDeal As Control() = Me.Controls.Find(CStr(needDealListView(k)), True)
 				For c As Integer = 0 To UBound(ctlDeal)
