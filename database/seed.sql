@@ -529,10 +529,10 @@ INSERT INTO States (class,state,attr,remark) VALUES
 ('tsk','提交',0,''),
 ('tsk','完成',0,''),
 ('tsk','取消',0,'');
--- root folders that PDMFolder.GetRootFolderId looks up, sa's rights on them, the types offered in them
+-- root folders that PDMFolder.GetRootFolderId looks up (the data folders' root is folder 1, where Sp_Folder_Expand stops), sa's rights on them, the types offered in them
 INSERT INTO prdfolder (folder_id,folder_name,super_id,creator,create_time,pdmstatus,folderType) VALUES
-(1,'个人目录',0,'sa','2026-01-01 00:00:00',2,0),
-(2,'目录',0,'sa','2026-01-01 00:00:00',0,0),
+(1,'目录',0,'sa','2026-01-01 00:00:00',0,0),
+(2,'个人目录',0,'sa','2026-01-01 00:00:00',2,0),
 (3,'工作空间',0,'sa','2026-01-01 00:00:00',2,0);
 INSERT INTO FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) VALUES
 ('sa',1,255,''),

@@ -73,14 +73,14 @@ Public Class DocPartFolderTests
 
     <Fact>
     Public Sub AFolderRightAddsItsBitsToTheParentFolderButNotToTheRoot()
-        Dim folder As New PDMFolder With {.FolderType = 2}
-        Dim a As Integer = folder.CreateFolder("R" & Guid.NewGuid().ToString("N"), 2, 0, "")
+        Dim folder As New PDMFolder With {.FolderType = 0}
+        Dim a As Integer = folder.CreateFolder("R" & Guid.NewGuid().ToString("N"), 1, 0, "")
         Dim b As Integer = folder.CreateFolder("B", a, 0, "")
         folder.AddSuperFolderRight(CStr(b), "r1", 128)
         folder.AddSuperFolderRight(CStr(b), "r1", 2)
         Assert.Equal(130, folder.GetFolderRolePower(a, "r1"))
         folder.AddSuperFolderRight(CStr(a), "r1", 128)
-        Assert.Equal(0, folder.GetFolderRolePower(2, "r1"))
+        Assert.Equal(0, folder.GetFolderRolePower(1, "r1"))
     End Sub
 
     <Fact>

@@ -1,0 +1,189 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.Folder
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.Common.Declare.PDMGlobal
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.Common
+Imports Evvovo.FenmeNo.UIL.Folder
+
+''' <summary>
+''' 目录管理（014 FrmFolderManage，经 UilFolderCommFunc 打开）、目录选择、我的工作区（032），在种子 PDM.mdb 上。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class FolderJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.g_PdmSystem.AppServer = "127.0.0.1"
+        Define.InitFunctionConfig(0)
+        Evvovo.FenmeNo.Program.StartUp()
+    End Sub
+
+    Private Shared Function Count(ByVal sql As String) As Integer
+        Return CInt(AccessDatabase.ExecuteScalar("select count(*) from " & sql))
+    End Function
+
+    ''' <summary>数据目录（根 1）下的新目录，里面放一个零件</summary>
+    Private Shared Function FolderWithPart(ByRef partId As String) As Integer
+        Dim folder As New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}
+        Dim id As Integer = folder.CreateFolder("J" & Guid.NewGuid().ToString("N").Substring(0, 8), 1, 0, "")
+        partId = "P" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,supplier,creater,createtime) values ('{partId}',1,'C-{partId}','n',1,'通用零件','0','sa','2026-01-01 00:00:00')")
+        AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,holder) values ('{partId}','n','')")
+        folder.InsertObj(partId, 1, "PartMaster", "零件", id, "", 0)
+        Return id
+    End Function
+
+    Private Shared Function Field(ByVal frm As Object, ByVal name As String) As Object
+        Return frm.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).GetValue(frm)
+    End Function
+
+    Private Shared Function ShowFolder(ByVal frm As FrmFolderManage, ByVal id As Integer) As DevExpress.XtraTreeList.TreeList
+        Dim tree As TreeView = CType(frm.Controls.Find("tvFolder", True)(0), TreeView)
+        tree.SelectedNode = tree.Nodes.Find("folder_" & id, True)(0)
+        Return CType(frm.Controls.Find("tvlFolder", True)(0), DevExpress.XtraTreeList.TreeList)
+    End Function
+
+    ''' <summary>消息框由定时器关闭（回答“是”）并计数，测试不会挂起</summary>
+    Private Shared Function Answering(ByVal action As Action) As Integer
+        Dim boxes As Integer = 0
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           boxes += 1
+                                           f.DialogResult = DialogResult.Yes
+                                           f.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
+        Return boxes
+    End Function
+
+    <Fact>
+    Public Sub FolderManagerFromTheMenuShowsTheDataFoldersAndTheirParts()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Try
+            Dim tree As TreeView = CType(frm.Controls.Find("tvFolder", True)(0), TreeView)
+            Assert.Equal("目录", tree.Nodes(0).Text)
+            Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
+            Assert.Equal(1, list.Nodes.Count)
+            Assert.Equal("C-" & partId, list.Nodes(0)(0).ToString)
+            ' 每类对象一页
+            Assert.Contains(CType(frm.Controls.Find("TabControlListView", True)(0), TabControl).TabPages.Cast(Of TabPage), Function(p) p.Text = "通用零件")
+            ' 在列表里右键“新建零部件”，新零件的一行进入列表
+            frm.GetType().GetField("currentTreeList", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, list)
+            UilCommFunc.delegateAddObject(New Collection From {New String() {"X1", "1", "零件", "PartMaster", "m", "2026-01-01", "检出", "sa", "", "C-X1"}}, id)
+            Assert.Equal("C-X1|X1|PartMaster", $"{list.Nodes(1)(0)}|{list.Nodes(1)("id")}|{list.Nodes(1)("goodsclsid")}")
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PickerHandsTheChosenPartToItsCaller()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        Dim picked As Collection = Nothing
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim frm As FrmFolderManage = Application.OpenForms.OfType(Of FrmFolderManage).FirstOrDefault
+                                   If frm Is Nothing OrElse CType(frm.Controls.Find("tvFolder", True)(0), TreeView).Nodes.Find("folder_" & id, True).Length = 0 Then Return
+                                   timer.Stop()
+                                   Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
+                                   list.Selection.Add(list.Nodes(0))
+                                   frm.GetType().GetField("currentTreeList", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, list)
+                                   CType(Field(frm, "ToolStripMenuItemRelate"), ToolStripMenuItem).PerformClick()
+                               End Sub
+        timer.Start()
+        Try
+            picked = UilFolderCommFunc.QueryFolder("PartMaster", True, "")
+        Finally
+            timer.Dispose()
+        End Try
+        Assert.Equal(1, picked.Count)
+        Assert.Equal(partId, CType(picked(1), String())(10))
+        Assert.Equal("PartMaster", CType(picked(1), String())(3))
+    End Sub
+
+    <Fact>
+    Public Sub AUserSeesOnlyTheFoldersWithTheViewBit()
+        Dim folder As New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}
+        Dim seen As Integer = folder.CreateFolder("V" & Guid.NewGuid().ToString("N"), 1, 0, "")
+        Dim hidden As Integer = folder.CreateFolder("H" & Guid.NewGuid().ToString("N"), 1, 0, "")
+        Dim role As String = "r" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        AccessDatabase.ExecuteNonQuery($"insert into funroleuser (personid,funroleid) values ('fu1','{role}')")
+        folder.SetFolderRight(New Collection From {"folder_" & seen}, {role}, 128 Or 2, "1")
+        folder.SetFolderRight(New Collection From {"folder_" & hidden}, {role}, 64 Or 2, "1")
+        Dim paths As List(Of String) = folder.GetFullLeafPath("fu1", "1")
+        Assert.Contains(paths, Function(p) p.StartsWith("1*#$&" & seen & "@@@@目录*#$&V"))
+        Assert.DoesNotContain(paths, Function(p) p.Contains("*#$&" & hidden & "@@@@"))
+    End Sub
+
+    <Fact>
+    Public Sub PasteCopiesTheFolderTreeUnderTheTarget()
+        Dim folder As New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}
+        Dim name As String = "S" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim source As Integer = folder.CreateFolder(name, 1, 0, "")
+        folder.CreateFolder("Sub", source, 0, "")
+        Dim target As Integer = folder.CreateFolder("T" & name, 1, 0, "")
+        Dim frm As New FrmFolderManage With {.FolderName = "目录", .FolderType = PDMFolderType.PersonFolder}
+        frm.Show()
+        Try
+            ShowFolder(frm, source)
+            CType(Field(frm, "ToolStripMenuItemCopyFolder"), ToolStripMenuItem).PerformClick()
+            ShowFolder(frm, target)
+            ' 右键点中的目录
+            frm.GetType().GetField("xNode", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, CType(frm.Controls.Find("tvFolder", True)(0), TreeView).SelectedNode)
+            Assert.Equal(0, Answering(Sub() CType(Field(frm, "ToolStripMenuItemPasteFolder"), ToolStripMenuItem).PerformClick()))
+        Finally
+            frm.Close()
+        End Try
+        Dim copy As Integer = CInt(AccessDatabase.ExecuteScalar($"select folder_id from prdfolder where super_id={target} and folder_name='{name}'"))
+        Assert.Equal(1, Count($"prdfolder where super_id={copy} and folder_name='Sub'"))
+        ' 移动：目录换上级
+        folder.MoveFolder(source, target)
+        Assert.Equal(2, Count($"prdfolder where super_id={target}"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteFolderStopsAtACheckedOutPart()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        AccessDatabase.ExecuteNonQuery($"update pmaster set holder='sa' where id='{partId}'")
+        Dim ok As Boolean = True
+        Assert.Equal(1, Answering(Sub() ok = New PDMFolder().DeleteFolder(id)))
+        Assert.False(ok)
+        Assert.Equal(1, Count($"prdfolder where folder_id={id}"))
+        Assert.Equal(1, Count($"partrevision where id='{partId}'"))
+    End Sub
+
+    <Fact>
+    Public Sub WorkspaceWindowListsTheUsersCheckedOutObjects()
+        Dim id As String = "W" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,supplier,creater,createtime) values ('{id}',1,'C-{id}','w',2,'通用零件','0','sa','2026-01-01 00:00:00')")
+        AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,holder) values ('{id}','w','sa')")
+        Call New Evvovo.FenmeNo.DEL.Rule.PdmWorkSpace().AddNew(id, "1", "零件", "w", "sa", "", False, "2026-01-01 00:00:00")
+        Dim frm As New Evvovo.FenmeNo.UIL.WorkSpace.FrmWorkSpace With {.clsId = "workspace", .clsName = "我的工作区"}
+        frm.Show()
+        Try
+            Dim lv As ListView = CType(frm.Controls.Find("LvWorkspace", True)(0), ListView)
+            Assert.Contains(lv.Items.Cast(Of ListViewItem), Function(i) i.Name = $"workspace<type>PartMaster<id>{id}<ver>1" And i.Text = "C-" & id)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+End Class
