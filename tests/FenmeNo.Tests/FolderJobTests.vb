@@ -119,6 +119,16 @@ Public Class FolderJobTests
     End Sub
 
     <Fact>
+    Public Sub ExactSearchTakesTheConditionsTheAttributeGridBuilds()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        Dim where As String = "partrevision.name like '%n%' and partrevision.createtime >= cdate('{0}')"
+        Dim found As Collection = New PDMFolder().GetFolderSearchObject2(id, String.Format(where, "2025-12-31"), "目录\J", "PartMaster", "通用零件")
+        Assert.Equal(partId & "|目录\J", CType(found(1), String())(0) & "|" & CType(found(1), String())(9))
+        Assert.Equal(0, New PDMFolder().GetFolderSearchObject2(id, String.Format(where, "2026-06-01"), "", "PartMaster", "通用零件").Count)
+    End Sub
+
+    <Fact>
     Public Sub AUserSeesOnlyTheFoldersWithTheViewBit()
         Dim folder As New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}
         Dim seen As Integer = folder.CreateFolder("V" & Guid.NewGuid().ToString("N"), 1, 0, "")
