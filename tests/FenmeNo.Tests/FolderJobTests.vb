@@ -7,9 +7,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Common
 Imports Evvovo.FenmeNo.UIL.Folder
 
-''' <summary>
-''' 目录管理（014 FrmFolderManage，经 UilFolderCommFunc 打开）、目录选择、我的工作区（032），在种子 PDM.mdb 上。
-''' </summary>
+''' <summary>目录管理、目录选择、我的工作区，在种子 PDM.mdb 上</summary>
 <Collection("PDM.mdb")>
 Public Class FolderJobTests
 
@@ -40,13 +38,18 @@ Public Class FolderJobTests
         Return frm.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).GetValue(frm)
     End Function
 
+    ''' <summary>用户右键点中的列表或目录</summary>
+    Private Shared Sub SetField(ByVal frm As Object, ByVal name As String, ByVal value As Object)
+        frm.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, value)
+    End Sub
+
     Private Shared Function ShowFolder(ByVal frm As FrmFolderManage, ByVal id As Integer) As DevExpress.XtraTreeList.TreeList
         Dim tree As TreeView = CType(frm.Controls.Find("tvFolder", True)(0), TreeView)
         tree.SelectedNode = tree.Nodes.Find("folder_" & id, True)(0)
         Return CType(frm.Controls.Find("tvlFolder", True)(0), DevExpress.XtraTreeList.TreeList)
     End Function
 
-    ''' <summary>消息框由定时器关闭（回答“是”）并计数，测试不会挂起</summary>
+    ''' <summary>定时器回答消息框并计数</summary>
     Private Shared Function Answering(ByVal action As Action) As Integer
         Dim boxes As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
@@ -81,10 +84,9 @@ Public Class FolderJobTests
             Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
             Assert.Equal(1, list.Nodes.Count)
             Assert.Equal("C-" & partId, list.Nodes(0)(0).ToString)
-            ' 每类对象一页
             Assert.Contains(CType(frm.Controls.Find("TabControlListView", True)(0), TabControl).TabPages.Cast(Of TabPage), Function(p) p.Text = "通用零件")
             ' 在列表里右键“新建零部件”，新零件的一行进入列表
-            frm.GetType().GetField("currentTreeList", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, list)
+            SetField(frm, "currentTreeList", list)
             UilCommFunc.delegateAddObject(New Collection From {New String() {"X1", "1", "零件", "PartMaster", "m", "2026-01-01", "检出", "sa", "", "C-X1"}}, id)
             Assert.Equal("C-X1|X1|PartMaster", $"{list.Nodes(1)(0)}|{list.Nodes(1)("id")}|{list.Nodes(1)("goodsclsid")}")
         Finally
@@ -104,7 +106,7 @@ Public Class FolderJobTests
                                    timer.Stop()
                                    Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
                                    list.Selection.Add(list.Nodes(0))
-                                   frm.GetType().GetField("currentTreeList", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, list)
+                                   SetField(frm, "currentTreeList", list)
                                    CType(Field(frm, "ToolStripMenuItemRelate"), ToolStripMenuItem).PerformClick()
                                End Sub
         timer.Start()
@@ -126,6 +128,26 @@ Public Class FolderJobTests
         Dim found As Collection = New PDMFolder().GetFolderSearchObject2(id, String.Format(where, "2025-12-31"), "目录\J", "PartMaster", "通用零件")
         Assert.Equal(partId & "|目录\J", CType(found(1), String())(0) & "|" & CType(found(1), String())(9))
         Assert.Equal(0, New PDMFolder().GetFolderSearchObject2(id, String.Format(where, "2026-06-01"), "", "PartMaster", "通用零件").Count)
+    End Sub
+
+    <Fact>
+    Public Sub DockedPickerHandsThePartToTheStructureWindow()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        Dim got As Collection = Nothing
+        Using main As New Evvovo.FenmeNo.FrmMain
+            main.Show()
+            Evvovo.FenmeNo.UIL.Part.UilPartCommFunc.AddSubPartHandler = Sub(c) got = c
+            Assert.Null(UilCommFunc.delegateQueryFolder("PartMaster", False, "(X,1)"))
+            Dim frm As FrmFolderManage = main.Controls.OfType(Of GroupBox).SelectMany(Function(g) g.Controls.OfType(Of FrmFolderManage)).First
+            Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
+            list.Selection.Add(list.Nodes(0))
+            SetField(frm, "currentTreeList", list)
+            CType(Field(frm, "ToolStripMenuItemRelate"), ToolStripMenuItem).PerformClick()
+            Evvovo.FenmeNo.UIL.Part.UilPartCommFunc.AddSubPartHandler = Nothing
+            Assert.Equal(partId, CType(got(1), String())(10))
+            Assert.False(frm.IsDisposed)
+        End Using
     End Sub
 
     <Fact>
@@ -155,8 +177,7 @@ Public Class FolderJobTests
             ShowFolder(frm, source)
             CType(Field(frm, "ToolStripMenuItemCopyFolder"), ToolStripMenuItem).PerformClick()
             ShowFolder(frm, target)
-            ' 右键点中的目录
-            frm.GetType().GetField("xNode", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, CType(frm.Controls.Find("tvFolder", True)(0), TreeView).SelectedNode)
+            SetField(frm, "xNode", CType(frm.Controls.Find("tvFolder", True)(0), TreeView).SelectedNode)
             Assert.Equal(0, Answering(Sub() CType(Field(frm, "ToolStripMenuItemPasteFolder"), ToolStripMenuItem).PerformClick()))
         Finally
             frm.Close()
