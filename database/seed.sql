@@ -64,7 +64,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('partrevision','creater','创建人','varchar',32,' ',17,' ',7,' ',1,100,100,'','1000000001',0),
 ('partrevision','createtime','创建时间','datetime',8,' ',8209,' ',8,' ',1,100,100,'','1000000001',0),
 ('partrevision','effecttime','生效时间','datetime',8,' ',529,' ',9,' ',1,100,100,'','1000000001',0),
-('partrevision','supplier','供应商','varchar',64,' ',256,' ',10,' ',1,100,100,'','1000000001',0),
+('partrevision','supplier','供应商','varchar',64,'0',256,' ',10,' ',1,100,100,'','1000000001',0),
 ('partrevision','weight','重量','float',8,' ',256,' ',11,' ',1,100,100,'','1000000001',0),
 ('partrevision','price','价格','float',8,' ',256,' ',12,' ',1,100,100,'','1000000001',0),
 ('通用零件','id','零件编号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
@@ -75,7 +75,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('通用零件','status','状态','int',4,' ',529,' ',6,' ',1,100,100,'','1000000001',0),
 ('通用零件','creater','创建人','varchar',32,' ',17,' ',7,' ',1,100,100,'','1000000001',0),
 ('通用零件','createtime','创建时间','datetime',8,' ',8209,' ',8,' ',1,100,100,'','1000000001',0),
-('通用零件','supplier','供应商','varchar',64,' ',256,' ',9,' ',1,100,100,'','1000000001',0),
+('通用零件','supplier','供应商','varchar',64,'0',256,' ',9,' ',1,100,100,'','1000000001',0),
 ('通用零件','weight','重量','float',8,' ',256,' ',10,' ',1,100,100,'','1000000001',0),
 ('通用零件','price','价格','float',8,' ',256,' ',11,' ',1,100,100,'','1000000001',0),
 ('partmaster','id','零件编号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
@@ -159,7 +159,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('tskviewprj','pristarttime','计划开始','datetime',8,' ',1,' ',5,' ',1,100,100,'','1000000001',0),
 ('tskviewprj','priendtime','计划结束','datetime',8,' ',1,' ',6,' ',1,100,100,'','1000000001',0),
 ('tskviewprj','completepercent','完成百分比','int',4,' ',1,' ',7,' ',1,100,100,'','1000000001',0),
-('Folder','folder_id','目录编号','int',4,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
+('Folder','folder_id','目录编号','int',4,' ',5,' ',1,' ',1,100,100,'','1000000001',0),
 ('Folder','folder_name','目录名称','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('Folder','creator','创建人','varchar',32,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
 ('Folder','create_time','创建时间','datetime',8,' ',8209,' ',4,' ',1,100,100,'','1000000001',0),
@@ -169,7 +169,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('Folder','productFolderId','产品目录','int',4,' ',513,' ',8,' ',1,100,100,'','1000000001',0),
 ('Folder','correlativepartid','相关零件','varchar',64,' ',513,' ',9,' ',1,100,100,'','1000000001',0),
 ('Folder','AllCustomProp','自定义属性','text',16,' ',513,' ',10,' ',1,100,100,'','1000000001',0),
-('ProductFolder','folder_id','目录编号','int',4,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
+('ProductFolder','folder_id','目录编号','int',4,' ',5,' ',1,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','folder_name','目录名称','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','creator','创建人','varchar',32,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
 ('ProductFolder','create_time','创建时间','datetime',8,' ',8209,' ',4,' ',1,100,100,'','1000000001',0),
@@ -535,10 +535,10 @@ INSERT INTO States (class,state,attr,remark) VALUES
 ('tsk','提交',0,''),
 ('tsk','完成',0,''),
 ('tsk','取消',0,'');
--- root folders that PDMFolder.GetRootFolderId looks up, sa's rights on them, the types offered in them
+-- root folders that PDMFolder.GetRootFolderId looks up (the data folders' root is folder 1, where Sp_Folder_Expand stops), sa's rights on them, the types offered in them
 INSERT INTO prdfolder (folder_id,folder_name,super_id,creator,create_time,pdmstatus,folderType) VALUES
-(1,'个人目录',0,'sa','2026-01-01 00:00:00',2,0),
-(2,'目录',0,'sa','2026-01-01 00:00:00',2,0),
+(1,'目录',0,'sa','2026-01-01 00:00:00',0,0),
+(2,'个人目录',0,'sa','2026-01-01 00:00:00',2,0),
 (3,'工作空间',0,'sa','2026-01-01 00:00:00',2,0);
 INSERT INTO FenmeNoFolderPower (pdmroleid,pdmfolderid,pdmpower,pdmroles) VALUES
 ('sa',1,255,''),
@@ -568,3 +568,7 @@ INSERT INTO newdictionary (username,sysname,doctype,type) VALUES
 ('图号','EvvovoObjectId','@drawing@','2'),('名称','name','@drawing@','2'),('数量','num','@drawing@','2'),
 ('图号','EvvovoObjectId','@drawing@','3'),('名称','name','@drawing@','3'),('零件类型','type','@drawing@','3');
 INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) VALUES ('drawing_structure','1111','structure.mod',X'504B030414000000080046868E5D263EC9170F0000000D0000000D0000007374727563747572652E6D6F648B2E2E292A4D2E292D4A8DE5E50200504B0102140314000000080046868E5D263EC9170F0000000D0000000D00000000000000000000008001000000007374727563747572652E6D6F64504B050600000000010001003B0000003A0000000000',139);
+-- one product-folder category (as FrmFolderConfig saves it) for the folder manager's new-product menu
+INSERT INTO foldertype (id,name,type,remark) VALUES ('100002','产品',1,'');
+INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('ProductFolder__100002','产品',1,'prdfolder','pdm2010');
+INSERT INTO classprops SELECT 'ProductFolder__100002',prop,name,dataType,length,defaultValue,attr,remark,dispIndex,inputParam,pdmnull,width,height,gridname,attrgroup,IsOnly FROM classprops WHERE class='ProductFolder';
