@@ -82,13 +82,7 @@ Public Class FrmCreateData
         If isNew Then
             Call (New PDMFolder).InsertObj(strValue(0), CInt(strValue(1)), strValue(3), clsName, FolderId, "", 0)
             Call (New PdmWorkSpace).AddNew(strValue(0), strValue(1), clsName, strValue(4), Define.g_PdmSystem.CurUser, "", False, strValue(5))
-            If UilCommFunc.delegateAddObject IsNot Nothing Then
-                ' 目录列表的行（同 PDMFolder.GetFolderObj）：(0)代号 (1)版本 (2)类型 (3)名称 (4)创建人 (5)创建时间
-                ' (6)状态 (7)检出人 (8)自定义属性 (9)类id (10)快捷方式 (11)id (12)有无文档 (13)文件名 (14)创建软件
-                Dim colRow As New Collection
-                colRow.Add(New String() {strValue(9), strValue(1), IIf(IsPart, ObjTypeId, clsName).ToString(), strValue(4), strValue(7), strValue(5), strValue(6), strValue(7), strValue(8), strValue(3), "0", strValue(0), "0", "", ""})
-                UilCommFunc.delegateAddObject(colRow, FolderId)
-            End If
+            If UilCommFunc.delegateAddObject IsNot Nothing Then UilCommFunc.delegateAddObject(mCol, FolderId)
             RaiseEvent RelateDoc(mCol)
         ElseIf UilCommFunc.delegateModifyObject IsNot Nothing Then
             UilCommFunc.delegateModifyObject(mCol)

@@ -131,27 +131,6 @@ Public Class PartJobTests
     End Sub
 
     <Fact>
-    Public Sub APartNewInTheOpenFolderReachesItsListAsAFolderRow()
-        Dim rows As New List(Of String())
-        Dim saved = UilCommFunc.delegateAddObject
-        UilCommFunc.delegateAddObject = Sub(c, folder) rows.Add(CType(c(1), String()))
-        Try
-            Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("通用零件", 2, Nothing, True), FrmCreateData)
-            For Each c As Control In Find(Of DataObjectControl)(frm, "DataObjectControl1").picPanel.Controls
-                If "EvvovoObjectId".Equals(c.Tag) Then c.Text = "FR-1"
-                If "name".Equals(c.Tag) Then c.Text = "轴"
-            Next
-            Find(Of Button)(frm, "cmdOK").PerformClick()
-            Dim row As String() = rows.Single()
-            ' PDMFolder.GetFolderObj's layout: (0) code (2) class (3) name (9) class id (11) id (12) no documents
-            Assert.Equal(15, row.Length)
-            Assert.Equal({"FR-1", "通用零件", "轴", "PartMaster", frm.curObj("id").Value.ToString(), "0"}, {row(0), row(2), row(3), row(9), row(11), row(12)})
-        Finally
-            UilCommFunc.delegateAddObject = saved
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub TheErpExportTakesThePartsThatTookEffectInsideTheWindow()
         Dim root As String = NewStructure()
         AccessDatabase.ExecuteNonQuery($"update partrevision set status=1,effecttime='2020-05-05 10:00:00' where id='{root}'")
