@@ -484,23 +484,29 @@ Public Class AccessDatabase
         ' inside the new call, past its own inner isnull, and the search goes on after it.
         While commandText.IndexOf("isnull", fromindex) > 0
             index = commandText.IndexOf("isnull", fromindex)
-            ' The first ")" after isnull is taken as the end of the call, so both arguments must
-            ' be free of parentheses: "isnull(sum(x),0)" is cut at "sum(x" and yields no second
-            ' argument. If no ")" follows, fromindex is -1 and Mid gets a negative length and
-            ' raises an error.
-            fromindex = commandText.IndexOf(")", index)
+            ' The call ends at the ")" that closes "isnull(", and its arguments part at the first
+            ' comma outside inner parentheses, so "isnull(convert(varchar(128),x),'')" has the
+            ' arguments "convert(varchar(128),x)" and "''".
+            Dim depth As Integer = 0
+            Dim comma As Integer = -1
+            fromindex = index + 6
+            Do
+                Select Case commandText.Chars(fromindex)
+                    Case "("c : depth += 1
+                    Case ")"c : depth -= 1
+                    Case ","c : If depth = 1 And comma < 0 Then comma = fromindex
+                End Select
+                If depth = 0 Then Exit Do
+                fromindex += 1
+            Loop
 
             ' Mid is 1-based, hence index + 1. The length runs from index to fromindex inclusive,
             ' so the cut covers "isnull(" through the closing ")".
             Dim originalStr = Mid(commandText, index + 1, fromindex - index + 1)
-            ' The +8 skips the 1-based offset plus the seven characters of "isnull(". The length
-            ' fromindex - index - 7 stops just before the ")", giving "qty,0" in the example.
-            Dim targetStr = Mid(commandText, index + 8, fromindex - index - 7)
-            Dim firstStr = Split(targetStr, ",")(0)
-            ' The text between the parentheses must contain a comma. With a single argument Split
-            ' yields one element and indexing (1) throws. Anything after a second comma is
-            ' dropped.
-            Dim secondStr = Split(targetStr, ",")(1)
+            ' The +7 skips the seven characters of "isnull(". A call with a single argument has no
+            ' comma and Substring throws.
+            Dim firstStr = commandText.Substring(index + 7, comma - index - 7)
+            Dim secondStr = commandText.Substring(comma + 1, fromindex - comma - 1)
             Dim newStr = "iif(isnull(" + firstStr + ")," + secondStr + "," + firstStr + ")"
             ' Replace swaps every identical occurrence at once, so repeated copies of the same
             ' isnull(a,b) call are all rewritten by one pass.

@@ -14,9 +14,9 @@ Public Class FileLoadFromDB
         Dim tmpFile As String = ""
 
         Try
-            ' The copy keeps the source's bare file name. That is the same name later stored as
-            ' orgname and asked of ExpandTo on download.
-            tmpFile = g_PdmSystem.TempFolder & Mid(strFile, InStrRev(strFile, "\"))
+            ' The copy keeps the source's bare file name (after the last "\" or "/"). That is the
+            ' same name later stored as orgname and asked of ExpandTo on download.
+            tmpFile = g_PdmSystem.TempFolder & Mid(strFile, InStrRev(Replace(strFile, "/", "\"), "\"))
             My.Computer.FileSystem.CopyFile(strFile, tmpFile, True)
 
 
@@ -85,7 +85,7 @@ Public Class FileLoadFromDB
 
             If compressFile(localFile) Then
                 Dim i As Integer
-                i = InStrRev(localFile, "\")
+                i = InStrRev(Replace(localFile, "/", "\"), "\")
                 Dim tmpVer As String
                 ' An empty revision is stored as "1.0".
                 If strVer = "" Then

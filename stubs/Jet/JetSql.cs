@@ -1,6 +1,7 @@
 // Stands in for the Jet SQL dialect: turns into SQLite's form only what SQLite can't parse or reads otherwise in the
 // code's SQL: "select top N" (to "limit N"), the multi-table "update T1 a, T2 b set a.c=..." (to "update .. from"), "+" between strings (to "||"), the operators "band" (to "&") and "mod" (to "%"),
-// and the Access functions whose names SQLite keeps as keywords (isnull, left, right, renamed to jet_*).
+// and the Access functions whose names SQLite keeps as keywords (isnull, left, right, renamed to jet_*); SQL Server's
+// "convert(varchar(N), x)" in the code's duplicate checks reads as cstr(x).
 using System;
 using System.Collections.Generic;
 using System.Text;
@@ -47,6 +48,7 @@ namespace Jet
                         t[k] = ""; t[n] = "";
                     }
                 }
+                else if (Is(s, "convert") && IsConvertToVarchar(t, i)) s = "cstr";
                 else if (Is(s, "band")) s = "&";
                 else if (Is(s, "mod")) s = "%";
                 else if (KeywordFunctions.Contains(s) && Next(t, i) < t.Count && t[Next(t, i)] == "(") s = "jet_" + s.ToLowerInvariant();
@@ -93,6 +95,17 @@ namespace Jet
             r2.Add(" ");
             for (; i < t.Count; i++) r2.Add(t[i]);
             return r2;
+        }
+
+        // "convert ( varchar ( N ) , x )" becomes "cstr ( x )": the tokens "varchar ( N ) ," are blanked.
+        private static bool IsConvertToVarchar(List<string> t, int i)
+        {
+            int[] k = new int[6];
+            k[0] = Next(t, i);
+            for (int n = 1; n < 6; n++) k[n] = Next(t, k[n - 1]);
+            if (k[5] >= t.Count || t[k[0]] != "(" || !Is(t[k[1]], "varchar") || t[k[2]] != "(" || !IsNumber(t[k[3]]) || t[k[4]] != ")" || t[k[5]] != ",") return false;
+            for (int n = 1; n < 6; n++) t[k[n]] = "";
+            return true;
         }
 
         private static void CloseLimit(List<KeyValuePair<int, string>> limits, int depth, StringBuilder sb)

@@ -1,0 +1,92 @@
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.Document
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.Document
+
+''' <summary>
+''' 文档作业 C7-C10、C17：在种子 PDM.mdb 上经客户端的入口新建、查找、查看、签出签入、比较、下载图档；消息框由定时器按第一个按钮回答。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class DocumentJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitFunctionConfig(0)
+        Evvovo.FenmeNo.Program.StartUp()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
+        ' 压缩程序 comexp.exe 在程序旁边：测试宿主把文件服务的程序集影子复制到别处，放一份在它旁边
+        Dim dir As String = IO.Path.GetDirectoryName(GetType(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB).Assembly.Location)
+        If Not IO.File.Exists(IO.Path.Combine(dir, "comexp.exe")) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "comexp.exe"), IO.Path.Combine(dir, "comexp.exe"))
+    End Sub
+
+    ''' <summary>消息框按第一个按钮回答并记下其文字</summary>
+    Private Shared Function Answer(ByVal act As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                           f.Controls.OfType(Of Button)().First().PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    Private Shared Sub Click(ByVal frm As Form, ByVal strip As String, ByVal button As String)
+        CType(frm.Controls.Find(strip, True)(0), ToolStrip).Items(button).PerformClick()
+    End Sub
+
+    ''' <summary>经文档管理的“新建”按钮建一份带源文件的图纸（名称与文件由用户填入的框和“重新上传”按钮写入），返回 oid</summary>
+    Private Shared Function CreateDrawing(ByVal name As String, ByVal file As String) As String
+        Dim frm As FrmDocCreateNormal = CType(UilDocCommFunc.CreateNewDoc("drawing", "图纸"), FrmDocCreateNormal)
+        Dim oid As String = frm.curOBJ("oid").Value.ToString
+        Dim panel As Control = frm.Controls.Find("picPanel", True)(0)
+        ' 进入代号框时取下一个编号
+        Dim code As TextBox = panel.Controls.OfType(Of TextBox).Single(Function(t) "EvvovoObjectId".Equals(t.Tag))
+        GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(code, {EventArgs.Empty})
+        panel.Controls.OfType(Of TextBox).Single(Function(t) "name".Equals(t.Tag)).Text = name
+        frm.strFileName = file
+        Click(frm, "ToolStrip1", "ToolStripButtonUpload")
+        ' 文档管理不在目录里新建（目录号 -1），存好后归档一步答“目录无效”
+        Assert.Equal("目录无效", String.Join(";", Answer(Sub() Click(frm, "ToolStrip1", "ToolStripButtonOk"))))
+        Assert.True(frm.successSave)
+        Return oid
+    End Function
+
+    Private Shared Function TempFile(ByVal text As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        IO.File.WriteAllText(path, text)
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub ANewDrawingWithItsFileIsNumberedAndStoredInBinaryFiles()
+        Dim code As String = Evvovo.FenmeNo.BRL.Counter.CounterCommFunc.NewGetDocCode("drawing", True)
+        Dim oid As String = CreateDrawing("支架", TempFile("v1"))
+        Assert.Equal(code & "|支架|1|1|sa", AccessDatabase.ExecuteScalar($"select EvvovoObjectId||'|'||name||'|'||currevision||'|'||status||'|'||holder from pdmdocmaster where oid='{oid}'"))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from drawing where oid='{oid}' and version=1 and filetype='png'"))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from binaryfiles where filename='{oid}' and docrevision=1"))
+    End Sub
+    <Fact>
+    Public Sub AFileGoesIntoBinaryFilesZippedAndComesBackUnderItsName()
+        Dim oid As String = "B" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_UpLoadtoDB(TempFile("round trip"), oid, "3", True))
+        Dim content As Byte() = CType(AccessDatabase.ExecuteScalar($"select content from binaryfiles where filename='{oid}' and docrevision='3'"), Byte())
+        Assert.Equal("PK", Text.Encoding.ASCII.GetString(content, 0, 2))
+        Dim name As String = ""
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), oid)).FullName
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(oid, name, dir, "3"))
+        Assert.Equal("round trip", IO.File.ReadAllText(name))
+    End Sub
+End Class
