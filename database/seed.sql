@@ -319,8 +319,8 @@ INSERT INTO manageobj (clsid,name) VALUES
 ('document','文档');
 -- document types (as ConfigCommFunc.CreateDocType makes them), part type, property team/page, counter, file and view types, rules, system options
 INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES
-('drawing','图纸',4,'1','none','none','none','none','pdmBinVault','DocCode',''),
-('document','文档',4,'1','none','none','none','none','pdmBinVault','','');
+('drawing','图纸',2,'1','none','none','none','none','pdmBinVault','DocCode',''),
+('document','文档',2,'1','none','none','none','none','pdmBinVault','','');
 INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) VALUES
 ('drawing','','pdmdoctype',0,''),
 ('document','','pdmdoctype',0,''),
@@ -334,17 +334,17 @@ INSERT INTO FenmeNoPropertyPage (id,name,team,dispindex) VALUES
 INSERT INTO FenmeNoCounter (CounterID,CounterPrefix,CounterMax,IsContinue,Remark) VALUES
 ('DocCode','DOC-','00000',0,'文档编号');
 INSERT INTO FenmeNoFileType (pdmfileid,pdmfileext,pdmcreatesoft,pdmattach,pdmviewsoft,pdmviewocx,pdmattachview,pdmremark,pdmfileico) VALUES
-('dwg','dwg','AutoCAD',0,'','','','',''),
-('dxf','dxf','AutoCAD',0,'','','','',''),
+('dwg','dwg','AutoCAD',0,'','0','','',''),
+('dxf','dxf','AutoCAD',0,'','0','','',''),
 ('doc','doc','Word',0,'','8','','',''),
 ('docx','docx','Word',0,'','8','','',''),
 ('xls','xls','Excel',0,'','8','','',''),
 ('xlsx','xlsx','Excel',0,'','8','','',''),
 ('pdf','pdf','Acrobat',0,'','4','','',''),
 ('txt','txt','Notepad',0,'','','','',''),
-('jpg','jpg','',0,'','','','',''),
-('png','png','',0,'','','','',''),
-('bmp','bmp','',0,'','','','','');
+('jpg','jpg','',0,'','0','','',''),
+('png','png','',0,'','0','','',''),
+('bmp','bmp','',0,'','0','','','');
 INSERT INTO tipdmviewtype (viewtypename,viewtypevalue,viewtypedefault,viewtyperemark,securitylevel,creater,createtime) VALUES
 ('设计者',1,'y','设计视图',3,'sa','2026-01-01 00:00:00');
 INSERT INTO pdmdictionary (dictoid,customerName,systemname,remark,oper) VALUES

@@ -773,7 +773,7 @@ Public Class FrmViewCompare
         Try
             '读取配置信息，即上一次窗体退出的时刻
             intKey = 0
-            m_BackColor = CLng(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Forms\", "BackColor", CStr(m_BackColor)))
+            m_BackColor = CLng(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "BackColor", CStr(m_BackColor)))
 
             Call Define.InitPartProp()
             colPartProperty = Define.g_GetPartProp
@@ -873,7 +873,7 @@ Public Class FrmViewCompare
             End If
             '释放控件
             FreeShwObject(tmppos)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Forms\", "BackColor", CStr(m_BackColor))
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "BackColor", CStr(m_BackColor))
 
         Else
             '释放控件
@@ -1106,7 +1106,7 @@ Public Class FrmViewCompare
         Dim strClassName As String = BrlCommFunc.GetClassName(cmpType)
         Try
             '背景色
-            m_BackColor = CLng(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Forms\", "BackColor", CStr(m_BackColor)))
+            m_BackColor = CLng(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "BackColor", CStr(m_BackColor)))
             Select Case CtlValue
                 Case cmpPDMV
                     ' Index cmpTotalCNT - 1 is the box just created. That holds while the box

@@ -71,7 +71,7 @@ Friend Class FrmViewDoc
 
     Private Sub FrmViewDoc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' If the key or value is missing this yields 0, which FromOle maps to black.
-        m_BackColor = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Forms\", "BackColor", CStr(m_BackColor))
+        m_BackColor = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "BackColor", CStr(m_BackColor))
 
         'Set the background color
         CtrlView.BkColor = ColorTranslator.FromOle(CInt(m_BackColor))

@@ -59,10 +59,13 @@ namespace ViewGwdStandIn
             catch (Exception) { }
         }
 
+        // Kept in a field: the control's own BackColor, while unset, asks the host, whose BackColor asks this again.
+        private Color backColor = SystemColors.Window;
+
         uint _DViewGwd.BackColor
         {
-            get { return (uint)ColorTranslator.ToOle(BackColor); }
-            set { BackColor = ColorTranslator.FromOle((int)value); }
+            get { return (uint)ColorTranslator.ToOle(backColor); }
+            set { backColor = ColorTranslator.FromOle((int)value); BackColor = backColor; }
         }
 
         private string fontPath = "", bwsPath = "", bwsName = "", defFilePath = "", plmLicense = "";

@@ -16,9 +16,14 @@ Public Class DocumentJobTests
         Define.InitFunctionConfig(0)
         Evvovo.FenmeNo.Program.StartUp()
         Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
-        ' 压缩程序 comexp.exe 在程序旁边：测试宿主把文件服务的程序集影子复制到别处，放一份在它旁边
-        Dim dir As String = IO.Path.GetDirectoryName(GetType(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB).Assembly.Location)
-        If Not IO.File.Exists(IO.Path.Combine(dir, "comexp.exe")) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "comexp.exe"), IO.Path.Combine(dir, "comexp.exe"))
+        ' 压缩程序 comexp.exe 和 kernel32 的替身在程序旁边：测试宿主把程序集影子复制到别处，各放一份在它旁边
+        Beside(GetType(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB), "comexp.exe")
+        Beside(GetType(Evvovo.FenmeNo.Common.Declare.PDMGlobal), "libkernel32.so")
+    End Sub
+
+    Private Shared Sub Beside(ByVal type As Type, ByVal file As String)
+        Dim target As String = IO.Path.Combine(IO.Path.GetDirectoryName(type.Assembly.Location), file)
+        If Not IO.File.Exists(target) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), target)
     End Sub
 
     ''' <summary>消息框按第一个按钮回答并记下其文字</summary>
@@ -27,7 +32,10 @@ Public Class DocumentJobTests
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If f.GetType.Name = "MessageBoxForm" Then
+                                       If f.Name = "FrmQuery" Then
+                                           Raise(f.Controls.Find("CmdQuery", True)(0), "OnClick")
+                                           Exit For
+                                       ElseIf f.GetType.Name = "MessageBoxForm" Then
                                            texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                                            f.Controls.OfType(Of Button)().First().PerformClick()
                                            Exit For
@@ -88,5 +96,38 @@ Public Class DocumentJobTests
         Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), oid)).FullName
         Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(oid, name, dir, "3"))
         Assert.Equal("round trip", IO.File.ReadAllText(name))
+    End Sub
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String)
+        GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>文档管理：选中类型树的图纸双击，查询条件框按“选择”，列表里聚焦该图档</summary>
+    Private Shared Function FindInManager(ByVal frm As FrmDocManage, ByVal oid As String) As ListView
+        Dim tv As TreeView = CType(frm.Controls.Find("tvObj", True)(0), TreeView)
+        tv.SelectedNode = tv.Nodes("drawing")
+        Assert.Empty(Answer(Sub() Raise(tv, "OnDoubleClick")))
+        ' 整页显示：列出全部
+        Click(frm, "Toolbar2", "Toolbar2_Whole")
+        Dim lv As ListView = CType(frm.Controls.Find("lvSmartView", True)(0), ListView)
+        Dim item As ListViewItem = lv.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = oid)
+        item.Selected = True
+        lv.FocusedItem = item
+        Return lv
+    End Function
+
+    <Fact>
+    Public Sub AFoundDrawingOpensInTheViewer()
+        Dim file As String = TempFile("v1")
+        Dim oid As String = CreateDrawing("视图", file)
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_View")))
+        End Using
+        ' 看图替身显示下载到临时目录的源文件
+        Using view As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "FrmViewDoc")
+            Dim info As Control = view.Controls.Find("CtrlView", True)(0).Controls.OfType(Of AxVIEWGWDLib.AxViewGwd).Single().Controls(0).Controls.OfType(Of Label).Single()
+            Assert.EndsWith(IO.Path.GetFileName(file) & " (2 bytes)", info.Text)
+        End Using
     End Sub
 End Class
