@@ -870,10 +870,10 @@ OpFail:
             ext = Mid(file, InStrRev(file, ".") + 1)
             filepath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), file, ResourceComm.GetResourceInfo("M_file") & " (*." & ext & ")|*." & ext, Me.cdlSRCSave, True)
             If Trim(filepath) = "" Then Exit Sub
-            ' The chosen path is split at the last "\": "C:\out\a.dwg" gives the directory
+            ' The chosen path is split at the last "\" or "/": "C:\out\a.dwg" gives the directory
             ' "C:\out" and the file "a.dwg", so the user may save under a different name.
-            dir = Mid(filepath, 1, InStrRev(filepath, "\") - 1)
-            filepath = Mid(filepath, InStrRev(filepath, "\") + 1)
+            dir = Mid(filepath, 1, InStrRev(Replace(filepath, "/", "\"), "\") - 1)
+            filepath = Mid(filepath, InStrRev(Replace(filepath, "/", "\"), "\") + 1)
             If DocCommFunc.DownLoadDoc(oid, docName, strVersion, typeid, filepath, dir, "") Then
                 MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & oid & " ] " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", vbInformation)
                 BrlCommFunc.SaveToLog(oid, docName, typename, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")

@@ -364,8 +364,9 @@ Public Class UilDocCommFunc
         Else
             Dim docForm As New FrmCreateData
             ' The normal edit form needs the folder that currently holds the document, looked
-            ' up by document id and class.
-            Dim folderId As Integer = (New PDMFolder).GetFolderId(docId, clsId)
+            ' up by document id and class; a document in no folder (made in the document
+            ' manager) gets 0.
+            Dim folderId As Integer = Val((New PDMFolder).GetFolderId(docId, clsId))
             With docForm
                 .curObj = obj
                 .operate = operater
