@@ -130,4 +130,85 @@ Public Class DocumentJobTests
             Assert.EndsWith(IO.Path.GetFileName(file) & " (2 bytes)", info.Text)
         End Using
     End Sub
+
+    ''' <summary>工作区的“检入”（不建审批流程）</summary>
+    Private Shared Sub CheckIn(ByVal oid As String, ByVal ver As String)
+        Dim obj As New Collection From {{oid, "id"}, {"n", "name"}, {ver, "ver"}, {"drawing", "objType"}, {"图纸", "objTypeName"}, {"", "objectId"}}
+        AccessDatabase.StartGlobalTransaction()
+        Assert.Equal(1, Evvovo.FenmeNo.UIL.WorkFlow.WorkFlowEditor.ObjCheckIn(True, New Collection From {obj}, ""))
+        AccessDatabase.CommitGlobalTransaction()
+    End Sub
+
+    Private Shared Function Master(ByVal oid As String) As String
+        Return CStr(AccessDatabase.ExecuteScalar($"select currevision||'|'||status||'|'||holder from pdmdocmaster where oid='{oid}'"))
+    End Function
+
+    <Fact>
+    Public Sub CheckedOutAndInAgainTheDrawingComparesVersionTwoWithOne()
+        Dim oid As String = CreateDrawing("比较", TempFile("v1"))
+        CheckIn(oid, "1")
+        Assert.Equal("1|8|", Master(oid))
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Equal({"检出图档成功 1 个；" & vbLf & vbLf}, Answer(Sub() Click(frm, "toolbar1", "Toolbar1_CheckOut")))
+        End Using
+        Assert.Equal("2|1|sa", Master(oid))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from binaryfiles where filename='{oid}' and docrevision='2'"))
+        CheckIn(oid, "2")
+        Assert.Equal("2|8|", Master(oid))
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Compare")))
+        End Using
+        ' 比较窗口左边是上一版本（下到 compare 子目录），右边是当前版本
+        Using cmp As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmDocCompare")
+            Dim file1 As String = CStr(cmp.GetType.GetField("strFile1").GetValue(cmp)).Replace("\", "/")
+            Dim file2 As String = CStr(cmp.GetType.GetField("strFile2").GetValue(cmp)).Replace("\", "/")
+            Assert.Contains("/compare/", file1)
+            Assert.Equal("v1", IO.File.ReadAllText(file1))
+            Assert.Equal("v1", IO.File.ReadAllText(file2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEffectiveDrawingGoesOnTheBoardAndFromThereIntoTheFavourites()
+        Dim oid As String = CreateDrawing("公告", TempFile("v1"))
+        CheckIn(oid, "1")
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Equal({"文档 [ " & oid & " ] 添加到电子公告板成功"}, Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Broadcast")))
+        End Using
+        Using board As New FrmDocBroadcast
+            board.Show()
+            Dim lv As ListView = CType(board.Controls.Find("LvBroadcast", True)(0), ListView)
+            lv.FocusedItem = lv.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = oid)
+            Assert.Single(Answer(Sub() Click(board, "ToolStrip1", "ToolStripButtonFavorite")))
+            Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from pdmprivatefolder where oid='{oid}'"))
+            Answer(Sub() Click(board, "ToolStrip1", "ToolStripButtonDelete"))
+            Assert.DoesNotContain(lv.Items.Cast(Of ListViewItem), Function(i) i.Text = oid)
+        End Using
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar($"select count(*) from pdmbroadcast where oid='{oid}'"))
+    End Sub
+
+    <Fact>
+    Public Sub ScrappingTogglesBetweenScrappedAndEffective()
+        Dim oid As String = CreateDrawing("作废", TempFile("v1"))
+        Using frm As New FrmDocManage
+            frm.Show()
+            Dim lv As ListView = FindInManager(frm, oid)
+            ' 检出中的图档不能作废
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|1|sa", Master(oid))
+            CheckIn(oid, "1")
+            lv = FindInManager(frm, oid)
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|16|", Master(oid))
+            Assert.Equal("作废", lv.FocusedItem.SubItems(lv.Columns("status").Index).Text)
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|8|", Master(oid))
+        End Using
+    End Sub
 End Class
