@@ -99,11 +99,12 @@ Partial Friend Class FrmSignImg
     End Sub
 
     ''' <summary>
-    ''' Hide keeps the form alive so the caller can still read Tag and HasSign.
+    ''' Ending the dialog by its result keeps the form alive so the caller can still read Tag and
+    ''' HasSign (under Mono, Hide would leave the calling property dialog disabled).
     ''' </summary>
     Private Sub CmdQuit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdQuit.Click
         '取消对数字印章的修改
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub cmdUpdate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUpdate.Click
