@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Document
 
 ''' <summary>
-''' 文档作业 C7-C10、C17：在种子 PDM.mdb 上经客户端的入口新建、查找、查看、签出签入、比较、下载图档；消息框由定时器按第一个按钮回答。
+''' 文档作业 C7-C10、C17，在种子 PDM.mdb 上；消息框由定时器按第一个按钮回答。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class DocumentJobTests
@@ -16,24 +16,16 @@ Public Class DocumentJobTests
         Define.InitFunctionConfig(0)
         Evvovo.FenmeNo.Program.StartUp()
         Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
-        ' 压缩程序 comexp.exe 和 kernel32 的替身在程序旁边：测试宿主把程序集影子复制到别处，各放一份在它旁边
-        Beside(GetType(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB), "comexp.exe")
-        Beside(GetType(Evvovo.FenmeNo.Common.Declare.PDMGlobal), "libkernel32.so")
     End Sub
 
-    Private Shared Sub Beside(ByVal type As Type, ByVal file As String)
-        Dim target As String = IO.Path.Combine(IO.Path.GetDirectoryName(type.Assembly.Location), file)
-        If Not IO.File.Exists(target) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), target)
-    End Sub
-
-    ''' <summary>消息框按第一个按钮回答并记下其文字</summary>
+    ''' <summary>回答查询框、印章框和消息框（第一个按钮），返回消息</summary>
     Private Shared Function Answer(ByVal act As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If f.Name = "FrmQuery" Then
-                                           Raise(f.Controls.Find("CmdQuery", True)(0), "OnClick")
+                                       If f.Name = "FrmQuery" Or f.Name = "FrmSignImg" Then
+                                           Raise(f.Controls.Find(If(f.Name = "FrmQuery", "CmdQuery", "cmdQuit"), True)(0), "OnClick")
                                            Exit For
                                        ElseIf f.GetType.Name = "MessageBoxForm" Then
                                            texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
@@ -55,18 +47,17 @@ Public Class DocumentJobTests
         CType(frm.Controls.Find(strip, True)(0), ToolStrip).Items(button).PerformClick()
     End Sub
 
-    ''' <summary>经文档管理的“新建”按钮建一份带源文件的图纸（名称与文件由用户填入的框和“重新上传”按钮写入），返回 oid</summary>
+    ''' <summary>文档管理“新建”的图纸：填名称，选源文件，确定；返回 oid</summary>
     Private Shared Function CreateDrawing(ByVal name As String, ByVal file As String) As String
         Dim frm As FrmDocCreateNormal = CType(UilDocCommFunc.CreateNewDoc("drawing", "图纸"), FrmDocCreateNormal)
         Dim oid As String = frm.curOBJ("oid").Value.ToString
         Dim panel As Control = frm.Controls.Find("picPanel", True)(0)
-        ' 进入代号框时取下一个编号
-        Dim code As TextBox = panel.Controls.OfType(Of TextBox).Single(Function(t) "EvvovoObjectId".Equals(t.Tag))
-        GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(code, {EventArgs.Empty})
+        ' 进入代号框取下一个编号
+        Raise(panel.Controls.OfType(Of TextBox).Single(Function(t) "EvvovoObjectId".Equals(t.Tag)), "OnEnter")
         panel.Controls.OfType(Of TextBox).Single(Function(t) "name".Equals(t.Tag)).Text = name
         frm.strFileName = file
         Click(frm, "ToolStrip1", "ToolStripButtonUpload")
-        ' 文档管理不在目录里新建（目录号 -1），存好后归档一步答“目录无效”
+        ' 不在目录里新建（目录号 -1）：归档答“目录无效”
         Assert.Equal("目录无效", String.Join(";", Answer(Sub() Click(frm, "ToolStrip1", "ToolStripButtonOk"))))
         Assert.True(frm.successSave)
         Return oid
@@ -101,12 +92,11 @@ Public Class DocumentJobTests
         GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>文档管理：选中类型树的图纸双击，查询条件框按“选择”，列表里聚焦该图档</summary>
+    ''' <summary>文档管理：双击类型“图纸”，查询框按“选择”，列出全部，聚焦该图档</summary>
     Private Shared Function FindInManager(ByVal frm As FrmDocManage, ByVal oid As String) As ListView
         Dim tv As TreeView = CType(frm.Controls.Find("tvObj", True)(0), TreeView)
         tv.SelectedNode = tv.Nodes("drawing")
         Assert.Empty(Answer(Sub() Raise(tv, "OnDoubleClick")))
-        ' 整页显示：列出全部
         Click(frm, "Toolbar2", "Toolbar2_Whole")
         Dim lv As ListView = CType(frm.Controls.Find("lvSmartView", True)(0), ListView)
         Dim item As ListViewItem = lv.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = oid)
@@ -124,7 +114,7 @@ Public Class DocumentJobTests
             FindInManager(frm, oid)
             Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_View")))
         End Using
-        ' 看图替身显示下载到临时目录的源文件
+        ' 看图替身显示下载的源文件
         Using view As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "FrmViewDoc")
             Dim info As Control = view.Controls.Find("CtrlView", True)(0).Controls.OfType(Of AxVIEWGWDLib.AxViewGwd).Single().Controls(0).Controls.OfType(Of Label).Single()
             Assert.EndsWith(IO.Path.GetFileName(file) & " (2 bytes)", info.Text)
@@ -162,7 +152,7 @@ Public Class DocumentJobTests
             FindInManager(frm, oid)
             Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Compare")))
         End Using
-        ' 比较窗口左边是上一版本（下到 compare 子目录），右边是当前版本
+        ' 左边是上一版本（compare 子目录），右边是当前版本
         Using cmp As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmDocCompare")
             Dim file1 As String = CStr(cmp.GetType.GetField("strFile1").GetValue(cmp)).Replace("\", "/")
             Dim file2 As String = CStr(cmp.GetType.GetField("strFile2").GetValue(cmp)).Replace("\", "/")
@@ -209,6 +199,23 @@ Public Class DocumentJobTests
             Assert.Equal("作废", lv.FocusedItem.SubItems(lv.Columns("status").Index).Text)
             Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
             Assert.Equal("1|8|", Master(oid))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePropertyDialogOfANewUserComesBackFromTheSealDialog()
+        Using frm As New Evvovo.FenmeNo.UIL.ClassProp.FrmProperty
+            frm.InObj.ClsId = "psn"
+            frm.InObj.ClassprosInitialize()
+            frm.Operation = Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.OpAdd
+            frm.Show()
+            ' 进入签名框出现印章按钮；印章窗口按“退出”
+            Raise(frm.Controls.Find("sign", True)(0), "OnEnter")
+            Dim cmd As Control = frm.Controls.Find("CmdSign", True)(0)
+            Assert.True(cmd.Visible)
+            Answer(Sub() Raise(cmd, "OnClick"))
+            Assert.True(frm.Enabled)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) f.Name = "FrmSignImg")
         End Using
     End Sub
 End Class
