@@ -1,0 +1,221 @@
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.Document
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.Document
+
+''' <summary>
+''' 文档作业 C7-C10、C17，在种子 PDM.mdb 上；消息框由定时器按第一个按钮回答。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class DocumentJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitFunctionConfig(0)
+        Evvovo.FenmeNo.Program.StartUp()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
+    End Sub
+
+    ''' <summary>回答查询框、印章框和消息框（第一个按钮），返回消息</summary>
+    Private Shared Function Answer(ByVal act As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Name = "FrmQuery" Or f.Name = "FrmSignImg" Then
+                                           Raise(f.Controls.Find(If(f.Name = "FrmQuery", "CmdQuery", "cmdQuit"), True)(0), "OnClick")
+                                           Exit For
+                                       ElseIf f.GetType.Name = "MessageBoxForm" Then
+                                           texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                           f.Controls.OfType(Of Button)().First().PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    Private Shared Sub Click(ByVal frm As Form, ByVal strip As String, ByVal button As String)
+        CType(frm.Controls.Find(strip, True)(0), ToolStrip).Items(button).PerformClick()
+    End Sub
+
+    ''' <summary>文档管理“新建”的图纸：填名称，选源文件，确定；返回 oid</summary>
+    Private Shared Function CreateDrawing(ByVal name As String, ByVal file As String) As String
+        Dim frm As FrmDocCreateNormal = CType(UilDocCommFunc.CreateNewDoc("drawing", "图纸"), FrmDocCreateNormal)
+        Dim oid As String = frm.curOBJ("oid").Value.ToString
+        Dim panel As Control = frm.Controls.Find("picPanel", True)(0)
+        ' 进入代号框取下一个编号
+        Raise(panel.Controls.OfType(Of TextBox).Single(Function(t) "EvvovoObjectId".Equals(t.Tag)), "OnEnter")
+        panel.Controls.OfType(Of TextBox).Single(Function(t) "name".Equals(t.Tag)).Text = name
+        frm.strFileName = file
+        Click(frm, "ToolStrip1", "ToolStripButtonUpload")
+        ' 不在目录里新建（目录号 -1）：归档答“目录无效”
+        Assert.Equal("目录无效", String.Join(";", Answer(Sub() Click(frm, "ToolStrip1", "ToolStripButtonOk"))))
+        Assert.True(frm.successSave)
+        Return oid
+    End Function
+
+    Private Shared Function TempFile(ByVal text As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        IO.File.WriteAllText(path, text)
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub ANewDrawingWithItsFileIsNumberedAndStoredInBinaryFiles()
+        Dim code As String = Evvovo.FenmeNo.BRL.Counter.CounterCommFunc.NewGetDocCode("drawing", True)
+        Dim oid As String = CreateDrawing("支架", TempFile("v1"))
+        Assert.Equal(code & "|支架|1|1|sa", AccessDatabase.ExecuteScalar($"select EvvovoObjectId||'|'||name||'|'||currevision||'|'||status||'|'||holder from pdmdocmaster where oid='{oid}'"))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from drawing where oid='{oid}' and version=1 and filetype='png'"))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from binaryfiles where filename='{oid}' and docrevision=1"))
+    End Sub
+    <Fact>
+    Public Sub AFileGoesIntoBinaryFilesZippedAndComesBackUnderItsName()
+        Dim oid As String = "B" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_UpLoadtoDB(TempFile("round trip"), oid, "3", True))
+        Dim content As Byte() = CType(AccessDatabase.ExecuteScalar($"select content from binaryfiles where filename='{oid}' and docrevision='3'"), Byte())
+        Assert.Equal("PK", Text.Encoding.ASCII.GetString(content, 0, 2))
+        Dim name As String = ""
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), oid)).FullName
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(oid, name, dir, "3"))
+        Assert.Equal("round trip", IO.File.ReadAllText(name))
+    End Sub
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String)
+        GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>文档管理：双击类型“图纸”，查询框按“选择”，列出全部，聚焦该图档</summary>
+    Private Shared Function FindInManager(ByVal frm As FrmDocManage, ByVal oid As String) As ListView
+        Dim tv As TreeView = CType(frm.Controls.Find("tvObj", True)(0), TreeView)
+        tv.SelectedNode = tv.Nodes("drawing")
+        Assert.Empty(Answer(Sub() Raise(tv, "OnDoubleClick")))
+        Click(frm, "Toolbar2", "Toolbar2_Whole")
+        Dim lv As ListView = CType(frm.Controls.Find("lvSmartView", True)(0), ListView)
+        Dim item As ListViewItem = lv.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = oid)
+        item.Selected = True
+        lv.FocusedItem = item
+        Return lv
+    End Function
+
+    <Fact>
+    Public Sub AFoundDrawingOpensInTheViewer()
+        Dim file As String = TempFile("v1")
+        Dim oid As String = CreateDrawing("视图", file)
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_View")))
+        End Using
+        ' 看图替身显示下载的源文件
+        Using view As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "FrmViewDoc")
+            Dim info As Control = view.Controls.Find("CtrlView", True)(0).Controls.OfType(Of AxVIEWGWDLib.AxViewGwd).Single().Controls(0).Controls.OfType(Of Label).Single()
+            Assert.EndsWith(IO.Path.GetFileName(file) & " (2 bytes)", info.Text)
+        End Using
+    End Sub
+
+    ''' <summary>工作区的“检入”（不建审批流程）</summary>
+    Private Shared Sub CheckIn(ByVal oid As String, ByVal ver As String)
+        Dim obj As New Collection From {{oid, "id"}, {"n", "name"}, {ver, "ver"}, {"drawing", "objType"}, {"图纸", "objTypeName"}, {"", "objectId"}}
+        AccessDatabase.StartGlobalTransaction()
+        Assert.Equal(1, Evvovo.FenmeNo.UIL.WorkFlow.WorkFlowEditor.ObjCheckIn(True, New Collection From {obj}, ""))
+        AccessDatabase.CommitGlobalTransaction()
+    End Sub
+
+    Private Shared Function Master(ByVal oid As String) As String
+        Return CStr(AccessDatabase.ExecuteScalar($"select currevision||'|'||status||'|'||holder from pdmdocmaster where oid='{oid}'"))
+    End Function
+
+    <Fact>
+    Public Sub CheckedOutAndInAgainTheDrawingComparesVersionTwoWithOne()
+        Dim oid As String = CreateDrawing("比较", TempFile("v1"))
+        CheckIn(oid, "1")
+        Assert.Equal("1|8|", Master(oid))
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Equal({"检出图档成功 1 个；" & vbLf & vbLf}, Answer(Sub() Click(frm, "toolbar1", "Toolbar1_CheckOut")))
+        End Using
+        Assert.Equal("2|1|sa", Master(oid))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from binaryfiles where filename='{oid}' and docrevision='2'"))
+        CheckIn(oid, "2")
+        Assert.Equal("2|8|", Master(oid))
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Compare")))
+        End Using
+        ' 左边是上一版本（compare 子目录），右边是当前版本
+        Using cmp As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmDocCompare")
+            Dim file1 As String = CStr(cmp.GetType.GetField("strFile1").GetValue(cmp)).Replace("\", "/")
+            Dim file2 As String = CStr(cmp.GetType.GetField("strFile2").GetValue(cmp)).Replace("\", "/")
+            Assert.Contains("/compare/", file1)
+            Assert.Equal("v1", IO.File.ReadAllText(file1))
+            Assert.Equal("v1", IO.File.ReadAllText(file2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEffectiveDrawingGoesOnTheBoardAndFromThereIntoTheFavourites()
+        Dim oid As String = CreateDrawing("公告", TempFile("v1"))
+        CheckIn(oid, "1")
+        Using frm As New FrmDocManage
+            frm.Show()
+            FindInManager(frm, oid)
+            Assert.Equal({"文档 [ " & oid & " ] 添加到电子公告板成功"}, Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Broadcast")))
+        End Using
+        Using board As New FrmDocBroadcast
+            board.Show()
+            Dim lv As ListView = CType(board.Controls.Find("LvBroadcast", True)(0), ListView)
+            lv.FocusedItem = lv.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = oid)
+            Assert.Single(Answer(Sub() Click(board, "ToolStrip1", "ToolStripButtonFavorite")))
+            Assert.Equal(1L, AccessDatabase.ExecuteScalar($"select count(*) from pdmprivatefolder where oid='{oid}'"))
+            Answer(Sub() Click(board, "ToolStrip1", "ToolStripButtonDelete"))
+            Assert.DoesNotContain(lv.Items.Cast(Of ListViewItem), Function(i) i.Text = oid)
+        End Using
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar($"select count(*) from pdmbroadcast where oid='{oid}'"))
+    End Sub
+
+    <Fact>
+    Public Sub ScrappingTogglesBetweenScrappedAndEffective()
+        Dim oid As String = CreateDrawing("作废", TempFile("v1"))
+        Using frm As New FrmDocManage
+            frm.Show()
+            Dim lv As ListView = FindInManager(frm, oid)
+            ' 检出中的图档不能作废
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|1|sa", Master(oid))
+            CheckIn(oid, "1")
+            lv = FindInManager(frm, oid)
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|16|", Master(oid))
+            Assert.Equal("作废", lv.FocusedItem.SubItems(lv.Columns("status").Index).Text)
+            Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Disbuse"))
+            Assert.Equal("1|8|", Master(oid))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePropertyDialogOfANewUserComesBackFromTheSealDialog()
+        Using frm As New Evvovo.FenmeNo.UIL.ClassProp.FrmProperty
+            frm.InObj.ClsId = "psn"
+            frm.InObj.ClassprosInitialize()
+            frm.Operation = Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.OpAdd
+            frm.Show()
+            ' 进入签名框出现印章按钮；印章窗口按“退出”
+            Raise(frm.Controls.Find("sign", True)(0), "OnEnter")
+            Dim cmd As Control = frm.Controls.Find("CmdSign", True)(0)
+            Assert.True(cmd.Visible)
+            Answer(Sub() Raise(cmd, "OnClick"))
+            Assert.True(frm.Enabled)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) f.Name = "FrmSignImg")
+        End Using
+    End Sub
+End Class
