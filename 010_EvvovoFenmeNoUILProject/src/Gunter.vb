@@ -216,7 +216,7 @@ Public Class Gunter
                     fillColor = System.Drawing.Color.Orange
                     storeStartTime = rs.StartTime
                     storeEndTime = Now
-                Case ResourceComm.GetResourceInfo("C_submit") '已提交
+                Case "提交" '已提交
                     fillColor = System.Drawing.Color.Violet
                     storeStartTime = rs.StartTime
                     storeEndTime = Now
@@ -325,7 +325,7 @@ Public Class Gunter
                     fillColor = System.Drawing.Color.Orange
                     storeStartTime = rs.StartTime
                     storeEndTime = Now
-                Case ResourceComm.GetResourceInfo("C_submit") '已提交
+                Case "提交" '已提交
                     fillColor = System.Drawing.Color.Violet
                     storeStartTime = rs.StartTime
                     storeEndTime = Now
