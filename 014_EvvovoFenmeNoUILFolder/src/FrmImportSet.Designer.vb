@@ -31,7 +31,7 @@ Partial Class FrmImportSet
     Private Sub InitializeComponent()
         Me.Flow = New System.Windows.Forms.FlowLayoutPanel With {.Name = "Flow"}
         Me.LblClass = New System.Windows.Forms.Label With {.Name = "LblClass", .Text = "导入类别", .AutoSize = True}
-        Me.CboClass = New System.Windows.Forms.ComboBox With {.Name = "CboClass", .DropDownStyle = ComboBoxStyle.DropDownList, .Width = 300}
+        Me.CboClass = New System.Windows.Forms.ComboBox With {.Name = "CboClass", .DropDownStyle = ComboBoxStyle.DropDownList, .Width = 300, .FormattingEnabled = True}
         Me.GrpSource = New System.Windows.Forms.GroupBox With {.Name = "GrpSource", .Text = "导入来源", .Size = New System.Drawing.Size(300, 45)}
         Me.RdoFile = New System.Windows.Forms.RadioButton With {.Name = "RdoFile", .Text = "选择文件", .Checked = True, .Location = New System.Drawing.Point(10, 18), .AutoSize = True}
         Me.RdoFolder = New System.Windows.Forms.RadioButton With {.Name = "RdoFolder", .Text = "选择目录", .Location = New System.Drawing.Point(150, 18), .AutoSize = True}
