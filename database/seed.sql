@@ -550,3 +550,6 @@ INSERT INTO FenmeNoFolderDocType (FolderID,DocTypeID,pdmRemark) VALUES
 (3,'通用零件','PartMaster');
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','cfgvar',63);
 INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','drawing',8191),('sa','document',8191);
+-- drawing catalogue (FrmReportOutPutDoc lists reports without a class): the drawing's code, name and file
+INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('DWGCAT','图纸目录','','','',8,0);
+INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('DWGCAT','图档代号',0,'',''),('DWGCAT','名称',1,'',''),('DWGCAT','文件名',2,'','');

@@ -363,7 +363,7 @@ Partial Public Class FrmExcelImport
 
                             ' A return value of 2 counts as failure, and any other value counts as
                             ' created.
-                            If CreateSinglePart("", partId, partName, partType, UpColProp, c_Value) = 2 Then '创建零件主记录
+                            If CreateSinglePart(partId, partId, partName, partType, UpColProp, c_Value) = 2 Then '创建零件主记录
                                 ReDim Preserve checkDoc(3, m)
                                 checkDoc(1, m) = GetResourceInfo("TM_di") & "  " & CStr(i + 1) & "  " & _
                                 GetResourceInfoReplace("M_LineCPart") & "[" & partId & "]" & _
