@@ -89,6 +89,8 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('partmaster','allcustomprop','自定义属性','text',16,' ',513,' ',9,' ',1,100,100,'','1000000001',0),
 ('parttopart','number','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),
 ('parttopart','remark','备注','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
+('parttopart','superid','父零件代号','varchar',64,' ',1,' ',3,' ',1,100,100,'','1000000001',0),
+('parttopart','subid','子零件代号','varchar',64,' ',1,' ',4,' ',1,100,100,'','1000000001',0),
 ('parttogroup','number','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),
 ('parttogroup','remark','备注','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('grouptopart','funnum','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),

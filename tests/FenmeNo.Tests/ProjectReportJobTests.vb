@@ -1,0 +1,142 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.BRL.Project
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' 项目管理器(010)的状态转换、甘特图、报表和视图设置，Excel 数据导入(081)，图纸目录报表(085)，在种子 PDM.mdb 上；模态框由定时器回答。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ProjectReportJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.g_PdmSystem.WorkFolder = IO.Path.GetTempPath()
+        Define.InitFunctionConfig(0)
+        Evvovo.FenmeNo.Program.StartUp()
+    End Sub
+
+    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = obj.GetType.GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
+        Return obj.GetType.GetField(name, flags).GetValue(obj)
+    End Function
+
+    Private Shared Sub Click(ByVal item As Object)
+        item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs act while a timer presses the first button of each message box and runs answer on the named dialog.</summary>
+    Private Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           f.Controls.OfType(Of Button)().First().PerformClick() : Exit For
+                                       ElseIf f.GetType.Name = dialog AndAlso f.Visible Then
+                                           answer(f) : Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub NewProject(ByVal prj As String, ByVal tsk As String)
+        AccessDatabase.ExecuteNonQuery($"insert into Projects (id,name,manager,creator,createtime,prestarttime,preendtime,state,status,securitylevel,proorg) values ('{prj}','PJ','sa','sa','2026-01-05','2026-01-05','2026-01-20','就绪',0,4,'admin')")
+        AccessDatabase.ExecuteNonQuery($"insert into Tasks (id,project,name,actor,creator,createtime,pristarttime,priendtime,state,status,securitylevel,completepercent) values ('{tsk}','{prj}','TK','sa','sa','2026-01-05','2026-01-06','2026-01-09','就绪',0,4,0)")
+        AccessDatabase.ExecuteNonQuery($"insert into TaskBreakdown (task,taskchild) values ('{prj}','{tsk}')")
+    End Sub
+
+    <Fact>
+    Public Sub ProjectIsStartedFromTheTreeAndShownAsGanttChartAndReport()
+        NewProject("PJ1", "TK1")
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            Dim node As TreeNode = tree.Nodes.Find("@prj@PJ1", True).Single()
+            ' 右键菜单作用于右击的节点：状态转换 → 开始，确认框回答“确定”
+            frm.GetType.GetField("rightClickTreeNode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, node)
+            Answering("", Nothing, Sub() Click(Member(frm, "ToolStripMenuItemStart")))
+            Assert.Equal("运行", AccessDatabase.ExecuteScalar("select state from Projects where id='PJ1'").ToString)
+        End Using
+        Using gantt As New Evvovo.FenmeNo.UIL.Project.FrmViewGunter With {.ProjectId = "PJ1"}
+            gantt.Show()
+            Dim grid As AxMSFlexGridLib.AxMSFlexGrid = CType(Member(Member(gantt, "GtProject"), "GridGunter"), AxMSFlexGridLib.AxMSFlexGrid)
+            Dim titles = Enumerable.Range(0, grid.Rows).Select(Function(r) grid.get_TextMatrix(r, 0)).ToList()
+            Assert.Contains(titles, Function(t) t.EndsWith("PJ"))
+            Assert.Contains(titles, Function(t) t.EndsWith("TK"))
+        End Using
+        Using report As New Evvovo.FenmeNo.UIL.Project.FrmProjectReport With {.ProjectId = "PJ1"}
+            report.Show()
+            Dim lv As ListView = CType(Member(report, "ListViewReport"), ListView)
+            Assert.EndsWith("TK1", lv.Items.Cast(Of ListViewItem).Single().Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewSettingsChosenInTheDialogAreSavedForTheTree()
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Answering("FrmProjectSet", Sub(d)
+                                           Dim clb As CheckedListBox = CType(Member(d, "ClbTsk"), CheckedListBox)
+                                           clb.SetItemChecked(clb.Items.Cast(Of String).ToList().FindIndex(Function(s) s.StartsWith("state####")), True)
+                                           Click(Member(d, "ButtonOk"))
+                                       End Sub, Sub() Click(Member(frm, "ToolStripMenuItemViewSet")))
+        End Using
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from useroption where userid='system' and optid='tsk' and optvalue='state'")))
+    End Sub
+
+    <Fact>
+    Public Sub PastedTaskStartsReadyAndCarriesItsDeliverables()
+        NewProject("PJ2", "TK2")
+        PrjCommfunc.CopyRootTask("PJ2", "PJ2", "TK2", "TK2B", False, False, False, False)
+        Assert.Equal("就绪", AccessDatabase.ExecuteScalar("select state from Tasks where id='TK2B'").ToString)
+        Dim task As New PDMTask
+        task.DbSelect("where id='TK2B'")
+        Assert.Equal("", task.AddTaskSubmitObject("D9", "DOC-9", "drawing", "图纸", 1, "sa", "支架图"))
+        Assert.NotEqual("", task.AddTaskSubmitObject("D9", "DOC-9", "drawing", "图纸", 1, "sa", "支架图"))
+        Dim obj As Collection = CType(PrjCommfunc.GetTaskObj("TK2B")(1), Collection)
+        Assert.Equal({"DOC-9", "D9", "支架图"}, {CStr(obj("objId")), CStr(obj("id")), CStr(obj("objName"))})
+    End Sub
+
+    <Fact>
+    Public Sub EveryPartOfAnExcelSheetIsImportedUnderItsCode()
+        Define.InitPartProp()
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
+            frm.Show()
+            ' 表格列 1..3 为零件编号、名称、分类，如 DataInput 读入后的样子
+            Dim rel(3, 5) As String
+            rel(1, 2) = "id" : rel(1, 5) = "1" : rel(2, 2) = "name" : rel(2, 5) = "2" : rel(3, 2) = "type" : rel(3, 5) = "3"
+            frm.GetType.GetField("propRel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, rel)
+            Dim lv As ListView = CType(Member(frm, "LvData"), ListView)
+            lv.Items.Add("1").SubItems.AddRange({"XP-1", "轴", "通用零件"})
+            lv.Items.Add("2").SubItems.AddRange({"XP-2", "齿轮", "通用零件"})
+            Answering("", Nothing, Sub() Assert.True(CBool(frm.GetType.GetMethod("PartToDb", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing))))
+        End Using
+        Assert.Equal("轴", AccessDatabase.ExecuteScalar("select name from pmaster where id='XP-1'").ToString)
+        Assert.Equal("齿轮", AccessDatabase.ExecuteScalar("select name from partrevision where id='XP-2' and EvvovoObjectId='XP-2'").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingCatalogueOffersTheReportWithoutClassAndImportOptionsNameTheClasses()
+        ' 结构编辑器的“图纸目录”打开的向导
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport().OutputReportDoc()
+        Using frm As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPutDoc")
+            Assert.Contains("DWGCAT", CType(Member(frm, "CmbReportID"), ComboBox).Items.Cast(Of String))
+        End Using
+        Using frm As New Evvovo.FenmeNo.UIL.Folder.FrmImportSet With {.ImportType = 0}
+            frm.Show()
+            Dim cbo As ComboBox = CType(Member(frm, "CboClass"), ComboBox)
+            Assert.Equal("图纸", cbo.GetItemText(cbo.Items(0)))
+        End Using
+    End Sub
+
+End Class
