@@ -15,6 +15,7 @@ Public Class ProjectReportJobTests
         Define.g_PdmSystem.CurUser = "sa"
         Define.g_PdmSystem.WorkFolder = IO.Path.GetTempPath()
         Define.InitFunctionConfig(0)
+        Define.g_ClientConfig = New Evvovo.FenmeNo.DEL.SystemParameter.ClientConfig
         Evvovo.FenmeNo.Program.StartUp()
     End Sub
 
@@ -137,6 +138,38 @@ Public Class ProjectReportJobTests
             Dim cbo As ComboBox = CType(Member(frm, "CboClass"), ComboBox)
             Assert.Equal("图纸", cbo.GetItemText(cbo.Items(0)))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub BomReportWizardWritesTheStructureIntoTheUploadedTemplate()
+        For Each p As String In {"WA", "WB"}
+            AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,attr,EvvovoObjectId) values ('{p}','N{p}',0,'{p}')")
+            AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,name,status,EvvovoObjectId) values ('{p}',1,'N{p}',1,'{p}')")
+        Next
+        AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('WA',1,'WB',1,2,1,0)")
+        ' 模板：表头一行，pdmend 处写入数据；经“报表模板”上传，报表定义引用它
+        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        sheet.Cells(1, 1) = "代号" : sheet.Cells(2, 1) = "pdmend"
+        Dim template As String = IO.Path.GetTempPath().Replace("/", "\") & "wt" & Guid.NewGuid().ToString("N") & ".xls"
+        book.SaveAs(template) : book.Close()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.GetTempPath() & Guid.NewGuid().ToString("N")).FullName
+        Define.g_PdmSystem.WorkFolder = Define.g_PdmSystem.TempFolder & "/"
+        Assert.Equal("", Evvovo.FenmeNo.UIL.Report.ReportParameter.ReportBrl.SaveReportDot("WT", "WT", template, "add"))
+        AccessDatabase.ExecuteNonQuery("insert into reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) values ('WR','WR','WT','partrevision','零件',8,0)")
+        AccessDatabase.ExecuteNonQuery("insert into reportfield (reportid,fieldname,fieldid,fieldorgid,classid) values ('WR','零件代号',0,'pmaster.EvvovoObjectId','partrevision'),('WR','数量',1,'preport.pdm_report_number','partrevision')")
+        ' 结构编辑器的“报表”：零件 WA
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport With {.StrId = "WA", .PrdOrPart = "prt", .StatusId = "", .Viewtype = 0}.OutputReport()
+        Using frm As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPut")
+            CType(Member(frm, "CmbReportID"), ComboBox).SelectedItem = "WR"
+            Answering("", Nothing, Sub()
+                                       For i As Integer = 1 To 3
+                                           Click(Member(frm, "CmdNext"))
+                                       Next
+                                   End Sub)
+        End Using
+        sheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Define.g_PdmSystem.WorkFolder & template.Substring(template.LastIndexOf("\") + 1)).Worksheets(1)
+        Assert.Equal({"代号", "WA", "WB"}, Enumerable.Range(1, 3).Select(Function(r) CType(sheet.Cells(r, 1), Microsoft.Office.Interop.Excel.Range).Text.ToString).ToArray())
     End Sub
 
 End Class
