@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.BRL.Project
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 项目管理器(010)的状态转换、甘特图、报表和视图设置，Excel 数据导入(081)，图纸目录报表(085)，在种子 PDM.mdb 上；模态框由定时器回答。
+''' 项目(010)、Excel 导入(081)、报表(085)的作业，在种子 PDM.mdb 上；模态框由定时器回答。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ProjectReportJobTests
@@ -30,15 +30,16 @@ Public Class ProjectReportJobTests
         item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs act while a timer presses the first button of each message box and runs answer on the named dialog.</summary>
+    ''' <summary>Runs act; message boxes get their first button, the named dialog gets answer.</summary>
     Private Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
         Dim timer As New Timer With {.Interval = 200}
+        Dim answered As New List(Of Form)
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.GetType.Name = "MessageBoxForm" Then
                                            f.Controls.OfType(Of Button)().First().PerformClick() : Exit For
-                                       ElseIf f.GetType.Name = dialog AndAlso f.Visible Then
-                                           answer(f) : Exit For
+                                       ElseIf f.GetType.Name = dialog AndAlso f.Visible AndAlso Not answered.Contains(f) Then
+                                           answered.Add(f) : answer(f) : Exit For
                                        End If
                                    Next
                                End Sub
@@ -63,7 +64,7 @@ Public Class ProjectReportJobTests
             frm.Show()
             Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
             Dim node As TreeNode = tree.Nodes.Find("@prj@PJ1", True).Single()
-            ' 右键菜单作用于右击的节点：状态转换 → 开始，确认框回答“确定”
+            ' 右击的节点：状态转换 → 开始
             frm.GetType.GetField("rightClickTreeNode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, node)
             Answering("", Nothing, Sub() Click(Member(frm, "ToolStripMenuItemStart")))
             Assert.Equal("运行", AccessDatabase.ExecuteScalar("select state from Projects where id='PJ1'").ToString)
@@ -113,7 +114,7 @@ Public Class ProjectReportJobTests
         Define.InitPartProp()
         Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
             frm.Show()
-            ' 表格列 1..3 为零件编号、名称、分类，如 DataInput 读入后的样子
+            ' 列 1..3：零件编号、名称、分类
             Dim rel(3, 5) As String
             rel(1, 2) = "id" : rel(1, 5) = "1" : rel(2, 2) = "name" : rel(2, 5) = "2" : rel(3, 2) = "type" : rel(3, 5) = "3"
             frm.GetType.GetField("propRel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, rel)
@@ -147,7 +148,7 @@ Public Class ProjectReportJobTests
             AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,name,status,EvvovoObjectId) values ('{p}',1,'N{p}',1,'{p}')")
         Next
         AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('WA',1,'WB',1,2,1,0)")
-        ' 模板：表头一行，pdmend 处写入数据；经“报表模板”上传，报表定义引用它
+        ' 模板经“报表模板”上传，数据写在 pdmend 处
         Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
         Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
         sheet.Cells(1, 1) = "代号" : sheet.Cells(2, 1) = "pdmend"
@@ -170,6 +171,23 @@ Public Class ProjectReportJobTests
         End Using
         sheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Define.g_PdmSystem.WorkFolder & template.Substring(template.LastIndexOf("\") + 1)).Worksheets(1)
         Assert.Equal({"代号", "WA", "WB"}, Enumerable.Range(1, 3).Select(Function(r) CType(sheet.Cells(r, 1), Microsoft.Office.Interop.Excel.Range).Text.ToString).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SummaryConditionIsAddedThroughItsEditor()
+        Using frm As New Evvovo.FenmeNo.UIL.Report.FrmCollectCondition
+            frm.Show()
+            Answering("FrmCollectConditionEdit", Sub(d)
+                                                     CType(Member(d, "TextBoxConditionName"), TextBox).Text = "SC1"
+                                                     CType(Member(d, "CmbClsID"), ComboBox).SelectedIndex = 1
+                                                     CType(Member(d, "CmbPartName"), ComboBox).SelectedIndex = 1
+                                                     CType(Member(d, "CmbOperator"), ComboBox).SelectedIndex = 1
+                                                     Click(Member(d, "ButtonAdd"))
+                                                     Click(Member(d, "CmdOk"))
+                                                 End Sub, Sub() Click(Member(frm, "ToolStripMenuItemAdd")))
+            Assert.Equal("SC1", CType(Member(frm, "ListViewCollectCondition"), ListView).Items.Cast(Of ListViewItem).Single().Text)
+        End Using
+        Assert.NotEqual("", AccessDatabase.ExecuteScalar("select description from assemblytype where classname='SC1'").ToString)
     End Sub
 
 End Class
