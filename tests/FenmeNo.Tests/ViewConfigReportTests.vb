@@ -117,7 +117,7 @@ Public Class ViewConfigReportTests
         Assert.Equal("BOMT", CType(Member(dots, "LvDot"), ListView).Items(0).Text)
         report.DefineReport()
         Dim reports As Form = Application.OpenForms.Cast(Of Form).Last()
-        Dim item As ListViewItem = CType(Member(reports, "LvReport"), ListView).Items(0)
+        Dim item As ListViewItem = CType(Member(reports, "LvReport"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "R1")
         Assert.Equal({"R1", "BOM", "BOMT"}, item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text).ToArray())
         dots.Close()
         reports.Close()
