@@ -89,6 +89,8 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('partmaster','allcustomprop','自定义属性','text',16,' ',513,' ',9,' ',1,100,100,'','1000000001',0),
 ('parttopart','number','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),
 ('parttopart','remark','备注','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
+('parttopart','superid','父零件代号','varchar',64,' ',1,' ',3,' ',1,100,100,'','1000000001',0),
+('parttopart','subid','子零件代号','varchar',64,' ',1,' ',4,' ',1,100,100,'','1000000001',0),
 ('parttogroup','number','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),
 ('parttogroup','remark','备注','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('grouptopart','funnum','数量','float',8,' ',1,' ',1,' ',1,100,100,'','1000000001',0),
@@ -523,13 +525,13 @@ INSERT INTO States (class,state,attr,remark) VALUES
 ('stpIns','终结',0,''),
 ('stpIns','完成',0,''),
 ('stpIns','暂停',0,''),
-('prj','就绪',0,''),
+('prj','就绪',1,''),
 ('prj','运行',0,''),
 ('prj','暂停',0,''),
 ('prj','提交',0,''),
 ('prj','完成',0,''),
 ('prj','取消',0,''),
-('tsk','就绪',0,''),
+('tsk','就绪',1,''),
 ('tsk','运行',0,''),
 ('tsk','暂停',0,''),
 ('tsk','提交',0,''),
@@ -572,3 +574,6 @@ INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) VALUES (
 INSERT INTO foldertype (id,name,type,remark) VALUES ('100002','产品',1,'');
 INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('ProductFolder__100002','产品',1,'prdfolder','pdm2010');
 INSERT INTO classprops SELECT 'ProductFolder__100002',prop,name,dataType,length,defaultValue,attr,remark,dispIndex,inputParam,pdmnull,width,height,gridname,attrgroup,IsOnly FROM classprops WHERE class='ProductFolder';
+-- drawing catalogue (FrmReportOutPutDoc lists reports without a class): the drawing's code, name and file
+INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('DWGCAT','图纸目录','','','',8,0);
+INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('DWGCAT','图档代号',0,'',''),('DWGCAT','名称',1,'',''),('DWGCAT','文件名',2,'','');

@@ -1,0 +1,193 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.BRL.Project
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' 项目(010)、Excel 导入(081)、报表(085)的作业，在种子 PDM.mdb 上；模态框由定时器回答。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ProjectReportJobTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.g_PdmSystem.WorkFolder = IO.Path.GetTempPath()
+        Define.InitFunctionConfig(0)
+        Define.g_ClientConfig = New Evvovo.FenmeNo.DEL.SystemParameter.ClientConfig
+        Evvovo.FenmeNo.Program.StartUp()
+    End Sub
+
+    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = obj.GetType.GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
+        Return obj.GetType.GetField(name, flags).GetValue(obj)
+    End Function
+
+    Private Shared Sub Click(ByVal item As Object)
+        item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs act; message boxes get their first button, the named dialog gets answer.</summary>
+    Private Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim timer As New Timer With {.Interval = 200}
+        Dim answered As New List(Of Form)
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           f.Controls.OfType(Of Button)().First().PerformClick() : Exit For
+                                       ElseIf f.GetType.Name = dialog AndAlso f.Visible AndAlso Not answered.Contains(f) Then
+                                           answered.Add(f) : answer(f) : Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub NewProject(ByVal prj As String, ByVal tsk As String)
+        AccessDatabase.ExecuteNonQuery($"insert into Projects (id,name,manager,creator,createtime,prestarttime,preendtime,state,status,securitylevel,proorg) values ('{prj}','PJ','sa','sa','2026-01-05','2026-01-05','2026-01-20','就绪',0,4,'admin')")
+        AccessDatabase.ExecuteNonQuery($"insert into Tasks (id,project,name,actor,creator,createtime,pristarttime,priendtime,state,status,securitylevel,completepercent) values ('{tsk}','{prj}','TK','sa','sa','2026-01-05','2026-01-06','2026-01-09','就绪',0,4,0)")
+        AccessDatabase.ExecuteNonQuery($"insert into TaskBreakdown (task,taskchild) values ('{prj}','{tsk}')")
+    End Sub
+
+    <Fact>
+    Public Sub ProjectIsStartedFromTheTreeAndShownAsGanttChartAndReport()
+        NewProject("PJ1", "TK1")
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            Dim node As TreeNode = tree.Nodes.Find("@prj@PJ1", True).Single()
+            ' 右击的节点：状态转换 → 开始
+            frm.GetType.GetField("rightClickTreeNode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, node)
+            Answering("", Nothing, Sub() Click(Member(frm, "ToolStripMenuItemStart")))
+            Assert.Equal("运行", AccessDatabase.ExecuteScalar("select state from Projects where id='PJ1'").ToString)
+        End Using
+        Using gantt As New Evvovo.FenmeNo.UIL.Project.FrmViewGunter With {.ProjectId = "PJ1"}
+            gantt.Show()
+            Dim grid As AxMSFlexGridLib.AxMSFlexGrid = CType(Member(Member(gantt, "GtProject"), "GridGunter"), AxMSFlexGridLib.AxMSFlexGrid)
+            Dim titles = Enumerable.Range(0, grid.Rows).Select(Function(r) grid.get_TextMatrix(r, 0)).ToList()
+            Assert.Contains(titles, Function(t) t.EndsWith("PJ"))
+            Assert.Contains(titles, Function(t) t.EndsWith("TK"))
+        End Using
+        Using report As New Evvovo.FenmeNo.UIL.Project.FrmProjectReport With {.ProjectId = "PJ1"}
+            report.Show()
+            Dim lv As ListView = CType(Member(report, "ListViewReport"), ListView)
+            Assert.EndsWith("TK1", lv.Items.Cast(Of ListViewItem).Single().Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewSettingsChosenInTheDialogAreSavedForTheTree()
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Answering("FrmProjectSet", Sub(d)
+                                           Dim clb As CheckedListBox = CType(Member(d, "ClbTsk"), CheckedListBox)
+                                           clb.SetItemChecked(clb.Items.Cast(Of String).ToList().FindIndex(Function(s) s.StartsWith("state####")), True)
+                                           Click(Member(d, "ButtonOk"))
+                                       End Sub, Sub() Click(Member(frm, "ToolStripMenuItemViewSet")))
+        End Using
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from useroption where userid='system' and optid='tsk' and optvalue='state'")))
+    End Sub
+
+    <Fact>
+    Public Sub PastedTaskStartsReadyAndCarriesItsDeliverables()
+        NewProject("PJ2", "TK2")
+        PrjCommfunc.CopyRootTask("PJ2", "PJ2", "TK2", "TK2B", False, False, False, False)
+        Assert.Equal("就绪", AccessDatabase.ExecuteScalar("select state from Tasks where id='TK2B'").ToString)
+        Dim task As New PDMTask
+        task.DbSelect("where id='TK2B'")
+        Assert.Equal("", task.AddTaskSubmitObject("D9", "DOC-9", "drawing", "图纸", 1, "sa", "支架图"))
+        Assert.NotEqual("", task.AddTaskSubmitObject("D9", "DOC-9", "drawing", "图纸", 1, "sa", "支架图"))
+        Dim obj As Collection = CType(PrjCommfunc.GetTaskObj("TK2B")(1), Collection)
+        Assert.Equal({"DOC-9", "D9", "支架图"}, {CStr(obj("objId")), CStr(obj("id")), CStr(obj("objName"))})
+    End Sub
+
+    <Fact>
+    Public Sub EveryPartOfAnExcelSheetIsImportedUnderItsCode()
+        Define.InitPartProp()
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
+            frm.Show()
+            ' 列 1..3：零件编号、名称、分类
+            Dim rel(3, 5) As String
+            rel(1, 2) = "id" : rel(1, 5) = "1" : rel(2, 2) = "name" : rel(2, 5) = "2" : rel(3, 2) = "type" : rel(3, 5) = "3"
+            frm.GetType.GetField("propRel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, rel)
+            Dim lv As ListView = CType(Member(frm, "LvData"), ListView)
+            lv.Items.Add("1").SubItems.AddRange({"XP-1", "轴", "通用零件"})
+            lv.Items.Add("2").SubItems.AddRange({"XP-2", "齿轮", "通用零件"})
+            Answering("", Nothing, Sub() Assert.True(CBool(frm.GetType.GetMethod("PartToDb", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing))))
+        End Using
+        Assert.Equal("轴", AccessDatabase.ExecuteScalar("select name from pmaster where id='XP-1'").ToString)
+        Assert.Equal("齿轮", AccessDatabase.ExecuteScalar("select name from partrevision where id='XP-2' and EvvovoObjectId='XP-2'").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingCatalogueOffersTheReportWithoutClassAndImportOptionsNameTheClasses()
+        ' 结构编辑器的“图纸目录”打开的向导
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport().OutputReportDoc()
+        Using frm As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPutDoc")
+            Assert.Contains("DWGCAT", CType(Member(frm, "CmbReportID"), ComboBox).Items.Cast(Of String))
+        End Using
+        Using frm As New Evvovo.FenmeNo.UIL.Folder.FrmImportSet With {.ImportType = 0}
+            frm.Show()
+            Dim cbo As ComboBox = CType(Member(frm, "CboClass"), ComboBox)
+            Assert.Equal("图纸", cbo.GetItemText(cbo.Items(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BomReportWizardWritesTheStructureIntoTheUploadedTemplate()
+        For Each p As String In {"WA", "WB"}
+            AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,attr,EvvovoObjectId) values ('{p}','N{p}',0,'{p}')")
+            AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,name,status,EvvovoObjectId) values ('{p}',1,'N{p}',1,'{p}')")
+        Next
+        AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('WA',1,'WB',1,2,1,0)")
+        ' 模板经“报表模板”上传，数据写在 pdmend 处
+        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        sheet.Cells(1, 1) = "代号" : sheet.Cells(2, 1) = "pdmend"
+        Dim template As String = IO.Path.GetTempPath().Replace("/", "\") & "wt" & Guid.NewGuid().ToString("N") & ".xls"
+        book.SaveAs(template) : book.Close()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.GetTempPath() & Guid.NewGuid().ToString("N")).FullName
+        Define.g_PdmSystem.WorkFolder = Define.g_PdmSystem.TempFolder & "/"
+        Assert.Equal("", Evvovo.FenmeNo.UIL.Report.ReportParameter.ReportBrl.SaveReportDot("WT", "WT", template, "add"))
+        AccessDatabase.ExecuteNonQuery("insert into reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) values ('WR','WR','WT','partrevision','零件',8,0)")
+        AccessDatabase.ExecuteNonQuery("insert into reportfield (reportid,fieldname,fieldid,fieldorgid,classid) values ('WR','零件代号',0,'pmaster.EvvovoObjectId','partrevision'),('WR','数量',1,'preport.pdm_report_number','partrevision')")
+        ' 结构编辑器的“报表”：零件 WA
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport With {.StrId = "WA", .PrdOrPart = "prt", .StatusId = "", .Viewtype = 0}.OutputReport()
+        Using frm As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPut")
+            CType(Member(frm, "CmbReportID"), ComboBox).SelectedItem = "WR"
+            Answering("", Nothing, Sub()
+                                       For i As Integer = 1 To 3
+                                           Click(Member(frm, "CmdNext"))
+                                       Next
+                                   End Sub)
+        End Using
+        sheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Define.g_PdmSystem.WorkFolder & template.Substring(template.LastIndexOf("\") + 1)).Worksheets(1)
+        Assert.Equal({"代号", "WA", "WB"}, Enumerable.Range(1, 3).Select(Function(r) CType(sheet.Cells(r, 1), Microsoft.Office.Interop.Excel.Range).Text.ToString).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SummaryConditionIsAddedThroughItsEditor()
+        Using frm As New Evvovo.FenmeNo.UIL.Report.FrmCollectCondition
+            frm.Show()
+            Answering("FrmCollectConditionEdit", Sub(d)
+                                                     CType(Member(d, "TextBoxConditionName"), TextBox).Text = "SC1"
+                                                     CType(Member(d, "CmbClsID"), ComboBox).SelectedIndex = 1
+                                                     CType(Member(d, "CmbPartName"), ComboBox).SelectedIndex = 1
+                                                     CType(Member(d, "CmbOperator"), ComboBox).SelectedIndex = 1
+                                                     Click(Member(d, "ButtonAdd"))
+                                                     Click(Member(d, "CmdOk"))
+                                                 End Sub, Sub() Click(Member(frm, "ToolStripMenuItemAdd")))
+            Assert.Equal("SC1", CType(Member(frm, "ListViewCollectCondition"), ListView).Items.Cast(Of ListViewItem).Single().Text)
+        End Using
+        Assert.NotEqual("", AccessDatabase.ExecuteScalar("select description from assemblytype where classname='SC1'").ToString)
+    End Sub
+
+End Class
