@@ -1,4 +1,4 @@
-﻿' 文件说明：建立一对象浏览器，显示类型对象，用户可以浏览类型数据
+' 文件说明：建立一对象浏览器，显示类型对象，用户可以浏览类型数据
 '
 Imports Evvovo.FenmeNo
 Imports Evvovo.FenmeNo.BRL

@@ -1,4 +1,4 @@
-﻿Option Strict Off
+Option Strict Off
 Option Explicit On
 Imports Evvovo.FenmeNo.Common.Resource
 Imports Evvovo.FenmeNo.Common.Declare

@@ -1,4 +1,4 @@
-﻿''' <summary>
+''' <summary>
 ''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)，每项打开一个客户端画面
 ''' </summary>
 Public Class FrmMain
