@@ -2,7 +2,7 @@
 ''' 客户端主窗口：按 pdm_function 建菜单，用户只见其角色在 funrolbind 中绑定的项(sa 全部)，每项打开一个客户端画面
 ''' </summary>
 Public Class FrmMain
-    Inherits Form
+    Inherits MdiMain
 
     ' 菜单项 id → 打开的画面
     Private ReadOnly screens As New Dictionary(Of String, Action)
@@ -42,26 +42,6 @@ Public Class FrmMain
         screens.Add("mnuEnvironmentSet", Sub() Call New UIL.SystemLog.FrmEnvironmentSet().ShowDialog(Me))
         screens.Add("mnuAbout", Sub() Call New UIL.Common.FrmAbout().ShowDialog(Me))
         BuildMenu()
-        AddHandler Application.Idle, AddressOf EnableAfterDialog
-    End Sub
-
-    ''' <summary>
-    ''' Mono enables the forms a dialog disabled only when the dialog closes; a dialog that ends by Hide leaves them disabled
-    ''' </summary>
-    Private Sub EnableAfterDialog(ByVal sender As Object, ByVal e As EventArgs)
-        If Enabled Then Return
-        For Each f As Form In Application.OpenForms
-            If f.Modal Then Return
-        Next
-        Enabled = True
-        For Each f As Form In MdiChildren
-            f.Enabled = True
-        Next
-    End Sub
-
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        RemoveHandler Application.Idle, AddressOf EnableAfterDialog
-        MyBase.Dispose(disposing)
     End Sub
 
     Private Sub BuildMenu()

@@ -2,7 +2,7 @@
 ''' 管理工具主窗口：按 pdm_function 中系统安全(mnuSecurity*)与系统配置(mnuConfig*)各项建菜单，每项打开一个管理界面
 ''' </summary>
 Public Class FrmMain
-    Inherits Form
+    Inherits MdiMain
 
     Public Sub New()
         IsMdiContainer = True
@@ -13,26 +13,6 @@ Public Class FrmMain
         MainMenuStrip = New MenuStrip
         Controls.Add(MainMenuStrip)
         BuildMenu()
-        AddHandler Application.Idle, AddressOf EnableAfterDialog
-    End Sub
-
-    ''' <summary>
-    ''' Mono enables the forms a dialog disabled only when the dialog closes; a dialog that ends by Hide leaves them disabled
-    ''' </summary>
-    Private Sub EnableAfterDialog(ByVal sender As Object, ByVal e As EventArgs)
-        If Enabled Then Return
-        For Each f As Form In Application.OpenForms
-            If f.Modal Then Return
-        Next
-        Enabled = True
-        For Each f As Form In MdiChildren
-            f.Enabled = True
-        Next
-    End Sub
-
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        RemoveHandler Application.Idle, AddressOf EnableAfterDialog
-        MyBase.Dispose(disposing)
     End Sub
 
     Private Sub BuildMenu()
