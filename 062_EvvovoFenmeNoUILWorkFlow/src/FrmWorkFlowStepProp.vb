@@ -384,10 +384,9 @@ Friend Class FrmWorkFlowStepProp
 
     End Sub
     ''' <summary>
-    ''' Unless Tag is "2", the form is only hidden. This ends ShowDialog but keeps the instance and
-    ''' its controls alive (a dialog's close does not dispose it), so the caller can still read Tag
-    ''' and call PutData. The close is not cancelled: Mono leaves the other windows disabled when a
-    ''' dialog hides itself in a cancelled close.
+    ''' Unless Tag is "2", closing is cancelled and the form is only hidden. This ends ShowDialog
+    ''' but keeps the instance and its controls alive, so the caller can still read Tag and call
+    ''' PutData.
     ''' </summary>
     Private Sub frmWorkflowStepProp_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Cancel As Boolean = eventArgs.Cancel
@@ -395,6 +394,7 @@ Friend Class FrmWorkFlowStepProp
         'Don't allow this form to unload unless it has been
         'closed properly
         If CStr(Me.Tag) <> "2" Then
+            Cancel = True
             Me.Visible = False
         End If
 
