@@ -927,6 +927,7 @@ Public Class IntegrationCommFunc
             Doc("securitylevel").Value = 3
             Doc("securitylevel").Frozen()
             Doc("oid").Value = strDocID
+            Doc("EvvovoObjectId").Value = strDocID
             Doc("filetype").Value = "inventor"
             i = InStrRev(strFileName, "\")
             Doc("filename").Value = Trim(CStr(IIf(i = 0, strFileName, Mid(strFileName, i + 1))))
