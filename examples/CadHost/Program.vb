@@ -68,8 +68,9 @@ Public Module Program
             Case "insert"
                 Return api.CallFrmInstpart("PartMaster", True)
             Case "standard"
-                MakeDrawing(work)
-                Return api.CallFrmStandardPutin("图号@-><$@$>名称<$@$><&&>EX-STD-1@-><$@$>标准螺栓<$@$>", "1.-" & drawing & "<$@$>").ToString
+                ' Each part: instance, code, name; the file is a Pro/ENGINEER part whose name before ".prt" is the document id.
+                File.WriteAllText(work & "\EX-STD-1.prt.1", "standard part")
+                Return api.CallFrmStandardPutin("实例@-><$@$>图号<$@$>名称<$@$><&&>EX-STD-1@-><$@$>EX-STD-1<$@$>标准螺栓<$@$>", "1.-" & work & "\EX-STD-1.prt.1<$@$>").ToString
             Case "docstruct"
                 Return api.DealWithDocStructor("1000001@->EX-010@->partId@->true").ToString
             Case "docfiles"
