@@ -1,7 +1,7 @@
 using System;
 using System.IO;
 using System.Data;
-using System.Data.OleDb;
+using Jet.OleDb;
 using System.Collections;
 using System.Collections.Generic;
 using org.in2bits.MyXls;

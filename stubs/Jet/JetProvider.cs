@@ -23,7 +23,7 @@ namespace Jet
     // served all its connections: a statement may then write while a reader of another connection is still open,
     // which Jet's page locks allowed and SQLite's file lock would refuse. A transaction begun while another is
     // open becomes a savepoint inside it.
-    public sealed class JetConnection : DbConnection
+    public class JetConnection : DbConnection
     {
         // per thread: one SqliteConnection must not be used by two threads at once (the message listener's thread reads too)
         [ThreadStatic] private static System.Collections.Generic.Dictionary<string, SqliteConnection> _files;
@@ -54,7 +54,13 @@ namespace Jet
                 if (file.StartsWith("|DataDirectory|", StringComparison.OrdinalIgnoreCase))
                     file = (AppDomain.CurrentDomain.GetData("DataDirectory") as string ?? AppDomain.CurrentDomain.BaseDirectory).TrimEnd('/') + "/" + file.Substring(15).TrimStart('/');
                 var lite = new SqliteConnectionStringBuilder { DataSource = file, Version = 3 };
-                if (!Files.TryGetValue(lite.ConnectionString, out Inner))
+                jet.TryGetValue("Extended Properties", out source);
+                if (Convert.ToString(source).IndexOf("Excel", StringComparison.OrdinalIgnoreCase) >= 0)
+                {
+                    Inner = JetExcel.Load(file);
+                    lock (Depth) Depth.Add(Inner, 0);
+                }
+                else if (!Files.TryGetValue(lite.ConnectionString, out Inner))
                 {
                     Inner = new SqliteConnection(lite.ConnectionString);
                     Files.Add(lite.ConnectionString, Inner);
@@ -255,7 +261,7 @@ namespace Jet
         public override System.Collections.IEnumerator GetEnumerator() { return new DbEnumerator(this); }
     }
 
-    public sealed class JetDataAdapter : DbDataAdapter
+    public class JetDataAdapter : DbDataAdapter
     {
         public event EventHandler<RowUpdatingEventArgs> RowUpdating;
 
