@@ -330,7 +330,7 @@ INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pd
 ('document','','pdmdoctype',0,''),
 ('通用零件','','pdmparttype',0,'');
 INSERT INTO parttype (parttype,partname,classid,verdictpriority,partremark,defaultag) VALUES
-('通用零件','通用零件','',1,'',1);
+('通用零件','通用零件','EX*',1,'',1);
 INSERT INTO FenmeNoPropertyTeam (id,name,remark,dispindex) VALUES
 (1000000001,'基本属性','',1);
 INSERT INTO FenmeNoPropertyPage (id,name,team,dispindex) VALUES
@@ -353,7 +353,7 @@ INSERT INTO tipdmviewtype (viewtypename,viewtypevalue,viewtypedefault,viewtypere
 ('设计者',1,'y','设计视图',3,'sa','2026-01-01 00:00:00');
 INSERT INTO pdmdictionary (dictoid,customerName,systemname,remark,oper) VALUES
 ('pdm127004','EvvovoObjectId','EvvovoObjectId','',''),
-('PartTypeCharacter','FirstCharacter','remark','',''),
+('PartTypeCharacter','FirstCharacter','EvvovoObjectId','',''),
 ('PartTypeCharacter','SecondCharacter','remark','','');
 INSERT INTO useroption (userid,opttype,optid,optvalue) VALUES
 ('system','system','PartID','1'),

@@ -140,6 +140,18 @@ Partial Public Class FrmPutIn
             Else
                 GoTo errhand
             End If
+        ElseIf LCase(strExt) = "sch" Then
+            strSchFilename = strFile
+            If UilCommFunc.CatchProcess(strFile, strItemFilename, strBomFileName, docTypeId) = "" Then
+                ' The capture's c:\ files by their full path: off Windows c: is a folder in the working
+                ' directory, which a file check finds only so.
+                strItemFilename = IO.Path.GetFullPath(strItemFilename)
+                strBomFileName = IO.Path.GetFullPath(strBomFileName)
+                schBomFilename = strBomFileName
+                Return True
+            Else
+                GoTo errhand
+            End If
         ElseIf LCase(strExt) = "gxk" Then
             If g_ClientConfig.SjVer Then
                 strItemFilename = "c:\title123.tle"

@@ -9,7 +9,7 @@ Imports Evvovo.FenmeNo.APP.FenmeNoIntegration
 ''' calls the API's jobs with a drawing, title block, BOM and attribute strings it writes into its
 ''' work folder, and logs out. It listens on 11031 for the "&lt;OPEN&gt;@@path" the personal folder
 ''' window sends when the user opens a file there. The arguments name the jobs to run, in order
-''' (all when none): putin docputin upload main attr folder insert standard docstruct docfiles partcode.
+''' (all when none): putin docputin upload main attr folder insert standard docstruct docfiles partcode protel.
 ''' </summary>
 Public Module Program
 
@@ -30,7 +30,7 @@ Public Module Program
         Dim work As String = api.GetWorkfolder()
         Directory.CreateDirectory(work)
         Console.WriteLine("work folder: " & work)
-        Dim jobs() As String = If(args.Length > 0, args, Split("putin docputin upload main attr folder insert standard docstruct docfiles partcode"))
+        Dim jobs() As String = If(args.Length > 0, args, Split("putin docputin upload main attr folder insert standard docstruct docfiles partcode protel"))
         For Each job As String In jobs
             Console.WriteLine(job & ": " & RunJob(api, job, work))
         Next
@@ -68,8 +68,9 @@ Public Module Program
             Case "insert"
                 Return api.CallFrmInstpart("PartMaster", True)
             Case "standard"
-                MakeDrawing(work)
-                Return api.CallFrmStandardPutin("图号@-><$@$>名称<$@$><&&>EX-STD-1@-><$@$>标准螺栓<$@$>", "1.-" & drawing & "<$@$>").ToString
+                ' The header (row number, then the parameter names) and one row per part; the part's model file.
+                File.WriteAllText(work & "\EX-STD-1.prt.1", "standard bolt")
+                Return api.CallFrmStandardPutin("序号@-><$@$>图号<$@$>名称<$@$><&&>1@-><$@$>EX-STD-1<$@$>标准螺栓<$@$>", "1.-" & work & "\EX-STD-1.prt.1<$@$>").ToString
             Case "docstruct"
                 Return api.DealWithDocStructor("1000001@->EX-010@->partId@->true").ToString
             Case "docfiles"
@@ -77,6 +78,12 @@ Public Module Program
                 Return api.DealWithDocFiles("EX-010@->" & drawing).ToString
             Case "partcode"
                 Return api.GetPartCode()
+            Case "protel"
+                ' The same session hands over a Protel schematic, as a Protel add-in would.
+                api.UsedSoftName = SoftName.protel
+                Dim answer As String = api.PutInPDMInterface(MakeSchematic(work), "", "").ToString
+                api.UsedSoftName = SoftName.PROENGINEERDRW
+                Return answer
         End Select
         Return "unknown job"
     End Function
@@ -91,6 +98,49 @@ Public Module Program
         File.WriteAllLines(work & "\EX-001.tle", {"标题栏", "", "3", "图号", "EX-001", "名称", "支架", "零件类型", "通用零件"}, New Text.UTF8Encoding(False))
         File.WriteAllLines(work & "\EX-001.bom", {"4", "图号", "名称", "数量", "零件类型", "", "2", "---->1", "EX-002", "螺栓", "4", "通用零件", "---->2", "EX-003", "垫圈", "4", "通用零件"}, New Text.UTF8Encoding(False))
     End Sub
+
+    ''' <summary>
+    ''' Writes a Protel 99 SE binary schematic: one library part (reference RES2, comment EX-R1, footprint
+    ''' AXIAL0.4) and a title block 500 x 200 whose anchor text is TITLE, with EX-SCH-1 in its drawing-number cell
+    ''' and BOARD in its name cell; beside it the supporting sheet EX-SCH.xls that names the board 电源板; and the
+    ''' installation's capture template and settings (ProtelImport_structure.mod, ImportAddin.xml) in the
+    ''' folder the registry names as the client's (APPLICATIONPATH).
+    ''' </summary>
+    Public Function MakeSchematic(ByVal work As String) As String
+        Dim sch As String = work & "\EX-SCH.sch"
+        Using w As New BinaryWriter(File.Create(sch))
+            w.Write(Text.Encoding.ASCII.GetBytes("DProtel for Windows - Schematic Capture Binary File Version 1.2 - 2.0".PadRight(73)))
+            w.Write(New Byte(1) {}) : w.Write(CShort(1)) : w.Write(CShort(1))
+            For Each field As String In {"RES2", "R", "EX-R1", "AXIAL0.4"}.Concat(Enumerable.Repeat("", 13))
+                w.Write(field)
+            Next
+            w.Write(CShort(0)) : w.Write(New Byte(12 + 16 + 24 - 1) {})
+            For Each line As Integer() In {New Integer() {100, 0, 100, 200}, New Integer() {0, 0, 600, 0}}
+                w.Write(CByte(6)) : w.Write(New Byte(6) {}) : w.Write(CShort(2))
+                For Each v As Integer In line : w.Write(CUShort(v)) : Next
+            Next
+            For Each label As Object() In {New Object() {550, 150, "TITLE"}, New Object() {150, 20, "EX-SCH-1"}, New Object() {350, 20, "BOARD"}}
+                w.Write(CByte(4)) : w.Write(CUShort(label(0))) : w.Write(CUShort(label(1))) : w.Write(New Byte(7) {}) : w.Write(CStr(label(2)))
+            Next
+            w.Write(CByte(255))
+        End Using
+        Dim sheet As New DataTable("附表")
+        sheet.Columns.Add("图号") : sheet.Columns.Add("名称") : sheet.Columns.Add("父件")
+        sheet.Rows.Add("EX-SCH-1", "电源板", DBNull.Value)
+        Dim book As New DataSet
+        book.Tables.Add(sheet)
+        DataFileProvider.ExcelProvider.SetExcelData(Path.ChangeExtension(sch, "xls"), book, Nothing)
+        Dim addin As String = Directory.CreateDirectory("protel").FullName
+        ' The capture writes its title block and BOM to c:\, off Windows a folder beside the program (in that case),
+        ' where it can't find an earlier run's output by that name to replace it.
+        If Directory.Exists("c:") Then Directory.Delete("c:", True)
+        Directory.CreateDirectory("c:")
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", addin)
+        File.WriteAllLines(Path.Combine(addin, "ProtelImport_structure.mod"), {"SIZE,500,200", "LOCATE,TITLE,0,0", "图号,0,0,200,50", "名称,200,0,400,50"}, Text.Encoding.GetEncoding("gb2312"))
+        File.WriteAllText(Path.Combine(addin, "ImportAddin.xml"), "<Protel><数量>数量</数量><图号>图号</图号><附表原理图号>图号</附表原理图号>" &
+                          "<附表父件代号>父件</附表父件代号><附表列合并项 合并值列名="""" 非合并列=""图号;名称""/></Protel>")
+        Return sch
+    End Function
 
     ''' <summary>
     ''' The CAD side of the personal folder's "open": prints each path that arrives on 11031.
