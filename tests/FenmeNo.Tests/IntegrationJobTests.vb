@@ -23,7 +23,7 @@ Public Class IntegrationJobTests
     End Sub
 
     ' Answers every message box with Yes (or OK) from a timer on this thread; counts them.
-    Private Shared Function Answering(Of T)(ByVal work As Func(Of T), ByRef boxes As Integer) As T
+    Friend Shared Function Answering(Of T)(ByVal work As Func(Of T), ByRef boxes As Integer) As T
         Dim count As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -46,16 +46,16 @@ Public Class IntegrationJobTests
         End Try
     End Function
 
-    Private Shared Function Ctl(Of T)(ByVal form As Object, ByVal name As String) As T
+    Friend Shared Function Ctl(Of T)(ByVal form As Object, ByVal name As String) As T
         Return CType(form.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form), T)
     End Function
 
-    Private Shared Function Scalar(ByVal sql As String) As String
+    Friend Shared Function Scalar(ByVal sql As String) As String
         Return CStr(AccessDatabase.ExecuteScalar(sql))
     End Function
 
     ' What CallPDMLogin does before its listener: the login as the host's program, then PDMSystemInit.
-    Private Shared Function LogIn() As FenmeNoIface
+    Friend Shared Function LogIn() As FenmeNoIface
         ' The login reads "workpath", GetWorkfolder "WorkPath": one value on Windows, two names in Mono's registry.
         For Each name As String In {"WorkPath", "workpath"}
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", name, Work())
@@ -78,7 +78,7 @@ Public Class IntegrationJobTests
         Return api
     End Function
 
-    Private Shared Function Work() As String
+    Friend Shared Function Work() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "tiwork-tests")
         Directory.CreateDirectory(dir)
         Return dir
