@@ -131,10 +131,6 @@ Public Module Program
         book.Tables.Add(sheet)
         DataFileProvider.ExcelProvider.SetExcelData(Path.ChangeExtension(sch, "xls"), book, Nothing)
         Dim addin As String = Directory.CreateDirectory("protel").FullName
-        ' The capture writes its title block and BOM to c:\, off Windows a folder beside the program (in that case),
-        ' where it can't find an earlier run's output by that name to replace it.
-        If Directory.Exists("c:") Then Directory.Delete("c:", True)
-        Directory.CreateDirectory("c:")
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", addin)
         File.WriteAllLines(Path.Combine(addin, "ProtelImport_structure.mod"), {"SIZE,500,200", "LOCATE,TITLE,0,0", "图号,0,0,200,50", "名称,200,0,400,50"}, Text.Encoding.GetEncoding("gb2312"))
         File.WriteAllText(Path.Combine(addin, "ImportAddin.xml"), "<Protel><数量>数量</数量><图号>图号</图号><附表原理图号>图号</附表原理图号>" &

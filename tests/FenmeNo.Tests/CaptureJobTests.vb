@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Evvovo.FenmeNo.APP.FenmeNoIntegration
 Imports Evvovo.FenmeNo.BRL.Integration
+Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Integration
 Imports Selleno.DraveLio.PLL.Product2
 
@@ -99,6 +100,23 @@ Public Class CaptureJobTests
         item.AttrValues("名称") = "BOARD"
         Dim items() As CatchItem = ProtelCommon.AnalyzeSupporting.AnalyzeSupportingTable(item, config)
         Assert.Equal("电源板", items(0).AttrValues("名称"))
+    End Sub
+
+    ' Part-id matching (FrmImport for a schematic): each BOM row after the title part's is looked up with the SQL of the
+    ' client's AddinConfig.xml, 【column】 standing for the row's value; a match is "code$$$$type".
+    <Fact>
+    Public Sub ProtelBomRowsAreMatchedToPartsByTheConfiguredSql()
+        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,type) values ('EX-M1',1,'EX-M1','RES2 10K','通用零件')")
+        Dim dir As String = IntegrationJobTests.Work()
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", dir)
+        File.WriteAllText(Path.Combine(dir, "AddinConfig.xml"), "<Addin><Sql>select EvvovoObjectId,type from partrevision where name like 【名称】</Sql>" &
+                          "<EDAResultAttr>名称</EDAResultAttr><PDMResultAttr>name</PDMResultAttr></Addin>")
+        Dim grid As New DataGridView With {.AllowUserToAddRows = False}
+        grid.Columns.Add("名称", "名称")
+        grid.Rows.Add("BOARD") : grid.Rows.Add("RES2")
+        Dim matches As New Collection, info As String = ""
+        Evvovo.FenmeNo.BRL.Protel.SVREntrance.InitializeProTelId(grid, matches, info)
+        Assert.Equal("EX-M1$$$$通用零件", CType(matches(1), Collection)(1))
     End Sub
 
     ' Attribute edit checks the code's uniqueness within the part class it derives from the code: the OK button hands
