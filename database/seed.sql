@@ -577,3 +577,6 @@ INSERT INTO classprops SELECT 'ProductFolder__100002',prop,name,dataType,length,
 -- drawing catalogue (FrmReportOutPutDoc lists reports without a class): the drawing's code, name and file
 INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('DWGCAT','图纸目录','','','',8,0);
 INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('DWGCAT','图档代号',0,'',''),('DWGCAT','名称',1,'',''),('DWGCAT','文件名',2,'','');
+-- part BOM (FrmReportOutPut; the id CadOutput names, M_partdetail), offered in the structure editor's quick-report menu (version=1)
+INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('零件明细表','零件明细表','','partrevision','零件',8,1);
+INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('零件明细表','零件代号',0,'pmaster.EvvovoObjectId','partrevision'),('零件明细表','零件名称',1,'preport.pdm_report_subname','partrevision'),('零件明细表','数量',2,'preport.pdm_report_number','partrevision');

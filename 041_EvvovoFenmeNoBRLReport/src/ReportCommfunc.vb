@@ -6,12 +6,12 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine.Define
 Public Class ReportCommfunc
 
     ''' <summary>
-    ''' 快速报表菜单中的报表
+    ''' 快速报表菜单中的报表：报表定义时勾选“快速报表”的（记在 reportdotinfo.version）
     ''' </summary>
     ''' <returns>每项为集合：(1)报表编号，(2)报表名称</returns>
     Public Shared Function GetReportUser() As Collection
         Dim col As New Collection
-        Dim data As New BaseDataReader("select oid,dotname from reportdotinfo order by oid")
+        Dim data As New BaseDataReader("select oid,dotname from reportdotinfo where version=1 order by oid")
         While data.Read
             Dim cls As New Collection
             cls.Add(Trim(data("oid").ToString))

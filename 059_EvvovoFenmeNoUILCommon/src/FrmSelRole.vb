@@ -66,6 +66,9 @@ Public Class FrmSelRole
         If m_isSelOrg = False Then
             ShowAllPerson()
         Else
+            ' The organisation tab is selected first, so it is the page shown once the
+            ' selected person tab is gone.
+            Me.Tab.SelectedTab = TabPage2
             Me.Tab.TabPages.RemoveAt(0)
         End If
         InitOrg() '初始化组织权限
