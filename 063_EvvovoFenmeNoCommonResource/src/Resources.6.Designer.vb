@@ -132,7 +132,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  查找类似 (YearMonthDay) 的本地化字符串。
+        '''  查找类似 yyyy-MM-dd 的本地化字符串。
         '''</summary>
         Friend ReadOnly Property C_YearMonthDay() As String
             Get
