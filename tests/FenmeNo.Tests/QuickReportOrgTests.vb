@@ -29,12 +29,15 @@ Public Class QuickReportOrgTests
         item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs act; each message box is answered “No” where it has that button, else with its first button.</summary>
-    Private Shared Sub AnsweringNo(ByVal act As Action)
+    ''' <summary>Runs act; a message box is answered “No” where it has that button, else with its first button; a folder dialog chooses folder.</summary>
+    Private Shared Sub AnsweringNo(ByVal act As Action, Optional ByVal folder As String = "")
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If f.GetType.Name = "MessageBoxForm" Then
+                                       Dim dialog = f.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Select(Function(x) x.GetValue(f)).OfType(Of FolderBrowserDialog)().FirstOrDefault()
+                                       If dialog IsNot Nothing Then
+                                           dialog.SelectedPath = folder : f.DialogResult = DialogResult.OK : Exit For
+                                       ElseIf f.GetType.Name = "MessageBoxForm" Then
                                            Dim buttons = f.Controls.OfType(Of Button)()
                                            If buttons.Any(Function(b) b.DialogResult = DialogResult.No) Then
                                                buttons.First(Function(b) b.DialogResult = DialogResult.No).PerformClick()
@@ -53,13 +56,24 @@ Public Class QuickReportOrgTests
         End Try
     End Sub
 
+    ''' <summary>The first rows of a written workbook's first column, read back through the Excel stand-in.</summary>
+    Private Shared Function Column(ByVal book As String, ByVal rows As Integer) As String()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(book).Worksheets(1)
+        Return Enumerable.Range(1, rows).Select(Function(r) CType(sheet.Cells(r, 1), Microsoft.Office.Interop.Excel.Range).Text.ToString).ToArray()
+    End Function
+
+    Private Shared Function NewFolder() As String
+        Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
     <Fact>
-    Public Sub QuickReportMenuOffersTheQuickReportsAndItsWizardListsEveryPart()
+    Public Sub QuickReportMenuOffersTheQuickReportsAndItsWizardWritesEveryPart()
         For Each p As String In {"QA", "QB"}
             AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('{p}','N{p}',0,0,4,'','{p}')")
             AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('{p}',1,'{p}','N{p}',1,'通用零件','sa','2026-01-01 08:00:00')")
         Next
         AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('QA',1,'QB',0,3,1,1)")
+        Dim folder As String = NewFolder()
         Assert.True(Evvovo.FenmeNo.UIL.Part.UilPartCommFunc.ViewPS(0, "QA", 1, True, Nothing, False))
         Using psm As Form = Application.OpenForms.OfType(Of Evvovo.FenmeNo.UIL.Part.FrmPSM)().Last()
             ' 菜单只列“快速报表”的报表：种子的零件明细表，不列图纸目录
@@ -69,15 +83,37 @@ Public Class QuickReportOrgTests
             Assert.DoesNotContain(items, Function(i) i.Text = "图纸目录")
             AnsweringNo(Sub() Click(items.First(Function(i) i.Text = "零件明细表")))
         End Using
+        ' 向导：报表、选项、预览，再写无模板的默认工作簿到所选文件夹
         Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPut")
             CType(Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "零件明细表"
             AnsweringNo(Sub()
-                            Click(Member(wizard, "CmdNext"))
-                            Click(Member(wizard, "CmdNext"))
-                        End Sub)
-            Dim rows = CType(Member(wizard, "LvData"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
-            Assert.Equal({"QA", "QB"}, rows)
+                            For i As Integer = 1 To 3
+                                Click(Member(wizard, "CmdNext"))
+                            Next
+                        End Sub, folder)
         End Using
+        Assert.Equal({"零件代号", "QA", "QB"}, Column(IO.Directory.GetFiles(folder, "零件明细表*.xls").Single(), 3))
+    End Sub
+
+    <Fact>
+    Public Sub DrawingCatalogueIsWrittenToADefaultWorkbookInTheChosenFolder()
+        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('CA','NCA',0,0,4,'','CA')")
+        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('CA',1,'CA','NCA',1,'通用零件','sa','2026-01-01 08:00:00')")
+        AccessDatabase.ExecuteNonQuery("insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater,EvvovoObjectId) values ('CD1','机架图','图纸',1,8,'',0,'ca.dwg','sa','DWG-CA')")
+        AccessDatabase.ExecuteNonQuery("insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('CD1',1,'机架图','2024-01-01','sa','ca.dwg',0,'8','DWG-CA')")
+        AccessDatabase.ExecuteNonQuery("insert into parttodoc (PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) values ('CA',1,'CD1',1,'图纸','sa','机架图',1)")
+        Dim folder As String = NewFolder()
+        ' 结构编辑器的“图纸目录”：零件 CA
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport With {.StrId = "CA", .PrdOrPart = "prt", .StatusId = "", .Viewtype = 1, .IsDate = False}.OutputReportDoc()
+        Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPutDoc")
+            CType(Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "DWGCAT"
+            AnsweringNo(Sub()
+                            For i As Integer = 1 To 3
+                                Click(Member(wizard, "CmdNext"))
+                            Next
+                        End Sub, folder)
+        End Using
+        Assert.Equal({"图档代号", "DWG-CA"}, Column(IO.Directory.GetFiles(folder, "DWGCAT*.xls").Single(), 2))
     End Sub
 
     <Fact>
