@@ -4,7 +4,7 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 结构编辑器的快速报表（054 → 085）、组织选择（059）、甘特图表头（010），在种子 PDM.mdb 上；消息框答“否”。
+''' 结构编辑器的快速报表与图纸目录（054 → 085）、组织选择（059）、任务提交与甘特图表头（033/010），在种子 PDM.mdb 上；消息框答“否”。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class QuickReportOrgTests
@@ -114,6 +114,19 @@ Public Class QuickReportOrgTests
                         End Sub, folder)
         End Using
         Assert.Equal({"图档代号", "DWG-CA"}, Column(IO.Directory.GetFiles(folder, "DWGCAT*.xls").Single(), 2))
+    End Sub
+
+    <Fact>
+    Public Sub TaskIsSubmittedOnlyOnceItsSubtasksAreDone()
+        AccessDatabase.ExecuteNonQuery("insert into Tasks (id,project,name,actor,state,completepercent) values ('RT','RP','t','sa','运行',100),('RS','RP','s','sa','运行',50)")
+        AccessDatabase.ExecuteNonQuery("insert into TaskBreakdown (task,taskchild) values ('RP','RT'),('RT','RS')")
+        Dim task As New Evvovo.FenmeNo.BRL.Project.PDMTask
+        task.DbSelect("where id='RT'")
+        AnsweringNo(Sub() Assert.False(task.TransformState("提交")))
+        AccessDatabase.ExecuteNonQuery("update Tasks set state='完成' where id='RS'")
+        task.DbSelect("where id='RT'")
+        Assert.True(task.TransformState("提交"))
+        Assert.Equal("提交", AccessDatabase.ExecuteScalar("select state from Tasks where id='RT'").ToString)
     End Sub
 
     <Fact>
