@@ -132,6 +132,7 @@ CREATE TABLE FulTxtSearchResult (filename VARCHAR(255) COLLATE NOCASE, orgname V
 CREATE TABLE FenmeNo_ProductVer (pdmRevision VARCHAR(64) COLLATE NOCASE);
 -- document types seeded in seed.sql (ConfigCommFunc.CreateDocType makes the same table for each new type)
 CREATE TABLE drawing (oid VARCHAR(64) COLLATE NOCASE, version INT, name VARCHAR(64) COLLATE NOCASE, createtime DATETIME, creater VARCHAR(32) COLLATE NOCASE, filename VARCHAR(255) COLLATE NOCASE, securitylevel INT, status VARCHAR(8) COLLATE NOCASE, filetype VARCHAR(64) COLLATE NOCASE, EvvovoObjectId VARCHAR(64) COLLATE NOCASE, PRIMARY KEY(oid,version));
+CREATE TABLE partdrawing (oid VARCHAR(64) COLLATE NOCASE, version INT, name VARCHAR(64) COLLATE NOCASE, createtime DATETIME, creater VARCHAR(32) COLLATE NOCASE, filename VARCHAR(255) COLLATE NOCASE, securitylevel INT, status VARCHAR(8) COLLATE NOCASE, filetype VARCHAR(64) COLLATE NOCASE, EvvovoObjectId VARCHAR(64) COLLATE NOCASE, PRIMARY KEY(oid,version));
 CREATE TABLE document (oid VARCHAR(64) COLLATE NOCASE, version INT, name VARCHAR(64) COLLATE NOCASE, createtime DATETIME, creater VARCHAR(32) COLLATE NOCASE, filename VARCHAR(255) COLLATE NOCASE, securitylevel INT, status VARCHAR(8) COLLATE NOCASE, filetype VARCHAR(64) COLLATE NOCASE, EvvovoObjectId VARCHAR(64) COLLATE NOCASE, PRIMARY KEY(oid,version));
 -- ERP comparison (PDMIntergrateERP, SQL Server branch): the PDM-side copies of the ERP lists
 CREATE TABLE zbomtmp (superno VARCHAR(64) COLLATE NOCASE, subno VARCHAR(64) COLLATE NOCASE, qty DOUBLE, number DOUBLE, inputdate DATETIME);

@@ -577,3 +577,14 @@ INSERT INTO classprops SELECT 'ProductFolder__100002',prop,name,dataType,length,
 -- drawing catalogue (FrmReportOutPutDoc lists reports without a class): the drawing's code, name and file
 INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('DWGCAT','图纸目录','','','',8,0);
 INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('DWGCAT','图档代号',0,'',''),('DWGCAT','名称',1,'',''),('DWGCAT','文件名',2,'','');
+-- a part-attachment document type (datatype bit 8, TiConfig's "零件附件") bound to Pro/ENGINEER beside 图纸: a drawing
+-- checked in under it is its title-block part's file, which insert part (CallFrmInstpart) hands to the CAD program
+INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES ('partdrawing','零件图',10,'1','none','none','none','none','pdmBinVault','DocCode','PROENGINEER');
+INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) VALUES ('partdrawing','','pdmdoctype',0,'');
+INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('partdrawing','零件图',4,'partdrawing','');
+INSERT INTO classprops SELECT 'partdrawing',prop,name,dataType,length,defaultValue,attr,remark,dispIndex,inputParam,pdmnull,width,height,gridname,attrgroup,IsOnly FROM classprops WHERE class='drawing';
+INSERT INTO classsecuritylevels (class,securityLevel) VALUES ('partdrawing',3);
+INSERT INTO manageobj (clsid,name) VALUES ('partdrawing','零件图');
+INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','partdrawing',8191);
+INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) SELECT 'partdrawing_structure',docrevision,orgname,content,filesize FROM binaryfiles WHERE filename='drawing_structure';
+INSERT INTO newdictionary (username,sysname,doctype,type) SELECT username,sysname,'@partdrawing@',type FROM newdictionary WHERE doctype='@drawing@';

@@ -841,7 +841,7 @@ listening:
                 docModule = folderInfos(3)
                 partDocTypeName = folderInfos(6)
                 If docModule = "PartMaster" Then
-                    Dim fileInfos As Collection = GetPartDocFile(folderInfos(10), 0)
+                    Dim fileInfos As Collection = GetPartDocFile(folderInfos(10), folderInfos(1))
                     ' A part master with no files returns "" with no message.
                     If fileInfos.Count > 0 Then
 
