@@ -580,3 +580,14 @@ INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES (
 -- part BOM (FrmReportOutPut; the id CadOutput names, M_partdetail), offered in the structure editor's quick-report menu (version=1)
 INSERT INTO reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) VALUES ('零件明细表','零件明细表','','partrevision','零件',8,1);
 INSERT INTO reportfield (reportid,fieldname,fieldid,fieldorgid,classid) VALUES ('零件明细表','零件代号',0,'pmaster.EvvovoObjectId','partrevision'),('零件明细表','零件名称',1,'preport.pdm_report_subname','partrevision'),('零件明细表','数量',2,'preport.pdm_report_number','partrevision');
+-- a part-attachment document type (datatype bit 8, TiConfig's "零件附件") bound to Pro/ENGINEER beside 图纸: a drawing
+-- checked in under it is its title-block part's file, which insert part (CallFrmInstpart) hands to the CAD program
+INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES ('partdrawing','零件图',10,'1','none','none','none','none','pdmBinVault','DocCode','PROENGINEER');
+INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) VALUES ('partdrawing','','pdmdoctype',0,'');
+INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('partdrawing','零件图',4,'partdrawing','');
+INSERT INTO classprops SELECT 'partdrawing',prop,name,dataType,length,defaultValue,attr,remark,dispIndex,inputParam,pdmnull,width,height,gridname,attrgroup,IsOnly FROM classprops WHERE class='drawing';
+INSERT INTO classsecuritylevels (class,securityLevel) VALUES ('partdrawing',3);
+INSERT INTO manageobj (clsid,name) VALUES ('partdrawing','零件图');
+INSERT INTO funrolepower (funroleid,objtype,power) VALUES ('sa','partdrawing',8191);
+INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) SELECT 'partdrawing_structure',docrevision,orgname,content,filesize FROM binaryfiles WHERE filename='drawing_structure';
+INSERT INTO newdictionary (username,sysname,doctype,type) SELECT username,sysname,'@partdrawing@',type FROM newdictionary WHERE doctype='@drawing@';
