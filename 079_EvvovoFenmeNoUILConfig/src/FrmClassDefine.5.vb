@@ -207,10 +207,10 @@ Partial Public Class FrmClassDefine
         tempStr = Mid(fileSourName, InStrRev(fileSourName, ".") + 1)
         outPutFilePath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), fileSourName, ResourceComm.GetResourceInfo("M_file") & " (*. " & tempStr & ")|*." & tempStr, SaveFileDlg, True)
         If outPutFilePath = "" Then Exit Sub
-        ' fileName gets the folder and fileExtent the file name, so "C:\out\a.dwg" gives "C:\out"
+        ' fileName gets the folder and fileExtent the file name (split at the last "\" or "/"), so "C:\out\a.dwg" gives "C:\out"
         ' and "a.dwg".
-        fileName = Mid(outPutFilePath, 1, InStrRev(outPutFilePath, "\") - 1)
-        fileExtent = Mid(outPutFilePath, InStrRev(outPutFilePath, "\") + 1)
+        fileName = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
+        fileExtent = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
 
         If DocCommFunc.GetFileToLocal(DefaultFilePath_structure, fileExtent, "1111", False, "", fileName, "") Then
             MsgBox(ResourceComm.GetResourceInfo("C_template") & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
@@ -466,8 +466,8 @@ next2:
         tempStr = Mid(fileSourName, InStrRev(fileSourName, ".") + 1)
         outPutFilePath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), fileSourName, ResourceComm.GetResourceInfo("M_file") & " (*. " & tempStr & ")|*." & tempStr, SaveFileDlg, True)
         If outPutFilePath = "" Then Exit Sub
-        fileName = Mid(outPutFilePath, 1, InStrRev(outPutFilePath, "\") - 1)
-        fileExtent = Mid(outPutFilePath, InStrRev(outPutFilePath, "\") + 1)
+        fileName = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
+        fileExtent = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
 
         If DocCommFunc.GetFileToLocal(DefaultFilePath_template, fileExtent, "1111", False, "", fileName, "") Then
             MsgBox(ResourceComm.GetResourceInfo("C_template") & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
