@@ -408,7 +408,7 @@ Public Class PDMPartType
             strSql = "delete from FenmeNoClassHierachy where pdmclassid='" & QuoteSql(typeId) & "'"
             AccessDatabase.ExecuteNonQuery(strSql)
 
-            strSql = "update classprops set defaultvalue =iif(instr(defaultvalue, '" & QuoteSql(typeId) & "')=1,'', left(defaultvalue, instr(defaultvalue, '" & QuoteSql(typeId) & "'))) + " & _
+            strSql = "update classprops set defaultvalue =iif(instr(defaultvalue, '" & QuoteSql(typeId) & "')=1,'', left(defaultvalue, instr(defaultvalue, '" & QuoteSql(typeId) & "')-1)) + " & _
                     "'' + right(defaultvalue, len(defaultvalue) - instr(defaultvalue, '" & QuoteSql(typeId) & "') - len('" & QuoteSql(typeId) & "')) " & _
                     " where class='PartRevision' and prop='type'"
             AccessDatabase.ExecuteNonQuery(strSql)

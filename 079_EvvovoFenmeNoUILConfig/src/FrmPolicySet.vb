@@ -89,6 +89,7 @@ Public Class FrmPolicySet
         Dim num As Integer
         For Each filePath In filePathArray
             policyData = IO.File.ReadAllText(filePath)
+            filePath = Replace(filePath, "/", "\") '下面按 "\" 取文件名（Mono 的对话框给出 "/" 路径）
             ' The name is the file name without its extension. For "C:\t\abc.xml", the last "\" is
             ' at 4 and the "." at 8, so Mid starts at 6 (1-based, the "a") and takes 8-4-1=3
             ' characters, giving "abc".

@@ -335,7 +335,7 @@ Public Class FrmSecuritySet
             ' reports it.
             Dim iPointFirst As Integer = source.LastIndexOf("__")
             Dim iPointSecond As Integer = source.LastIndexOf(".")
-            Dim iPointThird As Integer = source.LastIndexOf("\")
+            Dim iPointThird As Integer = source.Replace("/", "\").LastIndexOf("\")
             ' The folder keeps its trailing "\", so localPath + fileName at the mount step is a
             ' full path.
             localPath = source.Substring(0, iPointThird + 1)

@@ -40,10 +40,10 @@ Public Class FrmToolsSet
         If Trim(strLocalFile) = "" Then
             Exit Sub
         End If
-        ' Splits at the last backslash, e.g. "C:\cfg\PDMIntegrationConfig.ini" gives "C:\cfg" and
+        ' Splits at the last backslash or slash, e.g. "C:\cfg\PDMIntegrationConfig.ini" gives "C:\cfg" and
         ' "PDMIntegrationConfig.ini".
-        strLocalPath = Mid(strLocalFile, 1, InStrRev(strLocalFile, "\") - 1)
-        strFile = Mid(strLocalFile, InStrRev(strLocalFile, "\") + 1)
+        strLocalPath = Mid(strLocalFile, 1, InStrRev(Replace(strLocalFile, "/", "\"), "\") - 1)
+        strFile = Mid(strLocalFile, InStrRev(Replace(strLocalFile, "/", "\"), "\") + 1)
         If DocCommFunc.DownLoadDoc("erp", strFile, "5432", "", "", strLocalPath, "") = False Then '必须走文件上传下载
             MsgBox(ResourceComm.GetResourceInfo("M_dwfailresea") + Err.Description, MsgBoxStyle.Information)
         Else
