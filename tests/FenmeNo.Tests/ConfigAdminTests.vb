@@ -1,0 +1,175 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.Common.Declare
+Imports Evvovo.FenmeNo.DEL.Common
+
+''' <summary>
+''' TiConfig jobs not covered by AdminTests and ConfigJobTests: a type's form template (A7), part-class deletion and
+''' product-folder categories (A8), policy templates, security disk and the ERP switch (A9).
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ConfigAdminTests
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitFunctionConfig(0)
+        TiConfig.Program.StartUp()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
+    End Sub
+
+    Private Shared Function Member(Of T)(ByVal form As Object, ByVal name As String) As T
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = form.GetType.GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(form, Nothing), T)
+        Return CType(form.GetType.GetField(name, flags).GetValue(form), T)
+    End Function
+
+    Private Shared Sub Handler(ByVal form As Object, ByVal name As String)
+        form.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs act while a timer answers each message box with its first button; returns the texts.</summary>
+    Private Shared Function Answer(ByVal act As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           texts.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                           f.Controls.OfType(Of Button)().First().PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>A Word template (.docx content, as the Word stand-in reads) holding the given placeholders.</summary>
+    Private Shared Function WordTemplate(ByVal name As String, ByVal ParamArray placeholders() As String) As String
+        Dim file As String = IO.Path.Combine(Define.g_PdmSystem.TempFolder, "src", name)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        Dim doc As New NPOI.XWPF.UserModel.XWPFDocument
+        For Each p As String In placeholders
+            doc.CreateParagraph().CreateRun().SetText(p)
+        Next
+        Using fs As New IO.FileStream(file, IO.FileMode.Create)
+            doc.Write(fs)
+        End Using
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub AFormTemplateAppliedAgainReplacesTheStoredOneWhichTheTypeThenShows()
+        Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
+            screen.Show()
+            Dim tree As TreeView = Member(Of TreeView)(screen, "tvModel")
+            Dim open As Action = Sub() screen.GetType.GetMethod("tvModel_NodeMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, New Object() {tree, New TreeNodeMouseClickEventArgs(tree.Nodes.Find("doc__document", True)(0), MouseButtons.Left, 2, 0, 0)})
+            open()
+            Dim tabs As TabControl = Member(Of TabControl)(screen, "TabControl")
+            tabs.SelectedTab = tabs.TabPages("TabPageTemplate")
+            Dim view As UIL.Browser.PDMBrowser = Member(Of UIL.Browser.PDMBrowser)(screen, "PDMView")
+            Try
+                ' What the file dialog of cmdTemAdd_Click hands on; the template holds one of the type's attributes.
+                For Each name As String In {"first.doc", "second.doc"}
+                    view.BrowserFileName = WordTemplate(name, "<fenmeno_name>")
+                    Answer(Sub() Handler(screen, "cmdTemApply_Click"))
+                Next
+                Assert.Equal("second.doc", AccessDatabase.ExecuteScalar("select orgname from binaryfiles where filename='document__template'"))
+                Assert.Equal("name", AccessDatabase.ExecuteScalar("select sysname from newdictionary where doctype='@document@' and type='11'"))
+                view.BrowserFileName = ""
+                open()
+                Assert.Equal(IO.Path.Combine(Define.g_PdmSystem.TempFolder, "second.doc"), view.BrowserFileName.Replace("\", "/"))
+            Finally
+                BRL.Config.ConfigCommFunc.DeletePDMDict("document__template", "@document@", "'11'", "1111", "document")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAPartClassTakesJustItsNameOutOfThePartTypeList()
+        Const sql As String = "select defaultvalue from classprops where class='partrevision' and prop='type'"
+        Define.InitPartType()
+        Dim before As String = CStr(AccessDatabase.ExecuteScalar(sql))
+        Assert.Equal("", Define.g_PartTypeProcess.Create("pc15", "PC*", "", 9, 0, ""))
+        Assert.Equal(before & "pc15,", CStr(AccessDatabase.ExecuteScalar(sql)))
+        Assert.Equal("", BRL.Config.ConfigCommFunc.DeletePartChildClass("pc15"))
+        Assert.Equal(before, CStr(AccessDatabase.ExecuteScalar(sql)))
+    End Sub
+
+    <Fact>
+    Public Sub AProductFolderCategoryIsAddedWithItsAttributesAndDeleted()
+        Using screen As New UIL.Config.FrmFolderConfig
+            screen.Show()
+            Handler(screen, "ToolStripMenuItemNewFolderClass_Click")
+            Dim id As String = Member(Of TextBox)(screen, "TextBoxTypeId").Text
+            Member(Of TextBox)(screen, "TextBoxTypeName").Text = "fc15"
+            Answer(Sub() Handler(screen, "ButtonOK_Click"))
+            Assert.Equal("fc15", AccessDatabase.ExecuteScalar("select name from foldertype where id=" & id))
+            Assert.True(CInt(AccessDatabase.ExecuteScalar("select count(*) from classprops where class='ProductFolder__" & id & "'")) > 0)
+            Assert.Equal("ProductFolder__" & id, Member(Of TreeView)(screen, "tvModel").SelectedNode.Name)
+            Handler(screen, "ToolStripMenuItemDelFolderClass_Click")
+            Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from foldertype where id=" & id)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub APolicyTemplateDeletedFromTheListIsGoneOnceSaved()
+        AccessDatabase.ExecuteNonQuery("insert into TiFP_Template (name,contents) values ('p15','<policy/>')")
+        Using screen As New UIL.Config.FrmPolicySet
+            screen.Show()
+            Dim list As ListView = Member(Of ListView)(screen, "ListViewPolicy")
+            list.Items("p15").Selected = True
+            Answer(Sub() Handler(screen, "ToolStripButtonDelete_Click"))
+            Assert.False(list.Items.ContainsKey("p15"))
+            Handler(screen, "ToolStripButtonSave_Click")
+        End Using
+        Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from TiFP_Template where name='p15'")))
+    End Sub
+
+    <Fact>
+    Public Sub TheSecurityDiskSizeIsSavedAndABackupUnpacksBesideItsArchive()
+        Dim archive As String = IO.Path.Combine(Define.g_PdmSystem.TempFolder, "bak__d15.zip")
+        Dim disk As String = IO.Path.Combine(IO.Directory.CreateDirectory(Define.g_PdmSystem.TempFolder & "/src").FullName, "d15.dis")
+        IO.File.WriteAllText(disk, "disk")
+        Assert.True(BRL.FileService.Compress.CompressTo(disk, archive))
+        Using screen As New UIL.Config.FrmSecuritySet
+            screen.Show()
+            Member(Of CheckBox)(screen, "CheckBoxDiskStart").Checked = True
+            Member(Of TextBox)(screen, "TextBoxDiskSize").Text = "100"
+            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            ' The chosen archive path comes with '/' under Mono; the disk file is unpacked into its folder.
+            Member(Of TextBox)(screen, "TextBoxDisk").Text = archive
+            Answer(Sub() Handler(screen, "ButtonLoadDisk_Click"))
+        End Using
+        Assert.Equal("100", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "SecurityDiskSize"))
+        Assert.Equal("1", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartSecurityDisk"))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Define.g_PdmSystem.TempFolder, "d15.dis")))
+    End Sub
+
+    <Fact>
+    Public Sub TheErpSwitchTakesTheTableAtOnceButExcelOnlyWithAnUploadedConfigFile()
+        Using screen As New UIL.Config.FrmToolsSet
+            screen.Show()
+            Member(Of CheckBox)(screen, "CheckBoxStart").Checked = True
+            Member(Of RadioButton)(screen, "RadioButtonTable").Checked = True
+            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            Assert.Equal("3", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartIntegration"))
+            Assert.Equal("3", Define.IntegrateType)
+            Member(Of RadioButton)(screen, "RadioButtonK3").Checked = True
+            Dim texts As List(Of String) = Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            Assert.Equal(Common.Resource.ResourceComm.GetResourceInfo("M_nouploaderpfile"), texts.Single)
+            Assert.Equal("3", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartIntegration"))
+            Member(Of CheckBox)(screen, "CheckBoxStart").Checked = False
+            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+        End Using
+    End Sub
+End Class
