@@ -15,7 +15,11 @@ Imports Evvovo.FenmeNo.UIL.Integration
 Public Class CadInsertPartTests
     Implements IDisposable
 
+    Private ReadOnly typeName As String = IntegrationCommFunc.DocTypeFileName, typeId As String = IntegrationCommFunc.DocTypeId
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        IntegrationCommFunc.DocTypeFileName = typeName
+        IntegrationCommFunc.DocTypeId = typeId
         Call New IntegrationJobTests().Dispose()
     End Sub
 

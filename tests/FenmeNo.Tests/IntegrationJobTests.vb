@@ -20,6 +20,8 @@ Public Class IntegrationJobTests
         Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PDMS\PDM", True)
             If key IsNot Nothing Then key.DeleteValue("WorkPath", False) : key.DeleteValue("workpath", False)
         End Using
+        ' A check-in window remembers its folder there on closing; a later run's check-in would file into that id.
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FenmeNoConfig.ini"))
     End Sub
 
     ' Answers every message box with Yes (or OK) from a timer on this thread; counts them.
