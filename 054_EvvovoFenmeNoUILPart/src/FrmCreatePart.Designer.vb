@@ -561,7 +561,7 @@ Partial Class FrmCreatePart
         '
         Me.AcceptButton = Me.cmdImport
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.CancelButton = Me.cmdExit
         Me.ClientSize = New System.Drawing.Size(675, 452)

@@ -2,6 +2,7 @@ Imports Evvovo.FenmeNo.BRL.Part
 Imports Evvovo.FenmeNo.BRL.Folder
 Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.Common.Resource
+Imports Evvovo.FenmeNo.UIL.Common
 
 ''' <summary>
 ''' 零件界面的公共入口：产品结构、零件查询、新建零件菜单、复制零件，以及选择下级零件的回调。
@@ -38,9 +39,12 @@ Public Class UilPartCommFunc
         Return True
     End Function
 
-    ''' <summary>打开零件查询窗口；isRelate 时作为选择窗口，选定后发出 RelatePart</summary>
+    ''' <summary>先取零件查询条件，再打开零件查询窗口列出结果；isRelate 时作为选择窗口，选定后发出 RelatePart。取消查询时为 Nothing</summary>
     Public Shared Function QueryPart(ByVal parentWin As Form, ByVal partType As Integer, ByVal isRelate As Boolean) As FrmPartList
+        Dim sqlQuery As String = UilCommFunc.QueryString("partrevision", ResourceComm.GetResourceInfo("l"), "")
+        If sqlQuery = "" Then Return Nothing
         Dim frm As New FrmPartList
+        frm.strSqlSource = sqlQuery
         frm.partType = partType
         frm.IsRelate = isRelate
         If parentWin IsNot Nothing AndAlso parentWin.IsMdiContainer Then frm.MdiParent = parentWin
