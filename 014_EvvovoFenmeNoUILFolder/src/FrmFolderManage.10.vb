@@ -415,6 +415,7 @@ Partial Public Class FrmFolderManage
                         frmPsmCompare.PartObjectId2 = ObjectId
                         frmPsmCompare.PartVer2 = rev
                         frmPsmCompare.cboCompareOrder.Items.Add(ObjectId & "__" & rev)
+                        frmPsmCompare.cboCompareOrder.Tag = id '选中此项时比较窗口从 Tag 读回第二个零件
                         frmPsmCompare.cboCompareOrder.Text = ObjectId & "__" & rev
                         frmPsmCompare.Activate()
                     End If

@@ -1092,6 +1092,7 @@ lb_err:
             frmPsmCompare.PartObjectId2 = sObjectId
             frmPsmCompare.PartVer2 = CShort(sPartVer)
             frmPsmCompare.cboCompareOrder.Items.Add(sObjectId & "__" & CShort(sPartVer))
+            frmPsmCompare.cboCompareOrder.Tag = sPartId '选中此项时比较窗口从 Tag 读回第二个零件
             frmPsmCompare.cboCompareOrder.Text = sObjectId & "__" & CShort(sPartVer)
             frmPsmCompare.Activate()
         End If
