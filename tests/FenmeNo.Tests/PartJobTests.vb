@@ -8,9 +8,10 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Common
 Imports Evvovo.FenmeNo.UIL.DataObject
 Imports Evvovo.FenmeNo.UIL.Part
+Imports Evvovo.FenmeNo.UIL.Order
 
 ''' <summary>
-''' 零件与产品结构的作业（054）：结构编辑器、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限。
+''' 零件与产品结构的作业（054）：结构编辑器、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartJobTests
@@ -153,5 +154,81 @@ Public Class PartJobTests
             Assert.True(Define.g_RightClass.IfHasPropRight("part", prop, RoleRight.Browse, root, 1), prop)
         Next
         Assert.False(Define.g_RightClass.IfHasPropRight("part", "type", RoleRight.Browse, root, 1))
+    End Sub
+
+    <Fact>
+    Public Sub ThePartListAsksForItsConditionsFirstAndListsTheirResult()
+        NewStructure()
+        Dim list As FrmPartList = Nothing
+        WithDialogs(Sub() list = UilPartCommFunc.QueryPart(Nothing, 0, False), Sub(d) Find(Of Button)(d, "CmdExit").PerformClick())
+        Assert.Null(list)
+        WithDialogs(Sub() list = UilPartCommFunc.QueryPart(Nothing, 0, False), Sub(d) Find(Of Button)(d, "CmdQuery").PerformClick())
+        Assert.NotEmpty(Find(Of ListView)(list, "lvPart").Items)
+        list.Dispose()
+    End Sub
+
+    Private Shared Function Serial(ByVal root As String, ByVal subId As String) As Integer
+        Return CInt(AccessDatabase.ExecuteScalar($"select serial from parttopart where superid='{root}' and subid='{subId}'"))
+    End Function
+
+    <Fact>
+    Public Sub ReorderingSubPartsInTheirDialogSavesTheNewSerials()
+        Dim root As String = NewStructure()
+        Dim frm As FrmPSM = OpenPsm(root)
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        tv.SelectedNode = tv.Nodes(0)
+        GetType(FrmPSM).GetMethod("TvMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {tv.SelectedNode})
+        Dim inside As Boolean
+        WithDialogs(Sub() CType(Member(frm, "mnupoppartserial"), ToolStripMenuItem).PerformClick(),
+                    Sub(d)
+                        Dim ok As Button = Find(Of Button)(d, "cmdOk")
+                        inside = ok.Bottom <= d.ClientSize.Height AndAlso Find(Of ListView)(d, "LvPart").Bottom < ok.Top
+                        ' 第一个子件移到第 2 位
+                        Find(Of TextBox)(d, "txtSerial").Text = "2"
+                        d.GetType().GetMethod("TxtSerialKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, Nothing)
+                        ok.PerformClick()
+                    End Sub)
+        Assert.True(inside)
+        Assert.Equal({2, 1}, {Serial(root, root & "A"), Serial(root, root & "B")})
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ACopyGoesWithItsStructureIntoTheFolderPickedInTheDialog()
+        Dim root As String = NewStructure()
+        ' 代号末尾不是数字时窗体加载即提示手工填写（MsgBox）
+        WithDialogs(Sub() UilPartCommFunc.CopyPart(root, 1, True, False, True, ""), Sub(d) Return)
+        Dim frm As FrmCreatePart = Application.OpenForms.OfType(Of FrmCreatePart)().Last()
+        Dim picker As Control = Find(Of Control)(frm, "FolderTree1")
+        Assert.True(picker.Right <= picker.Parent.ClientSize.Width AndAlso picker.Bottom <= picker.Parent.ClientSize.Height)
+        picker.Tag = "1"
+        picker.Text = "目录"
+        Find(Of TextBox)(frm, "txtPartId").Text = root & "C"
+        WithDialogs(Sub() Find(Of Button)(frm, "cmdImport").PerformClick(), Sub(d) Return)
+        Dim copy As String = CStr(AccessDatabase.ExecuteScalar($"select id from pmaster where EvvovoObjectId='{root}C'"))
+        Assert.Equal(2, CInt(AccessDatabase.ExecuteScalar($"select count(*) from parttopart where superid='{copy}'")))
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar($"select count(*) from pdmfolder where containerid='1' and goodsoid='{copy}'")))
+    End Sub
+
+    <Fact>
+    Public Sub TheSecondPartChosenInTheListIsComparedWithTheFirst()
+        Dim a As String = NewStructure(), b As String = NewStructure()
+        Dim list As New FrmPartList With {.strSqlSource = $"select * from partrevision join pmaster on (partrevision.id=pmaster.id) where partrevision.id in ('{a}','{b}')"}
+        list.Show()
+        Dim lv As ListView = Find(Of ListView)(list, "lvPart")
+        a = lv.Items(0).Text : b = lv.Items(1).Text
+        AccessDatabase.ExecuteNonQuery($"delete from parttopart where superid='{b}' and subid='{b}B'")
+        For Each item As ListViewItem In lv.Items
+            item.Focused = True
+            Find(Of ToolStrip)(list, "Toolbar1").Items("compare").PerformClick()
+        Next
+        Dim frm As FrmProductStructureCompare = Application.OpenForms.OfType(Of FrmProductStructureCompare)().Last()
+        Assert.Equal(b, frm.PartId2)
+        WithDialogs(Sub() frm.ToolStripButtonOutput.PerformClick(), Sub(d) CType(d, FrmPsmCompareStyle).cmdOk.PerformClick())
+        ' b 少了子件 aB（数量 3）
+        Dim rows = Find(Of ListView)(frm, "LvChange").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text.Trim()).ToList()
+        Assert.Contains(a & "B", rows)
+        frm.Dispose()
+        list.Dispose()
     End Sub
 End Class
