@@ -211,8 +211,8 @@ Partial Public Class FrmImport
 
     Private Function GetDataGridViewRow(ByVal localFile As String, ByVal index As Integer) As DataGridViewRow
         Dim row As New DataGridViewRow
-        ' With no backslash, LastIndexOf returns -1, so the whole string is taken as the name.
-        Dim fileNameEx As String = localFile.Substring(localFile.LastIndexOf("\") + 1)
+        ' The name follows the last "\" or "/"; with neither, the whole string is taken as the name.
+        Dim fileNameEx As String = localFile.Substring(Replace(localFile, "/", "\").LastIndexOf("\") + 1)
 
         Dim strDocNumber As String
 

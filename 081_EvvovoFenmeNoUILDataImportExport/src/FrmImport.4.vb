@@ -181,7 +181,7 @@ Partial Public Class FrmImport
 
         For Each str In colFolder
             '把str的最后一级去掉，再去colFolderId中查找父目录的ID，这样目录才能多级创建，而不是始终在第一层创建
-            pathname = str.Substring(0, str.LastIndexOf("\"))
+            pathname = str.Substring(0, Replace(str, "/", "\").LastIndexOf("\"))
             If colFolderId.Contains(pathname) Then
                 parentFolderId = CInt(colFolderId(pathname))
             Else
@@ -189,7 +189,7 @@ Partial Public Class FrmImport
             End If
 
             '这里获取文件名的时候一定要用LastIndexOf，用IndexOf时遇到中文浮点数之类文件的时候会报错。
-            foldername = str.Substring(str.LastIndexOf("\") + 1)
+            foldername = str.Substring(Replace(str, "/", "\").LastIndexOf("\") + 1)
             LvInfo.Items.Add("")
             If pdmFolder.IsFolderExist(parentFolderId, foldername, newFolderId) Then
                 LvInfo.Items.Add(ResourceComm.GetResourceInfo("d") + " 【" + foldername + "】 " + ResourceComm.GetResourceInfo("M_HadNOp"))

@@ -183,7 +183,7 @@ Partial Public Class FrmImport
                     Continue For
                 End If
 
-                n = fName.LastIndexOf("\")
+                n = Replace(fName, "/", "\").LastIndexOf("\")
                 If n = Len(fName) Or Trim(fName) = "" Then
                     LvInfo.Items.Add("")
                     LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("M_LTTypeNNOp"))
@@ -331,7 +331,7 @@ Partial Public Class FrmImport
                                 ' file path. For example, "D:\out\sub\a.dwg" looks up the key
                                 ' "D:\out\sub". A missing key makes the Collection throw,
                                 ' which ends the whole import in the Catch.
-                                pdmFolder.InsertObj(oid, 1, pdmdoc.ClsId, pdmdoc.ClassName, CInt(colFolderId(fName.Substring(0, fName.LastIndexOf("\")))), "", 0)
+                                pdmFolder.InsertObj(oid, 1, pdmdoc.ClsId, pdmdoc.ClassName, CInt(colFolderId(fName.Substring(0, Replace(fName, "/", "\").LastIndexOf("\")))), "", 0)
                             End If
                         End If
                         LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_NewTFnsh"))
