@@ -570,6 +570,11 @@ INSERT INTO newdictionary (username,sysname,doctype,type) VALUES
 ('图号','EvvovoObjectId','@drawing@','2'),('名称','name','@drawing@','2'),('数量','num','@drawing@','2'),
 ('图号','EvvovoObjectId','@drawing@','3'),('名称','name','@drawing@','3'),('零件类型','type','@drawing@','3');
 INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) VALUES ('drawing_structure','1111','structure.mod',X'504B030414000000080046868E5D263EC9170F0000000D0000000D0000007374727563747572652E6D6F648B2E2E292A4D2E292D4A8DE5E50200504B0102140314000000080046868E5D263EC9170F0000000D0000000D00000000000000000000008001000000007374727563747572652E6D6F64504B050600000000010001003B0000003A0000000000',139);
+-- the title-block/BOM names of a document type that has none of its own (capture import, FrmImport: BOM quantity "number")
+INSERT INTO newdictionary (username,sysname,doctype,type) VALUES
+('图号','EvvovoObjectId','@default_docclass@','1'),('名称','name','@default_docclass@','1'),
+('图号','EvvovoObjectId','@default_docclass@','2'),('名称','name','@default_docclass@','2'),('数量','number','@default_docclass@','2'),
+('图号','EvvovoObjectId','@default_docclass@','3'),('名称','name','@default_docclass@','3'),('零件类型','type','@default_docclass@','3');
 -- one product-folder category (as FrmFolderConfig saves it) for the folder manager's new-product menu
 INSERT INTO foldertype (id,name,type,remark) VALUES ('100002','产品',1,'');
 INSERT INTO classes (id,name,attr,propTable,propDB) VALUES ('ProductFolder__100002','产品',1,'prdfolder','pdm2010');
