@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Evvovo.FenmeNo.BRL.GlobalDefine
+Imports Evvovo.FenmeNo.DEL.Common
+Imports Evvovo.FenmeNo.UIL.DataImportExport
+
+''' <summary>
+''' 081 FrmImport 的三种导入（本地文件、采集、Excel属性表）放进根目录，在种子 PDM.mdb 上；采集走 CATCHLIB 替身。
+''' </summary>
+<Collection("PDM.mdb")>
+Public Class ImportJobTests
+
+    Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "imp" & Guid.NewGuid().ToString("N").Substring(0, 8))
+
+    Public Sub New()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitFunctionConfig(265)   ' as the login leaves it (with parts)
+        Evvovo.FenmeNo.Program.StartUp()
+        Define.g_PdmSystem.TempFolder = Directory.CreateDirectory(Path.Combine(work, "tmp")).FullName
+    End Sub
+
+    Private Shared Function Scalar(ByVal sql As String) As String
+        Return CStr(AccessDatabase.ExecuteScalar(sql))
+    End Function
+
+    Private Shared Function Ctl(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+        Return CType(frm.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 and returns the log lines.</summary>
+    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False) As String()
+        Using frm As New FrmImport With {.ImportFile = files, .ImportType = type, .ClsId = cls, .ClsName = clsName, .ClsType = clsType,
+                                         .FolderId = 1, .IDCreateMode = "2", .IsCreateFolder = createFolder,
+                                         .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
+            frm.Show()
+            frm.cmdImport.PerformClick()
+            Return Ctl(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub LocalFilesLandInTheFolderUnderTheirNames()
+        Dim name As String = "L" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        File.WriteAllText(Path.Combine(work, name & ".txt"), "text")
+        Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".txt"})
+        Dim oid As String = Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
+        Assert.Equal(name & ".txt", Scalar($"select filename from drawing where oid='{oid}'"))
+        Assert.Equal(name, Scalar($"select name from drawing where oid='{oid}'"))
+        Assert.Equal("4", Scalar($"select filesize from binaryfiles where filename='{oid}'"))
+        Assert.Equal("1", Scalar($"select containerid from pdmfolder where goodsoid='{oid}'"))
+    End Sub
+
+    <Fact>
+    Public Sub AChosenDirectoryBecomesASubfolderHoldingItsFiles()
+        Dim dir As String = Path.Combine(work, "D" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(dir)
+        Dim name As String = "F" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        File.WriteAllText(Path.Combine(dir, name & ".txt"), "x")
+        Import(0, "drawing", "图纸", "doc", {dir}, True)
+        Dim oid As String = Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
+        Dim folder As String = Scalar($"select containerid from pdmfolder where goodsoid='{oid}'")
+        Assert.NotEqual("1", folder)
+        Assert.Equal(Path.GetFileName(dir), Scalar($"select folder_name from prdfolder where folder_id={folder}"))
+    End Sub
+
+    Private Function Dxf(ByVal top As String, ParamArray ByVal blocks()() As String) As String
+        Dim g As New Text.StringBuilder("0" & vbLf & "SECTION" & vbLf & "2" & vbLf & "ENTITIES" & vbLf)
+        For Each attrs As String() In blocks
+            g.Append("0" & vbLf & "INSERT" & vbLf & "66" & vbLf & "1" & vbLf)
+            For i As Integer = 0 To attrs.Length - 1 Step 2
+                g.Append($"0{vbLf}ATTRIB{vbLf}1{vbLf}{attrs(i + 1)}{vbLf}2{vbLf}{attrs(i)}{vbLf}")
+            Next
+            g.Append("0" & vbLf & "SEQEND" & vbLf)
+        Next
+        Dim file As String = Path.Combine(work, top & ".dxf")
+        IO.File.WriteAllText(file, g.Append("0" & vbLf & "ENDSEC" & vbLf & "0" & vbLf & "EOF" & vbLf).ToString)
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub CapturedDrawingBecomesDocumentPartsAndBom()
+        Dim top As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim file As String = Dxf(top, {"图号", top, "名称", "支架", "零件类型", "通用零件"},
+                                 {"图号", top & "-1", "名称", "螺钉", "数量", "4", "零件类型", "通用零件"})
+        Import(1, "document", "文档", "doc", {file})
+        Assert.Equal(top & ".dxf", Scalar($"select filename from document where EvvovoObjectId='{top}'"))
+        Dim id As String = Scalar($"select id from partrevision where EvvovoObjectId='{top}'")
+        Assert.Equal("4", Scalar($"select number from parttopart where superid='{id}'"))
+        Assert.Equal("螺钉", Scalar($"select name from partrevision where id=(select subid from parttopart where superid='{id}')"))
+        Assert.Equal("1", Scalar($"select count(*) from parttodoc where partid='{id}'"))
+    End Sub
+
+    <Fact>
+    Public Sub CaptureOfADrawingItCannotReadIsLoggedAndImportsNothing()
+        Dim file As String = Path.Combine(work, "bin.dwg")
+        IO.File.WriteAllText(file, "AC1015 binary")
+        Using frm As New FrmImport With {.ImportFile = {file}, .ImportType = 1, .ClsId = "document", .ClsName = "文档", .ClsType = "doc", .FolderId = 1}
+            frm.Show()
+            Dim log As ListViewItem = Ctl(Of ListView)(frm, "LvInfo").Items(0)
+            Assert.Contains("DXF", log.Text)
+            Assert.Equal(Drawing.Color.Red, log.ForeColor)
+            Assert.Equal(0, Ctl(Of DataGridView)(frm, "DataGridViewDoc").RowCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PartsOfAnExcelSheetLandInTheFolder()
+        Dim code As String = "E" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim file As String = Path.Combine(work, "parts.xls")
+        Dim xls As New Microsoft.Office.Interop.Excel.Application
+        Dim book As Microsoft.Office.Interop.Excel.Workbook = xls.Workbooks.Add
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = CType(book.Worksheets(1), Microsoft.Office.Interop.Excel.Worksheet)
+        Dim row()() As String = {New String() {"零件代号", "零件名称", "零件分类", "供应商", "重量", "价格"}, New String() {code, "机架", "通用零件", "甲厂", "3", "100"}}
+        For r As Integer = 0 To 1
+            For c As Integer = 0 To 5
+                sheet.Cells(r + 1, c + 1) = row(r)(c)
+            Next
+        Next
+        book.SaveAs(file)
+        book.Close()
+        Import(2, "partrevision", "零件", "partrevision", {file})
+        Assert.Equal("机架|甲厂", Scalar($"select name || '|' || supplier from partrevision where EvvovoObjectId='{code}'"))
+        Assert.Equal("1", Scalar($"select containerid from pdmfolder where goodsoid=(select id from partrevision where EvvovoObjectId='{code}')"))
+    End Sub
+
+End Class
