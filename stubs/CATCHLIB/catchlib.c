@@ -6,8 +6,8 @@
    attribute's tag is the item's name (the names of the class's title-block/BOM dictionary), its value
    the item's value. The result goes where CatchProcess's callers read it (UilCommFunc.TitleGet, BomGet),
    the program's c:\title123.tle and c:\bom123.bom. Off Windows these are names in the working
-   directory, which Mono reads two ways (File.Exists takes the name as it stands, FileOpen reads "\" as
-   "/"), so each is written under both:
+   directory, which Mono reads two ways (File.Exists takes the name as it stands, the file functions
+   read "\" as "/"), so each is the file c:/name with the name c:\name linking to it:
      title: the drawing, "headb", the number of items, then each item's name and value, a line each;
      BOM:   the number of columns, the column names, the drawing, the number of rows, then each row as
             "---->n" and its values in column order ("0" alone when there is no BOM).
@@ -15,26 +15,27 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
+#include <unistd.h>
 #include <sys/stat.h>
-
 
 struct attr { int ins; char tag[256]; char val[1024]; };
 
-/* writes text under the name the program gives (c:\name) and under c:/name; removes both without text */
+/* writes text to c:/file and links the name the program gives (c:\file) to it; removes both without text
+   (Mono's File.Exists sees the link even when the file has gone) */
 static int save(const char *text, size_t len, const char *file)
 {
-    char name[64];
-    int i, ok = 1;
+    char name[64], link[64];
     FILE *f;
+    snprintf(name, sizeof name, "c:/%s", file);
+    snprintf(link, sizeof link, "c:\\%s", file);
+    remove(name);
+    remove(link);
+    if (!text) return 1;
     mkdir("c:", 0777);
-    for (i = 0; i < 2; i++) {
-        snprintf(name, sizeof name, "c:%c%s", i ? '/' : '\\', file);
-        if (!text) { remove(name); continue; }
-        if (!(f = fopen(name, "w"))) { ok = 0; continue; }
-        fwrite(text, 1, len, f);
-        fclose(f);
-    }
-    return ok;
+    if (!(f = fopen(name, "w"))) return 0;
+    fwrite(text, 1, len, f);
+    fclose(f);
+    return symlink(name, link) == 0;
 }
 
 static void chomp(char *s)

@@ -9,6 +9,7 @@ Imports Evvovo.FenmeNo.UIL.DataImportExport
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ImportJobTests
+    Implements IDisposable
 
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "imp" & Guid.NewGuid().ToString("N").Substring(0, 8))
 
@@ -18,6 +19,14 @@ Public Class ImportJobTests
         Define.InitFunctionConfig(265)   ' as the login leaves it (with parts)
         Evvovo.FenmeNo.Program.StartUp()
         Define.g_PdmSystem.TempFolder = Directory.CreateDirectory(Path.Combine(work, "tmp")).FullName
+    End Sub
+
+    ''' <summary>The capture output goes (the name c:\title123.tle linking to the file c:/title123.tle, and the BOM's), as other captures expect.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each name As String In {"title123.tle", "bom123.bom"}
+            File.Delete("c:\" & name)
+            File.Delete("c:/" & name)
+        Next
     End Sub
 
     Private Shared Function Scalar(ByVal sql As String) As String
@@ -34,7 +43,8 @@ Public Class ImportJobTests
                                          .FolderId = 1, .IDCreateMode = "2", .IsCreateFolder = createFolder,
                                          .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
             frm.Show()
-            frm.cmdImport.PerformClick()
+            ' with no rows read the button only shows a message
+            If Ctl(Of DataGridView)(frm, "DataGridViewDoc").RowCount > 0 Then frm.cmdImport.PerformClick()
             Return Ctl(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
         End Using
     End Function
