@@ -27,16 +27,18 @@ namespace Jet
                 var names = new string[width];
                 for (int c = 0; c < width; c++)
                 {
-                    string name = head.GetCell(c) == null ? "" : head.GetCell(c).ToString().Trim();
+                    ICell cell = head.GetCell(c);
+                    string name = cell == null ? "" : cell.ToString().Trim();
                     names[c] = "[" + (name == "" ? "F" + (c + 1) : name) + "]";
                 }
                 Run(lite, "create table [" + sheet.SheetName + "$] (" + string.Join(",", names) + ")", null);
                 for (int r = sheet.FirstRowNum + 1; width > 0 && r <= sheet.LastRowNum; r++)
                 {
                     var values = new object[width];
+                    IRow row = sheet.GetRow(r);
                     for (int c = 0; c < width; c++)
                     {
-                        ICell cell = sheet.GetRow(r) == null ? null : sheet.GetRow(r).GetCell(c);
+                        ICell cell = row == null ? null : row.GetCell(c);
                         values[c] = cell == null || cell.ToString() == "" ? (object)DBNull.Value : cell.ToString();
                     }
                     Run(lite, "insert into [" + sheet.SheetName + "$] values (@p" + string.Join(",@p", System.Linq.Enumerable.Range(0, width)) + ")", values);
