@@ -19,17 +19,6 @@ Public Class ConfigAdminTests
         Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
     End Sub
 
-    Private Shared Function Member(Of T)(ByVal form As Object, ByVal name As String) As T
-        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim p As PropertyInfo = form.GetType.GetProperty(name, flags)
-        If p IsNot Nothing Then Return CType(p.GetValue(form, Nothing), T)
-        Return CType(form.GetType.GetField(name, flags).GetValue(form), T)
-    End Function
-
-    Private Shared Sub Handler(ByVal form As Object, ByVal name As String)
-        form.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
     ''' <summary>Runs act while a timer answers each message box with its first button; returns the texts.</summary>
     Private Shared Function Answer(ByVal act As Action) As List(Of String)
         Dim texts As New List(Of String)
@@ -71,17 +60,17 @@ Public Class ConfigAdminTests
     Public Sub AFormTemplateAppliedAgainReplacesTheStoredOneWhichTheTypeThenShows()
         Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
             screen.Show()
-            Dim tree As TreeView = Member(Of TreeView)(screen, "tvModel")
+            Dim tree As TreeView = ConfigJobTests.Member(Of TreeView)(screen, "tvModel")
             Dim open As Action = Sub() screen.GetType.GetMethod("tvModel_NodeMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, New Object() {tree, New TreeNodeMouseClickEventArgs(tree.Nodes.Find("doc__document", True)(0), MouseButtons.Left, 2, 0, 0)})
             open()
-            Dim tabs As TabControl = Member(Of TabControl)(screen, "TabControl")
+            Dim tabs As TabControl = ConfigJobTests.Member(Of TabControl)(screen, "TabControl")
             tabs.SelectedTab = tabs.TabPages("TabPageTemplate")
-            Dim view As UIL.Browser.PDMBrowser = Member(Of UIL.Browser.PDMBrowser)(screen, "PDMView")
+            Dim view As UIL.Browser.PDMBrowser = ConfigJobTests.Member(Of UIL.Browser.PDMBrowser)(screen, "PDMView")
             Try
                 ' What the file dialog of cmdTemAdd_Click hands on; the template holds one of the type's attributes.
                 For Each name As String In {"first.doc", "second.doc"}
                     view.BrowserFileName = WordTemplate(name, "<fenmeno_name>")
-                    Answer(Sub() Handler(screen, "cmdTemApply_Click"))
+                    Answer(Sub() ConfigJobTests.Handler(screen, "cmdTemApply_Click"))
                 Next
                 Assert.Equal("second.doc", AccessDatabase.ExecuteScalar("select orgname from binaryfiles where filename='document__template'"))
                 Assert.Equal("name", AccessDatabase.ExecuteScalar("select sysname from newdictionary where doctype='@document@' and type='11'"))
@@ -109,14 +98,14 @@ Public Class ConfigAdminTests
     Public Sub AProductFolderCategoryIsAddedWithItsAttributesAndDeleted()
         Using screen As New UIL.Config.FrmFolderConfig
             screen.Show()
-            Handler(screen, "ToolStripMenuItemNewFolderClass_Click")
-            Dim id As String = Member(Of TextBox)(screen, "TextBoxTypeId").Text
-            Member(Of TextBox)(screen, "TextBoxTypeName").Text = "fc15"
-            Answer(Sub() Handler(screen, "ButtonOK_Click"))
+            ConfigJobTests.Handler(screen, "ToolStripMenuItemNewFolderClass_Click")
+            Dim id As String = ConfigJobTests.Member(Of TextBox)(screen, "TextBoxTypeId").Text
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxTypeName").Text = "fc15"
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonOK_Click"))
             Assert.Equal("fc15", AccessDatabase.ExecuteScalar("select name from foldertype where id=" & id))
             Assert.True(CInt(AccessDatabase.ExecuteScalar("select count(*) from classprops where class='ProductFolder__" & id & "'")) > 0)
-            Assert.Equal("ProductFolder__" & id, Member(Of TreeView)(screen, "tvModel").SelectedNode.Name)
-            Handler(screen, "ToolStripMenuItemDelFolderClass_Click")
+            Assert.Equal("ProductFolder__" & id, ConfigJobTests.Member(Of TreeView)(screen, "tvModel").SelectedNode.Name)
+            ConfigJobTests.Handler(screen, "ToolStripMenuItemDelFolderClass_Click")
             Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from foldertype where id=" & id)))
         End Using
     End Sub
@@ -126,11 +115,11 @@ Public Class ConfigAdminTests
         AccessDatabase.ExecuteNonQuery("insert into TiFP_Template (name,contents) values ('p15','<policy/>')")
         Using screen As New UIL.Config.FrmPolicySet
             screen.Show()
-            Dim list As ListView = Member(Of ListView)(screen, "ListViewPolicy")
+            Dim list As ListView = ConfigJobTests.Member(Of ListView)(screen, "ListViewPolicy")
             list.Items("p15").Selected = True
-            Answer(Sub() Handler(screen, "ToolStripButtonDelete_Click"))
+            Answer(Sub() ConfigJobTests.Handler(screen, "ToolStripButtonDelete_Click"))
             Assert.False(list.Items.ContainsKey("p15"))
-            Handler(screen, "ToolStripButtonSave_Click")
+            ConfigJobTests.Handler(screen, "ToolStripButtonSave_Click")
         End Using
         Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from TiFP_Template where name='p15'")))
     End Sub
@@ -143,12 +132,12 @@ Public Class ConfigAdminTests
         Assert.True(BRL.FileService.Compress.CompressTo(disk, archive))
         Using screen As New UIL.Config.FrmSecuritySet
             screen.Show()
-            Member(Of CheckBox)(screen, "CheckBoxDiskStart").Checked = True
-            Member(Of TextBox)(screen, "TextBoxDiskSize").Text = "100"
-            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            ConfigJobTests.Member(Of CheckBox)(screen, "CheckBoxDiskStart").Checked = True
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxDiskSize").Text = "100"
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
             ' The chosen archive path comes with '/' under Mono; the disk file is unpacked into its folder.
-            Member(Of TextBox)(screen, "TextBoxDisk").Text = archive
-            Answer(Sub() Handler(screen, "ButtonLoadDisk_Click"))
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxDisk").Text = archive
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonLoadDisk_Click"))
         End Using
         Assert.Equal("100", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "SecurityDiskSize"))
         Assert.Equal("1", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartSecurityDisk"))
@@ -159,17 +148,17 @@ Public Class ConfigAdminTests
     Public Sub TheErpSwitchTakesTheTableAtOnceButExcelOnlyWithAnUploadedConfigFile()
         Using screen As New UIL.Config.FrmToolsSet
             screen.Show()
-            Member(Of CheckBox)(screen, "CheckBoxStart").Checked = True
-            Member(Of RadioButton)(screen, "RadioButtonTable").Checked = True
-            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            ConfigJobTests.Member(Of CheckBox)(screen, "CheckBoxStart").Checked = True
+            ConfigJobTests.Member(Of RadioButton)(screen, "RadioButtonTable").Checked = True
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
             Assert.Equal("3", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartIntegration"))
             Assert.Equal("3", Define.IntegrateType)
-            Member(Of RadioButton)(screen, "RadioButtonK3").Checked = True
-            Dim texts As List(Of String) = Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            ConfigJobTests.Member(Of RadioButton)(screen, "RadioButtonK3").Checked = True
+            Dim texts As List(Of String) = Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
             Assert.Equal(Common.Resource.ResourceComm.GetResourceInfo("M_nouploaderpfile"), texts.Single)
             Assert.Equal("3", BRL.Common.BrlCommFunc.GetUserOption("system", "system", "StartIntegration"))
-            Member(Of CheckBox)(screen, "CheckBoxStart").Checked = False
-            Answer(Sub() Handler(screen, "ButtonApply_Click"))
+            ConfigJobTests.Member(Of CheckBox)(screen, "CheckBoxStart").Checked = False
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
         End Using
     End Sub
 End Class

@@ -19,7 +19,7 @@ Public Class ConfigJobTests
     End Sub
 
     ''' <summary>A designer control (WithEvents property) or plain field of a form.</summary>
-    Private Shared Function Member(Of T)(ByVal form As Object, ByVal name As String) As T
+    Friend Shared Function Member(Of T)(ByVal form As Object, ByVal name As String) As T
         Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim p As PropertyInfo = form.GetType.GetProperty(name, flags)
         If p IsNot Nothing Then Return CType(p.GetValue(form, Nothing), T)
@@ -27,7 +27,7 @@ Public Class ConfigJobTests
     End Function
 
     ''' <summary>Calls a form's event handler as the click does.</summary>
-    Private Shared Sub Handler(ByVal form As Object, ByVal name As String)
+    Friend Shared Sub Handler(ByVal form As Object, ByVal name As String)
         form.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
     End Sub
 

@@ -29,14 +29,6 @@ Public Class ImportJobTests
         Next
     End Sub
 
-    Private Shared Function Scalar(ByVal sql As String) As String
-        Return CStr(AccessDatabase.ExecuteScalar(sql))
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
-        Return CType(frm.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 and returns the log lines.</summary>
     Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False) As String()
         Using frm As New FrmImport With {.ImportFile = files, .ImportType = type, .ClsId = cls, .ClsName = clsName, .ClsType = clsType,
@@ -44,8 +36,8 @@ Public Class ImportJobTests
                                          .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
             frm.Show()
             ' with no rows read the button only shows a message
-            If Ctl(Of DataGridView)(frm, "DataGridViewDoc").RowCount > 0 Then frm.cmdImport.PerformClick()
-            Return Ctl(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+            If PartJobTests.Find(Of DataGridView)(frm, "DataGridViewDoc").RowCount > 0 Then frm.cmdImport.PerformClick()
+            Return PartJobTests.Find(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
         End Using
     End Function
 
@@ -54,11 +46,11 @@ Public Class ImportJobTests
         Dim name As String = "L" & Guid.NewGuid().ToString("N").Substring(0, 8)
         File.WriteAllText(Path.Combine(work, name & ".txt"), "text")
         Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".txt"})
-        Dim oid As String = Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
-        Assert.Equal(name & ".txt", Scalar($"select filename from drawing where oid='{oid}'"))
-        Assert.Equal(name, Scalar($"select name from drawing where oid='{oid}'"))
-        Assert.Equal("4", Scalar($"select filesize from binaryfiles where filename='{oid}'"))
-        Assert.Equal("1", Scalar($"select containerid from pdmfolder where goodsoid='{oid}'"))
+        Dim oid As String = IntegrationJobTests.Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
+        Assert.Equal(name & ".txt", IntegrationJobTests.Scalar($"select filename from drawing where oid='{oid}'"))
+        Assert.Equal(name, IntegrationJobTests.Scalar($"select name from drawing where oid='{oid}'"))
+        Assert.Equal("4", IntegrationJobTests.Scalar($"select filesize from binaryfiles where filename='{oid}'"))
+        Assert.Equal("1", IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid='{oid}'"))
     End Sub
 
     <Fact>
@@ -68,10 +60,10 @@ Public Class ImportJobTests
         Dim name As String = "F" & Guid.NewGuid().ToString("N").Substring(0, 8)
         File.WriteAllText(Path.Combine(dir, name & ".txt"), "x")
         Import(0, "drawing", "图纸", "doc", {dir}, True)
-        Dim oid As String = Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
-        Dim folder As String = Scalar($"select containerid from pdmfolder where goodsoid='{oid}'")
+        Dim oid As String = IntegrationJobTests.Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
+        Dim folder As String = IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid='{oid}'")
         Assert.NotEqual("1", folder)
-        Assert.Equal(Path.GetFileName(dir), Scalar($"select folder_name from prdfolder where folder_id={folder}"))
+        Assert.Equal(Path.GetFileName(dir), IntegrationJobTests.Scalar($"select folder_name from prdfolder where folder_id={folder}"))
     End Sub
 
     Private Function Dxf(ByVal top As String, ParamArray ByVal blocks()() As String) As String
@@ -94,11 +86,11 @@ Public Class ImportJobTests
         Dim file As String = Dxf(top, {"图号", top, "名称", "支架", "零件类型", "通用零件"},
                                  {"图号", top & "-1", "名称", "螺钉", "数量", "4", "零件类型", "通用零件"})
         Import(1, "document", "文档", "doc", {file})
-        Assert.Equal(top & ".dxf", Scalar($"select filename from document where EvvovoObjectId='{top}'"))
-        Dim id As String = Scalar($"select id from partrevision where EvvovoObjectId='{top}'")
-        Assert.Equal("4", Scalar($"select number from parttopart where superid='{id}'"))
-        Assert.Equal("螺钉", Scalar($"select name from partrevision where id=(select subid from parttopart where superid='{id}')"))
-        Assert.Equal("1", Scalar($"select count(*) from parttodoc where partid='{id}'"))
+        Assert.Equal(top & ".dxf", IntegrationJobTests.Scalar($"select filename from document where EvvovoObjectId='{top}'"))
+        Dim id As String = IntegrationJobTests.Scalar($"select id from partrevision where EvvovoObjectId='{top}'")
+        Assert.Equal("4", IntegrationJobTests.Scalar($"select number from parttopart where superid='{id}'"))
+        Assert.Equal("螺钉", IntegrationJobTests.Scalar($"select name from partrevision where id=(select subid from parttopart where superid='{id}')"))
+        Assert.Equal("1", IntegrationJobTests.Scalar($"select count(*) from parttodoc where partid='{id}'"))
     End Sub
 
     <Fact>
@@ -107,10 +99,10 @@ Public Class ImportJobTests
         IO.File.WriteAllText(file, "AC1015 binary")
         Using frm As New FrmImport With {.ImportFile = {file}, .ImportType = 1, .ClsId = "document", .ClsName = "文档", .ClsType = "doc", .FolderId = 1}
             frm.Show()
-            Dim log As ListViewItem = Ctl(Of ListView)(frm, "LvInfo").Items(0)
+            Dim log As ListViewItem = PartJobTests.Find(Of ListView)(frm, "LvInfo").Items(0)
             Assert.Contains("DXF", log.Text)
             Assert.Equal(Drawing.Color.Red, log.ForeColor)
-            Assert.Equal(0, Ctl(Of DataGridView)(frm, "DataGridViewDoc").RowCount)
+            Assert.Equal(0, PartJobTests.Find(Of DataGridView)(frm, "DataGridViewDoc").RowCount)
         End Using
     End Sub
 
@@ -130,8 +122,8 @@ Public Class ImportJobTests
         book.SaveAs(file)
         book.Close()
         Import(2, "partrevision", "零件", "partrevision", {file})
-        Assert.Equal("机架|甲厂", Scalar($"select name || '|' || supplier from partrevision where EvvovoObjectId='{code}'"))
-        Assert.Equal("1", Scalar($"select containerid from pdmfolder where goodsoid=(select id from partrevision where EvvovoObjectId='{code}')"))
+        Assert.Equal("机架|甲厂", IntegrationJobTests.Scalar($"select name || '|' || supplier from partrevision where EvvovoObjectId='{code}'"))
+        Assert.Equal("1", IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid=(select id from partrevision where EvvovoObjectId='{code}')"))
     End Sub
 
 End Class

@@ -43,7 +43,7 @@ Public Class PartJobTests
         Return Application.OpenForms.OfType(Of FrmPSM)().Last()
     End Function
 
-    Private Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+    Friend Shared Function Find(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
         Return CType(frm.Controls.Find(name, True)(0), T)
     End Function
 

@@ -19,14 +19,14 @@ Public Class ProjectReportJobTests
         Evvovo.FenmeNo.Program.StartUp()
     End Sub
 
-    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
+    Friend Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
         Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim p As PropertyInfo = obj.GetType.GetProperty(name, flags)
         If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
         Return obj.GetType.GetField(name, flags).GetValue(obj)
     End Function
 
-    Private Shared Sub Click(ByVal item As Object)
+    Friend Shared Sub Click(ByVal item As Object)
         item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
     End Sub
 

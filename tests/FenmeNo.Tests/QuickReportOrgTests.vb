@@ -18,17 +18,6 @@ Public Class QuickReportOrgTests
         Evvovo.FenmeNo.Program.StartUp()
     End Sub
 
-    Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
-        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim p As PropertyInfo = obj.GetType.GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
-        Return obj.GetType.GetField(name, flags).GetValue(obj)
-    End Function
-
-    Private Shared Sub Click(ByVal item As Object)
-        item.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Runs act; a message box is answered “No” where it has that button, else with its first button; a folder dialog chooses folder.</summary>
     Private Shared Sub AnsweringNo(ByVal act As Action, Optional ByVal folder As String = "")
         Dim timer As New Timer With {.Interval = 200}
@@ -77,18 +66,18 @@ Public Class QuickReportOrgTests
         Assert.True(Evvovo.FenmeNo.UIL.Part.UilPartCommFunc.ViewPS(0, "QA", 1, True, Nothing, False))
         Using psm As Form = Application.OpenForms.OfType(Of Evvovo.FenmeNo.UIL.Part.FrmPSM)().Last()
             ' 菜单只列“快速报表”的报表：种子的零件明细表，不列图纸目录
-            Dim menu As ToolStripMenuItem = CType(Member(psm, "mnuPartReport"), ToolStripMenuItem)
+            Dim menu As ToolStripMenuItem = CType(ProjectReportJobTests.Member(psm, "mnuPartReport"), ToolStripMenuItem)
             Dim items = menu.DropDownItems.Cast(Of ToolStripItem)().ToList()
             Assert.Contains(items, Function(i) i.Text = "零件明细表")
             Assert.DoesNotContain(items, Function(i) i.Text = "图纸目录")
-            AnsweringNo(Sub() Click(items.First(Function(i) i.Text = "零件明细表")))
+            AnsweringNo(Sub() ProjectReportJobTests.Click(items.First(Function(i) i.Text = "零件明细表")))
         End Using
         ' 向导：报表、选项、预览，再写无模板的默认工作簿到所选文件夹
         Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPut")
-            CType(Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "零件明细表"
+            CType(ProjectReportJobTests.Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "零件明细表"
             AnsweringNo(Sub()
                             For i As Integer = 1 To 3
-                                Click(Member(wizard, "CmdNext"))
+                                ProjectReportJobTests.Click(ProjectReportJobTests.Member(wizard, "CmdNext"))
                             Next
                         End Sub, folder)
         End Using
@@ -106,10 +95,10 @@ Public Class QuickReportOrgTests
         ' 结构编辑器的“图纸目录”：零件 CA
         Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport With {.StrId = "CA", .PrdOrPart = "prt", .StatusId = "", .Viewtype = 1, .IsDate = False}.OutputReportDoc()
         Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPutDoc")
-            CType(Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "DWGCAT"
+            CType(ProjectReportJobTests.Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "DWGCAT"
             AnsweringNo(Sub()
                             For i As Integer = 1 To 3
-                                Click(Member(wizard, "CmdNext"))
+                                ProjectReportJobTests.Click(ProjectReportJobTests.Member(wizard, "CmdNext"))
                             Next
                         End Sub, folder)
         End Using
@@ -133,10 +122,10 @@ Public Class QuickReportOrgTests
     Public Sub OrganisationPickerShowsTheOrganisationTab()
         Using frm As New Evvovo.FenmeNo.UIL.Common.FrmSelRole With {.IsSelOrg = True}
             frm.Show()
-            Dim tab As TabControl = CType(Member(frm, "Tab"), TabControl)
-            Assert.Same(Member(frm, "TabPage2"), tab.SelectedTab)
+            Dim tab As TabControl = CType(ProjectReportJobTests.Member(frm, "Tab"), TabControl)
+            Assert.Same(ProjectReportJobTests.Member(frm, "TabPage2"), tab.SelectedTab)
             Assert.True(tab.SelectedTab.Visible)
-            Assert.NotEmpty(CType(Member(frm, "TvOrg"), TreeView).Nodes)
+            Assert.NotEmpty(CType(ProjectReportJobTests.Member(frm, "TvOrg"), TreeView).Nodes)
         End Using
     End Sub
 
@@ -147,7 +136,7 @@ Public Class QuickReportOrgTests
         AccessDatabase.ExecuteNonQuery("insert into TaskBreakdown (task,taskchild) values ('GP1','GT1')")
         Using gantt As New Evvovo.FenmeNo.UIL.Project.FrmViewGunter With {.ProjectId = "GP1"}
             gantt.Show()
-            Dim grid As AxMSFlexGridLib.AxMSFlexGrid = CType(Member(Member(gantt, "GtProject"), "GridGunter"), AxMSFlexGridLib.AxMSFlexGrid)
+            Dim grid As AxMSFlexGridLib.AxMSFlexGrid = CType(ProjectReportJobTests.Member(ProjectReportJobTests.Member(gantt, "GtProject"), "GridGunter"), AxMSFlexGridLib.AxMSFlexGrid)
             Assert.Equal({"2026-01-05", "2026-01-12"}, {grid.get_TextMatrix(0, 1), grid.get_TextMatrix(0, 8)})
         End Using
     End Sub
