@@ -16,8 +16,10 @@ Public Module Program
     <STAThread>
     Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
-        ' The API writes its hand-over files to C:\; off Windows that drive is a folder beside the program.
+        ' The API writes its hand-over files to C:\, a capture to c:\; off Windows that drive is one folder beside
+        ' the program, under both names.
         Directory.CreateDirectory("C:/")
+        If Not Directory.Exists("c:/") Then Process.Start("ln", "-s C: c:").WaitForExit()
         StartOpenListener()
         ' The work folder a CAD installation records for the PDM client: GetWorkfolder reads "WorkPath", the
         ' login "workpath" (one value on Windows, two names in Mono's registry).
@@ -104,7 +106,7 @@ Public Module Program
     ''' AXIAL0.4) and a title block 500 x 200 whose anchor text is TITLE, with EX-SCH-1 in its drawing-number cell
     ''' and BOARD in its name cell; beside it the supporting sheet EX-SCH.xls that names the board 电源板; and the
     ''' installation's capture template and settings (ProtelImport_structure.mod, ImportAddin.xml) in the
-    ''' folder the registry names as the client's (APPLICATIONPATH); and the capture's output folder c:\.
+    ''' folder the registry names as the client's (APPLICATIONPATH). The capture writes to c:\ (Main makes it).
     ''' </summary>
     Public Function MakeSchematic(ByVal work As String) As String
         Dim sch As String = work & "\EX-SCH.sch"
@@ -131,7 +133,6 @@ Public Module Program
         book.Tables.Add(sheet)
         DataFileProvider.ExcelProvider.SetExcelData(Path.ChangeExtension(sch, "xls"), book, Nothing)
         Dim addin As String = Directory.CreateDirectory("protel").FullName
-        Directory.CreateDirectory("c:")
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", addin)
         File.WriteAllLines(Path.Combine(addin, "ProtelImport_structure.mod"), {"SIZE,500,200", "LOCATE,TITLE,0,0", "图号,0,0,200,50", "名称,200,0,400,50"}, Text.Encoding.GetEncoding("gb2312"))
         File.WriteAllText(Path.Combine(addin, "ImportAddin.xml"), "<Protel><数量>数量</数量><图号>图号</图号><附表原理图号>图号</附表原理图号>" &
