@@ -16,7 +16,7 @@ Public Class AdminTests
     ''' <summary>
     ''' Runs an action while a timer answers every MsgBox (Yes where offered), and counts them.
     ''' </summary>
-    Private Shared Function Answering(ByVal action As Action) As Integer
+    Friend Shared Function Answering(ByVal action As Action) As Integer
         Dim count As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()

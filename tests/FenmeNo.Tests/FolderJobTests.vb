@@ -49,29 +49,6 @@ Public Class FolderJobTests
         Return CType(frm.Controls.Find("tvlFolder", True)(0), DevExpress.XtraTreeList.TreeList)
     End Function
 
-    ''' <summary>定时器回答消息框并计数</summary>
-    Private Shared Function Answering(ByVal action As Action) As Integer
-        Dim boxes As Integer = 0
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.GetType.Name = "MessageBoxForm" Then
-                                           boxes += 1
-                                           f.DialogResult = DialogResult.Yes
-                                           f.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            action()
-        Finally
-            timer.Dispose()
-        End Try
-        Return boxes
-    End Function
-
     <Fact>
     Public Sub FolderManagerFromTheMenuShowsTheDataFoldersAndTheirParts()
         Dim partId As String = Nothing
@@ -178,7 +155,7 @@ Public Class FolderJobTests
             CType(Field(frm, "ToolStripMenuItemCopyFolder"), ToolStripMenuItem).PerformClick()
             ShowFolder(frm, target)
             SetField(frm, "xNode", CType(frm.Controls.Find("tvFolder", True)(0), TreeView).SelectedNode)
-            Assert.Equal(0, Answering(Sub() CType(Field(frm, "ToolStripMenuItemPasteFolder"), ToolStripMenuItem).PerformClick()))
+            Assert.Equal(0, AdminTests.Answering(Sub() CType(Field(frm, "ToolStripMenuItemPasteFolder"), ToolStripMenuItem).PerformClick()))
         Finally
             frm.Close()
         End Try
@@ -195,7 +172,7 @@ Public Class FolderJobTests
         Dim id As Integer = FolderWithPart(partId)
         AccessDatabase.ExecuteNonQuery($"update pmaster set holder='sa' where id='{partId}'")
         Dim ok As Boolean = True
-        Assert.Equal(1, Answering(Sub() ok = New PDMFolder().DeleteFolder(id)))
+        Assert.Equal(1, AdminTests.Answering(Sub() ok = New PDMFolder().DeleteFolder(id)))
         Assert.False(ok)
         Assert.Equal(1, Count($"prdfolder where folder_id={id}"))
         Assert.Equal(1, Count($"partrevision where id='{partId}'"))
