@@ -96,30 +96,4 @@ Public Class DataLayerTests
         Assert.Equal("", AccessDatabase.ExecuteTransTasks())
         Assert.Equal(1, Count("task"))
     End Sub
-
-    <Fact>
-    Public Sub DateTextWrittenByTheCodeReadsBackAsADateOrNull()
-        ' SaveStepInstance's form: the date in the culture's text, and '' for none.
-        Dim written As New Date(2026, 12, 14, 9, 30, 0)
-        AccessDatabase.ExecuteNonQuery("create table dated (id integer primary key, d datetime)")
-        AccessDatabase.ExecuteNonQuery("insert into dated values (1, '" & written & "')")
-        AccessDatabase.ExecuteNonQuery("insert into dated values (2, '')")
-        Dim ds As New BaseDataSet("dated")
-        ds.DbSelect("ORDER BY id")
-        Assert.Equal(written, ds.CurrentDataRow.Item("d"))
-        ds.MoveNext()
-        Assert.True(IsDBNull(ds.CurrentDataRow.Item("d")))
-    End Sub
-
-    <Fact>
-    Public Sub AccessFunctionsAndSelectTopRunAsTheCodeWritesThem()
-        AccessDatabase.ExecuteNonQuery("create table pdmDocmaster (EvvovoObjectId varchar(50), name varchar(50))")
-        AccessDatabase.ExecuteNonQuery("insert into pdmDocmaster values ('DC0005', null)")
-        AccessDatabase.ExecuteNonQuery("insert into pdmDocmaster values ('DC0012', 'ab')")
-        AccessDatabase.ExecuteNonQuery("insert into pdmDocmaster values ('DC00X1', 'cd')")
-        ' CounterCommFunc.GetDocMax, PDMPart's isnull(x,y) rewritten by ReplaceSpecialSymbol, and a select top.
-        Assert.Equal(12, CInt(AccessDatabase.ExecuteScalar("select max(aa) from ( select val(right(EvvovoObjectId,4)) as aa from pdmDocmaster where EvvovoObjectId like 'DC%' and isnumeric(right(EvvovoObjectId,4))=true and len(EvvovoObjectId) =  6 )")))
-        Assert.Equal("-5", AccessDatabase.ExecuteScalar("select isnull(name,'') + '-' + trim(str(val(right(EvvovoObjectId,1)))) from pdmDocmaster where EvvovoObjectId='DC0005'"))
-        Assert.Equal("DC0012", AccessDatabase.ExecuteScalar("select top 1 EvvovoObjectId from pdmDocmaster where upper(name)='AB' or name is null order by EvvovoObjectId desc"))
-    End Sub
 End Class

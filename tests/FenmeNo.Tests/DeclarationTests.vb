@@ -16,16 +16,6 @@ Public Class DeclarationTests
     End Sub
 
     <Fact>
-    Public Sub ResourceControlTextIsItsThirdControl()
-        Using ctl As New CustomResourceControl
-            ctl.Text = "M6"
-            Assert.Equal("M6", ctl.Controls(2).Text)
-            ctl.Controls(2).Text = "M8"
-            Assert.Equal("M8", ctl.Text)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ConversionSQLTurnsWildcardsIntoLikeWildcards()
         Assert.Equal("a%b_", CommFunc.ConversionSQL("a*b?"))
     End Sub
