@@ -567,7 +567,7 @@ INSERT INTO partproright (roleid,partproid,partproname,isalledit,pdmobjpropid,pd
 -- CAD integration (examples/CadHost plays Pro/ENGINEER drawing mode): the drawing type's title-block (1 document, 3 part) and BOM (2) names, and its capture template
 INSERT INTO newdictionary (username,sysname,doctype,type) VALUES
 ('图号','EvvovoObjectId','@drawing@','1'),('名称','name','@drawing@','1'),
-('图号','EvvovoObjectId','@drawing@','2'),('名称','name','@drawing@','2'),('数量','num','@drawing@','2'),
+('图号','EvvovoObjectId','@drawing@','2'),('名称','name','@drawing@','2'),('数量','number','@drawing@','2'),
 ('图号','EvvovoObjectId','@drawing@','3'),('名称','name','@drawing@','3'),('零件类型','type','@drawing@','3');
 INSERT INTO binaryfiles (filename,docrevision,orgname,content,filesize) VALUES ('drawing_structure','1111','structure.mod',X'504B030414000000080046868E5D263EC9170F0000000D0000000D0000007374727563747572652E6D6F648B2E2E292A4D2E292D4A8DE5E50200504B0102140314000000080046868E5D263EC9170F0000000D0000000D00000000000000000000008001000000007374727563747572652E6D6F64504B050600000000010001003B0000003A0000000000',139);
 -- the title-block/BOM names of a document type that has none of its own (capture import, FrmImport: BOM quantity "number")

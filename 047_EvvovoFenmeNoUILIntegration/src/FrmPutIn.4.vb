@@ -259,7 +259,7 @@ Err_Handle:
                 For i = 1 To LvPart.Items.Count - 1
                     With LvPart.Items(i)
                         If .Name <> "" Then
-                            If Not CreateSubParts(.Name, .Text, .SubItems(LvPart.Columns("name").Index).Text, .SubItems(typeCol).Text, IIf(LvPart.Columns.ContainsKey("num"), Val(.SubItems(LvPart.Columns("num").Index).Text), 1), "", allClassAttrs(.SubItems(typeCol).Text), New Collection, objPart, Nothing, Nothing, i) Then GoTo Err_Handle
+                            If Not CreateSubParts(.Name, .Text, .SubItems(LvPart.Columns("name").Index).Text, .SubItems(typeCol).Text, IIf(LvPart.Columns.ContainsKey("number"), Val(.SubItems(LvPart.Columns("number").Index).Text), 1), "", allClassAttrs(.SubItems(typeCol).Text), New Collection, objPart, Nothing, Nothing, i) Then GoTo Err_Handle
                         End If
                     End With
                 Next

@@ -85,8 +85,8 @@ Public Class ImportJobTests
         Dim top As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim file As String = Dxf(top, {"图号", top, "名称", "支架", "零件类型", "通用零件"},
                                  {"图号", top & "-1", "名称", "螺钉", "数量", "4", "零件类型", "通用零件"})
-        Import(1, "document", "文档", "doc", {file})
-        Assert.Equal(top & ".dxf", IntegrationJobTests.Scalar($"select filename from document where EvvovoObjectId='{top}'"))
+        Import(1, "drawing", "图纸", "doc", {file})
+        Assert.Equal(top & ".dxf", IntegrationJobTests.Scalar($"select filename from drawing where EvvovoObjectId='{top}'"))
         Dim id As String = IntegrationJobTests.Scalar($"select id from partrevision where EvvovoObjectId='{top}'")
         Assert.Equal("4", IntegrationJobTests.Scalar($"select number from parttopart where superid='{id}'"))
         Assert.Equal("螺钉", IntegrationJobTests.Scalar($"select name from partrevision where id=(select subid from parttopart where superid='{id}')"))

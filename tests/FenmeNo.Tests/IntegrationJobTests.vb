@@ -135,7 +135,7 @@ Public Class IntegrationJobTests
                   End Function, boxes)
         Assert.True(form.CheckInSuccess)
         Dim partId As String = Scalar("select id from partrevision where EvvovoObjectId='T-100'")
-        Assert.Equal("2", Scalar("select count(*) from parttopart where superid='" & partId & "'"))
+        Assert.Equal("2", Scalar("select count(*) from parttopart where superid='" & partId & "' and number=4"))
         Assert.Equal("1", Scalar("select count(*) from drawing where EvvovoObjectId='T-100'"))
         Assert.Equal("1", Scalar("select count(*) from parttodoc where partid='" & partId & "'"))
     End Sub
