@@ -112,19 +112,28 @@ Public Class ProjectReportJobTests
     <Fact>
     Public Sub EveryPartOfAnExcelSheetIsImportedUnderItsCode()
         Define.InitPartProp()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim code As String = "XP" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
             frm.Show()
-            ' 列 1..3：零件编号、名称、分类
-            Dim rel(3, 5) As String
-            rel(1, 2) = "id" : rel(1, 5) = "1" : rel(2, 2) = "name" : rel(2, 5) = "2" : rel(3, 2) = "type" : rel(3, 5) = "3"
-            frm.GetType.GetField("propRel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, rel)
-            Dim lv As ListView = CType(Member(frm, "LvData"), ListView)
-            lv.Items.Add("1").SubItems.AddRange({"XP-1", "轴", "通用零件"})
-            lv.Items.Add("2").SubItems.AddRange({"XP-2", "齿轮", "通用零件"})
-            Answering("", Nothing, Sub() Assert.True(CBool(frm.GetType.GetMethod("PartToDb", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing))))
+            ' 零件的默认结构：模板发到所选文件夹（不打开），按模板填两行：必填的各列与名称、分类
+            QuickReportOrgTests.AnsweringNo(Sub() CType(Member(frm, "CmbModel"), ComboBox).SelectedIndex = 1, folder)
+            Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Directory.GetFiles(folder).Single())
+            Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+            Dim values As New Dictionary(Of String, String()) From {{"零件代号*", {code & "-1", code & "-2"}}, {"零件名称", {"轴", "齿轮"}}, {"零件分类", {"通用零件", "通用零件"}}}
+            For c As Integer = 1 To 7
+                Dim head As String = CType(sheet.Cells(1, c), Microsoft.Office.Interop.Excel.Range).Text.ToString
+                If values.ContainsKey(head) Then sheet.Cells(2, c) = values(head)(0) : sheet.Cells(3, c) = values(head)(1)
+            Next
+            Dim file As String = IO.Path.Combine(folder, "parts.xls")
+            book.SaveAs(file) : book.Close()
+            ' 打开文件(文件框选中它)，再点“数据导入”
+            frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
+            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
         End Using
-        Assert.Equal("轴", AccessDatabase.ExecuteScalar("select name from pmaster where id='XP-1'").ToString)
-        Assert.Equal("齿轮", AccessDatabase.ExecuteScalar("select name from partrevision where id='XP-2' and EvvovoObjectId='XP-2'").ToString)
+        Assert.Equal("轴", AccessDatabase.ExecuteScalar($"select name from pmaster where id='{code}-1' and EvvovoObjectId='{code}-1'").ToString)
+        Assert.Equal("齿轮", AccessDatabase.ExecuteScalar($"select name from partrevision where id='{code}-2' and EvvovoObjectId='{code}-2'").ToString)
     End Sub
 
     <Fact>

@@ -19,7 +19,7 @@ Public Class QuickReportOrgTests
     End Sub
 
     ''' <summary>Runs act; a message box is answered “No” where it has that button, else with its first button; a folder dialog chooses folder.</summary>
-    Private Shared Sub AnsweringNo(ByVal act As Action, Optional ByVal folder As String = "")
+    Friend Shared Sub AnsweringNo(ByVal act As Action, Optional ByVal folder As String = "")
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
