@@ -133,7 +133,8 @@ Partial Public Class UIEntrance
             If My.Computer.FileSystem.FileExists(protel99filepath) Then
                 My.Computer.FileSystem.DeleteFile(protel99filepath)
             End If
-            objstream = My.Computer.FileSystem.OpenTextFileWriter(protel99filepath, True, System.Text.Encoding.GetEncoding("gb2312"))
+            '以系统编码写（FrmPutIn用LineInput按系统编码读），UTF-8不带BOM（LineInput不跳过BOM）
+            objstream = My.Computer.FileSystem.OpenTextFileWriter(protel99filepath, True, If(System.Text.Encoding.Default.CodePage = 65001, New System.Text.UTF8Encoding(False), System.Text.Encoding.Default))
             objstream.WriteLine(catchItem.FileName)
             objstream.WriteLine("headb")
             objstream.WriteLine(catchItem.AttrValues.Count)
@@ -146,7 +147,7 @@ Partial Public Class UIEntrance
             If My.Computer.FileSystem.FileExists(bomfilepath) Then
                 My.Computer.FileSystem.DeleteFile(bomfilepath)
             End If
-            objstream = My.Computer.FileSystem.OpenTextFileWriter(bomfilepath, True, System.Text.Encoding.GetEncoding("gb2312"))
+            objstream = My.Computer.FileSystem.OpenTextFileWriter(bomfilepath, True, If(System.Text.Encoding.Default.CodePage = 65001, New System.Text.UTF8Encoding(False), System.Text.Encoding.Default))
             If catchItem.BomItems.Count <> 0 Then
                 bomItem = catchItem.BomItems.Item(0).AttrValues
                 objstream.WriteLine(bomItem.Count)

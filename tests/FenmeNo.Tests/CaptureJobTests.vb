@@ -66,14 +66,9 @@ Public Class CaptureJobTests
                                               Return True
                                           End Function, boxes)
             Assert.Equal(0, boxes)
-            ' FrmPutIn reads the title block and BOM from the capture's output, where the schematic's branch points.
-            Dim title() As String = Nothing, count As Integer
-            FrmPutIn.TitleGet(form.strItemFilename, title, count)
-            Assert.Contains("EX-SCH-7", title)
-            Assert.Contains("BOARD", title)
-            Dim content As DocContent = Nothing
-            form.BomGet(form.strBomFileName, content)
-            Assert.Equal(1L, content.DocContentProperties.count)
+            ' FrmPutIn lists the title block and the BOM part it reads, by their labels, from the capture's output.
+            Assert.Equal({"EX-SCH-7 BOARD"}, IntegrationJobTests.Ctl(Of ListView)(form, "lvDoc").Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+            Assert.Equal({"EX-SCH-7", "EX-R7"}, IntegrationJobTests.Ctl(Of ListView)(form, "LvPart").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Finally
             api.UsedSoftName = SoftName.PROENGINEERDRW
         End Try
