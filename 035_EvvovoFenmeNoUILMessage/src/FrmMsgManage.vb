@@ -10,7 +10,7 @@ Public Class FrmMsgManage
     Public WithEvents CboPsn As New ComboBox With {.Location = New Point(8, 8), .Width = 160, .DropDownStyle = ComboBoxStyle.DropDownList}
     Public WithEvents DtpSince As New DateTimePicker With {.Location = New Point(176, 8), .Width = 140}
     Public WithEvents CmdQuery As New Button With {.Location = New Point(324, 7), .Size = New Size(75, 23)}
-    Public WithEvents LstMsg As New ListView With {.Location = New Point(8, 38), .Size = New Size(520, 300), .View = View.Details, .FullRowSelect = True, .MultiSelect = False, .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
+    Public WithEvents LstMsg As New ListView With {.Location = New Point(8, 38), .Size = New Size(520, 300), .View = System.Windows.Forms.View.Details, .FullRowSelect = True, .MultiSelect = False, .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right}
 
     Public Sub New()
         ClientSize = New Size(536, 346)

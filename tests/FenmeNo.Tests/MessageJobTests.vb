@@ -11,6 +11,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.Stubs.AppServer
 Imports Evvovo.FenmeNo.UIL.Common
 Imports Evvovo.FenmeNo.UIL.Message
+Imports Evvovo.FenmeNo.UIL.UserRight
 Imports MsgMain = Evvovo.FenmeNo.UIL.Message.FrmMain
 
 ''' <summary>

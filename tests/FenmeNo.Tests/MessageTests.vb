@@ -8,6 +8,7 @@ Imports Evvovo.FenmeNo.BRL.Message
 Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.Stubs.AppServer
 Imports Evvovo.FenmeNo.UIL.Message
+Imports Evvovo.FenmeNo.UIL.UserRight
 Imports MsgMain = Evvovo.FenmeNo.UIL.Message.FrmMain
 
 ''' <summary>
