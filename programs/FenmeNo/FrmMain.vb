@@ -36,7 +36,7 @@ Public Class FrmMain
         screens.Add("mnuWorkflowMine", Sub() ShowDesk("ManagerWkf"))
         screens.Add("mnuWorkflowFuture", Sub() ShowDesk("FutureStep"))
         screens.Add("mnuWorkflowDesign", Sub() ShowChild(New UIL.WorkFlow.FrmWorkflow))
-        screens.Add("mnuWorkflowBrowser", Sub() UIL.WorkFlow.WorkFlowEditor.SelectObjects("WHERE id IN ('wkf','wkfIns','stpIns')", popMenu:=True, mdiParent:=Me))
+        screens.Add("mnuWorkflowBrowser", Sub() UIL.WorkFlow.WorkFlowEditor.SelectObjects("WHERE id IN ('wkf','wkfIns','stpIns')", popMenu:=True, doubleClick:=True, mdiParent:=Me))
         screens.Add("mnuReportDefine", Sub() Call New UIL.Report.PDMStdReport().DefineReport())
         screens.Add("mnuReportDot", Sub() Call New UIL.Report.PDMStdReport().DefineReportDot())
         screens.Add("mnuEnvironmentSet", Sub() Call New UIL.SystemLog.FrmEnvironmentSet().ShowDialog(Me))

@@ -167,6 +167,13 @@ Public Class WorkflowJobTests
             Menu(running, "ToolStripMenuItemDel")
             Assert.Null(wkfState(running))
             Assert.Equal(0L, AccessDatabase.ExecuteScalar($"SELECT count(*) FROM StepInstances WHERE workflowInstance='{running}'"))
+            ' 模板的“打开”在设计器中打开该模板
+            Dim wkf As String = done.Split("/"c)(0)
+            AccessDatabase.ExecuteNonQuery($"INSERT INTO Workflows (id,name,classApplicable,actor,EstCostTime,status,securityLevel,state,createTime) VALUES ('{wkf}','审批','drawing@','@psn@sa',24,0,0,'0','2099-01-01')")
+            WorkflowDeskTests.Answering(AddressOf classSelect.DropDownItems("wkf").PerformClick)
+            Menu(wkf, "ToolStripMenuItemWkfOpen")
+            Dim designer As FrmWorkflow = main.MdiChildren.OfType(Of FrmWorkflow)().Single()
+            Assert.Equal(wkf, CType(Field(designer, "m_curWorkflow"), TWorkFlow).Id)
         End Using
     End Sub
 
