@@ -6,6 +6,8 @@ Public Class FrmMain
 
     ' 菜单项 id → 打开的画面
     Private ReadOnly screens As New Dictionary(Of String, Action)
+    ''' <summary>注销后关闭：启动程序再显示登录窗口</summary>
+    Public LoggedOut As Boolean
 
     Public Sub New()
         IsMdiContainer = True
@@ -42,6 +44,21 @@ Public Class FrmMain
         screens.Add("mnuEnvironmentSet", Sub() Call New UIL.SystemLog.FrmEnvironmentSet().ShowDialog(Me))
         screens.Add("mnuAbout", Sub() Call New UIL.Common.FrmAbout().ShowDialog(Me))
         BuildMenu()
+        MainMenuStrip.Items.Add(New ToolStripMenuItem(ResourceComm.GetResourceInfo("C_logout"), Nothing, AddressOf Logout) With {.Name = "mnuLogout"})
+    End Sub
+
+    ' 注销：确认后关闭主窗口，以其他用户登录
+    Private Sub Logout(ByVal sender As Object, ByVal e As EventArgs)
+        If MsgBox(ResourceComm.GetResourceInfo("M_ConfirmLogoutCurrentUserToOtherUserLogin"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return
+        LoggedOut = True
+        Close()
+    End Sub
+
+    ' 关闭时同 047 的主窗口：用户离线，向应用服务器注销
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        BRL.User.UserCommFunc.SetPersonUsedHost(Define.g_PdmSystem.CurUser, "")
+        UilCommFunc.UnLogin(PDMGlobal.LoginType.FenmeNo)
+        MyBase.OnFormClosed(e)
     End Sub
 
     Private Sub BuildMenu()

@@ -6,9 +6,13 @@ Public Module Program
     <STAThread>
     Sub Main()
         Application.EnableVisualStyles()
-        If Not UIL.PDMLogin.PDMLoginCommFunc.LoginOn(PDMGlobal.LoginType.FenmeNo, False) Then Return
-        StartUp()
-        Application.Run(New FrmMain)
+        Dim main As FrmMain
+        Do ' 注销后再登录
+            If Not UIL.PDMLogin.PDMLoginCommFunc.LoginOn(PDMGlobal.LoginType.FenmeNo, False) Then Return
+            StartUp()
+            main = New FrmMain
+            Application.Run(main)
+        Loop While main.LoggedOut
     End Sub
 
     ''' <summary>
