@@ -53,17 +53,23 @@ Public Class FrmCreateData
         Me.Close()
     End Sub
 
-    ''' <summary>保存：零件经 PartCommFunc，文档经 DocCommFunc；新建的放入文件夹和工作区</summary>
+    ''' <summary>保存：零件经 PartCommFunc，文档经 DocCommFunc(新文档并上载其文件)；新建的放入文件夹和工作区</summary>
     Private Function SaveObj() As Boolean
         Dim isNew As Boolean = (operate = OpType.Create)
         Dim key As String = IIf(IsPart, "id", "oid").ToString()
         Dim ok As Boolean
+        ' 新文档的文件名只记文件名，文件保存后上载，同 FrmDocCreateNormal
+        Dim localFile As String = If(isNew And Not IsPart, CStr(curObj("filename").Value), "")
+        If localFile <> "" Then curObj("filename").Value = New IO.FileInfo(localFile).Name
         If IsPart Then
             ok = If(isNew, PartCommFunc.SavePartObject(curObj), PartCommFunc.UpdatePartObject(curObj))
         Else
             ok = If(isNew, DocCommFunc.AddNewDoc(curObj, True), DocCommFunc.UpdateDoc(curObj, True))
         End If
         If Not ok Then Return False
+        If localFile <> "" AndAlso Not DocCommFunc.UpLoadFile(localFile, CStr(curObj("oid").Value), CStr(curObj("version").Value), curObj.ClsId) Then
+            MsgBox(ResourceComm.GetResourceInfo("M_imgdocuploadfail"))
+        End If
 
         Dim clsName As String = IIf(IsPart, ResourceComm.GetResourceInfo("l"), curObj.ClsName).ToString()
         Dim strValue(9) As String

@@ -62,6 +62,24 @@ Public Class PartDataObjectTests
     End Sub
 
     <Fact>
+    Public Sub NewDocumentFromTheFolderMenuStoresItsFileForDownload()
+        Define.InitDocType()
+        Define.g_PdmSystem.TempFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmtmp" & Guid.NewGuid().ToString("N"))).FullName
+        Dim src As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(Define.g_PdmSystem.TempFolder, "src")).FullName, "图.dwg")
+        IO.File.WriteAllText(src, "图纸")
+        Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("drawing", 2, Nothing, False), FrmCreateData)
+        Box(frm, "EvvovoObjectId").Text = "DO-D1"
+        Box(frm, "filename").Text = src
+        ClickOk(frm)
+        Dim oid As String = frm.curObj("oid").Value.ToString()
+        Assert.Equal("图.dwg", AccessDatabase.ExecuteScalar($"select filename from drawing where oid='{oid}'"))
+        ' 目录的“下载文件”取回该文件
+        Dim got As String = ""
+        Assert.True(Evvovo.FenmeNo.BRL.Document.DocCommFunc.DownLoadDoc(oid, "", "1", "drawing", got, IO.Directory.CreateDirectory(IO.Path.Combine(Define.g_PdmSystem.TempFolder, "down")).FullName))
+        Assert.Equal("图纸", IO.File.ReadAllText(got))
+    End Sub
+
+    <Fact>
     Public Sub EditingAPartUpdatesRevisionAndMaster()
         Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("通用零件", 2, Nothing, True), FrmCreateData)
         Box(frm, "EvvovoObjectId").Text = "DO-2"
