@@ -53,11 +53,18 @@ Public Class FrmCreateData
         Me.Close()
     End Sub
 
-    ''' <summary>保存：零件经 PartCommFunc，文档经 DocCommFunc(新文档并上载其文件)；新建的放入文件夹和工作区</summary>
+    ''' <summary>保存：先查必填属性；零件经 PartCommFunc，文档经 DocCommFunc(新文档并上载其文件)；新建的放入文件夹和工作区</summary>
     Private Function SaveObj() As Boolean
         Dim isNew As Boolean = (operate = OpType.Create)
         Dim key As String = IIf(IsPart, "id", "oid").ToString()
         Dim ok As Boolean
+        ' 类定义中不允许为空的属性(pdmnull)为空时不保存，同 FrmFolderProperty
+        For Each pro As ClassProperty In curObj
+            If Not pro.IsAllowNull And (pro.Value Is Nothing OrElse pro.Value.ToString() = "") Then
+                MsgBox(ResourceComm.GetResourceInfo("M_that") + " [" + Me.Text + "] " + ResourceComm.GetResourceInfo("M_of") + ResourceComm.GetResourceInfo("C_property") + " [" + pro.PdmAlias + "] " + ResourceComm.GetResourceInfo("M_notallowempty"), MsgBoxStyle.Information)
+                Return False
+            End If
+        Next
         ' 新文档的文件名只记文件名，文件保存后上载，同 FrmDocCreateNormal
         Dim localFile As String = If(isNew And Not IsPart, CStr(curObj("filename").Value), "")
         If localFile <> "" Then curObj("filename").Value = New IO.FileInfo(localFile).Name

@@ -95,11 +95,21 @@ Public Class UilDataObjectCommFunc
         End If
     End Sub
 
-    ''' <summary>新对象：系统编号、版本 1、创建人和时间、检出状态（零件 2，文档 1）</summary>
+    ''' <summary>新对象：类定义的缺省值，系统编号、版本 1、创建人和时间、检出状态（零件 2，文档 1）</summary>
     Friend Shared Function NewDataObject(ByVal clsId As String, ByVal isPart As Boolean) As ColProperties
         Dim obj As New ColProperties
         obj.ClsId = IIf(isPart, "partrevision", clsId).ToString()
         obj.ClassprosInitialize()
+        ' 类定义的缺省值，同 FrmProperty：下拉框取第一项，"code" 不填
+        For Each pro As ClassProperty In obj
+            Dim values() As String = Nothing
+            If pro.IsCombox(values) Then
+                If pro.IsFromObject Then pro.GetDefaultValueFromObj(values, pro.DefaultValue)
+                pro.Value = values(1)
+            ElseIf Not pro.IsPassword And Not pro.IsReadonly Then
+                pro.Value = IIf(pro.DefaultValue = "code", "", pro.DefaultValue)
+            End If
+        Next
         If isPart Then
             obj("id").Value = OrdinalCode.GetCode("1")
             obj("type").Value = clsId

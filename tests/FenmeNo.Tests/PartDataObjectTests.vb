@@ -24,8 +24,8 @@ Public Class PartDataObjectTests
         Return Nothing
     End Function
 
-    ''' <summary>确定；出错时的消息框由定时器关闭并记下，测试不会挂起</summary>
-    Private Shared Sub ClickOk(ByVal frm As Form)
+    ''' <summary>确定；消息框由定时器关闭并记下，测试不会挂起</summary>
+    Private Shared Sub ClickOk(ByVal frm As Form, Optional ByVal expectedBoxes As Integer = 0)
         Dim boxes As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -40,7 +40,7 @@ Public Class PartDataObjectTests
         timer.Start()
         CType(frm.Controls.Find("cmdOK", True)(0), Button).PerformClick()
         timer.Dispose()
-        Assert.Equal(0, boxes)
+        Assert.Equal(expectedBoxes, boxes)
     End Sub
 
     <Fact>
@@ -51,12 +51,16 @@ Public Class PartDataObjectTests
         ' 状态框显示“检出”，值仍是 2
         Assert.Equal("检出", Box(frm, "status").Text)
         Assert.Equal(2, CInt(frm.curObj("status").Value))
+        ' 代号为空(类定义中不允许为空)：提示，不保存
+        ClickOk(frm, 1)
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar($"select count(*) from pmaster where id='{frm.curObj("id").Value}'"))
         Box(frm, "EvvovoObjectId").Text = "DO-1"
         Box(frm, "name").Text = "支架"
         ClickOk(frm)
         Assert.True(frm.IsDisposed)
         Dim id As String = CType(got(1), String())(0)
-        Assert.Equal("DO-1|支架|通用零件|2", AccessDatabase.ExecuteScalar($"select EvvovoObjectId||'|'||name||'|'||type||'|'||status from partrevision where id='{id}' and version=1"))
+        ' 供应商取类定义的缺省值 0(目录列表按它给零件图标)
+        Assert.Equal("DO-1|支架|通用零件|2|0", AccessDatabase.ExecuteScalar($"select EvvovoObjectId||'|'||name||'|'||type||'|'||status||'|'||supplier from partrevision where id='{id}' and version=1"))
         Assert.Equal("支架|sa", AccessDatabase.ExecuteScalar($"select name||'|'||holder from pmaster where id='{id}'"))
         Assert.Equal(1L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from pdmfolder where goodsoid='{id}' and containerid=2 and goodsclsid='PartMaster'")))
     End Sub
