@@ -88,7 +88,7 @@ Public Class DocumentJobTests
         Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(oid, name, dir, "3"))
         Assert.Equal("round trip", IO.File.ReadAllText(name))
     End Sub
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String)
+    Friend Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String)
         GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 

@@ -11,7 +11,7 @@ Imports Evvovo.FenmeNo.UIL.Part
 Imports Evvovo.FenmeNo.UIL.Order
 
 ''' <summary>
-''' 零件与产品结构的作业（054）：结构编辑器、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
+''' 零件与产品结构的作业（054）：结构编辑器、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartJobTests
@@ -82,6 +82,25 @@ Public Class PartJobTests
         Assert.Equal({ResourceComm.GetResourceInfo("C_relateimgdoc"), root & "A,1", root & "B,1"}, children)
         CType(Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1Refresh"), ToolStripItem).PerformClick()
         Assert.Equal(3, tv.Nodes(0).Nodes.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheStructureDescriptionSavesTheQuantityAndRemarkOfTheLink()
+        Dim root As String = NewStructure()
+        Dim frm As FrmPSM = OpenPsm(root)
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        tv.SelectedNode = tv.Nodes(0).Nodes(1)
+        WithDialogs(Sub() CType(Member(frm, "mnupoppartstruc"), ToolStripMenuItem).PerformClick(),
+                    Sub(d)
+                        For Each box In {Tuple.Create("number", "5"), Tuple.Create("remark", "r")}
+                            Dim txt As TextBox = Find(Of TextBox)(d, box.Item1)
+                            txt.Text = box.Item2
+                            DocumentJobTests.Raise(txt, "OnLeave")
+                        Next
+                        Find(Of Button)(d, "cmdOK").PerformClick()
+                    End Sub)
+        Assert.Equal("r", AccessDatabase.ExecuteScalar($"select remark from parttopart where superid='{root}' and subid='{root}A' and number=5"))
         frm.Dispose()
     End Sub
 
