@@ -302,6 +302,8 @@ Err:
                     dgvPart.CurrentCell = dgvPart.Rows(i).Cells(0)
                     dgvPart.CurrentCell.Style.BackColor = Me.cmdSearch.BackColor
                     dgvPart.CurrentCell.ReadOnly = True
+                    ' 结束进入单元格时开始的编辑（Mono 在单元格变只读时不结束，移开时把编辑框的旧文本写回）
+                    dgvPart.EndEdit()
                     dgvPart.Rows(i).Cells(0).Value = propertyItem.PdmAlias
                     If propertyItem.Name = "status" Then
                         ' NodeId is reused for the status code. With Option Strict Off the string
@@ -487,6 +489,8 @@ Err:
                         Me.dgvSub.CurrentCell = Me.dgvSub.Rows(rowOfpart).Cells(intIndex)
                         Me.dgvSub.CurrentCell.Style.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(218, 226, 237))
                     End If
+                    ' 结束进入单元格时开始的编辑，否则 Mono 移开时把编辑框的旧文本写回下面填的值
+                    Me.dgvSub.EndEdit()
                     If propertyItem.Name = "status" Then
                         colName = subPartItem.GetValue("status")
                         Select Case colName

@@ -231,7 +231,7 @@ Partial Public Class FrmPSM
         lvInfo.Visible = True '刷新后，造成bom区域不再可见。
 
         cmdAllCheckOut.Visible = False
-        Toolbar1.Items.Item("toolbar1bom").Enabled = True
+        Toolbar1.Items.Item("Toolbar1bom").Enabled = True
 
         isChangeSize = False
         RemoveContent()

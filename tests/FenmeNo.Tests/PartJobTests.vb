@@ -11,7 +11,7 @@ Imports Evvovo.FenmeNo.UIL.Part
 Imports Evvovo.FenmeNo.UIL.Order
 
 ''' <summary>
-''' 零件与产品结构的作业（054）：结构编辑器、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
+''' 零件与产品结构的作业（054）：结构编辑器、BOM 面板、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartJobTests
@@ -82,6 +82,24 @@ Public Class PartJobTests
         Assert.Equal({ResourceComm.GetResourceInfo("C_relateimgdoc"), root & "A,1", root & "B,1"}, children)
         CType(Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1Refresh"), ToolStripItem).PerformClick()
         Assert.Equal(3, tv.Nodes(0).Nodes.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheBomPanelListsThePropertiesAndSubPartsAndCancelClosesIt()
+        Dim root As String = NewStructure()
+        Dim frm As FrmPSM = OpenPsm(root)
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        tv.SelectedNode = tv.Nodes(0)
+        Dim bom As ToolStripItem = Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1bom")
+        bom.PerformClick()
+        Dim part As DataGridView = Find(Of DataGridView)(frm, "dgvPart")
+        Assert.Equal({"零件代号", root}, {part.Rows(1).Cells(0).Value, part.Rows(1).Cells(1).Value})
+        Dim subs As DataGridView = Find(Of DataGridView)(frm, "dgvSub")
+        Assert.Equal({root & "A", "n"}, {subs.Rows(0).Cells(3).Value, subs.Rows(0).Cells(4).Value})
+        Find(Of Button)(frm, "cmdCancel").PerformClick()
+        Assert.True(bom.Enabled)
+        Assert.False(Find(Of TabControl)(frm, "stBom").Visible)
         frm.Dispose()
     End Sub
 
