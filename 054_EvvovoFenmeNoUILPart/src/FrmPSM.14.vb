@@ -245,7 +245,10 @@ Partial Public Class FrmPSM
     Private Sub exportReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPartReport.Click
         ' 有子菜单时点本菜单只展开子菜单
         If sender Is mnuPartReport AndAlso mnuPartReport.HasDropDownItems Then Exit Sub
+        Dim oRpt As New PDMStdReport With {.ReportId = CStr(CType(sender, ToolStripItem).Tag)}
         Report(CommonReport, e)
+        ' 工具栏的数量报表不预选报表
+        oRpt.ReportId = Nothing
     End Sub
 
     ''' <summary>材料成本：统计所选零件结构的数量（pdm_bom_report），显示 Σ重量×数量 与 Σ价格×数量</summary>

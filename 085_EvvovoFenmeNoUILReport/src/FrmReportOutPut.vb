@@ -598,6 +598,7 @@ Friend Class FrmReportOutPut
         GbStep2.Visible = False
         GbStep3.Visible = False
         InitCmbReportID()
+        CmbReportID.Text = ReportParameter.ReportId
         ActivePage = 1
 
         ' These values must be read before CadOutput runs, because it passes them to the report

@@ -88,6 +88,11 @@ Public Class PDMStdReport
             ReportParameter.ChangeId = Value
         End Set
     End Property
+    Public WriteOnly Property ReportId() As String
+        Set(ByVal Value As String)
+            ReportParameter.ReportId = Value
+        End Set
+    End Property
 
     ''' <summary>
     ''' Show opens the form modelessly and returns at once, while the form stays open.

@@ -25,6 +25,7 @@ Public Class ReportParameter
     Private Shared m_OrderID As String
     Private Shared m_changeId As String
     Private Shared m_bParaCad As Boolean
+    Private Shared m_ReportId As String
 
     Public Shared Property Viewtype() As Integer
         Get
@@ -134,6 +135,15 @@ Public Class ReportParameter
         End Get
         Set(ByVal Value As String)
             m_changeId = Value
+        End Set
+    End Property
+    ''' <summary>报表向导打开时选中的报表标识（快速报表）</summary>
+    Public Shared Property ReportId() As String
+        Get
+            Return m_ReportId
+        End Get
+        Set(ByVal Value As String)
+            m_ReportId = Value
         End Set
     End Property
 

@@ -72,9 +72,9 @@ Public Class QuickReportOrgTests
             Assert.DoesNotContain(items, Function(i) i.Text = "图纸目录")
             AnsweringNo(Sub() ProjectReportJobTests.Click(items.First(Function(i) i.Text = "零件明细表")))
         End Using
-        ' 向导：报表、选项、预览，再写无模板的默认工作簿到所选文件夹
+        ' 向导：选中菜单的报表，选项、预览，再写无模板的默认工作簿到所选文件夹
         Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPut")
-            CType(ProjectReportJobTests.Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "零件明细表"
+            Assert.Equal("零件明细表", CType(ProjectReportJobTests.Member(wizard, "CmbReportID"), ComboBox).Text)
             AnsweringNo(Sub()
                             For i As Integer = 1 To 3
                                 ProjectReportJobTests.Click(ProjectReportJobTests.Member(wizard, "CmdNext"))
