@@ -70,6 +70,8 @@ Public Class DocumentImportTests
         Dim oid As String = NewDrawing()
         Dim sysDoc As String = NewDrawing()
         AccessDatabase.ExecuteNonQuery($"insert into pdmrelationship (source,souver,soutypename,target,tarver,tartypename) values ('{sysDoc}',1,'图纸','{oid}',1,'图纸')")
+        ' 登录后有工作流（265）：关联包也查发放记录 putoutinfo
+        Define.InitFunctionConfig(265)
         UilDocCommFunc.ViewObjSysDoc(oid, 1, "drawing", "图纸")
         Using sys As FrmDocRelatedSystem = Application.OpenForms.OfType(Of FrmDocRelatedSystem).Single()
             Dim lv As ListView = CType(sys.Controls.Find("lvSystem", True)(0), ListView)
