@@ -432,6 +432,7 @@ Partial Class FrmDocManage
         Me.Controls.Add(Me.SplitContainer1)
         Me.Controls.Add(Me.Toolbar2)
         Me.Controls.Add(Me.toolbar1)
+        Me.ActiveControl = Me.tvObj
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.Name = "FrmDocManage"

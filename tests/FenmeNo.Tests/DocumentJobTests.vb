@@ -19,7 +19,7 @@ Public Class DocumentJobTests
     End Sub
 
     ''' <summary>回答查询框、印章框和消息框（第一个按钮），返回消息</summary>
-    Private Shared Function Answer(ByVal act As Action) As List(Of String)
+    Friend Shared Function Answer(ByVal act As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -132,6 +132,19 @@ Public Class DocumentJobTests
     Private Shared Function Master(ByVal oid As String) As String
         Return CStr(AccessDatabase.ExecuteScalar($"select currevision||'|'||status||'|'||holder from pdmdocmaster where oid='{oid}'"))
     End Function
+
+    <Fact>
+    Public Sub TheFirstSearchOfAFreshManagerListsTheDocumentsInTheirColumns()
+        CreateDrawing("查询", TempFile("v1"))
+        Using frm As New FrmDocManage
+            frm.Show()
+            ' 未选类型就按“查询”：查全部图档，按图档主表列出
+            Assert.Empty(Answer(Sub() Click(frm, "toolbar1", "Toolbar1_Search")))
+            Dim lv As ListView = CType(frm.Controls.Find("lvSmartView", True)(0), ListView)
+            Assert.Equal("oid", lv.Columns(0).Name)
+            Assert.NotEmpty(lv.Items)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub CheckedOutAndInAgainTheDrawingComparesVersionTwoWithOne()
