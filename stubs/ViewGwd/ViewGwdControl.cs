@@ -60,12 +60,13 @@ namespace ViewGwdStandIn
         }
 
         // Kept in a field: the control's own BackColor, while unset, asks the host, whose BackColor asks this again.
+        // The file's name and the marks are written in white on a dark background (the viewer's default is black).
         private Color backColor = SystemColors.Window;
 
         uint _DViewGwd.BackColor
         {
             get { return (uint)ColorTranslator.ToOle(backColor); }
-            set { backColor = ColorTranslator.FromOle((int)value); BackColor = backColor; }
+            set { backColor = ColorTranslator.FromOle((int)value); BackColor = backColor; ForeColor = backColor.GetBrightness() < 0.5f ? Color.White : Color.Black; }
         }
 
         private string fontPath = "", bwsPath = "", bwsName = "", defFilePath = "", plmLicense = "";
