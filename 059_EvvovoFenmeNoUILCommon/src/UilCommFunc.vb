@@ -2095,9 +2095,12 @@ Public Class UilCommFunc
             .Filter = filter
             .FileName = ""
             .Multiselect = True
-            .ShowDialog()
+            If .ShowDialog = DialogResult.OK Then
+                MultiOpenFile = .FileNames
+            Else
+                MultiOpenFile = New String() {""}
+            End If
         End With
-        MultiOpenFile = opf.FileNames
         opf.Dispose()
     End Function
     Public Shared Function GetReadOnlyBackColor() As Drawing.Color

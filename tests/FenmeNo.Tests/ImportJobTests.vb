@@ -54,6 +54,28 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
+    Public Sub CancellingTheFileDialogOfALocalImportOpensNoImport()
+        Evvovo.FenmeNo.UIL.Folder.UilFolderCommFunc.OpenFolder("", "")
+        Dim folders As Form = Application.OpenForms("FrmFolderManage")
+        Try
+            Dim answers As New Dictionary(Of String, Action(Of Form))
+            answers("FrmImportSet") = Sub(d) ViewConfigReportTests.Click(d, "BtnOK")
+            ' “打开”时没有文件名，对话框还在；再“取消”
+            answers("DialogForm") = Sub(d)
+                                        For Each button As String In {"Open", "Cancel"}
+                                            ViewConfigReportTests.Click(d.Controls.OfType(Of Button).First(Function(b) b.Text = button), "")
+                                        Next
+                                    End Sub
+            ' 右键根目录“本地文件导入”
+            Dim seen As List(Of String) = ViewConfigReportTests.Answering(answers, Sub() folders.GetType.GetMethod("ImportFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folders, {1}))
+            Assert.Equal({"FrmImportSet", "DialogForm"}, seen.Where(Function(x) answers.ContainsKey(x)).ToArray())
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is FrmImport)
+        Finally
+            folders.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AChosenDirectoryBecomesASubfolderHoldingItsFiles()
         Dim dir As String = Path.Combine(work, "D" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(dir)

@@ -28,7 +28,7 @@ Public Class ViewConfigReportTests
     End Function
 
     ''' <summary>Runs act while a timer answers the modal forms it opens (dialog type name → answer); message boxes are closed.</summary>
-    Private Shared Function Answering(ByVal answers As Dictionary(Of String, Action(Of Form)), ByVal act As Action) As List(Of String)
+    Friend Shared Function Answering(ByVal answers As Dictionary(Of String, Action(Of Form)), ByVal act As Action) As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
@@ -59,7 +59,7 @@ Public Class ViewConfigReportTests
         Return seen
     End Function
 
-    Private Shared Sub Click(ByVal obj As Object, ByVal name As String)
+    Friend Shared Sub Click(ByVal obj As Object, ByVal name As String)
         Dim m As Object = If(name = "", obj, Member(obj, name))
         ' OnClick as a click does, also where Mono's PerformClick wants a focusable button
         m.GetType.GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {EventArgs.Empty})
