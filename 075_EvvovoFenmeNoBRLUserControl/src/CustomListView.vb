@@ -42,10 +42,10 @@ Public Class CustomListView
     End Property
 
     ''' <summary>
-    ''' Adds the rows of FillListViewItem to the list.
+    ''' Adds the rows of FillListViewItem to the list; an empty entry (a page without rows hands over one) adds none.
     ''' </summary>
     Public Sub FillData()
-        If m_items IsNot Nothing Then Me.Items.AddRange(m_items)
+        If m_items IsNot Nothing Then Me.Items.AddRange(Array.FindAll(m_items, Function(item) item IsNot Nothing))
     End Sub
 
     ''' <summary>

@@ -112,6 +112,21 @@ Public Class AdminTests
         Assert.Equal("sa", row("who").Value.ToString)
         Assert.Equal("删除文档", row("opname").Value.ToString)
         Assert.Equal("o048", row("opobjid").Value.ToString)
+        ' The screen pages by the rows the list shows; two full pages make the pager offer a third, empty one.
+        Using log As Form = New UIL.SystemLog.FrmSystemLog
+            log.Show()
+            Dim lv As ListView = CType(log.Controls.Find("LvLog", True)(0), ListView)
+            For i As Integer = 2 To 2 * UIL.Common.UilCommFunc.GetDisplayLineNum(lv)
+                BrlCommFunc.SaveToLog("o048", "n048", "文档", "sa", "删除文档", True, "")
+            Next
+            Dim pager As ToolStrip = CType(log.Controls.Find("ToolStrip2", True)(0), ToolStrip)
+            Assert.Empty(DocumentJobTests.Answer(Sub()
+                                                     CType(log.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("TsbQuery").PerformClick()
+                                                     pager.Items("ToolStrip_End").PerformClick()
+                                                 End Sub))
+            Assert.Empty(lv.Items)
+            Assert.EndsWith("3页", pager.Items("labelCount").Text)
+        End Using
     End Sub
 
     <Fact>
