@@ -51,38 +51,11 @@ static int lookup(const char *file, const char *section, const char *key, char *
     return 0;
 }
 
-/* VB hands a Declare's strings over by reference: Mono passes each as UTF-8 and afterwards reads the string
-   back from as many bytes of that buffer as the string has characters (UTF-16 units). Where a string is
-   longer in UTF-8 (Chinese text), those bytes would end inside a character and Mono throws "Partial byte
-   sequence": after the call, keep() leaves in them the whole characters that fit and zeros after them. */
-static size_t width(unsigned char c)
-{
-    return c < 0x80 ? 1 : c < 0xE0 ? 2 : c < 0xF0 ? 3 : 4;
-}
-
-static void keep(char *s)
-{
-    size_t len, units = 0, i, n;
-    if (!s) return;
-    len = strlen(s);
-    for (i = 0; i < len; i += n) {
-        n = width((unsigned char)s[i]);
-        units += n == 4 ? 2 : 1;
-    }
-    if (len <= units) return;
-    for (i = 0; i < len; i += n) {
-        n = width((unsigned char)s[i]);
-        if (i + n > units) break;
-    }
-    memset(s + i, 0, units - i);
-}
-
 int GetPrivateProfileStringA(char *section, char *key, char *def, char *buf, int size, char *file)
 {
     if (size <= 0) return 0;
     if (!section || !key || !lookup(file, section, key, buf, (size_t)size))
         snprintf(buf, (size_t)size, "%s", def ? def : "");
-    keep(section); keep(key); keep(def); keep(file);
     return (int)strlen(buf);
 }
 
@@ -133,7 +106,5 @@ static int write_profile(const char *section, const char *key, const char *value
 
 int WritePrivateProfileStringA(char *section, char *key, char *value, char *file)
 {
-    int ok = write_profile(section, key, value, file);
-    keep(section); keep(key); keep(value); keep(file);
-    return ok;
+    return write_profile(section, key, value, file);
 }

@@ -61,7 +61,11 @@ Public Class FolderJobTests
             Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
             Assert.Equal(1, list.Nodes.Count)
             Assert.Equal("C-" & partId, list.Nodes(0)(0).ToString)
-            Assert.Contains(CType(frm.Controls.Find("TabControlListView", True)(0), TabControl).TabPages.Cast(Of TabPage), Function(p) p.Text = "通用零件")
+            ' 零件类的页签：列表填上目录里的零件
+            Dim tabs As TabControl = CType(frm.Controls.Find("TabControlListView", True)(0), TabControl)
+            tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "通用零件")
+            Assert.Equal("C-" & partId, CType(tabs.SelectedTab.Controls(0), DevExpress.XtraTreeList.TreeList).Nodes(0)(0).ToString)
+            tabs.SelectedIndex = 0
             ' 在列表里右键“新建零部件”，新零件的一行进入列表
             SetField(frm, "currentTreeList", list)
             UilCommFunc.delegateAddObject(New Collection From {New String() {"X1", "1", "零件", "PartMaster", "m", "2026-01-01", "检出", "sa", "", "C-X1"}}, id)
