@@ -33,6 +33,7 @@ Public Class UilFolderCommFunc
             objFolderManage = New FrmFolderManage
             objFolderManage.FolderName = ResourceComm.GetResourceInfo(IIf(Define.g_FunctionConfig.HasSecurity, "C_workmenu", "d"))
             objFolderManage.FolderType = PDMFolderType.PersonFolder
+            objFolderManage.IsManager = Evvovo.FenmeNo.BRL.User.UserCommFunc.IsAdminRole(Define.g_PdmSystem.CurUser)
             ' These single delegates are replaced, so they always point to the newest instance.
             UilCommFunc.delegateRefreshFolder = AddressOf objFolderManage.FillTvl
             UilCommFunc.delegateRefreshFolderTree = AddressOf objFolderManage.RefreshFolderTree

@@ -76,6 +76,30 @@ Public Class FolderJobTests
     End Sub
 
     <Fact>
+    Public Sub AnAdministratorSavesTheFolderTreeAsATemplate()
+        Dim name As String = "M" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Call New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}.CreateFolder(name, 1, 0, "")
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Try
+            ' 右键点根目录：sa 是管理员，菜单里有“保存当前结构”
+            Dim tree As TreeView = CType(frm.Controls.Find("tvFolder", True)(0), TreeView)
+            Dim at As Drawing.Rectangle = tree.Nodes(0).Bounds
+            frm.GetType.GetMethod("tvFolder_MouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {tree, New MouseEventArgs(MouseButtons.Right, 1, at.X + 2, at.Y + 2, 0)})
+            Dim save As ToolStripMenuItem = CType(Field(frm, "ToolStripMenuItemSaveFolder"), ToolStripMenuItem)
+            Assert.True(save.Available)
+            ProjectReportJobTests.Answering("FrmInputName", Sub(f)
+                                                                CType(f, FrmInputName).txtPrdCate.Text = "T" & name
+                                                                CType(f, FrmInputName).cmdOK.PerformClick()
+                                                            End Sub, AddressOf save.PerformClick)
+        Finally
+            frm.Close()
+        End Try
+        Dim template As Integer = CInt(AccessDatabase.ExecuteScalar($"select pdmid from FenmeNoDefaultFolder where pdmsuperid=0 and pdmname='T{name}'"))
+        Assert.Equal(1, Count($"FenmeNoDefaultFolder where pdmsuperid={template} and pdmname='{name}'"))
+    End Sub
+
+    <Fact>
     Public Sub PickerHandsTheChosenPartToItsCaller()
         Dim partId As String = Nothing
         Dim id As Integer = FolderWithPart(partId)

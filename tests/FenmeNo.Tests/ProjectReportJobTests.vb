@@ -31,7 +31,7 @@ Public Class ProjectReportJobTests
     End Sub
 
     ''' <summary>Runs act; message boxes get their first button, the named dialog gets answer.</summary>
-    Private Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
+    Friend Shared Sub Answering(ByVal dialog As String, ByVal answer As Action(Of Form), ByVal act As Action)
         Dim timer As New Timer With {.Interval = 200}
         Dim answered As New List(Of Form)
         AddHandler timer.Tick, Sub()
