@@ -100,6 +100,28 @@ Public Class FolderJobTests
     End Sub
 
     <Fact>
+    Public Sub TheNewFolderDialogRefusesAnEmptyName()
+        Dim parent As Integer = New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}.CreateFolder("E" & Guid.NewGuid().ToString("N").Substring(0, 8), 1, 0, "")
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Dim refused As Boolean
+        Try
+            ' 目录名称留空按确定：对话框说不能为空并留着，再取消
+            ShowFolder(frm, parent)
+            ' 确定放到对话框自己的消息循环里按：计时器正在响应时不再触发，答不了它弹出的提示
+            ProjectReportJobTests.Answering("FrmFolderProperty", Sub(f) f.BeginInvoke(Sub()
+                                                                                          CType(f, FrmFolderProperty).cmdOK.PerformClick()
+                                                                                          refused = f.Visible
+                                                                                          CType(f, FrmFolderProperty).cmdCancel.PerformClick()
+                                                                                      End Sub), Sub() ProjectReportJobTests.Click(Field(frm, "ToolStripMenuItemNewFolder")))
+        Finally
+            frm.Close()
+        End Try
+        Assert.True(refused)
+        Assert.Equal(0, Count($"prdfolder where super_id={parent}"))
+    End Sub
+
+    <Fact>
     Public Sub PickerHandsTheChosenPartToItsCaller()
         Dim partId As String = Nothing
         Dim id As Integer = FolderWithPart(partId)
