@@ -61,7 +61,11 @@ Public Class FolderJobTests
             Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
             Assert.Equal(1, list.Nodes.Count)
             Assert.Equal("C-" & partId, list.Nodes(0)(0).ToString)
-            Assert.Contains(CType(frm.Controls.Find("TabControlListView", True)(0), TabControl).TabPages.Cast(Of TabPage), Function(p) p.Text = "通用零件")
+            ' 零件类的页签：列表填上目录里的零件
+            Dim tabs As TabControl = CType(frm.Controls.Find("TabControlListView", True)(0), TabControl)
+            tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "通用零件")
+            Assert.Equal("C-" & partId, CType(tabs.SelectedTab.Controls(0), DevExpress.XtraTreeList.TreeList).Nodes(0)(0).ToString)
+            tabs.SelectedIndex = 0
             ' 在列表里右键“新建零部件”，新零件的一行进入列表
             SetField(frm, "currentTreeList", list)
             UilCommFunc.delegateAddObject(New Collection From {New String() {"X1", "1", "零件", "PartMaster", "m", "2026-01-01", "检出", "sa", "", "C-X1"}}, id)
@@ -69,6 +73,52 @@ Public Class FolderJobTests
         Finally
             frm.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAdministratorSavesTheFolderTreeAsATemplate()
+        Dim name As String = "M" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Call New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}.CreateFolder(name, 1, 0, "")
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Try
+            ' 右键点根目录：sa 是管理员，菜单里有“保存当前结构”
+            Dim tree As TreeView = CType(frm.Controls.Find("tvFolder", True)(0), TreeView)
+            Dim at As Drawing.Rectangle = tree.Nodes(0).Bounds
+            frm.GetType.GetMethod("tvFolder_MouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {tree, New MouseEventArgs(MouseButtons.Right, 1, at.X + 2, at.Y + 2, 0)})
+            Dim save As ToolStripMenuItem = CType(Field(frm, "ToolStripMenuItemSaveFolder"), ToolStripMenuItem)
+            Assert.True(save.Available)
+            ProjectReportJobTests.Answering("FrmInputName", Sub(f)
+                                                                CType(f, FrmInputName).txtPrdCate.Text = "T" & name
+                                                                CType(f, FrmInputName).cmdOK.PerformClick()
+                                                            End Sub, AddressOf save.PerformClick)
+        Finally
+            frm.Close()
+        End Try
+        Dim template As Integer = CInt(AccessDatabase.ExecuteScalar($"select pdmid from FenmeNoDefaultFolder where pdmsuperid=0 and pdmname='T{name}'"))
+        Assert.Equal(1, Count($"FenmeNoDefaultFolder where pdmsuperid={template} and pdmname='{name}'"))
+    End Sub
+
+    <Fact>
+    Public Sub TheNewFolderDialogRefusesAnEmptyName()
+        Dim parent As Integer = New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}.CreateFolder("E" & Guid.NewGuid().ToString("N").Substring(0, 8), 1, 0, "")
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Dim refused As Boolean
+        Try
+            ' 目录名称留空按确定：对话框说不能为空并留着，再取消
+            ShowFolder(frm, parent)
+            ' 确定放到对话框自己的消息循环里按：计时器正在响应时不再触发，答不了它弹出的提示
+            ProjectReportJobTests.Answering("FrmFolderProperty", Sub(f) f.BeginInvoke(Sub()
+                                                                                          CType(f, FrmFolderProperty).cmdOK.PerformClick()
+                                                                                          refused = f.Visible
+                                                                                          CType(f, FrmFolderProperty).cmdCancel.PerformClick()
+                                                                                      End Sub), Sub() ProjectReportJobTests.Click(Field(frm, "ToolStripMenuItemNewFolder")))
+        Finally
+            frm.Close()
+        End Try
+        Assert.True(refused)
+        Assert.Equal(0, Count($"prdfolder where super_id={parent}"))
     End Sub
 
     <Fact>
