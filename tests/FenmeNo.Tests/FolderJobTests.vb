@@ -72,6 +72,32 @@ Public Class FolderJobTests
     End Sub
 
     <Fact>
+    Public Sub CheckInThenCheckOutInTheFolderWindowSwapsThePartIcon()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        AccessDatabase.ExecuteNonQuery($"update pmaster set attr=0 where id='{partId}'")
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Try
+            Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
+            Dim node As DevExpress.XtraTreeList.Nodes.TreeListNode = list.Nodes(0)
+            Dim plain As Integer = node.ImageIndex
+            list.Selection.Add(node)
+            SetField(frm, "currentTreeList", list)
+            ' 检出（升版）、检入、再检出：图标在检出与生效之间来回换
+            Dim icons As New List(Of String)
+            For Each item As String In {"ToolStripMenuItemObjCheckout", "ToolStripMenuItemObjCheckin", "ToolStripMenuItemObjCheckout"}
+                AdminTests.Answering(Sub() CType(Field(frm, item), ToolStripMenuItem).PerformClick())
+                icons.Add($"{node.ImageIndex}|{node(6)}")
+            Next
+            Assert.Equal({$"{plain + 1}|检出", $"{plain}|生效", $"{plain + 1}|检出"}, icons)
+            Assert.Equal("sa", AccessDatabase.ExecuteScalar($"select holder from pmaster where id='{partId}'").ToString)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PickerHandsTheChosenPartToItsCaller()
         Dim partId As String = Nothing
         Dim id As Integer = FolderWithPart(partId)
