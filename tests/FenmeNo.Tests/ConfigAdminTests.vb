@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.Common.Declare
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' TiConfig jobs not covered by AdminTests and ConfigJobTests: a type's form template (A7), part-class deletion and
+''' TiConfig jobs not covered by AdminTests and ConfigJobTests: a type's form template and capture mapping (A7), part-class deletion and
 ''' product-folder categories (A8), policy templates, security disk and the ERP switch (A9).
 ''' </summary>
 <Collection("PDM.mdb")>
@@ -80,6 +80,38 @@ Public Class ConfigAdminTests
             Finally
                 BRL.Config.ConfigCommFunc.DeletePDMDict("document__template", "@document@", "'11'", "1111", "document")
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CaptureMappingListsTheTitleAndListItemsOfAStructureFile()
+        Define.InitFunctionConfig(265)
+        Dim file As String = IO.Path.Combine(Define.g_PdmSystem.TempFolder, "cad.mod")
+        IO.File.WriteAllLines(file, {"<title bar projector>", "TITLE1图号,10,10,60,20", "<明细属性>", "BOM001代号,0,0,40,10", "BOM002数量,40,0,80,10", "<结束>"})
+        Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
+            screen.Show()
+            Dim tree As TreeView = ConfigJobTests.Member(Of TreeView)(screen, "tvModel")
+            screen.GetType.GetMethod("tvModel_NodeMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, New Object() {tree, New TreeNodeMouseClickEventArgs(tree.Nodes.Find("doc__drawing", True)(0), MouseButtons.Left, 2, 0, 0)})
+            ' “选定”的文件框：填文件名，按打开
+            Dim dialog As OpenFileDialog = ConfigJobTests.Member(Of OpenFileDialog)(screen, "OpenFileDlg")
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       Dim field = Function(type As Type, name As String) type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+                                       Dim form As Form = CType(field(GetType(CommonDialog), "form"), Form)
+                                       If form Is Nothing OrElse Not form.Visible Then Return
+                                       timer.Stop()
+                                       CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file
+                                       CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                   End Sub
+            timer.Start()
+            Try
+                ConfigJobTests.Handler(screen, "cmdCatchSel_Click")
+            Finally
+                timer.Dispose()
+            End Try
+            Dim items = Function(grid As String) ConfigJobTests.Member(Of DataGridView)(screen, grid).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value))
+            Assert.Equal({"图号"}, items("DGDoc"))
+            Assert.Equal({"代号", "数量"}, items("DGPart"))
         End Using
     End Sub
 
