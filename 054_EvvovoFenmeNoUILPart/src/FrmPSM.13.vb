@@ -74,9 +74,9 @@ Partial Public Class FrmPSM
         ' For the "相关图档" node itself, the part comes from its parent's tag. For a child of that
         ' node, it comes from the grandparent's tag. All other nodes are resolved by their tag
         ' prefix.
-        If (tvPS.SelectedNode.Text = ResourceComm.GetResourceInfo("C_relateimgdoc")) Then
+        If (tvPS.SelectedNode.Text = "相关图档") Then
             strCurNode = tvPS.SelectedNode.Parent.Tag.ToString
-        ElseIf (strCurNodeparent = ResourceComm.GetResourceInfo("C_relateimgdoc")) Then
+        ElseIf (strCurNodeparent = "相关图档") Then
             strCurNode = tvPS.SelectedNode.Parent.Parent.Tag.ToString
         Else
             ' The first three characters of the tag give the node kind: "prd", "prt", "grp" or
@@ -174,7 +174,7 @@ Partial Public Class FrmPSM
         ' This is the same check-out query as for the parent, but on the current part. bHasRightO
         ' and bHasLock drive the root and part-node menus.
         PartCommFunc.PartChkOutNoIncreateVer(objCurPart.PartID, objCurPart.Ver, bHasRightO, bHasLock)
-        If (tvPS.SelectedNode.Text = ResourceComm.GetResourceInfo("C_relateimgdoc")) Then
+        If (tvPS.SelectedNode.Text = "相关图档") Then
             Dim popdoc As ContextMenuStrip
             popdoc = mnupopdoc
             ' On the "相关图档" folder node, documents can be added or created only when the part is
@@ -219,7 +219,7 @@ Partial Public Class FrmPSM
             If Not (popdoc Is Nothing) Then
                 tvPS.ContextMenuStrip = popdoc
             End If
-        ElseIf strCurNodeparent = ResourceComm.GetResourceInfo("C_relateimgdoc") Then
+        ElseIf strCurNodeparent = "相关图档" Then
             Dim popdoca As ContextMenuStrip
             popdoca = mnupopdoc
             ' A document child's tag is split as "<prefix>__<ObjType>__<SelfId>". Its Name is
