@@ -77,7 +77,7 @@ Public Class PartJobTests
         Dim frm As FrmPSM = OpenPsm(root)
         Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
         Assert.Equal(root & ",1", tv.Nodes(0).Text)
-        ' 图档关联, then the sub-parts in serial order
+        ' 相关图档, then the sub-parts in serial order
         Dim children = tv.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
         Assert.Equal({ResourceComm.GetResourceInfo("C_relateimgdoc"), root & "A,1", root & "B,1"}, children)
         CType(Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1Refresh"), ToolStripItem).PerformClick()
@@ -218,6 +218,7 @@ Public Class PartJobTests
         Dim lv As ListView = Find(Of ListView)(list, "lvPart")
         a = lv.Items(0).Text : b = lv.Items(1).Text
         AccessDatabase.ExecuteNonQuery($"delete from parttopart where superid='{b}' and subid='{b}B'")
+        AccessDatabase.ExecuteNonQuery($"update parttopart set subid='{a}A',number=5 where superid='{b}' and subid='{b}A'")
         For Each item As ListViewItem In lv.Items
             item.Focused = True
             Find(Of ToolStrip)(list, "Toolbar1").Items("compare").PerformClick()
@@ -225,9 +226,10 @@ Public Class PartJobTests
         Dim frm As FrmProductStructureCompare = Application.OpenForms.OfType(Of FrmProductStructureCompare)().Last()
         Assert.Equal(b, frm.PartId2)
         WithDialogs(Sub() frm.ToolStripButtonOutput.PerformClick(), Sub(d) CType(d, FrmPsmCompareStyle).cmdOk.PerformClick())
-        ' b 少了子件 aB（数量 3）
-        Dim rows = Find(Of ListView)(frm, "LvChange").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text.Trim()).ToList()
-        Assert.Contains(a & "B", rows)
+        ' b 少了子件 aB（数量 3），子件 aA 的数量 2 在 b 中是 5
+        Dim rows = Find(Of ListView)(frm, "LvChange").Items.Cast(Of ListViewItem)().Select(Function(i) $"{i.Text.Trim()}|{i.SubItems(4).Text}|{i.SubItems(5).Text}").ToList()
+        Assert.Contains(a & "B||", rows)
+        Assert.Contains(a & "A|5|2", rows)
         frm.Dispose()
         list.Dispose()
     End Sub

@@ -124,6 +124,37 @@ Public Class ViewConfigReportTests
     End Sub
 
     <Fact>
+    Public Sub ANewReportDefinitionKeepsItsBlankColumn()
+        Define.InitClientConfig(0)   ' 登录设的客户端配置，零件类的输出项要读它
+        Dim id As String = "RB" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim blank As String = Common.Resource.ResourceComm.GetResourceInfo("C_blankfield")
+        Dim report As New Evvovo.FenmeNo.UIL.Report.PDMStdReport
+        report.DefineReport()
+        Dim reports As Form = Application.OpenForms.Cast(Of Form).Last()
+        ' 新建：零件类，输出项为一个空白列和零件名称（在对话框自己的消息循环里做，它的消息框由计时器回答）
+        Dim fill As Action(Of Form) = Sub(f)
+                                          CType(Member(f, "TxtReportID"), TextBox).Text = id
+                                          Dim cls As ComboBox = CType(Member(f, "CmbClsId"), ComboBox)
+                                          cls.SelectedIndex = cls.Items.IndexOf(Common.Resource.ResourceComm.GetResourceInfo("l"))
+                                          Dim all As ListBox = CType(Member(f, "LAll"), ListBox)
+                                          For Each field As String In {blank, "零件名称"}
+                                              all.SelectedIndex = all.Items.IndexOf(field)
+                                              CType(Member(f, "CmdAdd"), Button).PerformClick()
+                                          Next
+                                          CType(Member(f, "CmdOk"), Button).PerformClick()
+                                      End Sub
+        Try
+            Dim seen As List(Of String) = Answering(New Dictionary(Of String, Action(Of Form)) From {{"FrmReportView", Sub(f) f.BeginInvoke(fill, f)}},
+                                                    Sub() CType(Member(reports, "CmdNew"), Button).PerformClick())
+            Assert.Contains("box:" & Common.Resource.ResourceComm.GetResourceInfo("M_repsavesucc"), seen)
+            Assert.Equal($"{blank}1", AccessDatabase.ExecuteScalar($"select fieldorgid from reportfield where reportid='{id}' and fieldname='{blank} 1'"))
+        Finally
+            reports.Close()
+            Evvovo.FenmeNo.UIL.Report.ReportParameter.ReportBrl.DeleteReport(id)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BomReportRowsAreWrittenAtTheTemplatesEndMarker()
         Dim app As New Microsoft.Office.Interop.Excel.Application
         Dim book = app.Workbooks.Add()
