@@ -325,6 +325,10 @@ INSERT INTO manageobj (clsid,name) VALUES
 INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES
 ('drawing','图纸',2,'1','none','none','none','none','pdmBinVault','DocCode','PROENGINEER'),
 ('document','文档',2,'1','none','none','none','none','pdmBinVault','','');
+-- the CAD programs a document type can be bound to (TiConfig's 生成软件), as FenmeNoIface.UsedSoftName names them
+INSERT INTO FenmeNoIntegrateSoft (pdmintegrate) VALUES
+('SOLIDWORKS'),('SOLIDEDGE'),('IDEAS'),('PROENGINEER'),('UNIGRAPHICS'),('CAXA'),('INVENTOR'),
+('AUTOCAD'),('MDS'),('MECHANICAL'),('MSWORD'),('MSEXCEL'),('PROTEL'),('CATIA');
 INSERT INTO FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) VALUES
 ('drawing','','pdmdoctype',0,''),
 ('document','','pdmdoctype',0,''),

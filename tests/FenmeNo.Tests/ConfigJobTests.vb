@@ -99,9 +99,13 @@ Public Class ConfigJobTests
             Handler(screen, "ToolStripButtonNewDoc_Click")
             Member(Of TextBox)(screen, "txtId").Text = "t079"
             Member(Of TextBox)(screen, "txtName").Text = "T079"
+            ' 生成软件：绑定 AutoCAD
+            Dim soft As ComboBox = Member(Of ComboBox)(screen, "CboCreateSoft")
+            soft.SelectedIndex = soft.Items.IndexOf("AUTOCAD")
             Answering("", Nothing, Sub() Handler(screen, "cmdApply_Click"))
         End Using
         Try
+            Assert.Equal("AUTOCAD", AccessDatabase.ExecuteScalar("select createsoft from pdmdoctype where oid='t079'"))
             Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from pragma_table_info('t079') where name='EvvovoObjectId'")))
             ' The role's rights on the new type, as the detailed-rights screen (FrmSetRight) grants them.
             AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','t079',8191)")
