@@ -38,7 +38,7 @@ Public Class FrmPartDocRelationEdit
         cboPartProp.DropDownStyle = ComboBoxStyle.DropDownList
         cboDocProp.DropDownStyle = ComboBoxStyle.DropDownList
         cboRelation.DropDownStyle = ComboBoxStyle.DropDownList
-        cboRelation.Items.AddRange(New Object() {"", "+", "-"})
+        cboRelation.Items.AddRange(New Object() {"", ResourceComm.GetResourceInfo("M_Before"), ResourceComm.GetResourceInfo("M_Back")})
         cmdOK.Text = "确定"
         cmdOK.SetBounds(140, 135, 80, 25)
         cmdCancel.Text = "取消"

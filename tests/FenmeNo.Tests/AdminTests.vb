@@ -176,11 +176,28 @@ Public Class AdminTests
             dialog.PartProp = ""
             dialog.DocProp = ""
             dialog.GetType.GetMethod("OnLoad", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {EventArgs.Empty})
-            Field(Of ComboBox)(dialog, "cboPartProp").SelectedIndex = 0
-            Field(Of ComboBox)(dialog, "cboDocProp").SelectedIndex = 0
+            ' 零件名称与图档名称后 3 位相同即相关
+            Dim partProp As ComboBox = Field(Of ComboBox)(dialog, "cboPartProp")
+            Dim docProp As ComboBox = Field(Of ComboBox)(dialog, "cboDocProp")
+            partProp.SelectedIndex = partProp.FindStringExact("零件名称(name)")
+            docProp.SelectedIndex = docProp.FindStringExact("名称(name)")
+            Field(Of ComboBox)(dialog, "cboRelation").SelectedIndex = 2
+            Field(Of TextBox)(dialog, "txtDigit").Text = "3"
             PressOK(dialog)
             Assert.Equal(DialogResult.OK, dialog.DialogResult)
         End Using
-        Assert.True(CInt(AccessDatabase.ExecuteScalar("select count(*) from pdmdictionary where dictoid='pdm127004'")) > 0)
+        ' 系统选项 Userinput=1：只关联当前用户检出的图档
+        AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('RUL1','框架XYZ','图纸',1,1,'{Define.g_PdmSystem.CurUser}',0,'a.dwg','sa')")
+        AccessDatabase.ExecuteNonQuery("insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('RUL1',1,'框架XYZ','2024-01-01','sa','a.dwg',0,'8','RUL1')")
+        Define.InitDocType()
+        Define.InitDictionary()
+        Dim related() As PDMGlobal.ObjAssociated = Nothing
+        Try
+            Assert.True(BrlCommFunc.GetAssociatedObj(New Collection From {"name"}, New Collection From {"支座XYZ"}, "partrevision", related))
+            Assert.Equal("RUL1", related(1).objAssociatedId)
+        Finally
+            Define.g_Dictionary.DeletePdmDictionaryRule("name", "name")
+            Define.InitDictionary()
+        End Try
     End Sub
 End Class
