@@ -324,7 +324,7 @@ INSERT INTO manageobj (clsid,name) VALUES
 -- document types (as ConfigCommFunc.CreateDocType makes them), part type, property team/page, counter, file and view types, rules, system options
 INSERT INTO pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) VALUES
 ('drawing','图纸',2,'1','none','none','none','none','pdmBinVault','DocCode','PROENGINEER'),
-('document','文档',2,'1','none','none','none','none','pdmBinVault','','');
+('document','文档',2,'1','none','none','none','none','pdmBinVault','DocCode','');
 -- the CAD programs a document type can be bound to (TiConfig's 生成软件), as FenmeNoIface.UsedSoftName names them
 INSERT INTO FenmeNoIntegrateSoft (pdmintegrate) VALUES
 ('SOLIDWORKS'),('SOLIDEDGE'),('IDEAS'),('PROENGINEER'),('UNIGRAPHICS'),('CAXA'),('INVENTOR'),
@@ -349,10 +349,25 @@ INSERT INTO FenmeNoFileType (pdmfileid,pdmfileext,pdmcreatesoft,pdmattach,pdmvie
 ('xls','xls','Excel',0,'','8','','',''),
 ('xlsx','xlsx','Excel',0,'','8','','',''),
 ('pdf','pdf','Acrobat',0,'','4','','',''),
-('txt','txt','Notepad',0,'','','','',''),
+('txt','txt','Notepad',0,'','8','','',''),
 ('jpg','jpg','',0,'','0','','',''),
 ('png','png','',0,'','0','','',''),
-('bmp','bmp','',0,'','0','','','');
+('bmp','bmp','',0,'','0','','',''),
+-- the other types the code's file filters (M_Allexb, M_allfile, FrmPutIn, FrmClassDefine) and its signing and capture name; the producing program as UsedSoftName names it
+('exb','exb','CAXA',0,'','0','','',''),
+('gwd','gwd','MDS',0,'','0','','',''),
+('kmg','kmg','',0,'','0','','',''),
+('slddrw','slddrw','SOLIDWORKS',0,'','0','','',''),
+('drw','drw','PROENGINEER',0,'','0','','',''),
+('dft','dft','SOLIDEDGE',0,'','0','','',''),
+('schdoc','schdoc,sch','PROTEL',0,'','0','','',''),
+('gxk','gxk','',0,'','0','','',''),
+('cgm','cgm','',0,'','0','','',''),
+('ppt','ppt','PowerPoint',0,'','8','','',''),
+('mdb','mdb','',0,'','0','','',''),
+('xlf','xlf','',0,'','0','','',''),
+('dip','dip','',0,'','0','','',''),
+('cad','cad','',0,'','0','','','');
 INSERT INTO tipdmviewtype (viewtypename,viewtypevalue,viewtypedefault,viewtyperemark,securitylevel,creater,createtime) VALUES
 ('设计者',1,'y','设计视图',3,'sa','2026-01-01 00:00:00');
 INSERT INTO pdmdictionary (dictoid,customerName,systemname,remark,oper) VALUES

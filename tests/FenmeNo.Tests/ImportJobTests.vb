@@ -30,9 +30,9 @@ Public Class ImportJobTests
     End Sub
 
     ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 and returns the log lines.</summary>
-    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False) As String()
+    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False, Optional ByVal idMode As String = "2") As String()
         Using frm As New FrmImport With {.ImportFile = files, .ImportType = type, .ClsId = cls, .ClsName = clsName, .ClsType = clsType,
-                                         .FolderId = 1, .IDCreateMode = "2", .IsCreateFolder = createFolder,
+                                         .FolderId = 1, .IDCreateMode = idMode, .IsCreateFolder = createFolder,
                                          .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
             frm.Show()
             ' with no rows read the button only shows a message
@@ -44,14 +44,38 @@ Public Class ImportJobTests
     <Fact>
     Public Sub LocalFilesLandInTheFolderUnderTheirNames()
         Dim name As String = "L" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        File.WriteAllText(Path.Combine(work, name & ".txt"), "text")
-        Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".txt"})
+        ' a CAXA drawing, the type the dialog's filter offers
+        File.WriteAllText(Path.Combine(work, name & ".exb"), "text")
+        Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".exb"})
         Dim oid As String = IntegrationJobTests.Scalar($"select oid from drawing where EvvovoObjectId='{name}'")
-        Assert.Equal(name & ".txt", IntegrationJobTests.Scalar($"select filename from drawing where oid='{oid}'"))
+        Assert.Equal(name & ".exb", IntegrationJobTests.Scalar($"select filename from drawing where oid='{oid}'"))
         Assert.Equal(name, IntegrationJobTests.Scalar($"select name from drawing where oid='{oid}'"))
         Assert.Equal("4", IntegrationJobTests.Scalar($"select filesize from binaryfiles where filename='{oid}'"))
         Assert.Equal("1", IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid='{oid}'"))
     End Sub
+
+    <Fact>
+    Public Sub ADocumentNumberedByTheDefaultRuleTakesItsTypesCounterAndShowsInTheCompareView()
+        Dim txt As String = Path.Combine(work, "N" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".txt")
+        File.WriteAllText(txt, "hello")
+        Import(0, "document", "文档", "doc", {txt}, idMode:="1")
+        Dim oid As String = IntegrationJobTests.Scalar($"select oid from document where filename='{Path.GetFileName(txt)}'")
+        Assert.Matches("^DOC-\d{5}$", IntegrationJobTests.Scalar($"select EvvovoObjectId from document where oid='{oid}'"))
+        ' 目录列表的“比较视图”
+        ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() Evvovo.FenmeNo.UIL.View.PDMView.ComparedView(oid, "document", 1, 1))
+        Dim compare As Form = Evvovo.FenmeNo.UIL.View.PDMView.FrmCompare
+        Try
+            Assert.Equal("hello", Shown(compare))
+        Finally
+            compare.Close()
+        End Try
+    End Sub
+
+    ''' <summary>The text a viewer in the window shows.</summary>
+    Private Shared Function Shown(ByVal c As Control) As String
+        If TypeOf c Is TextBox Then Return c.Text
+        Return c.Controls.Cast(Of Control).Select(Function(k) Shown(k)).FirstOrDefault(Function(t) t <> "")
+    End Function
 
     <Fact>
     Public Sub CancellingTheFileDialogOfALocalImportOpensNoImport()

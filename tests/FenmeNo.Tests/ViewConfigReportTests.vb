@@ -182,7 +182,7 @@ Public Class ViewConfigReportTests
         Dim dir As String = IO.Directory.CreateDirectory(Define.g_PdmSystem.TempFolder & "/view").FullName
         Dim file As String = dir & "\a.txt"
         IO.File.WriteAllText(file, "x")
-        ' txt has neither viewer control nor viewer program: the built-in viewer
+        ' txt opens in the built-in viewer
         Evvovo.FenmeNo.UIL.View.PDMView.DocView(file, Define.g_FileType.GetFileType("txt", "ext"))
         Dim frm As Form = Application.OpenForms.Cast(Of Form).Last()
         Assert.Equal("FrmViewDoc", frm.GetType.Name)
