@@ -96,7 +96,7 @@ Partial Class FrmProjectReport
         'FrmProjectReport
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(671, 446)
         Me.Controls.Add(Me.SplitContainer1)
         Me.Name = "FrmProjectReport"

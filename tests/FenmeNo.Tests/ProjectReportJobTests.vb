@@ -80,6 +80,7 @@ Public Class ProjectReportJobTests
             report.Show()
             Dim lv As ListView = CType(Member(report, "ListViewReport"), ListView)
             Assert.EndsWith("TK1", lv.Items.Cast(Of ListViewItem).Single().Text)
+            Assert.InRange(CType(Member(report, "ButtonCancel"), Button).Right, 1, report.ClientSize.Width)   ' 取消 lies inside the window
         End Using
     End Sub
 
