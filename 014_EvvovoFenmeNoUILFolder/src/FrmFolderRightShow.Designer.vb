@@ -81,7 +81,7 @@ Partial Class FrmFolderRightShow
         'FrmFolderRightShow
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.CancelButton = Me.CmdExit
         Me.ClientSize = New System.Drawing.Size(490, 393)
