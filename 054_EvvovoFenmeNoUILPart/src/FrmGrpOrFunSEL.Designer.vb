@@ -229,7 +229,7 @@ Partial Class FrmGrpOrFunSEL
 		'FrmGrpOrFunSEL
 		'
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
 		Me.BackColor = System.Drawing.SystemColors.Control
 		Me.ClientSize = New System.Drawing.Size(746, 503)
 		Me.Controls.Add(Me.CmdQuery)
