@@ -320,7 +320,7 @@ Partial Class FrmCollectConditionEdit
         'FrmCollectConditionEdit
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.CmdCancel
         Me.ClientSize = New System.Drawing.Size(525, 407)
         Me.Controls.Add(Me.CmdCancel)
