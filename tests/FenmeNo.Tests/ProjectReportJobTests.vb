@@ -192,7 +192,9 @@ Public Class ProjectReportJobTests
                                                      CType(Member(d, "CmbClsID"), ComboBox).SelectedIndex = 1
                                                      CType(Member(d, "CmbPartName"), ComboBox).SelectedIndex = 1
                                                      CType(Member(d, "CmbOperator"), ComboBox).SelectedIndex = 1
-                                                     Click(Member(d, "ButtonAdd"))
+                                                     Dim add As Button = CType(Member(d, "ButtonAdd"), Button)
+                                                     Assert.InRange(add.Bottom, 1, add.Parent.ClientSize.Height)   ' 增加 lies inside its group box
+                                                     Click(add)
                                                      Click(Member(d, "CmdOk"))
                                                  End Sub, Sub() Click(Member(frm, "ToolStripMenuItemAdd")))
             Assert.Equal("SC1", CType(Member(frm, "ListViewCollectCondition"), ListView).Items.Cast(Of ListViewItem).Single().Text)
