@@ -100,7 +100,7 @@
         Me.ColumnHeader8.Width = 119
         'FrmPostilOut
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(750, 436)
         Me.Controls.Add(Me.cmdCancel)

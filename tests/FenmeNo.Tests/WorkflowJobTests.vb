@@ -20,6 +20,7 @@ Public Class WorkflowJobTests
         Define.g_PdmSystem.AppServer = "127.0.0.1"
         Define.InitPerson()
         Define.InitDocType()
+        Define.InitFunctionConfig(265)
     End Sub
 
     Private Shared Function Field(ByVal obj As Object, ByVal name As String) As Object
@@ -146,15 +147,20 @@ Public Class WorkflowJobTests
             Assert.Equal("暂停", wkfState(running))
             Menu(running, "ToolStripMenuItemPause")
             Assert.Equal("运行", wkfState(running))
-            ' 导出批注：列出对象名（按批注所记的 oid 取名）
+            ' 导出批注：列出对象名（按批注所记的 oid 取名）；按钮在窗口之内，点“输出Excel”选目录写出批注
             Dim names As New List(Of String)
+            Dim inside As Boolean
+            Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
             Dim timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each f As Form In Application.OpenForms
                                            If f.GetType().Name = "FrmPostilOut" Then
+                                               timer.Stop()
                                                For Each i As ListViewItem In CType(WorkflowDeskTests.Member(f, "ListView1"), ListView).Items
                                                    names.Add(i.SubItems(2).Text & "|" & i.SubItems(5).Text)
                                                Next
+                                               inside = {"cmdToExcel", "cmdCancel"}.All(Function(b) f.ClientRectangle.Contains(CType(WorkflowDeskTests.Member(f, b), Button).Bounds))
+                                               QuickReportOrgTests.AnsweringNo(AddressOf CType(WorkflowDeskTests.Member(f, "cmdToExcel"), Button).PerformClick, folder)
                                                f.Close()
                                                Exit For
                                            End If
@@ -164,6 +170,9 @@ Public Class WorkflowJobTests
             Menu(done, "ToolStripMenuItemOutputPostil")
             timer.Dispose()
             Assert.Equal({"图" & oid & "|缺尺寸"}, names)
+            Assert.True(inside)
+            Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Directory.GetFiles(folder).Single()).Worksheets(1)
+            Assert.Equal("缺尺寸", CType(sheet.Cells(2, 6), Microsoft.Office.Interop.Excel.Range).Text.ToString)
             Menu(running, "ToolStripMenuItemDel")
             Assert.Null(wkfState(running))
             Assert.Equal(0L, AccessDatabase.ExecuteScalar($"SELECT count(*) FROM StepInstances WHERE workflowInstance='{running}'"))
