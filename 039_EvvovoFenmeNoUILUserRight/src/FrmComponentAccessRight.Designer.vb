@@ -539,7 +539,7 @@ Partial Class FrmComponentAccessRight
         'FrmComponentAccessRight
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(711, 499)
         Me.Controls.Add(Me.SplitContainer2)
         Me.Controls.Add(Me.cmdCancelRight)

@@ -1406,7 +1406,7 @@ Partial Class FrmSetRight
         'FrmSetRight
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(868, 563)
         Me.Controls.Add(Me.cmdRightOk)

@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.Common.Declare
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' TiConfig jobs not covered by AdminTests: role members (A4), a type's security level (A5), a document type made in
+''' TiConfig jobs not covered by AdminTests: role members (A4), a type's security level and a component right (A5), a document type made in
 ''' class definition reaching the client's document manager, and an attribute's new length (A7).
 ''' </summary>
 <Collection("PDM.mdb")>
@@ -92,6 +92,46 @@ Public Class ConfigJobTests
         Public Name As String
         Public Level As Integer
     End Class
+
+    <Fact>
+    Public Sub AComponentRightIsGrantedAndRevokedWithTheDialogsButtons()
+        Define.InitFunctionConfig(265)   ' as the login leaves it (with parts)
+        Define.InitClientConfig(0)
+        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('CAR039','支架',0,0,0,'','CAR039')")
+        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('CAR039',1,'CAR039','支架',1,'通用零件','sa','2026-01-01 08:00:00')")
+        Dim dialog As Form = Nothing
+        Dim outside As New List(Of String)
+        Dim granted As Object = Nothing
+        Using main As New TiConfig.FrmMain, screen As Form = main.CreateScreen("mnuSecurityAccess")
+            screen.Show()
+            Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
+            tree.SelectedNode = tree.Nodes(0).Nodes("partrevision")
+            Assert.Empty(DocumentJobTests.Answer(Sub() Handler(screen, "ToolStripButtonQuery_Click")))
+            Handler(screen, "Toolbar2_Whole_Click")   ' 全部显示，不分页
+            Member(Of ListView)(screen, "LvObject").FindItemWithText("CAR039").Focused = True
+            ' 部件访问权限：按钮须在窗口内；给 sa 授“查看、检出”，再取消授权，退出
+            Answering("FrmComponentAccessRight", Sub(f)
+                                                     If dialog IsNot Nothing Then Return
+                                                     dialog = f
+                                                     For Each name As String In New String() {"cmdPerson", "cmdCancelRight", "cmdApply", "cmdCancel"}
+                                                         Dim button As Control = Member(Of Control)(f, name)
+                                                         If Not f.ClientRectangle.Contains(f.RectangleToClient(button.RectangleToScreen(button.ClientRectangle))) Then outside.Add(name)
+                                                     Next
+                                                     Member(Of TextBox)(f, "txtPerson").Text = "sa"
+                                                     Member(Of TreeView)(f, "TvPs").Nodes(0).Checked = True
+                                                     Member(Of ListView)(f, "lvPart").Items(0).Checked = True
+                                                     Member(Of ListView)(f, "lvPart").Items(1).Checked = True
+                                                     AdminTests.Answering(Sub() Member(Of Button)(f, "cmdApply").PerformClick())
+                                                     granted = AccessDatabase.ExecuteScalar("select access from manageableaccess where manageable='partmaster' and manageableobj='CAR039' and actor='psn' and actorobj='sa'")
+                                                     AdminTests.Answering(Sub() Member(Of Button)(f, "cmdCancelRight").PerformClick())
+                                                     Member(Of Button)(f, "cmdCancel").PerformClick()
+                                                 End Sub,
+                      Sub() Handler(screen, "ToolStripMenuItemComponentAccessRight_Click"))
+        End Using
+        Assert.Empty(outside)
+        Assert.Equal(6, CInt(granted))
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar("select count(*) from manageableaccess where manageableobj='CAR039'"))
+    End Sub
 
     <Fact>
     Public Sub ADocumentTypeMadeInClassDefinitionIsListedByTheClientsDocumentManager()
