@@ -39,6 +39,16 @@ Public Class AdminTests
         Return count
     End Function
 
+''' <summary>Whether a button lies wholly inside its container, and inside each container up to its window.</summary>
+    Friend Shared Function LiesInside(ByVal button As Control) As Boolean
+        Dim p As Control = button.Parent
+        While p IsNot Nothing
+            If Not p.ClientRectangle.Contains(p.RectangleToClient(button.RectangleToScreen(button.ClientRectangle))) Then Return False
+            p = p.Parent
+        End While
+        Return True
+    End Function
+
     Private Shared Function TiConfigLogin(ByVal user As String, ByRef boxes As Integer) As FrmLogin
         Dim form As New FrmLogin
         form.LoginType = PDMGlobal.LoginType.TiConfig

@@ -114,8 +114,7 @@ Public Class ConfigJobTests
                                                      If dialog IsNot Nothing Then Return
                                                      dialog = f
                                                      For Each name As String In New String() {"cmdPerson", "cmdCancelRight", "cmdApply", "cmdCancel"}
-                                                         Dim button As Control = Member(Of Control)(f, name)
-                                                         If Not f.ClientRectangle.Contains(f.RectangleToClient(button.RectangleToScreen(button.ClientRectangle))) Then outside.Add(name)
+                                                         If Not AdminTests.LiesInside(Member(Of Control)(f, name)) Then outside.Add(name)
                                                      Next
                                                      Member(Of TextBox)(f, "txtPerson").Text = "sa"
                                                      Member(Of TreeView)(f, "TvPs").Nodes(0).Checked = True

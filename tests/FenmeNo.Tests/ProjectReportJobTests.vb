@@ -80,7 +80,7 @@ Public Class ProjectReportJobTests
             report.Show()
             Dim lv As ListView = CType(Member(report, "ListViewReport"), ListView)
             Assert.EndsWith("TK1", lv.Items.Cast(Of ListViewItem).Single().Text)
-            Assert.InRange(CType(Member(report, "ButtonCancel"), Button).Right, 1, report.ClientSize.Width)   ' 取消 lies inside the window
+            Assert.True(AdminTests.LiesInside(CType(Member(report, "ButtonCancel"), Button)))   ' 取消 lies inside the window
         End Using
     End Sub
 
@@ -192,9 +192,8 @@ Public Class ProjectReportJobTests
                                                      CType(Member(d, "CmbClsID"), ComboBox).SelectedIndex = 1
                                                      CType(Member(d, "CmbPartName"), ComboBox).SelectedIndex = 1
                                                      CType(Member(d, "CmbOperator"), ComboBox).SelectedIndex = 1
-                                                     Dim add As Button = CType(Member(d, "ButtonAdd"), Button)
-                                                     Assert.InRange(add.Bottom, 1, add.Parent.ClientSize.Height)   ' 增加 lies inside its group box
-                                                     Click(add)
+                                                     Assert.True(AdminTests.LiesInside(CType(Member(d, "ButtonAdd"), Button)))   ' 增加 lies inside its group box
+                                                     Click(Member(d, "ButtonAdd"))
                                                      Click(Member(d, "CmdOk"))
                                                  End Sub, Sub() Click(Member(frm, "ToolStripMenuItemAdd")))
             Assert.Equal("SC1", CType(Member(frm, "ListViewCollectCondition"), ListView).Items.Cast(Of ListViewItem).Single().Text)

@@ -159,7 +159,7 @@ Public Class WorkflowJobTests
                                                For Each i As ListViewItem In CType(WorkflowDeskTests.Member(f, "ListView1"), ListView).Items
                                                    names.Add(i.SubItems(2).Text & "|" & i.SubItems(5).Text)
                                                Next
-                                               inside = {"cmdToExcel", "cmdCancel"}.All(Function(b) f.ClientRectangle.Contains(CType(WorkflowDeskTests.Member(f, b), Button).Bounds))
+                                               inside = {"cmdToExcel", "cmdCancel"}.All(Function(b) AdminTests.LiesInside(CType(WorkflowDeskTests.Member(f, b), Button)))
                                                QuickReportOrgTests.AnsweringNo(AddressOf CType(WorkflowDeskTests.Member(f, "cmdToExcel"), Button).PerformClick, folder)
                                                f.Close()
                                                Exit For
