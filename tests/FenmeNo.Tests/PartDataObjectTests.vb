@@ -55,6 +55,9 @@ Public Class PartDataObjectTests
         ClickOk(frm, 1)
         Assert.Equal(0L, AccessDatabase.ExecuteScalar($"select count(*) from pmaster where id='{frm.curObj("id").Value}'"))
         Box(frm, "EvvovoObjectId").Text = "DO-1"
+        ' 名称为空(类定义中同样不允许为空)：提示，不保存
+        ClickOk(frm, 1)
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar($"select count(*) from partrevision where id='{frm.curObj("id").Value}'"))
         Box(frm, "name").Text = "支架"
         ClickOk(frm)
         Assert.True(frm.IsDisposed)
