@@ -1237,7 +1237,7 @@ err_exec:
                 End If
             Next l
             strSQL1 = " from pdm_bom_report preport,parttodoc,pmaster,partrevision,partrevision super,pdmdocmaster,pdmdoctype "
-            whereStr = "where 1=1"
+            whereStr = " where 1=1"
             If AccessDatabase.DatabaseType = "sql" Then
                 optionStr = " and preport.pdm_report_subid=pmaster.id and preport.pdm_report_subid=partrevision.id  and preport.pdm_report_subver=partrevision.version and preport.pdm_report_subid=parttodoc.partid and preport.pdm_report_superid = super.id and preport.pdm_report_superver = super.version  and preport.pdm_report_subver=parttodoc.partversion and pdmdocmaster.oid=parttodoc.docid  and pdmdoctype.name=pdmdocmaster.doctype  and (parttodoc.viewtype band " & viewType & ")=" & viewType
             Else

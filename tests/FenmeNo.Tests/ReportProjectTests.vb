@@ -32,6 +32,29 @@ Public Class ReportProjectTests
     End Sub
 
     <Fact>
+    Public Sub CrossClassReportListsEachPartWithItsDrawing()
+        ' XA has XB, each linked to a drawing; report XR on 零件 + 图纸 (跨类) as FrmReportView saves it
+        For Each p As String In {"XA", "XB"}
+            AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('{p}','N{p}',0,0,4,'','{p}')")
+            AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('{p}',1,'{p}','N{p}',1,'通用零件','sa','2026-01-01 08:00:00')")
+            AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater,EvvovoObjectId) values ('D{p}','D{p}','图纸',1,8,'',0,'{p}.dwg','sa','DWG-{p}')")
+            AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('D{p}',1,'D{p}','2024-01-01','sa','{p}.dwg',0,'8','DWG-{p}')")
+            AccessDatabase.ExecuteNonQuery($"insert into parttodoc (PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) values ('{p}',1,'D{p}',1,'图纸','sa','D{p}',1)")
+        Next
+        AccessDatabase.ExecuteNonQuery("insert into parttopart (superid,superver,subid,subver,number,serial,viewtype) values ('XA',1,'XB',1,2,1,1)")
+        AccessDatabase.ExecuteNonQuery("insert into reportdotinfo (oid,dotname,dotfilename,dotclassid,dotclassname,status,version) values ('XR','XR','','*partrevision*drawing*','*零件*图纸*',8,1)")
+        AccessDatabase.ExecuteNonQuery("insert into reportfield (reportid,fieldname,fieldid,fieldorgid,classid) values ('XR','零件代号',0,'pmaster.EvvovoObjectId','partrevision'),('XR','图档代号',1,'drawing.EvvovoObjectId','drawing')")
+        ' as FrmReportOutPut's preview calls it: the structure, the wizard's checks, the count, then each row
+        Dim report As New BRLReport With {.CheckPsm = "0@@0@@0@@0"}
+        Dim effect As String = Now.ToString()
+        Assert.Equal("", report.ExecPartReport("XA", "", effect, False, 1, 10, False, False))
+        Dim rows As Integer
+        QuickReportOrgTests.AnsweringNo(Sub() rows = report.GetPartSum("XR", False, effect, 1, "", ""))
+        Assert.Equal(2, rows)
+        Assert.Equal({"XA@@DWG-XA", "XB@@DWG-XB"}, Enumerable.Range(0, rows).Select(Function(k) String.Join("@@", report.GetReportData(k).Split({"@@"}, StringSplitOptions.None).Take(2))).OrderBy(Function(s) s).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ExcelEndMarkerAddressGivesItsRow()
         Assert.Equal(12, ReportCommfunc.FindRowNO("$A$12"))
     End Sub
