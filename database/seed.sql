@@ -55,7 +55,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('syslog','opobjid','对象编号','varchar',255,' ',17,' ',7,' ',1,100,100,'','1000000001',0),
 ('syslog','opobjname','对象名称','varchar',255,' ',17,' ',8,' ',1,100,100,'','1000000001',0),
 ('syslog','result','结果','varchar',64,' ',17,' ',9,' ',1,100,100,'','1000000001',0),
-('partrevision','id','零件代号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
+('partrevision','id','零件编号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
 ('partrevision','version','版本','int',4,' ',21,' ',2,' ',0,100,100,'','1000000001',0),
 ('partrevision','EvvovoObjectId','零件代号','varchar',64,' ',4097,' ',3,' ',0,100,100,'','1000000001',0),
 ('partrevision','name','零件名称','varchar',255,' ',1,' ',4,' ',1,100,100,'','1000000001',0),

@@ -270,7 +270,7 @@ Partial Public Class FrmExcelImport
 
                 For j = 1 To UBound(propRel, 1)
                     If propRel(j, 2) <> "" Then
-                        If propRel(j, 2) = "id" Then
+                        If propRel(j, 2) = "EvvovoObjectId" Then
                             partId = LvData.Items(i).SubItems(CInt(propRel(j, 5))).Text
                         ElseIf propRel(j, 2) = "name" Then
                             bName = True
@@ -282,7 +282,7 @@ Partial Public Class FrmExcelImport
                                     InitPartType()
                                 End If
                                 ' This fallback derives the type from partId, so it relies on the
-                                ' id mapping coming before the type mapping in propRel. The type
+                                ' code mapping coming before the type mapping in propRel. The type
                                 ' processor is created on first use only.
                                 partTypeName = g_PartTypeProcess.GetPartType(partId, "", False)
                             End If

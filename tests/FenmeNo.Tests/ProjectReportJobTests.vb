@@ -126,6 +126,8 @@ Public Class ProjectReportJobTests
                 Dim head As String = CType(sheet.Cells(1, c), Microsoft.Office.Interop.Excel.Range).Text.ToString
                 If values.ContainsKey(head) Then sheet.Cells(2, c) = values(head)(0) : sheet.Cells(3, c) = values(head)(1)
             Next
+            ' 必填的零件代号只有一列（零件编号另列，不必填）
+            Assert.Equal(1, Enumerable.Range(1, 7).Count(Function(c) CType(sheet.Cells(1, c), Microsoft.Office.Interop.Excel.Range).Text.ToString = "零件代号*"))
             Dim file As String = IO.Path.Combine(folder, "parts.xls")
             book.SaveAs(file) : book.Close()
             ' 打开文件(文件框选中它)，再点“数据导入”
@@ -135,6 +137,42 @@ Public Class ProjectReportJobTests
         End Using
         Assert.Equal("轴", AccessDatabase.ExecuteScalar($"select name from pmaster where id='{code}-1' and EvvovoObjectId='{code}-1'").ToString)
         Assert.Equal("齿轮", AccessDatabase.ExecuteScalar($"select name from partrevision where id='{code}-2' and EvvovoObjectId='{code}-2'").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub APartWhoseIdIsNotItsCodeIsExportedWithItsCodeUnderPartCode()
+        ' 如目录里新建的零件：编号是计数器的号，代号是填的
+        Dim id As String = "9" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Assert.Equal(0, Evvovo.FenmeNo.BRL.Part.PartCommFunc.CreateSinglePart(id, "R3-" & id, "支架", "通用零件", New Collection, New Collection))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), id & ".xls")
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelExport
+            frm.Show()
+            ' 零件：查询（不加条件），再“导出数据”：属性全选按确定，存到 file
+            DocumentJobTests.Answer(Sub() Click(Member(frm, "TsbQuery")))
+            Dim dialog As SaveFileDialog = CType(Member(frm, "SaveFile"), SaveFileDialog)
+            Dim field = Function(type As Type, name As String) type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       Dim sel = Application.OpenForms.OfType(Of Evvovo.FenmeNo.UIL.DataImportExport.FrmSelAttr)().FirstOrDefault()
+                                       Dim form As Form = CType(field(GetType(CommonDialog), "form"), Form)
+                                       If sel IsNot Nothing Then
+                                           CType(Member(sel, "cmdOK"), Button).PerformClick()
+                                       ElseIf form IsNot Nothing AndAlso form.Visible Then
+                                           CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file
+                                           CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                       End If
+                                   End Sub
+            timer.Start()
+            Try
+                Click(Member(frm, "TsbExport"))
+            Finally
+                timer.Dispose()
+            End Try
+        End Using
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(file).Worksheets(1)
+        Dim cell = Function(r As Integer, c As Integer) CType(sheet.Cells(r, c), Microsoft.Office.Interop.Excel.Range).Text.ToString
+        Dim col As Integer = Enumerable.Range(1, 12).First(Function(c) cell(1, c) = "零件代号")
+        Assert.Contains("R3-" & id, Enumerable.Range(2, sheet.UsedRange.Rows.Count - 1).Select(Function(r) cell(r, col)))
     End Sub
 
     <Fact>
