@@ -327,9 +327,9 @@ Partial Public Class FrmExcelImport
                                 Next
 
                                 If bPartType Then
-                                    UpdatePart(partId, newVer, UpColProp, c_Value, partTypeName, partName, "")
+                                    UpdatePart(partId, newVer, UpColProp, c_Value, partTypeName, partName, partId)
                                 Else
-                                    UpdatePart(partId, newVer, UpColProp, c_Value, partType, partName, "")
+                                    UpdatePart(partId, newVer, UpColProp, c_Value, partType, partName, partId)
                                 End If
 
                                 ReDim Preserve checkDoc(3, m)

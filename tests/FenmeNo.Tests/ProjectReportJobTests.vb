@@ -134,6 +134,9 @@ Public Class ProjectReportJobTests
             frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
             frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
             QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
+            ' 同一表再导入：已有的零件更新，代号不变
+            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
         End Using
         Assert.Equal("轴", AccessDatabase.ExecuteScalar($"select name from pmaster where id='{code}-1' and EvvovoObjectId='{code}-1'").ToString)
         Assert.Equal("齿轮", AccessDatabase.ExecuteScalar($"select name from partrevision where id='{code}-2' and EvvovoObjectId='{code}-2'").ToString)
