@@ -131,10 +131,14 @@ Public Class ProjectReportJobTests
             ' 打开文件(文件框选中它)，再点“数据导入”
             frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
             frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
-            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
+            ' 工作目录如登录所设(末尾无斜杠)；“输出结果”答“是”
+            Define.g_PdmSystem.WorkFolder = folder
+            Answering("", Nothing, Sub() Click(Member(frm, "TsbInput")))
         End Using
         Assert.Equal("轴", AccessDatabase.ExecuteScalar($"select name from pmaster where id='{code}-1' and EvvovoObjectId='{code}-1'").ToString)
         Assert.Equal("齿轮", AccessDatabase.ExecuteScalar($"select name from partrevision where id='{code}-2' and EvvovoObjectId='{code}-2'").ToString)
+        ' 结果日志是工作目录里的文本文件，记着导入的各行
+        Assert.Contains($"[{code}-2]", IO.File.ReadAllText(IO.Directory.GetFiles(folder, "*.txt").Single()))
     End Sub
 
     <Fact>
