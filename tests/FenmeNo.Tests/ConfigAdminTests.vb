@@ -96,12 +96,7 @@ Public Class ConfigAdminTests
             Dim dialog As OpenFileDialog = ConfigJobTests.Member(Of OpenFileDialog)(screen, "OpenFileDlg")
             Dim timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
-                                       Dim field = Function(type As Type, name As String) type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
-                                       Dim form As Form = CType(field(GetType(CommonDialog), "form"), Form)
-                                       If form Is Nothing OrElse Not form.Visible Then Return
-                                       timer.Stop()
-                                       CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file
-                                       CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                       If ChooseFile(dialog, file) Then timer.Stop()
                                    End Sub
             timer.Start()
             Try
@@ -193,4 +188,14 @@ Public Class ConfigAdminTests
             Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
         End Using
     End Sub
+
+    ''' <summary>Types file into Mono's file dialog, once it is shown, and presses its open/save button; False while it isn't shown.</summary>
+    Friend Shared Function ChooseFile(ByVal dialog As FileDialog, ByVal file As String) As Boolean
+        Dim field = Function(type As Type, name As String) type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+        Dim form As Form = CType(field(GetType(CommonDialog), "form"), Form)
+        If form Is Nothing OrElse Not form.Visible Then Return False
+        CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file
+        CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+        Return True
+    End Function
 End Class

@@ -156,16 +156,13 @@ Public Class ProjectReportJobTests
             ' 零件：查询（不加条件），再“导出数据”：属性全选按确定，存到 file
             DocumentJobTests.Answer(Sub() Click(Member(frm, "TsbQuery")))
             Dim dialog As SaveFileDialog = CType(Member(frm, "SaveFile"), SaveFileDialog)
-            Dim field = Function(type As Type, name As String) type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
             Dim timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        Dim sel = Application.OpenForms.OfType(Of Evvovo.FenmeNo.UIL.DataImportExport.FrmSelAttr)().FirstOrDefault()
-                                       Dim form As Form = CType(field(GetType(CommonDialog), "form"), Form)
                                        If sel IsNot Nothing Then
                                            CType(Member(sel, "cmdOK"), Button).PerformClick()
-                                       ElseIf form IsNot Nothing AndAlso form.Visible Then
-                                           CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file
-                                           CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+                                       Else
+                                           ConfigAdminTests.ChooseFile(dialog, file)
                                        End If
                                    End Sub
             timer.Start()
