@@ -29,14 +29,15 @@ Public Class ImportJobTests
         Next
     End Sub
 
-    ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 and returns the log lines.</summary>
-    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False, Optional ByVal idMode As String = "2") As String()
+    ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 (then 导出提醒, closing its prompt, if export) and returns the log lines.</summary>
+    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False, Optional ByVal idMode As String = "2", Optional ByVal export As Boolean = False) As String()
         Using frm As New FrmImport With {.ImportFile = files, .ImportType = type, .ClsId = cls, .ClsName = clsName, .ClsType = clsType,
                                          .FolderId = 1, .IDCreateMode = idMode, .IsCreateFolder = createFolder,
                                          .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
             frm.Show()
             ' with no rows read the button only shows a message
             If PartJobTests.Find(Of DataGridView)(frm, "DataGridViewDoc").RowCount > 0 Then frm.cmdImport.PerformClick()
+            If export Then ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() frm.cmdExport.PerformClick())
             Return PartJobTests.Find(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
         End Using
     End Function
@@ -52,6 +53,16 @@ Public Class ImportJobTests
         Assert.Equal(name, IntegrationJobTests.Scalar($"select name from drawing where oid='{oid}'"))
         Assert.Equal("4", IntegrationJobTests.Scalar($"select filesize from binaryfiles where filename='{oid}'"))
         Assert.Equal("1", IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid='{oid}'"))
+    End Sub
+
+    <Fact>
+    Public Sub TheExportedLogOfALocalImportIsATextFileInTheWorkFolder()
+        Dim name As String = "G" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        File.WriteAllText(Path.Combine(work, name & ".exb"), "text")
+        ' 工作目录如登录所设(末尾无斜杠)
+        Define.g_PdmSystem.WorkFolder = Directory.CreateDirectory(Path.Combine(work, "wk")).FullName
+        Dim lines() As String = Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".exb"}, export:=True)
+        Assert.Equal(lines, File.ReadAllLines(Directory.GetFiles(Define.g_PdmSystem.WorkFolder, "*.txt").Single(), Text.Encoding.GetEncoding("gb2312")))
     End Sub
 
     <Fact>
