@@ -288,7 +288,7 @@ Partial Public Class FrmPSM
                 '判断是否有部件检出
                 If tvPS.CheckOutBomPart Then
                     If MsgBox(ResourceComm.GetResourceInfoReplace("M_CurrProStruExistPartC") & vbCrLf & _
-                        ResourceComm.GetResourceInfo("M_DetailsIn") & " [" & Define.g_PdmSystem.WorkFolder & ResourceComm.GetResourceInfo("M_BOMCheckoutResutxt") & vbCrLf & vbCrLf & _
+                        ResourceComm.GetResourceInfo("M_DetailsIn") & " [" & Define.g_PdmSystem.WorkFolder & ResourceComm.GetResourceInfo("M_BOMCheckoutResutxt") & "]" & vbCrLf & vbCrLf & _
                         ResourceComm.GetResourceInfo("M_WheContinue"), _
                         MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical) = MsgBoxResult.No Then
                         ' Answering No stops the report because checked-out parts exist; Yes

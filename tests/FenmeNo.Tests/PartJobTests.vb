@@ -26,7 +26,7 @@ Public Class PartJobTests
     End Sub
 
     ''' <summary>sa 检出的部件（重量 10，价格 0），两个子件：数量 2 的 (3kg, 5元) 和数量 3 的 (1kg, 7元)，都在目录 2 中</summary>
-    Private Shared Function NewStructure() As String
+    Friend Shared Function NewStructure() As String
         Dim root As String = "J" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim parts = {Tuple.Create(root, 10, 0), Tuple.Create(root & "A", 3, 5), Tuple.Create(root & "B", 1, 7)}
         For Each p In parts
@@ -38,7 +38,7 @@ Public Class PartJobTests
         Return root
     End Function
 
-    Private Shared Function OpenPsm(ByVal id As String) As FrmPSM
+    Friend Shared Function OpenPsm(ByVal id As String) As FrmPSM
         Assert.True(UilPartCommFunc.ViewPS(0, id, 1, True, Nothing, False))
         Return Application.OpenForms.OfType(Of FrmPSM)().Last()
     End Function
