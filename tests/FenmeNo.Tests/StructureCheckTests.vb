@@ -3,7 +3,7 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.UIL.Part
 
 ''' <summary>
-''' 产品结构视图的“结构检查”（054 FrmPSM）：检查报告写进工作目录；消息框答“否”。
+''' 产品结构视图的“结构检查”（054 FrmPSM）：检查报告写进工作目录；消息框关掉，不打开报告。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class StructureCheckTests
@@ -25,7 +25,7 @@ Public Class StructureCheckTests
         Using frm As FrmPSM = PartJobTests.OpenPsm(root)
             Dim tv As TreeView = PartJobTests.Find(Of TreeView)(frm, "tvPS")
             tv.SelectedNode = tv.Nodes(0)
-            QuickReportOrgTests.AnsweringNo(Sub() PartJobTests.Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1cfgcheck").PerformClick())
+            ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() PartJobTests.Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1cfgcheck").PerformClick())
         End Using
         Dim report As String = IO.File.ReadAllText(IO.Directory.GetFiles(Define.g_PdmSystem.WorkFolder, "*.txt").Single())
         ' 子件由 sa 检出
