@@ -94,12 +94,25 @@ Public Class PartJobTests
         Dim bom As ToolStripItem = Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1bom")
         bom.PerformClick()
         Dim part As DataGridView = Find(Of DataGridView)(frm, "dgvPart")
-        Assert.Equal({"零件代号", root}, {part.Rows(1).Cells(0).Value, part.Rows(1).Cells(1).Value})
+        Assert.Equal({"零件代号", root}, {part.Rows(0).Cells(0).Value, part.Rows(0).Cells(1).Value})
         Dim subs As DataGridView = Find(Of DataGridView)(frm, "dgvSub")
-        Assert.Equal({root & "A", "n"}, {subs.Rows(0).Cells(3).Value, subs.Rows(0).Cells(4).Value})
+        Assert.Equal({root & "A", "n"}, {subs.Rows(0).Cells(2).Value, subs.Rows(0).Cells(4).Value})
         Find(Of Button)(frm, "cmdCancel").PerformClick()
         Assert.True(bom.Enabled)
         Assert.False(Find(Of TabControl)(frm, "stBom").Visible)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ThePartListOfTheStructureViewHeadsEachColumnWithWhatItHolds()
+        ' 代号不是内部编号的零件（如 CAD 检入的：编号 1、2，代号 EX-001）
+        Dim root As String = NewStructure()
+        AccessDatabase.ExecuteNonQuery($"update partrevision set EvvovoObjectId='C' || id where id like '{root}%'")
+        Dim frm As FrmPSM = OpenPsm(root)
+        Find(Of TreeView)(frm, "tvPS").SelectedNode = Find(Of TreeView)(frm, "tvPS").Nodes(0)
+        Dim lv As ListView = Find(Of ListView)(frm, "lvInfo")
+        Dim under = Function(row As Integer, head As String) lv.Items(row).SubItems(lv.Columns.Cast(Of ColumnHeader)().First(Function(c) c.Text = head).Index).Text
+        Assert.Equal({"C" & root, "1", "C" & root & "A", root, root & "A"}, {under(0, "零件代号"), under(0, "版本"), under(1, "零件代号"), under(1, "父零件编号"), under(1, "子零件编号")})
         frm.Dispose()
     End Sub
 
