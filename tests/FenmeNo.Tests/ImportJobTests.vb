@@ -29,15 +29,15 @@ Public Class ImportJobTests
         Next
     End Sub
 
-    ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 (then 导出提醒, closing its prompt, if export) and returns the log lines.</summary>
-    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False, Optional ByVal idMode As String = "2", Optional ByVal export As Boolean = False) As String()
+    ''' <summary>Opens the import window as the folder manager does, clicks 导入数据 (then hands the window to export, if given) and returns the log lines.</summary>
+    Private Shared Function Import(ByVal type As Integer, ByVal cls As String, ByVal clsName As String, ByVal clsType As String, ByVal files() As String, Optional ByVal createFolder As Boolean = False, Optional ByVal idMode As String = "2", Optional ByVal export As Action(Of FrmImport) = Nothing) As String()
         Using frm As New FrmImport With {.ImportFile = files, .ImportType = type, .ClsId = cls, .ClsName = clsName, .ClsType = clsType,
                                          .FolderId = 1, .IDCreateMode = idMode, .IsCreateFolder = createFolder,
                                          .IsCreateDoc = True, .IsCreatePart = True, .IsCreatePartStr = True, .IsCreatePartToDoc = True}
             frm.Show()
             ' with no rows read the button only shows a message
             If PartJobTests.Find(Of DataGridView)(frm, "DataGridViewDoc").RowCount > 0 Then frm.cmdImport.PerformClick()
-            If export Then ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() frm.cmdExport.PerformClick())
+            If export IsNot Nothing Then export(frm)
             Return PartJobTests.Find(Of ListView)(frm, "LvInfo").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
         End Using
     End Function
@@ -61,8 +61,20 @@ Public Class ImportJobTests
         File.WriteAllText(Path.Combine(work, name & ".exb"), "text")
         ' 工作目录如登录所设(末尾无斜杠)
         Define.g_PdmSystem.WorkFolder = Directory.CreateDirectory(Path.Combine(work, "wk")).FullName
-        Dim lines() As String = Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".exb"}, export:=True)
+        ' 导出提醒, its prompt closed (not Yes)
+        Dim lines() As String = Import(0, "drawing", "图纸", "doc", {work & "/" & name & ".exb"}, export:=Sub(f) ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() f.cmdExport.PerformClick()))
         Assert.Equal(lines, File.ReadAllLines(Directory.GetFiles(Define.g_PdmSystem.WorkFolder, "*.txt").Single(), Text.Encoding.GetEncoding("gb2312")))
+    End Sub
+
+    <Fact>
+    Public Sub YesToOpenTheLocalImportLogLeavesTheImportWindowOpen()
+        File.WriteAllText(Path.Combine(work, "x.dxf"), "x")
+        Define.g_PdmSystem.WorkFolder = work & "/"
+        ' 导出提醒: the log is written, then Yes opens it through ShellExecute (shell32)
+        Import(0, "drawing", "图纸", "doc", {work & "/x.dxf"}, export:=Sub(f)
+                                                                        Assert.Equal(1, AdminTests.Answering(Sub() f.cmdExport.PerformClick()))
+                                                                        Assert.True(f.Visible)
+                                                                    End Sub)
     End Sub
 
     <Fact>

@@ -11,7 +11,7 @@ Imports Evvovo.FenmeNo.UIL.Part
 Imports Evvovo.FenmeNo.UIL.Order
 
 ''' <summary>
-''' 零件与产品结构的作业（054）：结构编辑器、BOM 面板、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
+''' 零件与产品结构的作业（054）：结构编辑器、结构检查、BOM 面板、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartJobTests
@@ -26,7 +26,7 @@ Public Class PartJobTests
     End Sub
 
     ''' <summary>sa 检出的部件（重量 10，价格 0），两个子件：数量 2 的 (3kg, 5元) 和数量 3 的 (1kg, 7元)，都在目录 2 中</summary>
-    Friend Shared Function NewStructure() As String
+    Private Shared Function NewStructure() As String
         Dim root As String = "J" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim parts = {Tuple.Create(root, 10, 0), Tuple.Create(root & "A", 3, 5), Tuple.Create(root & "B", 1, 7)}
         For Each p In parts
@@ -38,7 +38,7 @@ Public Class PartJobTests
         Return root
     End Function
 
-    Friend Shared Function OpenPsm(ByVal id As String) As FrmPSM
+    Private Shared Function OpenPsm(ByVal id As String) As FrmPSM
         Assert.True(UilPartCommFunc.ViewPS(0, id, 1, True, Nothing, False))
         Return Application.OpenForms.OfType(Of FrmPSM)().Last()
     End Function
@@ -101,6 +101,22 @@ Public Class PartJobTests
         Assert.True(bom.Enabled)
         Assert.False(Find(Of TabControl)(frm, "stBom").Visible)
         frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheStructureCheckWritesItsReportIntoTheWorkFolder()
+        Dim root As String = NewStructure()
+        ' 登录给的工作目录，不带末尾的分隔符
+        Define.g_PdmSystem.WorkFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmwork" & Guid.NewGuid().ToString("N"))).FullName
+        Using frm As FrmPSM = OpenPsm(root)
+            Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+            tv.SelectedNode = tv.Nodes(0)
+            ' 消息框关掉，不打开报告
+            ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)), Sub() Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1cfgcheck").PerformClick())
+        End Using
+        Dim report As String = IO.File.ReadAllText(IO.Directory.GetFiles(Define.g_PdmSystem.WorkFolder, "*.txt").Single())
+        ' 子件由 sa 检出
+        Assert.Contains($"零件 [ {root}A ]   按  [ sa ]  已检出", report)
     End Sub
 
     <Fact>
