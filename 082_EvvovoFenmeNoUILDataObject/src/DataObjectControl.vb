@@ -170,7 +170,7 @@ Public Class DataObjectControl
         End If
         cobX.Visible = False
         ' A code is drawn only while the value is empty, so entering the box again keeps it.
-        If Pro.Value = "" And Pro.Name = "EvvovoObjectId" Then
+        If Pro.Name = "EvvovoObjectId" AndAlso Pro.Value = "" Then
             Pro.ObjID = CounterCommFunc.NewGetDocCode(curOBJ.ClsId, True)
             txtX.Text = Pro.ObjID
         End If

@@ -16,7 +16,7 @@ Public Class PartDataObjectTests
         Define.g_PdmSystem.AppServer = "127.0.0.1"
     End Sub
 
-    Private Shared Function Box(ByVal frm As Form, ByVal prop As String) As TextBox
+    Friend Shared Function Box(ByVal frm As Form, ByVal prop As String) As TextBox
         Dim ctl As DataObjectControl = CType(frm.Controls.Find("DataObjectControl1", True)(0), DataObjectControl)
         For Each c As Control In ctl.picPanel.Controls
             If prop.Equals(TryCast(c.Tag, String)) Then Return CType(c, TextBox)
