@@ -26,7 +26,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Looks up a localized string similar to CDL file has been generated, send result.
+        '''  Looks up a localized string similar to 添加源文件.
         '''</summary>
         Friend ReadOnly Property C_sendCdlFile() As String
             Get
@@ -332,7 +332,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  Looks up a localized string similar to Select head and no operation!.
+        '''  Looks up a localized string similar to 行的子零件不存在，不能导入.
         '''</summary>
         Friend ReadOnly Property C_SNullNOp() As String
             Get
