@@ -141,8 +141,9 @@ Public Class PartJobTests
         Dim edit As FrmCreateData = Application.OpenForms.OfType(Of FrmCreateData)().Single()
         ' 点进数字框（值是表里读出的数），改了，离开再点回来
         For Each entry In {Tuple.Create("price", "17"), Tuple.Create("weight", "4"), Tuple.Create("price", "17")}
-            PartDataObjectTests.Box(edit, entry.Item1).Select()
-            PartDataObjectTests.Box(edit, entry.Item1).Text = entry.Item2
+            Dim box As TextBox = PartDataObjectTests.Box(edit, entry.Item1)
+            box.Select()
+            box.Text = entry.Item2
         Next
         Find(Of Button)(edit, "cmdOK").PerformClick()
         Assert.Equal("4.0|17.0", AccessDatabase.ExecuteScalar($"select weight||'|'||price from partrevision where id='{root}' and version=1"))
