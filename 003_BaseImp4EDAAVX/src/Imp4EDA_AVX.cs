@@ -196,8 +196,8 @@ namespace BaseImp4EDA_AVX
 				XmlNodeList nodeList =xDoc.SelectSingleNode("CustomAttConfig").ChildNodes;
 				foreach ( XmlNode node in nodeList )
 				{
-					XmlElement colAttMapNode=(XmlElement)node;
-					if(colAttMapNode.Name=="ColAttMap")
+					XmlElement colAttMapNode=node as XmlElement;
+					if(colAttMapNode!=null && colAttMapNode.Name=="ColAttMap")
 					{
 						string autoVueColAtt=colAttMapNode.GetAttribute("autoVueColAtt");
 						string protelColAtt=colAttMapNode.GetAttribute("protelColAtt");
@@ -311,7 +311,7 @@ namespace BaseImp4EDA_AVX
 									{
 										if(attValue.Contains(strCustomCut))
 										{
-											attValue=attValue.Replace(strCustomCut,"");
+											attValue=strCustomCut==""?attValue:attValue.Replace(strCustomCut,"");
 										}
 										else
 										{
@@ -365,7 +365,7 @@ namespace BaseImp4EDA_AVX
 										{
 											if(attValue.Contains(strCustomCut))
 											{
-												attValue=attValue.Replace(strCustomCut,"");
+												attValue=strCustomCut==""?attValue:attValue.Replace(strCustomCut,"");
 											}
 											else
 											{
