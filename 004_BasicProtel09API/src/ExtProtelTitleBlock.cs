@@ -119,15 +119,15 @@ namespace BasicProtel09API
                     Rectangle rcArea = new Rectangle(RefPoint, tbSize);
                     // 在定位文本的基础上， 遍历参数项
                     ArrayList lstItemParas = new ArrayList();
+                    htTitleBlockParas = null;
                     foreach (ImpModItem pTBItem in lstTBItems)
                     {
-                        // Cell size comes from the unshifted corners; only the left-bottom corner
-                        // is moved, so the size has to be taken first.
+                        // Cell size comes from the configured corners; the shifted left-bottom
+                        // corner is a copy, so the caller's items stay as they were.
                         Size sz = new Size(Math.Abs(pTBItem.pLeftBottom.X - pTBItem.pRightTop.X), Math.Abs(pTBItem.pLeftBottom.Y - pTBItem.pRightTop.Y));
                         // 定位该参数的实际位置
-                        pTBItem.pLeftBottom.X += RefPoint.X;
-                        pTBItem.pLeftBottom.Y += RefPoint.Y;
-                        Rectangle rcValueArea = new Rectangle(pTBItem.pLeftBottom, sz);
+                        Point ptLeftBottom = new Point(pTBItem.pLeftBottom.X + RefPoint.X, pTBItem.pLeftBottom.Y + RefPoint.Y);
+                        Rectangle rcValueArea = new Rectangle(ptLeftBottom, sz);
                         lstItemParas.Clear();
                         // 遍历所有参数对象， 判断其位置是否出于参数矩形区域内
                         foreach (ProtelRecord pr in lstTextObjs)
@@ -135,10 +135,8 @@ namespace BasicProtel09API
                             //通过包含来进行判断
                             if (rcValueArea.Contains(pr.pLocation) && rcArea.Contains(rcValueArea))
                             {
-                                // The table is created only once a match exists and is kept on the
-                                // instance, so a call with no matches returns null unless an
-                                // earlier call filled it, and values from earlier calls stay in
-                                // it.
+                                // The table is created only once a match exists, so a call with
+                                // no matches returns null.
                                 if (htTitleBlockParas == null)
                                 {
                                     htTitleBlockParas = new Hashtable();

@@ -35,11 +35,14 @@ Public Class CatchItemTests
             Next
         End Using
         Dim msg As String = Nothing
-        Dim values As Hashtable = New BasicProtel09API.ExtProtelTitleBlock().getTitleBolockParas(path, New Size(500, 200),
-            New BasicProtel09API.ImpModItem With {.strName = "TITLE"},
-            New ArrayList From {New BasicProtel09API.ImpModItem With {.strName = "DrawingNo", .pRightTop = New Point(200, 50)}}, msg)
-        Assert.Equal("success", msg)
-        Assert.Equal("A-001", values("DrawingNo"))
+        Dim cells As New ArrayList From {New BasicProtel09API.ImpModItem With {.strName = "DrawingNo", .pRightTop = New Point(200, 50)}}
+        ' Read twice with the same cells, as for a second drawing: the value is found in the same cell again.
+        For Each reading As Integer In {1, 2}
+            Dim values As Hashtable = New BasicProtel09API.ExtProtelTitleBlock().getTitleBolockParas(path, New Size(500, 200),
+                New BasicProtel09API.ImpModItem With {.strName = "TITLE"}, cells, msg)
+            Assert.Equal("success", msg)
+            Assert.Equal("A-001", values("DrawingNo"))
+        Next
     End Sub
 
     ' The same title block in a Protel 99 SE binary schematic: header, empty font table, part library and
