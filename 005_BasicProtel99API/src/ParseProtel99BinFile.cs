@@ -345,8 +345,8 @@ namespace BasicProtel99API
                     }
                 }
             }
-            // This always returns true, even when an unknown type byte sets flagRet to false.
-            return true;
+            // Returns false when an unknown type byte or a short read sets flagRet to false.
+            return flagRet;
         }
         /// <summary>
         /// 验证Sheet

@@ -71,4 +71,22 @@ Public Class CatchItemTests
         Assert.Equal("A-001", item.AttrValues("DrawingNo"))
     End Sub
 
+    ' A part in the schematic's library whose object list holds a type this reader does not know: the library is refused,
+    ' and nothing after it is read from the wrong place.
+    <Fact>
+    Public Sub Protel99PartLibraryWithAnUnknownObjectIsRefused()
+        Dim path As String = IO.Path.GetTempFileName()
+        Using w As New BinaryWriter(File.Create(path))
+            w.Write(System.Text.Encoding.ASCII.GetBytes("DProtel for Windows - Schematic Capture Binary File Version 1.2 - 2.0".PadRight(73, " "c)))
+            w.Write(New Byte(1) {})
+            w.Write(CShort(1)) : w.Write(CShort(0)) : w.Write(New Byte(15) {})
+            w.Write(CShort(1)) : w.Write(New Byte(3) {}) : w.Write(CByte(99))
+        End Using
+        Dim err As String = Nothing
+        Dim item As CatchItem = New BasicProtel99API.ImpProtel99Sch().Process2D(path, New Size(500, 200),
+            New BasicProtel99API.ImpModItem With {.strName = "TITLE"}, New ArrayList, Nothing, New ArrayList, "", "", err)
+        Assert.Null(item)
+        Assert.Equal("文件格式错误：元件库格式不匹配", err)
+    End Sub
+
 End Class
