@@ -38,6 +38,8 @@ namespace Evvovo.FenmeNo.BRL.Socket
 		private const int READ_BUFFER_SIZE = 255;
 		//文件读取字节缓冲区
 		private byte[] readBuffer = new byte[READ_BUFFER_SIZE+1];
+		//GB2312解码器，跨次读取保留未完成的字节
+		private Decoder readDecoder = System.Text.Encoding.GetEncoding("gb2312").GetDecoder();
 		//声明tcp连接对象
 		private TcpClient client;
 		//连接对象用户名
@@ -162,7 +164,9 @@ namespace Evvovo.FenmeNo.BRL.Socket
 				if (BytesRead == 0)
 					return;
 				//通过事件返回数据
-				strMessage = System.Text.Encoding.GetEncoding("gb2312").GetString(readBuffer, 0, BytesRead);
+				char[] chars = new char[readDecoder.GetCharCount(readBuffer, 0, BytesRead)];
+				int charCount = readDecoder.GetChars(readBuffer, 0, BytesRead, chars, 0);
+				strMessage = new string(chars, 0, charCount);
 				//隐含事件LineRecieved判断
 				LineReceivedEventHandler handler = lineReceived;
 				if ((handler != null))
