@@ -151,10 +151,10 @@ namespace Evvovo.FenmeNo.BRL.Socket
                 LineReceivedEventHandler handler = LineReceived;
                 if ((handler != null))
                 {
-                    // The handler gets the whole reused buffer, not a copy. Only the first
-                    // BytesRead bytes belong to this chunk, and the length is not passed. The next
-                    // read overwrites the buffer, so copy it before returning.
-                    handler(this, readBuffer);
+                    // The handler gets a copy holding exactly the BytesRead bytes of this chunk.
+                    byte[] chunk = new byte[BytesRead];
+                    Array.Copy(readBuffer, chunk, BytesRead);
+                    handler(this, chunk);
                 }
 
                 lock (client.GetStream())
