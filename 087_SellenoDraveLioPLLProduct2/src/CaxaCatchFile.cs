@@ -69,6 +69,10 @@ namespace Selleno.DraveLio.PLL.Product2
                     {
                         j = head.IndexOf("&", j + 1);
                     }
+                    if (j == -1)
+                    {
+                        break;
+                    }
                     headItem = head.Substring(x, j - x);
                     x = j + 1;
                     if (headItem.IndexOf("^") != -1)
@@ -143,8 +147,6 @@ namespace Selleno.DraveLio.PLL.Product2
                 while (bom.IndexOf("&", x) != -1)
                 {
 
-                    SW.WriteLine("---->" + k.ToString());
-
                     i = bom.IndexOf("&", x);
 
                     // Same escaped "&" rule as the title block; each row's fields are split on "^"
@@ -153,6 +155,12 @@ namespace Selleno.DraveLio.PLL.Product2
                     {
                         i = bom.IndexOf("&", i + 1);
                     }
+
+                    if (i == -1)
+                    {
+                        break;
+                    }
+                    SW.WriteLine("---->" + k.ToString());
 
                     OneItem = bom.Substring(x, i - x);
 
