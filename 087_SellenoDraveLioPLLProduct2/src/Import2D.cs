@@ -98,6 +98,7 @@ namespace Selleno.DraveLio.PLL.Product2
 							if( pos < 0 )
 							{
 								errMsg = errMsg + file + "相对路径不合法\r\n";
+								fullPath = "";
 								break;
 							}
 							// Walks up one directory per "..\" by cutting at the last backslash.
@@ -108,7 +109,7 @@ namespace Selleno.DraveLio.PLL.Product2
 						}
 						// If the walk-up removed the drive part, the entry is reported and left
 						// out of the result, but the other entries are still processed.
-						if( fullPath.IndexOf(":\\") == -1 )
+						if( fullPath.IndexOf(":") == -1 )
 						{
 							errMsg = errMsg + file + "相对路径不合法\r\n";
 							continue;
@@ -335,6 +336,7 @@ namespace Selleno.DraveLio.PLL.Product2
 				}
 
 				rowItemFile[CatchFile.ImportOidColumnName] = oid.ToString();
+				rowItemFile[impBom.FileItemId] = rowItem[impBom.IdName].ToString();
 				if( impBom.FIdName != "" )
 					rowItemFile[impBom.FIdName] = GetGenerateObjectId(impBom.DocClass,
 						rowItemFile[impBom.FIdName],"ItemFile",impBom,rowItemFile);
@@ -1001,6 +1003,8 @@ namespace Selleno.DraveLio.PLL.Product2
 							string temp_dir = System.IO.Path.GetDirectoryName( fileName );
         
 							tempFileName = temp_dir + "\\" +System.IO.Path.GetFileNameWithoutExtension( fileName ) + ".DWG";  
+							if( File.Exists( tempFileName ) )
+								tempFileName = temp_dir + "\\" + System.IO.Path.GetFileNameWithoutExtension( fileName ) + "_" + Guid.NewGuid().ToString("N") + ".DWG";
         
 							//调用转换器GWD转档
 							int i=0;
@@ -1718,6 +1722,8 @@ namespace Selleno.DraveLio.PLL.Product2
 					return ht;
 
 				DataRow rowPart = GetPartRow(itemId,impBom,row.Table.DataSet);
+				if( rowPart == null )
+					return ht;
 				foreach( object o in impBom.lstDocAttr )
 				{
 					item = (AttrItem)o;
@@ -1897,7 +1903,7 @@ namespace Selleno.DraveLio.PLL.Product2
 			// keeps the original ID.
 			impBom.GetMergeAttrValue(ref item.AttrValues,ref lstBom);
 
-			if( PSConvert.ToItemId(item.AttrValues[impBom.IdName].ToString()).Equals(item.Id) == false )
+			if( item.AttrValues[impBom.IdName] != null && PSConvert.ToItemId(item.AttrValues[impBom.IdName].ToString()).Equals(item.Id) == false )
 				docMainAttrName = PSConvert.ToItemId(item.AttrValues[impBom.IdName].ToString().Trim());
 
 			DataTable dtItem = ds.Tables["Item"];
