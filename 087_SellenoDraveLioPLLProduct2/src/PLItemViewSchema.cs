@@ -21,8 +21,7 @@ namespace Selleno.DraveLio.PLL.Product2
 		}
 
 		/// <summary>
-		/// The key is the schema oid text, class name and relation name joined with no separator;
-		/// the user oid is not part of it.
+		/// The key is the schema oid text, user oid text, class name and relation name joined with no separator.
 		/// </summary>
 		private static Hashtable RSViewStyles=null;
 
@@ -30,14 +29,14 @@ namespace Selleno.DraveLio.PLL.Product2
 		{		
 			if(RSViewStyles == null)
 				RSViewStyles=new Hashtable();																				
-			// The first style fetched for a key is then returned to every user who asks for that
-			// key.
-			if(RSViewStyles.ContainsKey(schemaOid.ToString()+className+relName))
-				return (DERelationStructureView)RSViewStyles[schemaOid.ToString()+className+relName];
+			// The first style fetched for a key is then returned to every later call for that
+			// user and key.
+			if(RSViewStyles.ContainsKey(schemaOid.ToString()+userOid.ToString()+className+relName))
+				return (DERelationStructureView)RSViewStyles[schemaOid.ToString()+userOid.ToString()+className+relName];
 			DERelationStructureView style=Agent.GetRSViewStyle(schemaOid,className,relName,userOid);
 			// A null style is not cached, so a missing style is asked for again on each call.
 			if(style != null)
-				RSViewStyles.Add(schemaOid.ToString()+className+relName,style);
+				RSViewStyles.Add(schemaOid.ToString()+userOid.ToString()+className+relName,style);
 			return style;
 		}
 
