@@ -321,6 +321,7 @@ namespace Selleno.DraveLio.PLL.Product2
 							return Convert.ToString(attrValue);
 					}
 				case "I":
+					attrName=attrClass+"."+attrName;
 					switch(attrName)
 					{
 						case "I.CREATOR":
@@ -334,6 +335,7 @@ namespace Selleno.DraveLio.PLL.Product2
 							return Convert.ToString(attrValue);
 					}
 				case "S":
+					attrName=attrClass+"."+attrName;
 					switch(attrName)
 					{
 						case "S.RIGHTREVISION":
