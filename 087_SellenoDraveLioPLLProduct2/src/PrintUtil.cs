@@ -175,11 +175,13 @@ namespace Selleno.DraveLio.PLL.Product2
                 {
                     case "CREATETIME":
                     case "RELEASETIME":
-                        // The cast throws when the attribute is null or not a DateTime; the I.
-                        // branch checks for null first, this one does not.
+                        // The cast throws when the attribute is not a DateTime; a null attribute
+                        // (e.g. not yet released) gives an empty string.
+                        if (value == null) return "";
                         return ((DateTime)value).ToString(dateFormat);
                     case "CREATOR":
                     case "RELEASER":
+                        if (value == null) return "";
                         return PrincipalRepository.GetPrincipalNameOnly((Guid)value);
                     case "REVSTATE":
                     case "版本状态":
