@@ -45,6 +45,7 @@ namespace Selleno.DraveLio.PLL.Product2
             signDateFormart = PLSystemParam.ParameterSignTimeFormat;
             if (string.IsNullOrEmpty(signDateFormart))
                 signDateFormart = "yyyyMMdd";
+            ParseRemarkInfo();
         }
 
         /// <summary>
