@@ -5,7 +5,7 @@ Imports System.Threading
 Imports Evvovo.FenmeNo.APP.FenmeNoIntegration
 
 ''' <summary>
-''' Plays the CAD program that hosts the integration API (060 FenmeNoIface): names itself, logs in,
+''' Plays the CAD program that hosts the integration API (APP.FenmeNoIntegration FenmeNoIface): names itself, logs in,
 ''' calls the API's jobs with a drawing, title block, BOM and attribute strings it writes into its
 ''' work folder, and logs out. It listens on 11031 for the "&lt;OPEN&gt;@@path" the personal folder
 ''' window sends when the user opens a file there. The arguments name the jobs to run, in order

@@ -54,7 +54,7 @@ Public Class FrmMain
         Close()
     End Sub
 
-    ' 关闭时同 047 的主窗口：用户离线，向应用服务器注销
+    ' 关闭时同 UIL.Integration 的主窗口：用户离线，向应用服务器注销
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         BRL.User.UserCommFunc.SetPersonUsedHost(Define.g_PdmSystem.CurUser, "")
         UilCommFunc.UnLogin(PDMGlobal.LoginType.FenmeNo)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 消息工具启动：登录，打开托盘窗口（035 FrmMain，它自己载入人员并开始监听与在线报告）
+''' 消息工具启动：登录，打开托盘窗口（UIL.Message FrmMain，它自己载入人员并开始监听与在线报告）
 ''' </summary>
 Module Program
 

@@ -1,13 +1,13 @@
 // Stands in for the application server, which is not in the tree. It takes what the client code sends:
 //  - port 11001 (LoginPort): the strings of StringCryptography.EncryptString, sent as ASCII hex:
-//      "$$$$!@#$<tool>"                  login (067 FrmLogin.TxtServerLeave), answered with the server/FTP list;
-//      "****<user>$<host>|<db>!@#$<tool>" heartbeat (059 UilCommFunc.SendOnlineMessage), no answer;
-//      "@@##<user>$<host>!@#$<tool>"      logout (059 UilCommFunc.UnLogin), no answer;
-//    and in plain GB2312 "&$$&<u1>&&&&&<u2>..." role reset (039 FrmSetRight), answered "ok", pushes "ResetRight"
-//    to each listed online user's tool listener (060 FenmeNoIface listens on its LoginType's number);
-//  - port 11002 (MessagePort): GB2312 "<sender>@@<receiver>@@<topic>@@<time>" (035, 040 SaveAndSendMessageToServer),
+//      "$$$$!@#$<tool>"                  login (UIL.PDMLogin FrmLogin.TxtServerLeave), answered with the server/FTP list;
+//      "****<user>$<host>|<db>!@#$<tool>" heartbeat (UIL.Common UilCommFunc.SendOnlineMessage), no answer;
+//      "@@##<user>$<host>!@#$<tool>"      logout (UIL.Common UilCommFunc.UnLogin), no answer;
+//    and in plain GB2312 "&$$&<u1>&&&&&<u2>..." role reset (UIL.UserRight FrmSetRight), answered "ok", pushes "ResetRight"
+//    to each listed online user's tool listener (APP.FenmeNoIntegration FenmeNoIface listens on its LoginType's number);
+//  - port 11002 (MessagePort): GB2312 "<sender>@@<receiver>@@<topic>@@<time>" (UIL.Message, BRL.Common SaveAndSendMessageToServer),
 //    answered "ok" or "offline", pushed as "#####<sender>#####<topic>#####<time>" to the receiver's TiMessage
-//    listener (035 FrmMain.DoListen, port 11011 = ClientPort) on the address the receiver is online from.
+//    listener (UIL.Message FrmMain.DoListen, port 11011 = ClientPort) on the address the receiver is online from.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -22,7 +22,7 @@ namespace Evvovo.FenmeNo.Stubs.AppServer
 {
     public sealed class Server : IDisposable
     {
-        // SocketCommFunc and UserConnection (013) encode and decode with GB2312.
+        // SocketCommFunc and UserConnection (BRL.Socket) encode and decode with GB2312.
         static readonly Encoding Gb = Encoding.GetEncoding("gb2312");
 
         sealed class Online
@@ -161,7 +161,7 @@ namespace Evvovo.FenmeNo.Stubs.AppServer
             return StringCryptography.DecryptString(text, ref plain) > 0 ? plain : null;
         }
 
-        // The integration (060 FenmeNoIface) listens on the port numbered by its LoginType and reads "ResetRight".
+        // The integration (APP.FenmeNoIntegration FenmeNoIface) listens on the port numbered by its LoginType and reads "ResetRight".
         string ResetRoles(string[] users)
         {
             List<Online> targets;
@@ -189,7 +189,7 @@ namespace Evvovo.FenmeNo.Stubs.AppServer
                                   .Select(ClientAddress).Distinct().ToList();
             Console.WriteLine("notice  {0} -> {1} \"{2}\" to {3} host(s)", sender, receiver, topic, to.Count);
             if (to.Count == 0) return "offline";   // the message stays in MsgServer; the inbox shows it
-            string notice = "#####" + sender + "#####" + topic + "#####" + time;   // 035 FrmMain.OnLineReceived
+            string notice = "#####" + sender + "#####" + topic + "#####" + time;   // UIL.Message FrmMain.OnLineReceived
             foreach (var a in to) ThreadPool.QueueUserWorkItem(_ => Push(a, settings.ClientPort, notice));
             return "ok";
         }
@@ -200,7 +200,7 @@ namespace Evvovo.FenmeNo.Stubs.AppServer
             return Dns.GetHostAddresses(settings.ClientHost).First(a => a.AddressFamily == AddressFamily.InterNetwork);
         }
 
-        // The listener answers "ok" once its handler has the text. UserConnection (013) starts reading before the
+        // The listener answers "ok" once its handler has the text. UserConnection (BRL.Socket) starts reading before the
         // listener attaches its handler, so a text read in that gap is lost unanswered: send it once more then.
         static void Push(IPAddress address, int port, string text)
         {

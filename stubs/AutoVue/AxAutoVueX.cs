@@ -1,4 +1,4 @@
-// Stand-in for AxAUTOVUEXLib.AxAutoVueX, the AutoVue viewer control that 003 reads EDA schematics through.
+// Stand-in for AxAUTOVUEXLib.AxAutoVueX, the AutoVue viewer control that BaseImp4EDA_AVX reads EDA schematics through.
 // The renderer can't be had: a loaded file shows no pages and no ECAD entities.
 using System.ComponentModel;
 using System.Windows.Forms;

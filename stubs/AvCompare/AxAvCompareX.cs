@@ -1,4 +1,4 @@
-// Stand-in for AxAVCOMPAREXLib.AxAvCompareX, the AutoVue control that 049 FrmDocCompare shows two
+// Stand-in for AxAVCOMPAREXLib.AxAvCompareX, the AutoVue control that UIL.Document FrmDocCompare shows two
 // versions of a drawing in, side by side. The renderer can't be had: each half shows the name of
 // the file it was given.
 using System.ComponentModel;

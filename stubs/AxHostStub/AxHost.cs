@@ -1,5 +1,5 @@
 // Stands in for System.Windows.Forms.AxHost, the ActiveX host that the decompiled wrappers in
-// 001_AxOfficeControlLIB and 002_AxVIEWGWDLib derive from. Mono can't host ActiveX, so this base
+// AxOfficeControlLIB and AxVIEWGWDLib derive from. Mono can't host ActiveX, so this base
 // creates the managed stand-in class whose Guid is the wrapper's CLSID (or whose ProgId is the name it gives) (the way CreateObject finds a
 // class by ProgId), shows it inside the host when it is a control, and hands events from it to the
 // wrapper's sink through ConnectionPointCookie.

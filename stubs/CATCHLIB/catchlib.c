@@ -1,5 +1,5 @@
 /* Stands in for CATCHLIB.DLL, the capture library that reads a drawing's title block and BOM, in the
-   two functions the code calls (053 PDMDeclare: CatchProc, GetCatchErrorInfo; UilCommFunc.CatchProcess).
+   two functions the code calls (Common.Declare PDMDeclare: CatchProc, GetCatchErrorInfo; UilCommFunc.CatchProcess).
    Mono finds it as libCATCHLIB.DLL.so beside the program. It reads text (ASCII) DXF drawings; a .dwg,
    .exb or .kmg is read when it holds such text, other drawings give an error. In the drawing the first
    block reference (INSERT) that carries attributes is the title block, each later one a BOM row; an

@@ -1,6 +1,6 @@
 // Stands in for CAXAINFOLib (CAXA's EBInfo COM object, which reads the title block, the parts list
-// (BOM) and the paper of a CAXA .exb drawing) as 047 FrmPutIn, 059 UilCommFunc/FileSignature and
-// 087 CaxaCatchFile call it. The CAXA reader can't be had, so every drawing answers with no title
+// (BOM) and the paper of a CAXA .exb drawing) as UIL.Integration FrmPutIn, UIL.Common UilCommFunc/FileSignature and
+// Selleno.DraveLio.PLL.Product2 CaxaCatchFile call it. The CAXA reader can't be had, so every drawing answers with no title
 // block, no BOM and no paper: counts 0, empty strings.
 namespace CAXAINFOLib
 {

@@ -1,4 +1,4 @@
-// Stand-in for Crownwood DotNetMagic (not to be had here), written from 047 FrmMain's calls: a DockingManager that
+// Stand-in for Crownwood DotNetMagic (not to be had here), written from UIL.Integration FrmMain's calls: a DockingManager that
 // docks titled content panels (with a splitter) to the sides of a form inside its OuterControl, and a TreeControl
 // with keyed nodes and document indicators, built on a WinForms TreeView.
 using System;

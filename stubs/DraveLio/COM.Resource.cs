@@ -1,5 +1,5 @@
 // Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.COM.Resource), which the tree does not hold:
-// only the types and members that 086 and 087 call; the server-side objects come from RemoteProxy.
+// only the types and members that Selleno.DraveLio.Common.Interface and Selleno.DraveLio.PLL.Product2 call; the server-side objects come from RemoteProxy.
 using System;
 using System.Collections;
 using System.Data;

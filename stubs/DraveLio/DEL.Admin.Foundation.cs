@@ -1,5 +1,5 @@
 // Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.DEL.Admin.Foundation), which the tree does not hold:
-// a namespace that 086 and 087 import and call nothing from; it exists only through a type; the server-side objects come from RemoteProxy.
+// a namespace that Selleno.DraveLio.Common.Interface and Selleno.DraveLio.PLL.Product2 import and call nothing from; it exists only through a type; the server-side objects come from RemoteProxy.
 using System;
 using System.Collections;
 using System.Data;

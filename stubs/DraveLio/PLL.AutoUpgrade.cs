@@ -1,5 +1,5 @@
 // Stand-in for the Selleno.DraveLio platform (namespace Selleno.DraveLio.PLL.AutoUpgrade), which the tree does not hold:
-// only the member that 067 LiveUpDateCommFunc.AutoLiveUpdate calls. There is no upgrade FTP server here: nothing is newer.
+// only the member that UIL.PDMLogin LiveUpDateCommFunc.AutoLiveUpdate calls. There is no upgrade FTP server here: nothing is newer.
 namespace Selleno.DraveLio.PLL.AutoUpgrade
 {
     public class PLLiveUpdate

@@ -1,4 +1,4 @@
-// Stands in for FingerComLib.Finger, the fingerprint reader's COM object that 021 Fingerprint calls.
+// Stands in for FingerComLib.Finger, the fingerprint reader's COM object that BRL.Security Fingerprint calls.
 // No reader is attached here: every call answers NoDevice, captures no image or feature and makes
 // no key or fingerprint file.
 namespace FingerComLib

@@ -1,6 +1,6 @@
 // Jet's Excel 8.0 driver (Extended Properties 'Excel 8.0;HDR=Yes'): the workbook is read through NPOI into an SQLite
 // database in memory, one table per sheet named as Jet names it ("Sheet1$"), the first row giving the column names
-// (F1, F2... where blank) and every cell read as text (IMEX=1). Also the System.Data.OleDb names that 006 ExcelProvider
+// (F1, F2... where blank) and every cell read as text (IMEX=1). Also the System.Data.OleDb names that DataFileProvider ExcelProvider
 // opens such a connection with, since Mono's OleDb provider can't.
 using System;
 using System.Data;

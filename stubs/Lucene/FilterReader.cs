@@ -1,5 +1,5 @@
 // Stands in for Evvovo.FenmeNo.BRL.IFilter.FilterReader, the reader over the Windows IFilter text
-// extractors that 051 indexes files through. IFilter can't be had here: the file is read as plain
+// extractors that BRL.FullTxtSearch indexes files through. IFilter can't be had here: the file is read as plain
 // text (UTF-8 or UTF-16 with a byte-order mark, else UTF-8 when it decodes as such, else GB2312).
 using System.IO;
 using System.Text;

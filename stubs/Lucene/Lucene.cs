@@ -1,5 +1,5 @@
 // Stands in for the product's vendored Lucene.Net 2.x (namespace Evvovo.FenmeNo.BRL.Lucene.Net) as
-// 051 FullTxtSearchCommFunc calls it: an index in a folder written through IndexWriter and searched
+// BRL.FullTxtSearch FullTxtSearchCommFunc calls it: an index in a folder written through IndexWriter and searched
 // through IndexSearcher and MultiFieldQueryParser. The work is handed on to the Lucene.Net 4.8 package.
 using System;
 using System.IO;
@@ -46,7 +46,7 @@ namespace Evvovo.FenmeNo.BRL.Lucene.Net.Documents
 {
     public class Field
     {
-        // The one kind of field that 051 makes: kept whole and split into words for search.
+        // The one kind of field that BRL.FullTxtSearch makes: kept whole and split into words for search.
         public enum Store { YES }
         public enum Index { ANALYZED }
 

@@ -1,4 +1,4 @@
-// Stands in for MyXls (org.in2bits.MyXls) as 006 ExcelProvider uses it: a document with named
+// Stands in for MyXls (org.in2bits.MyXls) as DataFileProvider ExcelProvider uses it: a document with named
 // worksheets whose cells are added by 1-based row and column, and its bytes as an .xls file. The
 // file is written by NPOI's HSSF.
 using System;

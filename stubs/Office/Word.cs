@@ -1,5 +1,5 @@
 // Stands in for Word automation (Microsoft.Office.Interop.Word and the "Word.Application" COM
-// server) as 017 OfficeCommFunc/SignProcess and 059 UilCommFunc call it: open a .docx (NPOI XWPF),
+// server) as BRL.OfficeSign OfficeCommFunc/SignProcess and UIL.Common UilCommFunc call it: open a .docx (NPOI XWPF),
 // find text, replace the selection with text or a picture, move the selection, save, close. Printing
 // answers without printing: there is no Word renderer here.
 using System;

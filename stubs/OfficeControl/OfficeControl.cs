@@ -1,5 +1,5 @@
-// Stands in for the office-document control (ActiveX, interop OfficeControlLIB) that 001's
-// AxOfficeControl hosts in 025 PDMBrowser. It embeds no Office: it shows the file it was given (the
+// Stands in for the office-document control (ActiveX, interop OfficeControlLIB) that AxOfficeControlLIB's
+// AxOfficeControl hosts in UIL.Browser PDMBrowser. It embeds no Office: it shows the file it was given (the
 // text of a plain-text file, else its name and size), keeps the settings, saves the document to the
 // path asked, and tells the host when a document opens or closes.
 using System;

@@ -1,5 +1,5 @@
 // Stands in for ProtelAD6SignAddin, the add-in that stamps signatures into a Protel schematic, as
-// 059 FileSignature.ProtelSignProcess calls it: read the stamp layout (structure.mod), place its
+// UIL.Common FileSignature.ProtelSignProcess calls it: read the stamp layout (structure.mod), place its
 // items on the schematic, write the filled items into the file. The add-in can't be had, so no
 // stamp item is found and the schematic is left as it is.
 using System.Collections;

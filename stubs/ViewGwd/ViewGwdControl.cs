@@ -1,5 +1,5 @@
 // Stands in for the ViewGwd drawing viewer (ActiveX control VIEWGWDLib.ViewGwd, CLSID
-// DDC2B9A5-F981-11D3-8830-52544CBA783B) that 002's AxViewGwd hosts. It renders no drawing: it shows
+// DDC2B9A5-F981-11D3-8830-52544CBA783B) that AxVIEWGWDLib's AxViewGwd hosts. It renders no drawing: it shows
 // the file it was given (a picture when the file is an image, else its name and size) and the marks
 // and signs added to it, keeps the settings, and raises the load events to the host.
 using System;

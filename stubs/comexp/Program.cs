@@ -1,4 +1,4 @@
-// Stands in for comexp.exe, the outside archiver that 073 Compress runs:
+// Stands in for comexp.exe, the outside archiver that BRL.FileService Compress runs:
 //   comexp n <archive> <file>                 stores <file> under its bare name in a new zip <archive>
 //   comexp -o x <archive> <entry> <dir>\      writes <entry> of <archive> to <dir>\<entry>, overwriting
 // Exit code 0 on success, 1 otherwise (the caller checks for the output file).

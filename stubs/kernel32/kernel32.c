@@ -1,5 +1,5 @@
 /* Stands in for the two profile (.ini) functions of the Windows library kernel32 that the code declares
-   (053 PDMDeclare: GetPrivateProfileStringA, WritePrivateProfileStringA); Mono finds this library as
+   (Common.Declare PDMDeclare: GetPrivateProfileStringA, WritePrivateProfileStringA); Mono finds this library as
    libkernel32.so beside the program. Keys and sections compare without case, as on Windows. */
 #include <stdio.h>
 #include <stdlib.h>

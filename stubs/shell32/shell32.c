@@ -1,4 +1,4 @@
-/* Stands in for ShellExecuteA of the Windows library shell32 that the code declares (053 PDMDeclare: ShellExecute,
+/* Stands in for ShellExecuteA of the Windows library shell32 that the code declares (Common.Declare PDMDeclare: ShellExecute,
    which opens a file in the program the system binds to its type); Mono finds this library as libshell32.so beside
    the program. Hands the file to the system's opener, xdg-open, and answers as ShellExecute does: above 32 when the
    opener started, 2 (file not found) or 31 (no program for it) when not. */

@@ -8,7 +8,7 @@ Imports Evvovo.FenmeNo.UIL.PDMLogin
 
 ''' <summary>
 ''' The administration tool TiConfig as its program joins it: admin-only login, the main window's entries,
-''' the system log and the edit dialogs of 079 (class attribute, part class, part-drawing relation rule).
+''' the system log and the edit dialogs of UIL.Config (class attribute, part class, part-drawing relation rule).
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class AdminTests

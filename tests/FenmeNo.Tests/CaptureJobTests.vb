@@ -8,7 +8,7 @@ Imports Selleno.DraveLio.PLL.Product2
 
 ''' <summary>
 ''' The Protel job of examples/CadHost (a schematic captured and checked in through FrmPutIn), the supporting sheet
-''' read through 006 ExcelProvider on Jet's Excel driver, and the part type that attribute edit and standard-part
+''' read through DataFileProvider ExcelProvider on Jet's Excel driver, and the part type that attribute edit and standard-part
 ''' check-in derive from a part code by the seeded rule (code characteristic EvvovoObjectId, 通用零件 for EX*).
 ''' </summary>
 <Collection("PDM.mdb")>
@@ -74,7 +74,7 @@ Public Class CaptureJobTests
         End Try
     End Sub
 
-    ' A supporting sheet <schematic>.xls beside the schematic gives the board's attributes; 006 ExcelProvider reads it
+    ' A supporting sheet <schematic>.xls beside the schematic gives the board's attributes; DataFileProvider ExcelProvider reads it
     ' through the Jet stand-in's Excel driver, which lists each sheet as "<name>$".
     <Fact>
     Public Sub SupportingSheetIsReadThroughExcelProviderAndNamesTheBoard()

@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.BRL.Part
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' The rules under the document, part and folder screens (034, 045, 057) on the seeded PDM.mdb.
+''' The rules under the document, part and folder screens (BRL.Document, BRL.Part, BRL.Folder) on the seeded PDM.mdb.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class DocPartFolderTests

@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Document
 
 ''' <summary>
-''' 049 的文档管理、收藏夹、关联系统和批阅窗体，081 的零件结构检查，在种子 PDM.mdb 上；确认框由定时器回答“是”。
+''' UIL.Document 的文档管理、收藏夹、关联系统和批阅窗体，UIL.DataImportExport 的零件结构检查，在种子 PDM.mdb 上；确认框由定时器回答“是”。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class DocumentImportTests

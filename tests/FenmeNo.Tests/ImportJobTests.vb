@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.DataImportExport
 
 ''' <summary>
-''' 081 FrmImport 的三种导入（本地文件、采集、Excel属性表）放进根目录，在种子 PDM.mdb 上；采集走 CATCHLIB 替身。
+''' UIL.DataImportExport FrmImport 的三种导入（本地文件、采集、Excel属性表）放进根目录，在种子 PDM.mdb 上；采集走 CATCHLIB 替身。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ImportJobTests

@@ -8,7 +8,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.Integration
 
 ''' <summary>
-''' The CAD integration API (060) as examples/CadHost drives it, on the seeded PDM.mdb: the host names itself
+''' The CAD integration API (APP.FenmeNoIntegration) as examples/CadHost drives it, on the seeded PDM.mdb: the host names itself
 ''' Pro/ENGINEER drawing mode, logs in as sa, then each job's form is opened without ShowDialog and driven.
 ''' </summary>
 <Collection("PDM.mdb")>

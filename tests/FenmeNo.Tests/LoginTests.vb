@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.PDMLogin
 
 ''' <summary>
-''' The real FrmLogin path (067) on a fresh PDM.mdb, without showing the form: what cmdOK_Click does.
+''' The real FrmLogin path (UIL.PDMLogin) on a fresh PDM.mdb, without showing the form: what cmdOK_Click does.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class LoginTests

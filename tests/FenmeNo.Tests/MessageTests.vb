@@ -12,7 +12,7 @@ Imports Evvovo.FenmeNo.UIL.UserRight
 Imports MsgMain = Evvovo.FenmeNo.UIL.Message.FrmMain
 
 ''' <summary>
-''' The message tool (035 FrmMain and its forms, 028, 066) on the seeded PDM.mdb, as sa after the login.
+''' The message tool (UIL.Message FrmMain and its forms, BRL.Message, DEL.Message) on the seeded PDM.mdb, as sa after the login.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class MessageTests

@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.DEL.Common
 Imports Evvovo.FenmeNo.UIL.DataObject
 
 ''' <summary>
-''' 082 的数据对象窗口 FrmCreateData（经 UilDataObjectCommFunc 打开），在种子 PDM.mdb 上新建和修改零件。
+''' UIL.DataObject 的数据对象窗口 FrmCreateData（经 UilDataObjectCommFunc 打开），在种子 PDM.mdb 上新建和修改零件。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartDataObjectTests

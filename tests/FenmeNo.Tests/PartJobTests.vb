@@ -11,7 +11,7 @@ Imports Evvovo.FenmeNo.UIL.Part
 Imports Evvovo.FenmeNo.UIL.Order
 
 ''' <summary>
-''' 零件与产品结构的作业（054）：结构编辑器、结构检查、BOM 面板、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
+''' 零件与产品结构的作业（UIL.Part）：结构编辑器、结构检查、BOM 面板、结构描述、代号搜索的“下一个”、材料成本、图档节点菜单、目录中新建零件、ERP 导出的零件、批量修改的权限、零件查询、子件排序、复制零件、结构比较。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class PartJobTests

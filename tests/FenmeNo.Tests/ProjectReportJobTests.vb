@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.BRL.Project
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 项目(010)、Excel 导入(081)、报表(085)的作业，在种子 PDM.mdb 上；模态框由定时器回答。
+''' 项目(UIL.Project)、Excel 导入(UIL.DataImportExport)、报表(UIL.Report)的作业，在种子 PDM.mdb 上；模态框由定时器回答。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ProjectReportJobTests

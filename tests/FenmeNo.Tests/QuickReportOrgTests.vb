@@ -4,7 +4,7 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 结构编辑器的快速报表与图纸目录（054 → 085）、组织选择（059）、任务提交与甘特图表头（033/010），在种子 PDM.mdb 上；消息框答“否”。
+''' 结构编辑器的快速报表与图纸目录（UIL.Part → UIL.Report）、组织选择（UIL.Common）、任务提交与甘特图表头（BRL.Project/UIL.Project），在种子 PDM.mdb 上；消息框答“否”。
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class QuickReportOrgTests

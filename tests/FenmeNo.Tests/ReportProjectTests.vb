@@ -4,7 +4,7 @@ Imports Evvovo.FenmeNo.BRL.Report
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 041 BRLReport/ReportCommfunc and 033 PDMTask on the seeded PDM.mdb.
+''' BRL.Report BRLReport/ReportCommfunc and BRL.Project PDMTask on the seeded PDM.mdb.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ReportProjectTests

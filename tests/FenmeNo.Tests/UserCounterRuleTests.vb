@@ -5,7 +5,7 @@ Imports Evvovo.FenmeNo.BRL.User
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' The rules of BRL.User (046) that FrmUsers and the TiConfig login rest on, BRL.Counter's (072) numbering and BRL.Config's (071) class tables, on the seeded PDM.mdb.
+''' The rules of BRL.User (BRL.User) that FrmUsers and the TiConfig login rest on, BRL.Counter's (BRL.Counter) numbering and BRL.Config's (BRL.Config) class tables, on the seeded PDM.mdb.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class UserCounterRuleTests

@@ -4,7 +4,7 @@ Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.DEL.Common
 
 ''' <summary>
-''' 080 configuration variables, 085 report definition/templates/BOM wizard and 023 viewers, driven as the user does.
+''' UIL.Configuration configuration variables, UIL.Report report definition/templates/BOM wizard and UIL.View viewers, driven as the user does.
 ''' </summary>
 <Collection("PDM.mdb")>
 Public Class ViewConfigReportTests

@@ -8,7 +8,7 @@ Imports Evvovo.FenmeNo.DEL.InterFace
 Imports Evvovo.FenmeNo.UIL.WorkFlow
 
 ''' <summary>
-''' 062 的流程界面在种子 PDM.mdb 上：设计器保存模板、提交审批、审批台三种方式、签字、退回（FrmWorkFlowChooseDest）、
+''' UIL.WorkFlow 的流程界面在种子 PDM.mdb 上：设计器保存模板、提交审批、审批台三种方式、签字、退回（FrmWorkFlowChooseDest）、
 ''' 转给（FrmSendPackTo）、文本批注。模板 Entry → S1 → S2 → Success，S2 退回 S1，步骤负责人 sa；弹框由定时器回答。
 ''' </summary>
 <Collection("PDM.mdb")>
