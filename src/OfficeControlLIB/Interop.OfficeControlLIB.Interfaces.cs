@@ -6,8 +6,7 @@ namespace OfficeControlLIB
 {
     /// <summary>
     /// The file commands the control reports in OnFileCommand and AfterFileCommand, under the name
-    /// AxOfficeControlLIB's wrapper gives it (the sink helper here wrote calnonoFileCommandType). No caller names a
-    /// value, and the tree holds none.
+    /// AxOfficeControlLIB's wrapper gives it. No caller names a value, and the tree holds none.
     /// </summary>
     public enum ntkoFileCommandType
     {
