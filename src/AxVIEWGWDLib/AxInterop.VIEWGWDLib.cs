@@ -686,8 +686,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("PenAssign",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.PenAssign();
-            return retVal;
+            return this.ocx.PenAssign();
         }
 
         /// <summary>
@@ -738,8 +737,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("OutputPreviewBmp",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.OutputPreviewBmp(filename);
-            return retVal;
+            return this.ocx.OutputPreviewBmp(filename);
         }
 
         /// <summary>
@@ -761,8 +759,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("BmpSign",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.BmpSign(bmpFilePath, fieldName);
-            return retVal;
+            return this.ocx.BmpSign(bmpFilePath, fieldName);
         }
 
         /// <summary>
@@ -825,8 +822,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("InsertSign",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.InsertSign(insertfilename, fieldName);
-            return retVal;
+            return this.ocx.InsertSign(insertfilename, fieldName);
         }
 
         /// <summary>
@@ -850,8 +846,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("TextSign",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.TextSign(textString, fieldName, chHeight);
-            return retVal;
+            return this.ocx.TextSign(textString, fieldName, chHeight);
         }
 
         /// <summary>
@@ -873,8 +868,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("GetDrawingSize",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.GetDrawingSize(width, height);
-            return retVal;
+            return this.ocx.GetDrawingSize(width, height);
         }
 
         /// <summary>
@@ -895,8 +889,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("ExistEnityInField",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.ExistEnityInField(fieldName);
-            return retVal;
+            return this.ocx.ExistEnityInField(fieldName);
         }
 
         /// <summary>
@@ -941,8 +934,7 @@ namespace AxVIEWGWDLib
                 throw new InvalidActiveXStateException("OutputCur",
                     ActiveXInvokeKind.MethodInvoke);
             }
-            bool retVal = this.ocx.OutputCur(ref pDC, rect, bColorToWidth);
-            return retVal;
+            return this.ocx.OutputCur(ref pDC, rect, bColorToWidth);
         }
 
         /// <summary>

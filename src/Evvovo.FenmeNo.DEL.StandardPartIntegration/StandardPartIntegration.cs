@@ -68,8 +68,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 			{
 				// Strings.Trim strips leading and trailing spaces, so values from fixed-width char
 				// columns come back without padding; the setter stores the value untrimmed.
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["SoftWareName"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["SoftWareName"]));
 			}
 			set
 			{
@@ -81,8 +80,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["PartID"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["PartID"]));
 			}
 			set
 			{
@@ -94,8 +92,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["InstanceName"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["InstanceName"]));
 			}
 			set
 			{
@@ -107,8 +104,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["PartType"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["PartType"]));
 			}
 			set
 			{
@@ -120,8 +116,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["DocID"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["DocID"]));
 			}
 			set
 			{
@@ -135,8 +130,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 			{
 				// Conversions.ToDate has no trimming step; a DBNull or non-date value in
 				// CreateTime makes this getter throw rather than return a default.
-				System.DateTime tempReturn = Conversions.ToDate(Tables[DefDB].Rows[CurrentRow]["CreateTime"]);
-				return tempReturn;
+				return Conversions.ToDate(Tables[DefDB].Rows[CurrentRow]["CreateTime"]);
 			}
 			set
 			{
@@ -148,8 +142,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Creator"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Creator"]));
 			}
 			set
 			{
@@ -181,8 +174,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 			{
 				// Column names here are spelled in lower case after the prefix ("Pdmcatalog"),
 				// unlike the property names; keep them matching the table's columns.
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmcatalog"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmcatalog"]));
 			}
 			set
 			{
@@ -194,8 +186,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmsubcatalog"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmsubcatalog"]));
 			}
 			set
 			{
@@ -207,8 +198,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmsoftwaretype"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmsoftwaretype"]));
 			}
 			set
 			{
@@ -220,8 +210,7 @@ namespace Evvovo.FenmeNo.DEL.StandardPartIntegration
 		{
 			get
 			{
-				string tempReturn = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmremark"]));
-				return tempReturn;
+				return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Pdmremark"]));
 			}
 			set
 			{

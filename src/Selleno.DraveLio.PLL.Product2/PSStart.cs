@@ -897,16 +897,14 @@ namespace Selleno.DraveLio.PLL.Product2
 
             // The template uses [NAME] for custom attributes and {NAME} for fixed master and
             // revision attributes.
-            string name = ConvertExpressionToDisplay(strFormat, master, revision, iter, attributes, userOid);
-            return name;
+            return ConvertExpressionToDisplay(strFormat, master, revision, iter, attributes, userOid);
         }
 
         public static string GetTreeNodeDisplayValueOfRelation(string optionName, DERelation2 relation, ArrayList attributes, Guid userOid)
         {
             // Here optionName is used directly as the template, not looked up in the user options
             // as in the other overloads.
-            string name = ConvertExpressionToDisplayOfRelation(optionName, relation, attributes, userOid);
-            return name;
+            return ConvertExpressionToDisplayOfRelation(optionName, relation, attributes, userOid);
         }
 
         //取得当前用户对指定页面的树节点显示优选选项，DESmartBizItem
@@ -916,8 +914,7 @@ namespace Selleno.DraveLio.PLL.Product2
             if (strFormat == null)
                 return "";
             
-            string name = ConvertExpressionToDisplay(strFormat, sbzItem, attributes, userOid);
-            return name;
+            return ConvertExpressionToDisplay(strFormat, sbzItem, attributes, userOid);
         }
         
         //转换格式表达式，并返回结果

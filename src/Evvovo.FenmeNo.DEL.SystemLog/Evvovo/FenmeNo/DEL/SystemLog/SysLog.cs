@@ -23,8 +23,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
             {
                 // ToString on a DBNull cell yields an empty string, so an unset column reads as ""
                 // and never as null.
-                var result = Tables[defDB].Rows[CurrentRow]["who"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["who"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["who"] = value; }
         }
@@ -33,8 +32,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["atwhere"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["atwhere"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["atwhere"] = value; }
         }
@@ -47,8 +45,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["atwhen"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["atwhen"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["atwhen"] = value; }
         }
@@ -57,8 +54,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["opname"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["opname"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["opname"] = value; }
         }
@@ -67,8 +63,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["opobjtype"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["opobjtype"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["opobjtype"] = value; }
         }
@@ -77,8 +72,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["opobjid"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["opobjid"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["opobjid"] = value; }
         }
@@ -87,8 +81,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["opobjname"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["opobjname"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["opobjname"] = value; }
         }
@@ -97,8 +90,7 @@ namespace Evvovo.FenmeNo.DEL.SystemLog
         {
             get
             {
-                var result = Tables[defDB].Rows[CurrentRow]["result"].ToString();
-                return result;
+                return Tables[defDB].Rows[CurrentRow]["result"].ToString();
             }
             set { Tables[defDB].Rows[CurrentRow]["result"] = value; }
         }

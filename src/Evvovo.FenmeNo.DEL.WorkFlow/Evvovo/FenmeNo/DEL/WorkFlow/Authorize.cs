@@ -25,8 +25,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // ToString() turns a DBNull column into an empty string. Unlike PdmRelationShip,
                 // the value is not trimmed.
-                string _Author = this.Tables[DefDB].Rows[CurrentRow]["Author"].ToString();
-                return _Author;
+                return this.Tables[DefDB].Rows[CurrentRow]["Author"].ToString();
             }
             set
             {
@@ -39,8 +38,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
         {
             get
             {
-                string _Authorized = this.Tables[DefDB].Rows[CurrentRow]["Authorized"].ToString();
-                return _Authorized;
+                return this.Tables[DefDB].Rows[CurrentRow]["Authorized"].ToString();
             }
             set
             {

@@ -24,8 +24,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // The getter trims, but the setter stores the value as given. A value written with
                 // padding reads back without it.
-                string _SourceFileID = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Source"]));
-                return _SourceFileID;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Source"]));
             }
             set
             {
@@ -41,8 +40,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
                 // The column is "souver", not "SourceVer". Conversions.ToInteger also parses
                 // string contents and rounds fractional values, so the column need not be an
                 // integer type.
-                int _SourceVer = Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["souver"]);
-                return _SourceVer;
+                return Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["souver"]);
             }
             set
             {
@@ -57,8 +55,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // Reads the "soutypename" column. Trailing blanks, such as those from fixed-width
                 // columns, are removed on read only.
-                string _SourceTypeName = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["soutypename"]));
-                return _SourceTypeName;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["soutypename"]));
             }
             set
             {
@@ -71,8 +68,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
         {
             get
             {
-                string _TargetFileID = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Target"]));
-                return _TargetFileID;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Target"]));
             }
             set
             {
@@ -86,8 +82,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             get
             {
                 // Reads the "tarver" column and converts it the same way as SourceVer.
-                int _TargetVer = Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["tarver"]);
-                return _TargetVer;
+                return Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["tarver"]);
             }
             set
             {
@@ -100,8 +95,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
         {
             get
             {
-                string _TargetFileTypeName = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["TarTypeName"]));
-                return _TargetFileTypeName;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["TarTypeName"]));
             }
             set
             {
@@ -116,8 +110,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // The property name maps to the "RelType" column. Codes are stored as plain
                 // integers with no range check here.
-                int _RelationType = Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["RelType"]);
-                return _RelationType;
+                return Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["RelType"]);
             }
             set
             {
@@ -132,8 +125,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // Stored as an int flag rather than a bool, so any integer value is accepted and
                 // returned unchanged.
-                int _IsRoot = Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["IsRoot"]);
-                return _IsRoot;
+                return Conversions.ToInteger(Tables[DefDB].Rows[CurrentRow]["IsRoot"]);
             }
             set
             {
@@ -148,8 +140,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
             {
                 // Ties this link to a workflow step instance. The value is trimmed like the other
                 // string fields.
-                string _StepInstanceId = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["StepInstanceId"]));
-                return _StepInstanceId;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["StepInstanceId"]));
             }
             set
             {
@@ -162,8 +153,7 @@ namespace Evvovo.FenmeNo.DEL.WorkFlow
         {
             get
             {
-                string _Creator = Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Creator"]));
-                return _Creator;
+                return Strings.Trim(Conversions.ToString(Tables[DefDB].Rows[CurrentRow]["Creator"]));
             }
             set
             {
