@@ -281,7 +281,7 @@ Public Class FrmProjectEdit
             Dim tmpD As String
             Dim tmpD1 As String
             For Each tmpD1 In tmpArrStr
-                If tmpD1.StartsWith(strParentId) Then
+                If tmpD1.StartsWith(strParentId & "=") Then
                     ' This keeps the text after the first "=". With no "=", InStr returns 0 and
                     ' the whole entry is kept.
                     tmpD = Microsoft.VisualBasic.Right(tmpD1, Len(tmpD1) - InStr(tmpD1, "="))
@@ -406,9 +406,9 @@ Public Class FrmProjectEdit
 
                     strValue = Trim(IIf(DataGridViewAttr.Rows(i).Cells(1).Value Is Nothing, "", DataGridViewAttr.Rows(i).Cells(1).Value).ToString())
                     ' Cells display "id(name)" for people and organisations, so everything from
-                    ' the first "(" onward is dropped before saving. Any value containing "(" is
-                    ' cut the same way.
-                    If InStr(strValue, "(") > 0 Then
+                    ' the first "(" onward is dropped before saving. Other values are kept as
+                    ' entered.
+                    If (clsProp.Name = "manager" Or clsProp.Name = "proorg") And InStr(strValue, "(") > 0 Then
                         strValue = Microsoft.VisualBasic.Left(strValue, InStr(strValue, "(") - 1)
                     End If
                     ' Values are keyed by property name. A repeated name makes Collection.Add
