@@ -329,7 +329,11 @@ Partial Public Class FrmProjectManager
             ' The user "sa" sees every project. Other users see only projects whose proorg is
             ' in their branch organisations.
             If LCase(Define.g_PdmSystem.CurUser).Trim() = "sa" Then
-                Prjs.DbSelect(" order by createtime")
+                If queryCondition <> "" Then
+                    Prjs.DbSelect(" " & queryCondition & " order by createtime")
+                Else
+                    Prjs.DbSelect(" order by createtime")
+                End If
                 Call AddProjectTreeNode(Prjs)
             Else
                 branchIDs = UserCommFunc.GetBranchIdByUser(Define.g_PdmSystem.CurUser)
@@ -340,7 +344,11 @@ Partial Public Class FrmProjectManager
                     TreeViewProject.EndUpdate()
                     Exit Sub
                 End If
-                Prjs.DbSelect(" where proorg in (" & branchOrgs & ")  order by createtime")
+                If queryCondition <> "" Then
+                    Prjs.DbSelect(" where proorg in (" & branchOrgs & ") and (" & queryCondition.Substring(5) & ")  order by createtime")
+                Else
+                    Prjs.DbSelect(" where proorg in (" & branchOrgs & ")  order by createtime")
+                End If
                 Call AddProjectTreeNode(Prjs)
             End If
         ElseIf nodeType = ConstMyProjectRootNodeName Then
@@ -592,6 +600,8 @@ Partial Public Class FrmProjectManager
         tmp = taskNode.Name
         If tmp.IndexOf(ConstProjectPreStr) >= 0 Then
             GetProjectId = tmp.Substring(5)
+        ElseIf taskNode.Parent IsNot Nothing AndAlso taskNode.Parent.Name = ConstMyTaskRootNodeName Then
+            GetProjectId = PrjCommfunc.GetProjectId(tmp.Substring(6))
         Else
             GetProjectId = GetProjectId(taskNode.Parent)
         End If
