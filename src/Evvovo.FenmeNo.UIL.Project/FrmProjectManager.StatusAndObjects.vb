@@ -45,7 +45,7 @@ Partial Public Class FrmProjectManager
             ' never asked.
             If MsgBox(ResourceComm.GetResourceInfo("M_confdelproj"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
             pdmPrj.Delete()
-            TreeViewProject.Nodes.Remove(tDeleteNode)
+            tDeleteNode.Remove()
         ElseIf tNodeType = ConstTaskPreStr Then
             Dim tActor As String
             ' A task's owner is the manager of its parent project, or the actor of its parent
@@ -73,6 +73,7 @@ Partial Public Class FrmProjectManager
                 If MsgBox(ResourceComm.GetResourceInfo("M_taskrunconfdel"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
             End If
             PrjCommfunc.DeleteTask(tTaskId)
+            tDeleteNode.Remove()
         End If
     End Sub
 
@@ -151,28 +152,29 @@ Partial Public Class FrmProjectManager
 
                 '任务提交时，最好能够自动将任务进度设置为100%，在修改任务时：将修改任务进度和转换状态放在一起，这样就能很完整有效处理此事
                 '如果任务能提交，则该任务进度一定为100%
+                Dim pdmTask As PDMTask = Nothing
+                Dim progress As Integer = 100
                 If status = "提交" Then
-                    SaveToLog(nodeId, status, "任务", g_PdmSystem.CurUser, "转换状态", True, "")
-
-                    Dim pdmTask As PDMTask = New PDMTask
+                    pdmTask = New PDMTask
                     pdmTask.DbSelect("where id = '" & Replace(nodeId, "'", "''") & "'")
-                    Dim progress As Integer = pdmTask.Progress
+                    progress = pdmTask.Progress
                     If progress < 100 Then
 
                         If MsgBox(ResourceComm.GetResourceInfo("M_submittask100") + vbCrLf + ResourceComm.GetResourceInfo("M_currentis") & progress & "%," + ResourceComm.GetResourceInfo("M_upd100isnot") + "", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then
                             Return False
                         Else
                             pdmTask.Progress = 100
-                            pdmTask.Update()
                         End If
                     End If
                 End If
 
                 If (MsgBox(ResourceComm.GetResourceInfo("M_conftranstasksta") + "【" + status + "】" + ResourceComm.GetResourceInfo("M_ma") + "？", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Cancel) Then Return False
 
+                If progress < 100 Then pdmTask.Update()
                 ' When TransTask fails, no Return is reached and the function returns its
                 ' default, False.
                 If TransTask(nodeId, status) Then
+                    SaveToLog(nodeId, status, "任务", g_PdmSystem.CurUser, "转换状态", True, "")
                     If status = "提交" Then
                         parentNode.Nodes.Clear()
                         TreeViewExpand(parentNode)
@@ -182,6 +184,9 @@ Partial Public Class FrmProjectManager
                         SetStateImage(status, selectedTreeNode)
                         Return True
                     End If
+                ElseIf progress < 100 Then
+                    pdmTask.Progress = progress
+                    pdmTask.Update()
                 End If
             End If
 
@@ -373,10 +378,10 @@ Partial Public Class FrmProjectManager
         Me.Cursor = Cursors.WaitCursor
         Dim partId As String, objectVer As String
         Dim selItem As ListViewItem = Me.ListViewProject.FocusedItem
-        partId = selItem.Name
+        partId = Split(selItem.Name, "%%%%")(1)
         objectVer = selItem.SubItems(1).Text
-        ' The full row name is passed as the part id here, while the other handlers split it
-        ' on "%%%%".
+        ' The part id is taken from the row name by splitting it on "%%%%", as the other
+        ' handlers do.
         UilPartCommFunc.ViewPS(0, partId, CInt(objectVer), False, Me.MdiParent, False)
         Me.Cursor = Cursors.Arrow
     End Sub
