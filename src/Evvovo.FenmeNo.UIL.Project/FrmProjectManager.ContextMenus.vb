@@ -220,6 +220,7 @@ Partial Public Class FrmProjectManager
                 End If
                 ' Objects can be added or removed only when the selected node's parent has an
                 ' image key containing Running.
+                ToolStripMenuItemAddObject.Visible = True
                 If TreeViewProject.SelectedNode.Parent.ImageKey Like "*Running*" = False Then
                     ToolStripMenuItemAddObject.Visible = False
                     ToolStripMenuItemDeleteObject.Visible = False
@@ -358,6 +359,7 @@ Partial Public Class FrmProjectManager
                     Exit Sub
                 Else
                     ToolStripMenuItemViewSet.Visible = False
+                    ToolStripMenuItemTreeNodeView.Visible = True
                 End If
 
                 ' A right-clicked node other than the selected one turns red, because the menu
@@ -446,6 +448,8 @@ Partial Public Class FrmProjectManager
 
                     ToolStripMenuItemTreeNodeModify.Visible = False
                     ToolStripMenuItemTreeNodeTaskPercent.Visible = False
+                    ToolStripMenuItemTreeNodeDelete.Visible = Not (InStr(thisItem.Parent.Name, ConstMyTaskRootNodeName) > 0 Or _
+                        InStr(thisItem.Parent.Name, ConstMyProjectRootNodeName) > 0)
                 End If
 
                 Me.ContextMenuStripChangeStatus.Show(Me.TreeViewProject, e.Location)
