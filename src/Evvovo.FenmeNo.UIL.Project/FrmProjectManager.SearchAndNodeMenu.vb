@@ -93,7 +93,7 @@ Partial Public Class FrmProjectManager
             isExpandAll = False
             If CStr(Me.ListViewSeachResult.Tag) = ConstTaskPreStr Then
                 pnodes = Me.TreeViewProject.Nodes.Find(ConstTaskPreStr & tskId, True)
-            Else
+            ElseIf CStr(Me.ListViewSeachResult.Tag) <> ConstProjectPreStr Then
                 pnodes = Me.TreeViewProject.Nodes.Find(ConstSubmitObjectPreStr & tskId, True)
                 ' For search results other than tasks, the project list is switched to
                 ' deliverable columns and refilled with the task's objects.
@@ -128,13 +128,13 @@ Partial Public Class FrmProjectManager
             Dim item As ListViewItem = ListViewSeachResult.GetItemAt(e.X, e.Y)
             ' Menu that occurs when you right click on a node
             If item IsNot Nothing Then
-                Me.ToolStripMenuItemOpenTask.Visible = False
-                Me.ToolStripSeparator5.Visible = False
+                Me.ToolStripMenuItemOpenTask.Visible = True
+                Me.ToolStripSeparator5.Visible = True
             Else
                 Me.ToolStripMenuItemOpenTask.Visible = False
                 Me.ToolStripSeparator5.Visible = False
             End If
-            Me.ContextMenuStripSearchListView.Show(ListViewProject, e.Location)
+            Me.ContextMenuStripSearchListView.Show(ListViewSeachResult, e.Location)
         End If
     End Sub
 
