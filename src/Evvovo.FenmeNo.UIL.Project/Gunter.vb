@@ -410,6 +410,9 @@ Public Class Gunter
 
                 '先画每个任务
                 DrawCell(rootTaskCreateTime, v, taskNum, taskLevel)
+            Else
+                '任务不存在时未添加行，收回调用方的步进
+                taskNum = taskNum - 2
             End If
 
             '再重新调整任务的位置(缩进)
