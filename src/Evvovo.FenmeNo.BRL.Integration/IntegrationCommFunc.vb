@@ -175,15 +175,21 @@ Public Class IntegrationCommFunc
                 sqlStr = "delete from cadpsnworkspace where caduserid = '" & g_PdmSystem.CurUser & _
                   "' AND  cadfilename = '" & SqlText(colFileItemText) & "' and pdmpsnfolder=" & folderId
                 AccessDatabase.ExecuteNonQuery(sqlStr)
-                ' Overwrite deletes the target row, then copies from folder copyId every row
-                ' whose name or pdmmainfile matches, so the dependents come along. The rows in
+                ' Overwrite deletes the target row. A cut then moves the file and its status-2
+                ' dependents from folder copyId. Otherwise every row in copyId whose name or
+                ' pdmmainfile matches is copied, so the dependents come along, and the rows in
                 ' copyId stay in place.
-                sqlStr = "INSERT INTO cadpsnworkspace(caduserid, cadfilename, cadcontent, cadremark, cadcreatetime, " & _
-                         " pdmdocoid, bSysfile, pdmdocver, pdmstatus, pdmmainfile, pdmpsnfolder) " & _
-                         " SELECT caduserid, cadfilename, cadcontent, cadremark, GETDATE(), pdmdocoid, bSysfile, " & _
-                         " pdmdocver , pdmstatus, pdmmainfile," & folderId & " From cadpsnworkspace WHERE caduserid = '" & g_PdmSystem.CurUser & _
-                         "' AND (cadfilename = '" & SqlText(colFileItemText) & "'" & " or pdmmainfile='" & SqlText(colFileItemText) & "') and pdmpsnfolder=" & copyId
-                AccessDatabase.ExecuteNonQuery(sqlStr)
+                If nCopyOrCut = 2 Then
+                    AccessDatabase.ExecuteNonQuery("update cadpsnworkspace set pdmpsnfolder=" & folderId & " where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(colFileItemText) & "' and pdmpsnfolder=" & copyId)
+                    AccessDatabase.ExecuteNonQuery("update cadpsnworkspace set pdmpsnfolder=" & folderId & " where caduserid='" & g_PdmSystem.CurUser & "' and pdmmainfile='" & SqlText(colFileItemText) & "' and pdmstatus=2 and pdmpsnfolder=" & copyId)
+                Else
+                    sqlStr = "INSERT INTO cadpsnworkspace(caduserid, cadfilename, cadcontent, cadremark, cadcreatetime, " & _
+                             " pdmdocoid, bSysfile, pdmdocver, pdmstatus, pdmmainfile, pdmpsnfolder) " & _
+                             " SELECT caduserid, cadfilename, cadcontent, cadremark, GETDATE(), pdmdocoid, bSysfile, " & _
+                             " pdmdocver , pdmstatus, pdmmainfile," & folderId & " From cadpsnworkspace WHERE caduserid = '" & g_PdmSystem.CurUser & _
+                             "' AND (cadfilename = '" & SqlText(colFileItemText) & "'" & " or pdmmainfile='" & SqlText(colFileItemText) & "') and pdmpsnfolder=" & copyId
+                    AccessDatabase.ExecuteNonQuery(sqlStr)
+                End If
             End If
         Else
             ' 1 copies and 2 moves; any other value changes nothing. A copy takes rows
@@ -256,7 +262,7 @@ Public Class IntegrationCommFunc
         Dim sqlStr As String
         Dim Reader As BaseDataReader
         Dim Id As Object
-        sqlStr = "delete from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
+        sqlStr = "select cadfilename from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId) & " and bsysfile<>'n'"
         Reader = New BaseDataReader(sqlStr)
         If Reader.HasRows Then   '-----是系统物理库中的文档
             Reader.Close()
@@ -314,6 +320,7 @@ Public Class IntegrationCommFunc
                         My.Computer.FileSystem.DeleteFile(lprdlc)
                     Else
                         DealDownloadFromWk = ""
+                        reader.Close()
                         Exit Function
                     End If
                 End If
@@ -333,6 +340,7 @@ Public Class IntegrationCommFunc
                 Exit Function
             End If
             '3.下载所有装载到引用目录
+            reader.Close()
             DealDownloadFromWk = DownAllFileFromPsnWk(cadFilename, folderId, lpdir)
         Catch ex As Exception
             ' A failure here shows the message, and the function returns Nothing.
@@ -589,7 +597,8 @@ Public Class IntegrationCommFunc
             sqlTransaction = sqlConnection.BeginTransaction
             dataset = New BaseDataSet("cadpsnworkspace")
             ' The existing-name check ignores case through lower() on both sides.
-            dataset.DbSelect("Where lower(cadfilename)='" & SqlText(LCase(tarFilename)) & "' and pdmpsnfolder = '" & Trim(CStr(rootId)) & "' and caduserid = '" & g_PdmSystem.CurUser & "'")
+            ' The select joins the transaction, so the overwrite's delete below is rolled back with it.
+            dataset.DbSelect("Where lower(cadfilename)='" & SqlText(LCase(tarFilename)) & "' and pdmpsnfolder = '" & Trim(CStr(rootId)) & "' and caduserid = '" & g_PdmSystem.CurUser & "'", sqlTransaction, BaseDataSet.SelectType.Normal)
             If dataset.RecordCount > 0 Then
                 If MsgBox(ResourceComm.GetResourceInfo("M_PersonWorkspaceFolderHadSameNameFile") & "【" & tarFilename & "】，" & ResourceComm.GetResourceInfo("M_IfCover"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                     dataset.DeleteCurrentDataRow()
@@ -645,17 +654,20 @@ Public Class IntegrationCommFunc
         Dim reader As System.IO.BinaryReader
         Dim buffer() As Byte
         Dim offset As Integer
-        ' With a delete length of 0, UPDATETEXT inserts each block at @Offset without removing
+        ' The first block replaces the one-byte placeholder (delete length 1). Later blocks use
+        ' a delete length of 0, so UPDATETEXT inserts each block at @Offset without removing
         ' existing bytes.
-        Dim cm As New SqlCommand("UPDATETEXT cadpsnworkspace.cadcontent @Pointer @Offset 0 @Bytes")
+        Dim cm As New SqlCommand("UPDATETEXT cadpsnworkspace.cadcontent @Pointer @Offset @Delete @Bytes")
         Dim size As Integer = ChunkSize
-        Dim parameter1, parameter2 As SqlParameter
+        Dim parameter1, parameter2, parameter3 As SqlParameter
         Dim para As SqlParameter
         para = cm.Parameters.Add("@Pointer", SqlDbType.Binary, 16)
         para.Value = pointer
         parameter2 = cm.Parameters.Add("@Bytes", SqlDbType.Image, size)
         parameter1 = cm.Parameters.Add("@Offset", SqlDbType.Int, 8)
         parameter1.Value = 0
+        parameter3 = cm.Parameters.Add("@Delete", SqlDbType.Int, 4)
+        parameter3.Value = 1
         Try
             stream = New FileStream(fileName, FileMode.Open, FileAccess.Read)
             reader = New BinaryReader(stream)  ' Open the disk file.
@@ -668,6 +680,7 @@ Public Class IntegrationCommFunc
                 cm.Connection = transaction.Connection
                 cm.Transaction = transaction
                 cm.ExecuteNonQuery()
+                parameter3.Value = 0
                 ' The offset grows by the full block size each time. Only the last block can
                 ' be shorter, so before every call the offset equals the number of bytes
                 ' already sent.
@@ -679,6 +692,7 @@ Public Class IntegrationCommFunc
             stream.Close()
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_FileStorageErrorReason") & ex.Message, MsgBoxStyle.Information)
+            Throw
 
         End Try
     End Sub
