@@ -524,8 +524,8 @@ Partial Public Class FrmFolderManage
             ' An empty path means the save dialog was cancelled, so nothing is written.
             If savePath <> "" Then
                 UilCommFunc.InputTreeListToExcel(savePath, currentTreeList, True)
+                Call BrlCommFunc.SaveToLog(CStr(curFolderId), CStr(curFolderId), " 数据目录", Define.g_PdmSystem.CurUser, "数据目录对象导出", True, "")
             End If
-            Call BrlCommFunc.SaveToLog(CStr(curFolderId), CStr(curFolderId), " 数据目录", Define.g_PdmSystem.CurUser, "数据目录对象导出", True, "")
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             ' The cursor is reset on both paths, so a failed export does not leave the wait cursor
