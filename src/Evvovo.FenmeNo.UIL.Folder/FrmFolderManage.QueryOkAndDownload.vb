@@ -147,8 +147,11 @@ Partial Public Class FrmFolderManage
         ' Node names hold the folder id from the 8th character on. A shorter or non-numeric
         ' name makes CInt throw.
         curFolderId = CInt(Mid(Me.xNode.Name, 8))
-        LoopDownload(Me.xNode, downPath, strUnright, strError, intDownload)
-        pdmTaskProgress.EndProgress()
+        Try
+            LoopDownload(Me.xNode, downPath, strUnright, strError, intDownload)
+        Finally
+            pdmTaskProgress.EndProgress()
+        End Try
         ' Counts only successful downloads; denied and failed ids are reported separately
         ' below.
         If intDownload > 0 Then
@@ -284,6 +287,7 @@ Partial Public Class FrmFolderManage
         ' The first five characters of the selection result are dropped before the value is
         ' stored in the cell.
         strActor = Microsoft.VisualBasic.Mid(frmSel.SelSend, 6)
+        frmSel.Dispose()
         Me.DataGridViewAttr.CurrentCell.Value = strActor
         Me.Cursor = Cursors.Arrow
     End Sub
