@@ -112,7 +112,7 @@ Partial Public Class FrmFolderManage
         cols(8).Caption = "自定义属性集"
         cols(8).Name = "allcustomprop"
         cols(8).VisibleIndex = 8
-        cols(0).Width = 200
+        cols(8).Width = 200
         cols(8).OptionsColumn.AllowSort = True
         cols(8).OptionsColumn.AllowMove = True
 
