@@ -288,6 +288,7 @@ Partial Public Class FrmFolderManage
         ' item's Name. With no entries, the new-product menu is hidden.
         If folderTypeL.Count > 0 Then
             For Each folderType As Collection In folderTypeL
+                If ToolStripMenuItemNewProduct.DropDownItems.ContainsKey(CStr(folderType.Item(1))) Then Continue For
                 Dim item As System.Windows.Forms.ToolStripItem = ToolStripMenuItemNewProduct.DropDownItems.Add(CStr(folderType.Item(2)))
                 item.Name = folderType.Item(1)
                 AddHandler item.Click, AddressOf NewProductClick
