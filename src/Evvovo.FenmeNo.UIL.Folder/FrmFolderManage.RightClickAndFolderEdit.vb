@@ -326,7 +326,7 @@ Partial Public Class FrmFolderManage
             ToolStripMenuItemSep3.Visible = flgHasAuthoCheckOut
 
             selectedColumn = hInfo.Column
-            If Not selectedColumn Is Nothing Then
+            If Not selectedColumn Is Nothing AndAlso Not selectedNode Is Nothing Then
                 ' The clicked cell's text is kept in strCopyLV for the copy command, and the
                 ' menu caption names the clicked column.
                 keyVal = selectedNode(selectedColumn.Name).ToString
@@ -381,7 +381,7 @@ Partial Public Class FrmFolderManage
                 ToolStripMenuItemSep1.Visible = False
                 ToolStripMenuItemSep9.Visible = False
             End If
-            ContextMenuStripObj.Show(tvlFolder, buttons.Location)
+            ContextMenuStripObj.Show(currentTreeList, buttons.Location)
         Else
             If Not selectedNode Is Nothing Then
                 ContextMenuStripRelate.Show(currentTreeList, buttons.Location)
@@ -453,45 +453,43 @@ Partial Public Class FrmFolderManage
             docFactory("creator").Value = Define.g_PdmSystem.CurUser
             docFactory("creator").Frozen()
 
-            Dim FormFolderProp As FrmFolderProperty
+            Using FormFolderProp As New FrmFolderProperty
+                With FormFolderProp
+                    .Text = title
+                    .operate = PDMGlobal.OpType.opnew
+                    .CurOBJ = docFactory
+                    .SuperId = superid.ToString
+                End With
 
-            FormFolderProp = New FrmFolderProperty
-            With FormFolderProp
-                .Text = title
-                .operate = PDMGlobal.OpType.opnew
-                .CurOBJ = docFactory
-                .SuperId = superid.ToString
-            End With
+                If FormFolderProp.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                    txt = CStr(docFactory("folder_name").Value)
+                    ' The folder is created only when the dialog returns OK; cancelling leaves
+                    ' nothing in the database or the tree.
+                    id = pdmFolder.CreateFolder(txt, superid, folderType, strInfo, FormFolderProp.IsInheritObjectRight, docFactory)
 
-            If FormFolderProp.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                txt = CStr(docFactory("folder_name").Value)
-                ' The folder is created only when the dialog returns OK; cancelling leaves
-                ' nothing in the database or the tree.
-                id = pdmFolder.CreateFolder(txt, superid, folderType, strInfo, FormFolderProp.IsInheritObjectRight, docFactory)
+                    Dim isSynchronization As Boolean
+                    isSynchronization = Define.g_PdmSystem.IsFTPAutomaticSynchronization
 
-                Dim isSynchronization As Boolean
-                isSynchronization = Define.g_PdmSystem.IsFTPAutomaticSynchronization
+                    If folderType = 0 Then
+                        ' A plain folder child takes its parent's tag, while a product folder
+                        ' child is tagged with its own new id.
+                        childnod = selectedNod.Nodes.Add("folder_" & CStr(id), txt, 8, 7)
+                        childnod.Tag = strInfo
+                        MsgBox(ResourceComm.GetResourceInfo("C_New") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_sucess") & "。", MsgBoxStyle.Information)
+                    Else
+                        childnod = selectedNod.Nodes.Add("folder_" & CStr(id), txt, imageIndexProductFolder, imageIndexProductFolder)
+                        childnod.Tag = id
+                        MsgBox(ResourceComm.GetResourceInfo("M_newprosucc"), MsgBoxStyle.Information)
+                    End If
 
-                If folderType = 0 Then
-                    ' A plain folder child takes its parent's tag, while a product folder
-                    ' child is tagged with its own new id.
-                    childnod = selectedNod.Nodes.Add("folder_" & CStr(id), txt, 8, 7)
-                    childnod.Tag = strInfo
-                    MsgBox(ResourceComm.GetResourceInfo("C_New") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_sucess") & "。", MsgBoxStyle.Information)
-                Else
-                    childnod = selectedNod.Nodes.Add("folder_" & CStr(id), txt, imageIndexProductFolder, imageIndexProductFolder)
-                    childnod.Tag = id
-                    MsgBox(ResourceComm.GetResourceInfo("M_newprosucc"), MsgBoxStyle.Information)
+                    ' The folder rights collection is reloaded so that later right checks see the
+                    ' new folder.
+                    UilCommFunc.colRight = Define.g_RightClass.ColFolderRight
+
+                    ' Each new folder is logged with its id, name and the current user.
+                    BrlCommFunc.SaveToLog(id.ToString, txt, UilFolderCommFunc.TiTleKeyword, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_New") & UilFolderCommFunc.TiTleKeyword & "：" & CStr(id), True, "")
                 End If
-
-                ' The folder rights collection is reloaded so that later right checks see the
-                ' new folder.
-                UilCommFunc.colRight = Define.g_RightClass.ColFolderRight
-
-                ' Each new folder is logged with its id, name and the current user.
-                BrlCommFunc.SaveToLog(id.ToString, txt, UilFolderCommFunc.TiTleKeyword, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_New") & UilFolderCommFunc.TiTleKeyword & "：" & CStr(id), True, "")
-                FormFolderProp.Dispose()
-            End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("C_New") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_ErrErrReason") & ex.Message)
@@ -558,31 +556,30 @@ Partial Public Class FrmFolderManage
             docFactory("create_time").Frozen()
             docFactory("creator").Frozen()
 
-            Dim FormFolderProp As FrmFolderProperty
+            Using FormFolderProp As New FrmFolderProperty
+                FormFolderProp.CurOBJ = docFactory
+                FormFolderProp.SuperId = supid.ToString
+                FormFolderProp.SelectedNodeName = tvFolder.SelectedNode.Text
 
-            FormFolderProp = New FrmFolderProperty
-            FormFolderProp.CurOBJ = docFactory
-            FormFolderProp.SuperId = supid.ToString
-            FormFolderProp.SelectedNodeName = tvFolder.SelectedNode.Text
+                If result = True Then
+                    FormFolderProp.operate = PDMGlobal.OpType.opedit
+                    FormFolderProp.Text = ResourceComm.GetResourceInfo("C_update") & strTypename
+                Else
+                    FormFolderProp.operate = PDMGlobal.OpType.oplook
+                    FormFolderProp.Text = ResourceComm.GetResourceInfo("C_lookover") & strTypename
+                End If
 
-            If result = True Then
-                FormFolderProp.operate = PDMGlobal.OpType.opedit
-                FormFolderProp.Text = ResourceComm.GetResourceInfo("C_update") & strTypename
-            Else
-                FormFolderProp.operate = PDMGlobal.OpType.oplook
-                FormFolderProp.Text = ResourceComm.GetResourceInfo("C_lookover") & strTypename
-            End If
+                Dim isSynchronization As Boolean
 
-            Dim isSynchronization As Boolean
-
-            ' The dialog is shown in both modes; saving happens only when it returns OK and
-            ' edit rights were granted.
-            If FormFolderProp.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK And result = True Then
-                pdmFolder.ModifyFolder(id, docFactory)
-                isSynchronization = Define.g_PdmSystem.IsFTPAutomaticSynchronization
-                ' After saving, the tree text is refreshed from the stored folder name.
-                tvFolder.SelectedNode.Text = CStr(docFactory("folder_name").Value)
-            End If
+                ' The dialog is shown in both modes; saving happens only when it returns OK and
+                ' edit rights were granted.
+                If FormFolderProp.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK And result = True Then
+                    pdmFolder.ModifyFolder(id, docFactory)
+                    isSynchronization = Define.g_PdmSystem.IsFTPAutomaticSynchronization
+                    ' After saving, the tree text is refreshed from the stored folder name.
+                    tvFolder.SelectedNode.Text = CStr(docFactory("folder_name").Value)
+                End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_upddirproerr") & ex.Message, MsgBoxStyle.Information)
