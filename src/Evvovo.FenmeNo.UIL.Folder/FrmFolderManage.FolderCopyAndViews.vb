@@ -65,10 +65,7 @@ Partial Public Class FrmFolderManage
                 ' The delete runs inside a transaction; ExecuteTransTasks commits it and returns
                 ' an error text, or "" on success.
                 DEL.Common.AccessDatabase.StartTransTasks()
-                If pdmFolder.DeleteFolder(iObjId) = True Then
-                    tvFolder.Nodes.Remove(tvFolder.SelectedNode) '文件夹树
-                    tvlFolder.Nodes.Clear()
-                Else
+                If pdmFolder.DeleteFolder(iObjId) = False Then
                     DEL.Common.AccessDatabase.CancelTransTasks()
                     MsgBox(ResourceComm.GetResourceInfo("C_delete") + TiTleKeyword + ResourceComm.GetResourceInfo("M_fail") + "。", MsgBoxStyle.Information)
                     Exit Sub
@@ -78,6 +75,8 @@ Partial Public Class FrmFolderManage
                     MsgBox(ResourceComm.GetResourceInfo("C_delete") + TiTleKeyword + ResourceComm.GetResourceInfo("M_deldeliverfail") + strErrData, MsgBoxStyle.Information)
                     Exit Sub
                 End If
+                tvFolder.Nodes.Remove(tvFolder.SelectedNode) '文件夹树
+                tvlFolder.Nodes.Clear()
                 '保存日志
                 SaveToLog(iObjId, objName, TiTleKeyword, g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete") & TiTleKeyword, True, "")
 
