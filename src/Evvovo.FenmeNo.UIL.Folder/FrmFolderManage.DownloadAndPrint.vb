@@ -97,146 +97,149 @@ Partial Public Class FrmFolderManage
             myTask.title = ResourceComm.GetResourceInfo("M_dwimgdocwait")
             myTask.BeginProgress()
         End If
-        For Each onlyOneNode In currentTreeList.Selection
-            ''判断所选对象类名、图标序号是否正确
-            ''图标序号要判断，否则零件上一次下载了图档，但是再下载时，会产生文件不存在的错误
-            classname = onlyOneNode(keyClsId).ToString
-            ' Folders in the selection are skipped silently.
-            If classname = "ProductFolder" Or classname = "Folder" Then
-                Continue For
-            End If
-            Dim olObjs As Collection
-            ' Part masters take the drawing number from column 3. Documents reuse column 0, the
-            ' name, as their code.
-            If LCase(classname) = "partmaster" Then
-                objId = onlyOneNode(keyId).ToString
-                objName = onlyOneNode(0).ToString
-                objVer = CInt(onlyOneNode(1).ToString)
-                objCode = onlyOneNode(3).ToString
-                EXTNAME = onlyOneNode(2).ToString
-                objAppVersion = onlyOneNode(7).ToString
-            Else
-                objId = onlyOneNode(keyId).ToString
-                objName = onlyOneNode(0).ToString
-                objVer = CInt(onlyOneNode(1).ToString)
-                objCode = onlyOneNode(0).ToString
-                EXTNAME = onlyOneNode(2).ToString
-                objAppVersion = onlyOneNode(7).ToString
-            End If
-            ' A part master with the attached-document icon downloads every drawing document
-            ' linked to that part version.
-            If LCase(classname) = "partmaster" And (onlyOneNode.ImageIndex = imageIndexPartWithDoc Or onlyOneNode.ImageIndex = imageIndexPartWithDocCheck) Then
-                ''零件文档
-                If Not Define.g_RightClass.IfHasObjRight2(classname, objId, EnumObjectRight.READ, curFolderId, objVer.ToString) Then
-                    strPermitDownDocNames &= objName & ControlChars.NewLine
-                Else
-                    ''取零件文档关联的图纸文档
-                    olObjs = PartCommFunc.GetPartDocFile(objId, objVer)
-                    For Each somStr As String() In olObjs
-                        If bSignByPro = True Then
-                            ' nProfessSignDocsIndex counts both sign-off entries and successful
-                            ' downloads. For example, three good downloads give 3 in the summary.
-                            nProfessSignDocsIndex += 1
-                            ' ReDim Preserve may grow only the last dimension, so entries are
-                            ' stored in columns. Because the counter is incremented first, column
-                            ' and row 0 are never used.
-                            ReDim Preserve g_ProfessSignDocs(5, nProfessSignDocsIndex)
-                            g_ProfessSignDocs(1, nProfessSignDocsIndex) = somStr(0) '零件文档ID
-                            g_ProfessSignDocs(2, nProfessSignDocsIndex) = somStr(3) '零件文档版本
-                            g_ProfessSignDocs(3, nProfessSignDocsIndex) = somStr(4) '零件文档后缀名
-                            g_ProfessSignDocs(4, nProfessSignDocsIndex) = "" '零件文档原文件路径
-                            g_ProfessSignDocs(5, nProfessSignDocsIndex) = somStr(1) '零件文档图档号
-                        ElseIf (Define.g_DocType.GetTypeAttr(somStr(4)) And 64) = 64 Then
-                            If DocCommFunc.FormFileDownLoadFromDB(somStr(0), somStr(3), somStr(4), strDownPath, "") = True Then
-                                nProfessSignDocsIndex += 1
-                            Else
-                                strErrorDoc &= objName & ControlChars.NewLine
-                            End If
-                        Else
-                            strLocalFile = ""
-                            If DocCommFunc.DownLoadDoc(somStr(0), "", somStr(3), somStr(4), strLocalFile, strDownPath, "") = True Then
-                                '记录日志
-                                BrlCommFunc.SaveToLog(somStr(0), somStr(1), somStr(4), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
-                                nProfessSignDocsIndex += 1
-                            Else
-                                strErrorDoc &= objName & ControlChars.NewLine
-                            End If
-                        End If
-                    Next
-                End If
-            Else
-                If LCase(classname) <> "partmaster" Then
-                    ' Icons 18 to 23 are the locked states. These documents are listed in
-                    ' strErrorCode and are not downloaded.
-                    If onlyOneNode.ImageIndex >= imageIndexPartWithDocST And onlyOneNode.ImageIndex <= imageIndexDocCheckST Then
-                        strErrorCode &= objName & ControlChars.NewLine
-                        Continue For
-                    End If
-                Else
-                    ' A part master without the attached-document icon has nothing to download.
+        Try
+            For Each onlyOneNode In currentTreeList.Selection
+                ''判断所选对象类名、图标序号是否正确
+                ''图标序号要判断，否则零件上一次下载了图档，但是再下载时，会产生文件不存在的错误
+                classname = onlyOneNode(keyClsId).ToString
+                ' Folders in the selection are skipped silently.
+                If classname = "ProductFolder" Or classname = "Folder" Then
                     Continue For
                 End If
-                ''对象不是锁定状态
-                ''--------同一个用户，允许下载自己已检出的文档
-                If LCase(Define.g_PdmSystem.CurUser) <> LCase(objAppVersion) Then
-                    ''非检出者本人才判断有没有下载的权限
+                Dim olObjs As Collection
+                ' Part masters take the drawing number from column 3. Documents reuse column 0, the
+                ' name, as their code.
+                If LCase(classname) = "partmaster" Then
+                    objId = onlyOneNode(keyId).ToString
+                    objName = onlyOneNode(0).ToString
+                    objVer = CInt(onlyOneNode(1).ToString)
+                    objCode = onlyOneNode(3).ToString
+                    EXTNAME = onlyOneNode(2).ToString
+                    objAppVersion = onlyOneNode(7).ToString
+                Else
+                    objId = onlyOneNode(keyId).ToString
+                    objName = onlyOneNode(0).ToString
+                    objVer = CInt(onlyOneNode(1).ToString)
+                    objCode = onlyOneNode(0).ToString
+                    EXTNAME = onlyOneNode(2).ToString
+                    objAppVersion = onlyOneNode(7).ToString
+                End If
+                ' A part master with the attached-document icon downloads every drawing document
+                ' linked to that part version.
+                If LCase(classname) = "partmaster" And (onlyOneNode.ImageIndex = imageIndexPartWithDoc Or onlyOneNode.ImageIndex = imageIndexPartWithDocCheck) Then
+                    ''零件文档
                     If Not Define.g_RightClass.IfHasObjRight2(classname, objId, EnumObjectRight.READ, curFolderId, objVer.ToString) Then
                         strPermitDownDocNames &= objName & ControlChars.NewLine
-                        Continue For
-                    End If
-                End If
-                If bSignByPro = True Then
-                    nProfessSignDocsIndex += 1
-                    ReDim Preserve g_ProfessSignDocs(5, nProfessSignDocsIndex)
-                    g_ProfessSignDocs(1, nProfessSignDocsIndex) = objId '文档ID
-                    g_ProfessSignDocs(2, nProfessSignDocsIndex) = objVer.ToString '文档版本
-                    g_ProfessSignDocs(3, nProfessSignDocsIndex) = classname '文档后缀名
-                    g_ProfessSignDocs(4, nProfessSignDocsIndex) = objName '文档原文件路径
-                    g_ProfessSignDocs(5, nProfessSignDocsIndex) = objCode '图档号
-                ElseIf (Define.g_DocType.GetTypeAttr(classname) And 64) = 64 Then
-                    If DocCommFunc.FormFileDownLoadFromDB(objId, objVer, classname, strDownPath, "") = True Then
-                        '记录日志
-                        BrlCommFunc.SaveToLog(objName, objCode, EXTNAME, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
-                        nProfessSignDocsIndex += 1
                     Else
-                        strErrorDoc &= objName & ControlChars.NewLine
+                        ''取零件文档关联的图纸文档
+                        olObjs = PartCommFunc.GetPartDocFile(objId, objVer)
+                        For Each somStr As String() In olObjs
+                            If bSignByPro = True Then
+                                ' nProfessSignDocsIndex counts both sign-off entries and successful
+                                ' downloads. For example, three good downloads give 3 in the summary.
+                                nProfessSignDocsIndex += 1
+                                ' ReDim Preserve may grow only the last dimension, so entries are
+                                ' stored in columns. Because the counter is incremented first, column
+                                ' and row 0 are never used.
+                                ReDim Preserve g_ProfessSignDocs(5, nProfessSignDocsIndex)
+                                g_ProfessSignDocs(1, nProfessSignDocsIndex) = somStr(0) '零件文档ID
+                                g_ProfessSignDocs(2, nProfessSignDocsIndex) = somStr(3) '零件文档版本
+                                g_ProfessSignDocs(3, nProfessSignDocsIndex) = somStr(4) '零件文档后缀名
+                                g_ProfessSignDocs(4, nProfessSignDocsIndex) = "" '零件文档原文件路径
+                                g_ProfessSignDocs(5, nProfessSignDocsIndex) = somStr(1) '零件文档图档号
+                            ElseIf (Define.g_DocType.GetTypeAttr(somStr(4)) And 64) = 64 Then
+                                If DocCommFunc.FormFileDownLoadFromDB(somStr(0), somStr(3), somStr(4), strDownPath, "") = True Then
+                                    nProfessSignDocsIndex += 1
+                                Else
+                                    strErrorDoc &= objName & ControlChars.NewLine
+                                End If
+                            Else
+                                strLocalFile = ""
+                                If DocCommFunc.DownLoadDoc(somStr(0), "", somStr(3), somStr(4), strLocalFile, strDownPath, "") = True Then
+                                    '记录日志
+                                    BrlCommFunc.SaveToLog(somStr(0), somStr(1), somStr(4), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
+                                    nProfessSignDocsIndex += 1
+                                Else
+                                    strErrorDoc &= objName & ControlChars.NewLine
+                                End If
+                            End If
+                        Next
                     End If
                 Else
-                    strLocalFile = ""
-                    If DocCommFunc.DownLoadDoc(objId, objCode, objVer, classname, strLocalFile, strDownPath, "") = True Then
-                        '记录日志
-                        BrlCommFunc.SaveToLog(objName, objCode, EXTNAME, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
-                        nProfessSignDocsIndex += 1
+                    If LCase(classname) <> "partmaster" Then
+                        ' Icons 18 to 23 are the locked states. These documents are listed in
+                        ' strErrorCode and are not downloaded.
+                        If onlyOneNode.ImageIndex >= imageIndexPartWithDocST And onlyOneNode.ImageIndex <= imageIndexDocCheckST Then
+                            strErrorCode &= objName & ControlChars.NewLine
+                            Continue For
+                        End If
                     Else
-                        strErrorDoc &= objName & ControlChars.NewLine
+                        ' A part master without the attached-document icon has nothing to download.
+                        Continue For
+                    End If
+                    ''对象不是锁定状态
+                    ''--------同一个用户，允许下载自己已检出的文档
+                    If LCase(Define.g_PdmSystem.CurUser) <> LCase(objAppVersion) Then
+                        ''非检出者本人才判断有没有下载的权限
+                        If Not Define.g_RightClass.IfHasObjRight2(classname, objId, EnumObjectRight.READ, curFolderId, objVer.ToString) Then
+                            strPermitDownDocNames &= objName & ControlChars.NewLine
+                            Continue For
+                        End If
+                    End If
+                    If bSignByPro = True Then
+                        nProfessSignDocsIndex += 1
+                        ReDim Preserve g_ProfessSignDocs(5, nProfessSignDocsIndex)
+                        g_ProfessSignDocs(1, nProfessSignDocsIndex) = objId '文档ID
+                        g_ProfessSignDocs(2, nProfessSignDocsIndex) = objVer.ToString '文档版本
+                        g_ProfessSignDocs(3, nProfessSignDocsIndex) = classname '文档后缀名
+                        g_ProfessSignDocs(4, nProfessSignDocsIndex) = objName '文档原文件路径
+                        g_ProfessSignDocs(5, nProfessSignDocsIndex) = objCode '图档号
+                    ElseIf (Define.g_DocType.GetTypeAttr(classname) And 64) = 64 Then
+                        If DocCommFunc.FormFileDownLoadFromDB(objId, objVer, classname, strDownPath, "") = True Then
+                            '记录日志
+                            BrlCommFunc.SaveToLog(objName, objCode, EXTNAME, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
+                            nProfessSignDocsIndex += 1
+                        Else
+                            strErrorDoc &= objName & ControlChars.NewLine
+                        End If
+                    Else
+                        strLocalFile = ""
+                        If DocCommFunc.DownLoadDoc(objId, objCode, objVer, classname, strLocalFile, strDownPath, "") = True Then
+                            '记录日志
+                            BrlCommFunc.SaveToLog(objName, objCode, EXTNAME, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
+                            nProfessSignDocsIndex += 1
+                        Else
+                            strErrorDoc &= objName & ControlChars.NewLine
+                        End If
                     End If
                 End If
-            End If
-        Next
+            Next
 
-        ' In sign-off mode nothing has been downloaded yet, and the collected entries go to
-        ' PrintDocSign. With no entries, nothing is printed.
-        If nProfessSignDocsIndex > 0 Then
-            If bSignByPro = True Then
-                FileSignature.PrintDocSign(g_ProfessSignDocs, 3)
-            Else
-                strOKDoc = ResourceComm.GetResourceInfo("M_sucess") & ResourceComm.GetResourceInfo("C_downloadFile") + "：" & nProfessSignDocsIndex & ResourceComm.GetResourceInfo("M_piece") & "。" + ControlChars.NewLine
+            ' In sign-off mode nothing has been downloaded yet, and the collected entries go to
+            ' PrintDocSign. With no entries, nothing is printed.
+            If nProfessSignDocsIndex > 0 Then
+                If bSignByPro = True Then
+                    FileSignature.PrintDocSign(g_ProfessSignDocs, 3)
+                Else
+                    strOKDoc = ResourceComm.GetResourceInfo("M_sucess") & ResourceComm.GetResourceInfo("C_downloadFile") + "：" & nProfessSignDocsIndex & ResourceComm.GetResourceInfo("M_piece") & "。" + ControlChars.NewLine
+                End If
             End If
-        End If
-        ' The summary gathers four parts: successes, missing rights, locked documents and failed
-        ' downloads.
-        If strPermitDownDocNames <> "" Then
-            strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocnodwautho") & ControlChars.NewLine & strPermitDownDocNames
-        End If
-        If strErrorCode <> "" Then
-            strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocshorcut") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_indownload") + "：" + ControlChars.NewLine + strErrorCode
-        End If
-        If strErrorDoc <> "" Then
-            strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocnodwfail") & ControlChars.NewLine & strErrorDoc
-        End If
-        If bSignByPro = False Then
-            myTask.EndProgress()
-        End If
+            ' The summary gathers four parts: successes, missing rights, locked documents and failed
+            ' downloads.
+            If strPermitDownDocNames <> "" Then
+                strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocnodwautho") & ControlChars.NewLine & strPermitDownDocNames
+            End If
+            If strErrorCode <> "" Then
+                strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocshorcut") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_indownload") + "：" + ControlChars.NewLine + strErrorCode
+            End If
+            If strErrorDoc <> "" Then
+                strOKDoc &= ResourceComm.GetResourceInfo("M_follimgdocnodwfail") & ControlChars.NewLine & strErrorDoc
+            End If
+        Finally
+            If bSignByPro = False Then
+                myTask.EndProgress()
+            End If
+        End Try
         ' The message is shown only when there is something to report.
         If strOKDoc <> "" Then
             MsgBox(strOKDoc, MsgBoxStyle.Information)
@@ -271,7 +274,7 @@ Partial Public Class FrmFolderManage
         DocCommFunc.GetDocIDSouFile(objClsId, objId, objVer, strSouFile, objExt)
         objExt = LCase(objExt)
         ' The extension is lower-cased first, so the check ignores case.
-        If objExt.IndexOf("dwg") < 0 And objExt.IndexOf("doc") < 0 And objExt.IndexOf("xls") < 0 Then
+        If objExt <> "dwg" And objExt <> "doc" And objExt <> "xls" Then
             MsgBox("当前系统仅支持源文件后缀名为dwg\doc\xls格式的图档打印。", MsgBoxStyle.Information)
             Return
         End If
@@ -292,6 +295,8 @@ Partial Public Class FrmFolderManage
                     Dim linfo As Boolean = DocCommFunc.GetFileToLocal(strTempClsid, strPrnFile, "1111", False, "", Define.g_PdmSystem.WorkFolder, "")
                     If linfo = False Then
                         MsgBox("图纸没有模板，打印失败。", MsgBoxStyle.Information)
+                        If My.Computer.FileSystem.FileExists(strSouFile) Then My.Computer.FileSystem.DeleteFile(strSouFile)
+                        Exit Select
                     End If
 
                     '打开CAD
