@@ -257,27 +257,6 @@ Next_:
                             strMessageUndo = strMessageUndo & ResourceComm.GetResourceInfo("l") & " 【" & strObjName & "】 " & ResourceComm.GetResourceInfo("M_revfail") & vbCrLf
                             GoTo Next_
                         End If
-                        ' bDelDoc is an output of UndoPart and selects which folder update
-                        ' follows.
-                        If bDelDoc Then
-                            If UIL.Common.UilCommFunc.delegateUpdateStatusInFolder IsNot Nothing Then
-                                UIL.Common.UilCommFunc.delegateUpdateStatusInFolder.Invoke(strObjID, classId, ResourceComm.GetResourceInfo("M_effect"), "", "", "", "")
-                            End If
-                        Else
-                            ' Undoing version 1 leaves no version, so the part is removed from the
-                            ' folder. Otherwise the folder shows the previous version: undoing
-                            ' version 3 displays version 2.
-                            If verNo = 1 Then
-                                '只有一个版本，删除关联
-                                If UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder IsNot Nothing Then
-                                    UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder.Invoke(strObjID, classId)
-                                End If
-                            Else
-                                If UIL.Common.UilCommFunc.delegateUpdateStatusInFolder IsNot Nothing Then
-                                    UIL.Common.UilCommFunc.delegateUpdateStatusInFolder.Invoke(strObjID, classId, ResourceComm.GetResourceInfo("M_effect"), "", CStr(verNo - 1), "", "")
-                                End If
-                            End If
-                        End If
                     Else
                         doc = New BRL.Document.PdmDocMaster
                         ' For documents, undoing a version above 1 rolls back to the previous
@@ -288,17 +267,11 @@ Next_:
                                 strMessageUndo = strMessageUndo & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & strObjName & "】 " & ResourceComm.GetResourceInfo("M_revfail") & vbCrLf
                                 GoTo Next_
                             End If
-                            If UIL.Common.UilCommFunc.delegateUpdateStatusInFolder IsNot Nothing Then
-                                UIL.Common.UilCommFunc.delegateUpdateStatusInFolder.Invoke(strObjID, classId, ResourceComm.GetResourceInfo("M_effect"), "", CStr(verNo - 1), "", "")
-                            End If
                         Else
                             If Not doc.Delete(strObjID, classId, strFileName, "1") Then
                                 DEL.Common.AccessDatabase.CancelTransTasks()
                                 strMessageUndo = strMessageUndo & ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & strObjName & "】 " & ResourceComm.GetResourceInfo("M_revfail") & vbCrLf
                                 GoTo Next_
-                            End If
-                            If UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder IsNot Nothing Then
-                                UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder.Invoke(strObjID, classId)
                             End If
                         End If
                     End If
@@ -308,6 +281,24 @@ Next_:
                     If tmpMsg <> "" Then
                         strMessageUndo = strMessageUndo & ResourceComm.GetResourceInfo("C_object") & " 【" & strObjName & "】 " & ResourceComm.GetResourceInfo("M_revfailres") & tmpMsg & vbCrLf
                     Else
+                        ' For parts, bDelDoc is an output of UndoPart and selects which folder
+                        ' update follows. Undoing version 1 leaves no version, so the object is
+                        ' removed from the folder. Otherwise the folder shows the previous
+                        ' version: undoing version 3 displays version 2.
+                        If LCase(classId) = "partmaster" And bDelDoc Then
+                            If UIL.Common.UilCommFunc.delegateUpdateStatusInFolder IsNot Nothing Then
+                                UIL.Common.UilCommFunc.delegateUpdateStatusInFolder.Invoke(strObjID, classId, ResourceComm.GetResourceInfo("M_effect"), "", "", "", "")
+                            End If
+                        ElseIf (LCase(classId) = "partmaster" And verNo = 1) Or (LCase(classId) <> "partmaster" And verNo <= 1) Then
+                            '只有一个版本，删除关联
+                            If UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder IsNot Nothing Then
+                                UIL.Common.UilCommFunc.delegateDeleteObjectFromFolder.Invoke(strObjID, classId)
+                            End If
+                        Else
+                            If UIL.Common.UilCommFunc.delegateUpdateStatusInFolder IsNot Nothing Then
+                                UIL.Common.UilCommFunc.delegateUpdateStatusInFolder.Invoke(strObjID, classId, ResourceComm.GetResourceInfo("M_effect"), "", CStr(verNo - 1), "", "")
+                            End If
+                        End If
                         ' delegateDeleteObject runs only when the commit returns no error text,
                         ' and count counts those successes.
                         If UIL.Common.UilCommFunc.delegateDeleteObject IsNot Nothing Then
