@@ -74,8 +74,8 @@ Partial Public Class FrmFolderManage
 			Dim indexStrack As Integer = ImageList1.Images.IndexOfKey(strICoName)
 			Dim iImageIndex As Integer = ImageList1.Images.IndexOfKey(strCheckIcoName)
 
-			' If either lookup gives index 0, the fixed document icons are used instead.
-			If indexStrack = 0 Or iImageIndex = 0 Then
+			' If either lookup finds no icon, the fixed document icons are used instead.
+			If indexStrack < 0 Or iImageIndex < 0 Then
 				itemX.ImageIndex = CType(IIf(state = ResourceComm.GetResourceInfo("M_effect"), imageIndexDoc, imageIndexDocCheck), Integer)
 			Else
 				' The effective state shows the "####effect" icon. Any other state shows the
@@ -207,15 +207,16 @@ Partial Public Class FrmFolderManage
 								Dim intState As Integer = nodeFoud.ImageIndex
 								Dim strTemp As String
 								Dim strState As String = ImageList1.Images.Keys(intState)
-								' Toggles between the plain icon key and its "####effect"
-								' variant. The suffix is 10 characters, so "abc####effect"
-								' becomes "abc", and "abc" becomes "abc####effect".
+								' Sets the "####effect" variant of the plain icon key, so
+								' "abc" becomes "abc####effect" and "abc####effect" stays.
 								If strState.IndexOf("effect") > 0 Then
-									strTemp = Strings.Left(strState, Len(strState) - 10)
+									strTemp = strState
 								Else
 									strTemp = LCase(strState & "####effect")
 								End If
-								nodeFoud.ImageIndex = ImageList1.Images.IndexOfKey(strTemp)
+								If ImageList1.Images.IndexOfKey(strTemp) >= 0 Then
+									nodeFoud.ImageIndex = ImageList1.Images.IndexOfKey(strTemp)
+								End If
 							End If
 						ElseIf status = "检出" Then
 							If nodeFoud.ImageIndex = imageIndexPartNoDoc Then
@@ -519,6 +520,7 @@ Partial Public Class FrmFolderManage
 				If LCase(Define.g_PdmSystem.CurUser) <> LCase(creator) Then
 					If Not Define.g_RightClass.IfHasObjRight2(clsId, id, PDMRightDefine.Open256, curFolderId, ver.ToString) Then
 						MsgBox(ResourceComm.GetResourceInfo("M_nodwobjauthoopinv"), MsgBoxStyle.Information)
+						Me.Cursor = Cursors.Default
 						Exit Sub
 					End If
 				End If
