@@ -305,6 +305,7 @@ Partial Public Class FrmFolderManage
 
             ' fileVer is "1" when the part node shows a document icon (index 12 or 16), otherwise
             ' "0". It is passed to AddCheckoutObj as its last argument.
+            fileVer = "0"
             If clsType = "PartMaster" Then
                 If selObj.ImageIndex = imageIndexPartWithDoc Or selObj.ImageIndex = imageIndexPartWithDocCheck Then
                     fileVer = "1"
@@ -371,8 +372,9 @@ Partial Public Class FrmFolderManage
                         Else
                             '-------  不升版检出零件, 授权判断         
                             If (define.g_RightClass.GetObjARight("partmaster", id, CStr(ver)) And 1024) > 0 Then
-                                If PartCommFunc.CheckBeforeCheckout(id, ver, _
-                                           name, checkOutVer) = "" Then
+                                retValue = PartCommFunc.CheckBeforeCheckout(id, ver, _
+                                           name, checkOutVer)
+                                If retValue = "" Then
                                     retValue = PartCommFunc.CheckoutPart(id, picId, name, checkOutVer, _
                                               change2NewVer)
                                     If retValue = "" Then
