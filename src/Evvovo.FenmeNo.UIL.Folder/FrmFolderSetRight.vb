@@ -355,7 +355,7 @@ Public Class FrmFolderSetRight
                 For Each vcolOrg In vcolChildOrgs
                     '需求变更：将流程组织隐藏掉，名称为“项目组织机构”
                     '修改时间：2009-09-9
-                    If Not g_FunctionConfig.HasProject And vcolOrg(1) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ProjectOrg") Then
+                    If Not g_FunctionConfig.HasProject And vcolOrg(2) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ProjectOrg") Then
                         Continue For
                     End If
                     '=========================================================================================================================
@@ -458,7 +458,7 @@ Public Class FrmFolderSetRight
             End If
             ' The enterprise root's children were loaded in InitOrg, so that node is never
             ' reloaded here.
-            If strOrgId = VROOT Or Strings.Left(strOrgId, 5) = "psn__" Then Exit Sub
+            If strOrgId = VROOT Or Strings.Left(node.Name, 5) = "psn__" Then Exit Sub
             ' Every expand clears and reloads the children, so check marks below a node are lost
             ' when it is opened again.
             If node.Nodes.Count > 0 Then node.Nodes.Clear()
@@ -974,7 +974,7 @@ Public Class FrmFolderSetRight
             Dim myFolder As Evvovo.FenmeNo.BRL.Folder.PDMFolder
             If TvRole.SelectedNode Is Nothing Then Exit Sub
             strCurrentRoleName = TvRole.SelectedNode.Text
-            If strCurrentRoleName = "pdmrole" Or Strings.Left(strCurrentRoleName, 5) = "psn__" Then Exit Sub
+            If TvRole.SelectedNode.Name = "pdmrole" Or Strings.Left(TvRole.SelectedNode.Name, 5) = "psn__" Then Exit Sub
             myFolder = New Evvovo.FenmeNo.BRL.Folder.PDMFolder
             intbrrRole = myFolder.GetFolderRolePower(intFolderId, strCurrentRoleName)
             ShowRolePower(1, intbrrRole)
