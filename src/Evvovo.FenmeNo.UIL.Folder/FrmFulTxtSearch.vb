@@ -29,7 +29,7 @@ Public Class FrmFulTxtSearch
     End Sub
 
     Private Function SendFulSearch(ByVal encryptString As String)
-        Dim tempSocket As Socket
+        Dim tempSocket As Socket = Nothing
         Dim recBuffer(10240) As Byte
         Dim retCount As Integer
         Dim sendCount As Integer
@@ -47,7 +47,7 @@ Public Class FrmFulTxtSearch
 
             ' A reply of 1 means results are fetched separately and listed, and 0 clears the list.
             ' Any other number leaves the list unchanged, and non-numeric text throws into the
-            ' empty Catch.
+            ' Catch, which shows the error message.
             If ret = 1 Then
                 FillLv()
             ElseIf ret = 0 Then
@@ -56,8 +56,12 @@ Public Class FrmFulTxtSearch
 
             tempSocket.Shutdown(SocketShutdown.Both)
             tempSocket.Close()
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            If tempSocket IsNot Nothing Then
+                tempSocket.Close()
+            End If
         End Try
     End Function
 
