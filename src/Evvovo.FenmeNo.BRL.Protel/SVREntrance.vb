@@ -32,6 +32,7 @@ Public Class SVREntrance
             returnArr = GetMatchObjectData(edaAttrGridView, ResultEDAAttr, ResultPDMAttr)
             If returnArr IsNot Nothing Then
                 matchObjectData = returnArr.Item(0)
+                IsAllowFillIdMamual = CStr(returnArr.Item(1))
             End If
         End If
     End Sub
@@ -75,20 +76,23 @@ Public Class SVREntrance
                 b_Have = False
                 selStr = New Collection()
 
-                '获取sqlReader中的内容
-                If sqlReader.FieldCount > 1 Then
-                    While sqlReader.Read()
-                        selStr.Add(sqlReader(0).ToString() + "$$$$" + sqlReader(1).ToString())
-                        b_Have = True
-                    End While
-                Else
-                    While sqlReader.Read()
-                        selStr.Add(sqlReader(0).ToString())
-                        b_Have = True
-                    End While
-                End If
+                Try
+                    '获取sqlReader中的内容
+                    If sqlReader.FieldCount > 1 Then
+                        While sqlReader.Read()
+                            selStr.Add(sqlReader(0).ToString() + "$$$$" + sqlReader(1).ToString())
+                            b_Have = True
+                        End While
+                    Else
+                        While sqlReader.Read()
+                            selStr.Add(sqlReader(0).ToString())
+                            b_Have = True
+                        End While
+                    End If
 
-                sqlReader.Close()
+                Finally
+                    sqlReader.Close()
+                End Try
 
                 '将从图面上获取到的属性及其其对应的属性值对信息保存至List中
                 If b_Have Then
@@ -100,6 +104,7 @@ Public Class SVREntrance
 
         Catch ex As Exception
             MsgBox("使用已知的sql语句进行数据的查询获取:" & ex.Message)
+            Return Nothing
         End Try
 
         returnList.Add(lstSrc)
