@@ -71,7 +71,7 @@ Public Class Person
 
     Sub Remove(ByVal vntIndexKey As String)
         '用 vntIndexKey 来移除集合中的元素
-        mCol.Remove(vntIndexKey)
+        mCol.Remove(CInt(vntIndexKey))
     End Sub
 
 
@@ -149,6 +149,7 @@ Public Class Person
             rdr.Close()
             LoadAllId = True
         Else
+            rdr.Close()
             LoadAllId = False
         End If
     End Function
@@ -225,6 +226,7 @@ Public Class Person
             RDR.Close()
             LoadAllObject = True
         Else
+            RDR.Close()
             LoadAllObject = False
         End If
     End Function
@@ -281,6 +283,7 @@ Public Class Person
             RDR.Close()
             LoadOneObject = objclass
         Else
+            RDR.Close()
             LoadOneObject = Nothing
         End If
     End Function
