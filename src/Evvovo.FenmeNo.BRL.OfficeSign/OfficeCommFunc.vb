@@ -175,6 +175,7 @@ Public Class OfficeCommFunc
 
             ' MatchWholeWord is False here, unlike in WordMacro, so the tag is also found inside
             ' longer words.
+            wordApp.Selection.HomeKey(6)
             wordApp.Selection.Find.ClearFormatting()
             With wordApp.Selection.Find
                 '定义要找的内容
@@ -184,7 +185,7 @@ Public Class OfficeCommFunc
                 '向前搜索
                 .Forward = True
                 ' 定义查找范围为当前文档
-                .Wrap = Word.WdFindWrap.wdFindContinue
+                .Wrap = Word.WdFindWrap.wdFindStop
                 .Format = False
                 ' 是否区分大小写
                 .MatchCase = False
@@ -268,6 +269,7 @@ Public Class OfficeCommFunc
 
         Dim targetRange As Excel.Range
         Dim sheet As Excel.Worksheet
+        ExcelMacro = True
 
         For Each sheet In excelWorkbook.Sheets
             sheet.Activate()
@@ -357,7 +359,7 @@ Public Class OfficeCommFunc
                 For pageNo = 1 To (signPIC.Count)
                     excelApp.Cells(rowNo, colNo) = signPIC(pageNo)
                     excelApp.ActiveCell.Cells.Select()
-                    With excelApp.ActiveCell.Font
+                    With CType(excelApp.Cells(rowNo, colNo), Excel.Range).Font
                         .Name = "宋体"
                         .Size = 10
                         .Strikethrough = False

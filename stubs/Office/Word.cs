@@ -11,7 +11,7 @@ using NPOI.XWPF.UserModel;
 
 namespace Microsoft.Office.Interop.Word
 {
-    public enum WdFindWrap { wdFindContinue = 1 }
+    public enum WdFindWrap { wdFindStop = 0, wdFindContinue = 1 }
     public enum WdSaveOptions { wdDoNotSaveChanges = 0, wdPromptToSaveChanges = -2 }
     public enum WdAlertLevel { wdAlertsNone = 0 }
 
@@ -127,7 +127,7 @@ namespace Microsoft.Office.Interop.Word
         public bool MatchAllWordForms { get; set; }
         public void ClearFormatting() { }
 
-        /// <summary>Selects the next occurrence of Text after the selection (wrapping round); False when there is none.</summary>
+        /// <summary>Selects the next occurrence of Text after the selection (wrapping round unless Wrap is wdFindStop); False when there is none.</summary>
         public bool Execute()
         {
             if (string.IsNullOrEmpty(Text)) return false;
@@ -136,6 +136,7 @@ namespace Microsoft.Office.Interop.Word
             int start = Math.Max(0, ps.IndexOf(sel.para));
             for (int k = 0; k <= ps.Count; k++)
             {
+                if (Wrap == WdFindWrap.wdFindStop && start + k >= ps.Count) return false;
                 int i = (start + k) % ps.Count;
                 int from = k == 0 && ps[i] == sel.para ? sel.end : 0;
                 if (k == ps.Count && ps[i] == sel.para) { from = 0; }
@@ -253,6 +254,9 @@ namespace Microsoft.Office.Interop.Word
             run.SetText(text);
             return run;
         }
+
+        /// <summary>Unit 6 (wdStory): the cursor goes to the start of the document.</summary>
+        public void HomeKey(object Unit = null, object Extend = null) { Reset(); }
 
         /// <summary>Types over the selection and leaves the cursor after the text.</summary>
         public void TypeText(string Text) { Replace(Text); start = end; }
