@@ -71,9 +71,9 @@ Public Class SignProcess
                 Return -5
             End If
         Catch ex As Exception
-            ' Exceptions are shown to the user and not rethrown. The caller still receives
-            ' whatever value was set before the error.
+            ' Exceptions are shown to the user and not rethrown. The caller receives 0.
             MsgBox(ResourceComm.GetResourceInfo("M_OfficeSignaturePoint") & ex.Message, MsgBoxStyle.Exclamation)
+            OfficeSign = 0
         End Try
     End Function
 #End Region
@@ -115,9 +115,9 @@ Public Class SignProcess
             End If
 
         Catch ex As Exception
-            ' Exceptions are shown to the user and not rethrown. The caller still receives
-            ' whatever value was set before the error.
+            ' Exceptions are shown to the user and not rethrown. The caller receives 0.
             MsgBox("Office网格签字.Net提示：" & ex.Message, MsgBoxStyle.Exclamation)
+            OfficeFormGridSignForNet = 0
         End Try
     End Function
 #End Region
@@ -188,13 +188,13 @@ Public Class SignProcess
                 Try
 
                     excelApp = New Excel.Application
-                    ' An open failure only shows a message. Signing then proceeds with msExcel
-                    ' still Nothing.
+                    ' An open failure shows a message and returns 0.
                     excelWorkbook = excelApp.Workbooks.Open(signFile, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value)
                     excelApp.Visible = True
                     msExcel = excelApp.Name
                 Catch ex As Exception
                     MsgBox(ResourceComm.GetResourceInfo("M_OpenExcelPoint") & ex.Message, MsgBoxStyle.Exclamation)
+                    Return 0
                 End Try
 
             End If
