@@ -581,7 +581,7 @@ Public Class FrmProperty
             .Value = Microsoft.VisualBasic.Trim(IIf(IsNothing(.Value), "", .Value).ToString)
         End With
 
-        If txt_x.ReadOnly AndAlso Not PpsA.Name = "sign" And PpsA.ClsId = "psn" Then
+        If txt_x.ReadOnly AndAlso Not (PpsA.Name = "sign" And PpsA.ClsId = "psn") Then
             Exit Sub
         End If
 
@@ -609,13 +609,13 @@ Public Class FrmProperty
             CmdSign.Top = txt_x.Top
             CmdSign.Left = txt_x.Left + txt_x.Width + 10
             CmdSign.Tag = CStr(Index)
+            CmdSign.Visible = True
             If PpsA.Value.ToString = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_have") Then '已写名有签名，用户可以改签名，或是改自己的签名
             Else
                 If ByPsn Then
                     CmdSign.Visible = False
                 End If
             End If
-            CmdSign.Visible = True
         Else
             cmdCode.Visible = False
             cmdPart.Visible = False
@@ -735,7 +735,12 @@ Public Class FrmProperty
                 txtPassword.Focus()
             Else
                 i = 0
-                txt_x.Focus()
+                For Each c As Control In picbox.Controls
+                    If TypeOf c Is TextBox AndAlso c.TabIndex = index AndAlso c.Visible AndAlso Not c Is txtPassword Then
+                        c.Focus()
+                        Exit For
+                    End If
+                Next
             End If
         Else '限制数值输入
             PpsA = InObj.Item(proIndex(index))
@@ -837,6 +842,7 @@ Public Class FrmProperty
             End If
         End If
         curFrm.IsSelOrg = False
+        curFrm.Dispose()
     End Sub
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim w_Mesg As String
@@ -913,6 +919,11 @@ Public Class FrmProperty
             ' This runs after txtX_Leave has put oldPassWord back into the password property.
             ' Calling it here lets a confirmed new password replace that value before saving.
             txtPassword_Leave(Me.txtPassword, New EventArgs)
+            Dim pwdTxt As TextBox = TryCast(picbox.Controls("password"), TextBox)
+            If Not pwdTxt Is Nothing AndAlso Trim(Me.txtPassword.Text) <> Trim(pwdTxt.Text) Then
+                Me.txtPassword.Focus()
+                Return
+            End If
         End If
 
         Dim strReturn As String
