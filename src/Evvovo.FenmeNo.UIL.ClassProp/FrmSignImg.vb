@@ -41,8 +41,10 @@ Partial Friend Class FrmSignImg
                         If lvSign.Items.Count = 1 Then
                             UserCommFunc.SetPersonSign(PsnId, "")
                         End If
+                        lvSign.FocusedItem.Remove()
+                    Else
+                        MsgBox(ResourceComm.GetResourceInfo("M_delfail"), MsgBoxStyle.Information)
                     End If
-                    lvSign.FocusedItem.Remove()
                 End If
                 If lvSign.Items.Count = 0 Then
                     HasSign = False
@@ -70,12 +72,16 @@ Partial Friend Class FrmSignImg
                 ' The extension is the text after the last dot, lowercased, e.g. "seal.BMP" gives
                 ' "bmp"; with no dot the whole name is used.
                 If LCase(strImgFile.Substring(strImgFile.LastIndexOf(".") + 1)) <> "sgn" Then
+                    Dim oldImg As Image = picSignImg.Image
                     picSignImg.Image = Image.FromFile(strImgFile)
+                    If Not oldImg Is Nothing Then
+                        oldImg.Dispose()
+                    End If
                 Else
                     MsgBox(ResourceComm.GetResourceInfo("M_NoSuppImgDisplay"), MsgBoxStyle.Information)
                 End If
 
-                For i As Integer = 0 To lvSign.Items.Count - 1   '如果该用户存在同类型的章，则自动先从列表中删掉
+                For i As Integer = lvSign.Items.Count - 1 To 0 Step -1   '如果该用户存在同类型的章，则自动先从列表中删掉
                     str1 = LCase(strImgFile.Substring(strImgFile.LastIndexOf(".") + 1))
                     If InStr(lvSign.Items(i).Text, str1) > 0 Then
                         lvSign.Items(i).Remove()
@@ -238,6 +244,7 @@ Partial Friend Class FrmSignImg
         ' released before a new one is loaded.
         If Not picSignImg.Image Is Nothing Then
             picSignImg.Image.Dispose()
+            picSignImg.Image = Nothing
         End If
         ' No Tag means a stored seal, fetched by its GUID into the temp folder; otherwise the
         ' local path is shown directly.
