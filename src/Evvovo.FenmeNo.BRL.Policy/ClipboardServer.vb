@@ -9,7 +9,7 @@ Public Class ClipboardServer
         ' ProcessPolicy.
         Install()
         SetParam(ProcessPolicy)
-        Enable()
+        Return Enable()
     End Function
 
     Public Function Close() As Integer
