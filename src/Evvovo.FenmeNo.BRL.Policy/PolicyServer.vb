@@ -19,9 +19,18 @@ Public Class PolicyServer
             filterStr = System.Text.Encoding.Unicode.GetBytes(FilterPolicy)
             ' Both lists reach the driver as addresses of UTF-16 bytes, while String parameters of
             ' these Declare functions are passed as ANSI.
-            piProcess = System.Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(processStr, 0).ToInt32
-            piFilter = System.Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(filterStr, 0).ToInt32
-            Return startDriver(KeyPolicy, piProcess, piFilter)
+            Dim hProcess As System.Runtime.InteropServices.GCHandle
+            Dim hFilter As System.Runtime.InteropServices.GCHandle
+            Try
+                hProcess = System.Runtime.InteropServices.GCHandle.Alloc(processStr, System.Runtime.InteropServices.GCHandleType.Pinned)
+                hFilter = System.Runtime.InteropServices.GCHandle.Alloc(filterStr, System.Runtime.InteropServices.GCHandleType.Pinned)
+                piProcess = hProcess.AddrOfPinnedObject().ToInt32
+                piFilter = hFilter.AddrOfPinnedObject().ToInt32
+                Return startDriver(KeyPolicy, piProcess, piFilter)
+            Finally
+                If hFilter.IsAllocated Then hFilter.Free()
+                If hProcess.IsAllocated Then hProcess.Free()
+            End Try
         Catch exp As Exception
             Throw exp
         End Try
@@ -39,9 +48,18 @@ Public Class PolicyServer
             Dim filterStr() As Byte
             processStr = System.Text.Encoding.Unicode.GetBytes(process)
             filterStr = System.Text.Encoding.Unicode.GetBytes(filterPostfix)
-            piProcess = System.Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(processStr, 0).ToInt32
-            piFilter = System.Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(filterStr, 0).ToInt32
-            Return startDriver(KeyPolicy, piProcess, piFilter)
+            Dim hProcess As System.Runtime.InteropServices.GCHandle
+            Dim hFilter As System.Runtime.InteropServices.GCHandle
+            Try
+                hProcess = System.Runtime.InteropServices.GCHandle.Alloc(processStr, System.Runtime.InteropServices.GCHandleType.Pinned)
+                hFilter = System.Runtime.InteropServices.GCHandle.Alloc(filterStr, System.Runtime.InteropServices.GCHandleType.Pinned)
+                piProcess = hProcess.AddrOfPinnedObject().ToInt32
+                piFilter = hFilter.AddrOfPinnedObject().ToInt32
+                Return startDriver(KeyPolicy, piProcess, piFilter)
+            Finally
+                If hFilter.IsAllocated Then hFilter.Free()
+                If hProcess.IsAllocated Then hProcess.Free()
+            End Try
         Catch exp As Exception
             Throw exp
         End Try
