@@ -68,7 +68,7 @@ Public Class ViewtypeCommFunc
                                         ' so the first link gets serial 1. The top 1 query in the
                                         ' sql branch returns no row instead, and the Read check
                                         ' covers that case.
-                                        sqlStr = "select max(serial) from parttopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
+                                        sqlStr = "select max(serial) from parttopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ")"
                                     End If
                                     rdr = New BaseDataReader(sqlStr)
                                     If rdr.Read = False Then
@@ -194,7 +194,7 @@ Public Class ViewtypeCommFunc
                                     If AccessDatabase.DatabaseType = "sql" Then
                                         sqlStr = "select top 1 serial from parttogroup where superid='" & superId & "' and superver=" & superVer & " and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
                                     Else
-                                        sqlStr = "select max(serial) from parttogroup where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
+                                        sqlStr = "select max(serial) from parttogroup where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ")"
                                     End If
                                     rdr = New BaseDataReader(sqlStr)
                                     If rdr.Read = False Then
@@ -466,7 +466,7 @@ Public Class ViewtypeCommFunc
                                 If AccessDatabase.DatabaseType = "sql" Then
                                     sqlStr = "select top 1 serial from grouptopart where superid='" & superId & "' and superver=" & superVer & " and name='" & Name & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
                                 Else
-                                    sqlStr = "select max(serial) from grouptopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and upper(name)='" & UCase(Name) & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
+                                    sqlStr = "select max(serial) from grouptopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and upper(name)='" & UCase(Name) & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ")"
                                 End If
                                 rdr = New BaseDataReader(sqlStr)
                                 If rdr.Read = False Then
@@ -563,7 +563,7 @@ Public Class ViewtypeCommFunc
                                 If AccessDatabase.DatabaseType = "sql" Then
                                     sqlStr = "select top 1 serial from grouptopart where superid='" & superId & "' and superver=" & superVer & " and name='" & Name & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
                                 Else
-                                    sqlStr = "select max(serial) from grouptopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and upper(name)='" & UCase(Name) & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ") order by serial desc"
+                                    sqlStr = "select max(serial) from grouptopart where upper(superid)='" & UCase(superId) & "' and superver=" & superVer & " and upper(name)='" & UCase(Name) & "' and (viewtype=" & CShort(ViewtypeAutoCols(I)) & ")"
                                 End If
                                 rdr = New BaseDataReader(sqlStr)
                                 If rdr.Read = False Then
@@ -1325,14 +1325,14 @@ Public Class ViewtypeCommFunc
 
     End Sub
     ''' <summary>
-    ''' The stored name is upper-cased before the comparison but viewName is not, so only an
-    ''' upper-case viewName can match a row. No transaction is opened here, and an exception is
+    ''' The stored name and viewName are both upper-cased before the comparison, so the match
+    ''' ignores case. No transaction is opened here, and an exception is
     ''' passed on.
     ''' </summary>
     Public Shared Sub UpdateViewInfo(ByVal viewName As String, ByVal viewRemark As String)
         Try
             Dim sqlstr As String
-            sqlstr = "update Tipdmviewtype set viewtyperemark='" & SqlText(viewRemark) & " ' where upper(viewtypename)='" & SqlText(viewName) & "'"
+            sqlstr = "update Tipdmviewtype set viewtyperemark='" & SqlText(viewRemark) & "' where upper(viewtypename)='" & SqlText(UCase(viewName)) & "'"
             AccessDatabase.ExecuteNonQuery(sqlstr)
         Catch ex As Exception
             Throw ex
