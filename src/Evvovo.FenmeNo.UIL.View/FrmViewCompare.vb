@@ -343,6 +343,7 @@ Public Class FrmViewCompare
             Dim ColorSb As New System.Drawing.ColorConverter
             'Browser 都是放在第一个位置的
             CType(CType(sender, Button).Parent.Controls.Item(0), PDMBrowser).BkColor = DialogColor.Color
+            m_BackColor = Drawing.ColorTranslator.ToOle(DialogColor.Color)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
@@ -600,8 +601,10 @@ Public Class FrmViewCompare
             ' the Mod and divisions below would fail.
             If LpCnt = 0 Then
                 Me.Visible = False
-                If Not IO.Directory.Exists(Define.g_PdmSystem.TempFolder + "\") Then
-                    IO.File.Delete(Define.g_PdmSystem.TempFolder + "\*.*")
+                If IO.Directory.Exists(Define.g_PdmSystem.TempFolder + "\") Then
+                    For Each tmpName As String In IO.Directory.GetFiles(Define.g_PdmSystem.TempFolder)
+                        IO.File.Delete(tmpName)
+                    Next
                 End If
                 Exit Sub
             End If
@@ -806,7 +809,7 @@ Public Class FrmViewCompare
             ' A chosen date at or before the part's creation, counted in minute boundaries, is
             ' refused. For a part created at 10:30:40, a chosen 10:30 gives 0 and is refused,
             ' while 10:31 gives 1 and is accepted.
-            If CType(Tv, Windows.Forms.TreeView).Parent.Controls(1).Enabled = True AndAlso _
+            If CType(CType(Tv, Windows.Forms.TreeView).Parent.Controls(1), CheckBox).Checked = True AndAlso _
                 DateDiff(DateInterval.Minute, CType(ObjPart.GetValue("createtime"), Date), CDate(Format(dtpDate.Value, "yyyy-MM-dd HH:mm:ss"))) <= 0 Then
                 MsgBox(ResourceComm.GetResourceInfo("l") & " [ " & ObjPart.PartID & " ] " & ResourceComm.GetResourceInfo("M_zai") & " [ " & Format(dtpDate.Value, "yyyy-MM-dd HH:mm:ss").ToString & " ] " & ResourceComm.GetResourceInfo("M_noCresetTime"), MsgBoxStyle.Exclamation)
                 Exit Sub
@@ -864,10 +867,12 @@ Public Class FrmViewCompare
         Dim LpCnt As Integer
         ' The parent box's Tag is the pane's grid slot.
         Dim tmppos As Integer = CInt(CType(sender, Button).Parent.Tag)
+        Dim paneFile As String = ""
 
         '删除临时文件
 
         If TypeOf (CType(sender, Button).Parent.Controls(0)) Is PDMBrowser Then
+            paneFile = CType(CType(sender, Button).Parent.Controls(0), PDMBrowser).BrowserFileName
             If IO.File.Exists(Define.g_PdmSystem.TempFolder & "\" & CType(CType(sender, Button).Parent.Controls(0), PDMBrowser).BrowserFileName) Then
                 IO.File.Delete(Define.g_PdmSystem.TempFolder & "\" & CType(CType(sender, Button).Parent.Controls(0), PDMBrowser).BrowserFileName)
             End If
@@ -881,8 +886,8 @@ Public Class FrmViewCompare
         End If
 
         cmpTotalCNT = cmpTotalCNT - 1
-        If IO.File.Exists(tmpFile) Then
-            IO.File.Delete(tmpFile)
+        If IO.File.Exists(paneFile) Then
+            IO.File.Delete(paneFile)
             GC.Collect()
         End If
         UpDateParameter()
@@ -1113,7 +1118,7 @@ Public Class FrmViewCompare
                     ' count equals cmpTotalCNT and new boxes are added last.
                     GbMain.Controls(cmpTotalCNT - 1).Controls(1).Text = ResourceComm.GetResourceInfo("t") & ":" & strClassName & "," & m_cmpid & "," & CStr(m_cmpVer)
                     GbMain.Controls(cmpTotalCNT - 1).Controls(1).Tag = cmpType & "," & m_cmpid & "," & CStr(m_cmpVer)
-                    ShowCtl(GbMain.Controls(cmpTotalCNT - 1).Controls(0), Fname, False, CType(fType.viewOcx, PDMBrowser.BrowserType), drwLocalFile, Define.g_PdmSystem.PdmViewIs3D, Drawing.ColorTranslator.FromOle(m_BackColor))
+                    ShowCtl(GbMain.Controls(cmpTotalCNT - 1).Controls(0), Fname, False, CType(IIf(fType.viewOcx = "", "0", fType.viewOcx).ToString, PDMBrowser.BrowserType), drwLocalFile, Define.g_PdmSystem.PdmViewIs3D, Drawing.ColorTranslator.FromOle(m_BackColor))
                 Case cmpSW, cmpCAXA, cmpMDS, cmpLISTVIEW, cmpOLE
                 Case cmpTREEVIEW
                     ' This Tag on the date check box is what IsObjectExist and CmdRefresh_Click
