@@ -45,8 +45,8 @@ Friend Class FrmViewDoc
         Try
 
             ' fileName holds the last file passed to SetSRC, so only the last viewed file and its
-            ' folder are removed. An empty name also skips the temp folder.
-            If fileName = "" Then
+            ' folder are removed. An empty name with no temp folder leaves nothing to remove.
+            If fileName = "" AndAlso tempDir = "" Then
                 Exit Sub
             End If
 
@@ -57,7 +57,10 @@ Friend Class FrmViewDoc
                     Thread.Sleep(1)
                     ' Removes the folder that held the file. Without the recursive flag,
                     ' Directory.Delete only succeeds if that folder is now empty.
-                    Directory.Delete(fileName.Substring(0, fileName.LastIndexOf("\")))
+                    Try
+                        Directory.Delete(fileName.Substring(0, fileName.LastIndexOf("\")))
+                    Catch exDir As Exception
+                    End Try
                 End If
 
                 ' tempDir is set only in paging mode and holds every file downloaded by this form.
@@ -78,9 +81,9 @@ Friend Class FrmViewDoc
 
         fileCount = ViewFilesCol.Count
         If fileCount > 0 Then
-            ' Rnd is not seeded here, so the name can repeat between runs. An existing folder is
+            ' A new GUID names the folder for each form. An existing folder is
             ' reused.
-            tempDir = Define.g_PdmSystem.TempFolder + "\tempfile" + CStr(Rnd())
+            tempDir = Define.g_PdmSystem.TempFolder + "\tempfile" + Guid.NewGuid().ToString("N")
 
             If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
                 My.Computer.FileSystem.CreateDirectory(tempDir)
