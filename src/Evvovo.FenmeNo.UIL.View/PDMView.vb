@@ -72,6 +72,7 @@ Public Class PDMView
                 Dim mr As DialogResult
                 mr = FrmSelect.ShowDialog()
                 If mr = DialogResult.Cancel Then
+                    FrmSelect.Dispose()
                     Exit Sub
                 End If
                 DocType = FrmSelect.selectViewDoc
@@ -290,6 +291,7 @@ Public Class PDMView
             Dim mr As DialogResult
             mr = FrmSelect.ShowDialog()
             If mr = DialogResult.Cancel Then
+                FrmSelect.Dispose()
                 Exit Sub
             Else : DocType = FrmSelect.selectViewDoc
             End If
@@ -382,6 +384,7 @@ Public Class PDMView
             FrmSelectPlugView.FileTypeCol = fileTypeCol
             FrmSelectPlugView.SelectType = 1
             If FrmSelectPlugView.ShowDialog <> Windows.Forms.DialogResult.OK Then
+                FrmSelectPlugView.Dispose()
                 Exit Sub
             Else
                 view_shell = FrmSelectPlugView.ViewSoftDir
@@ -422,6 +425,7 @@ Public Class PDMView
             F_SelectPlugView.SelectType = 2
 
             If F_SelectPlugView.ShowDialog <> Windows.Forms.DialogResult.OK Then
+                F_SelectPlugView.Dispose()
                 Exit Sub
             Else
                 ' Trimmed so a blank editor path counts as unset and falls through to
