@@ -356,16 +356,21 @@ Public Class PDMBrowser
     End Sub
 
     ''' <summary>
-    ''' References are dropped and the flags reset, so the next ShowFile builds new viewer controls.
+    ''' Viewer controls are removed and disposed and the flags reset, so the next ShowFile builds new viewer controls.
     ''' </summary>
     Public Sub Clear()
         If Not Gwd Is Nothing Then
             Gwd.Visible = False
+            RemoveHandler Gwd.EndLoadFile, AddressOf Gwd_EndLoadFile
+            Me.Controls.Remove(Gwd)
+            Gwd.Dispose()
             Gwd = Nothing
             Me.UseViewGwd = False
         End If
         If Not OffCtl Is Nothing Then
             OffCtl.Visible = False
+            Me.Controls.Remove(OffCtl)
+            OffCtl.Dispose()
             OffCtl = Nothing
             Me.UseOff = False
         End If
@@ -534,9 +539,9 @@ Public Class PDMBrowser
     '进入浏览文件的标记状态
     Public Sub EnterMarkUp()
         Dim tempMarkFile As String  '当前标记文件
-        ' ShowFile picks the viewer from m_IsAttFile; the Office path skips it because it reopens
-        ' the mark copy below.
-        If Not Me.UseOff Then
+        ' ShowFile picks the viewer from m_IsAttFile; the Office path skips it once its control
+        ' exists, because it reopens the mark copy below.
+        If Not Me.UseOff OrElse OffCtl Is Nothing Then
             Me.ShowFile()
         End If
         If m_IsAttFile Then
@@ -554,6 +559,7 @@ Public Class PDMBrowser
             Gwd.EnterMkMode()
         ElseIf Me.UseCaXa = True Then
         ElseIf Me.UseOff = True Then
+            OffCtl.BringToFront()
             If m_ShowMarkBar Then
                 OffCtl.IsShowToolMenu = True
                 OffCtl.Toolbars = True
@@ -592,7 +598,7 @@ Public Class PDMBrowser
         ElseIf UseOff Then
             ' The Office document is written back to the mark file before leaving mark-up; opening
             ' the other file discards unsaved marks.
-            OffCtl.SaveToLocal(m_MarkPath + "\" + m_MarkFile, True)
+            OffCtl.SaveToLocal(m_MarkPath + "\" + CStr(IIf(m_IsAttFile, m_AttMarkFile, m_MarkFile)), True)
         End If
         ' The switch button is shown again only if attached files are enabled.
         If m_ShowAttFile Then
@@ -681,7 +687,9 @@ Public Class PDMBrowser
         ' before re-entering mark-up on the other file. The type must be set first because
         ' EnterMarkUp checks UseOff to decide whether to call ShowFile.
         If markUpState = True Then
+            m_IsAttFile = Not m_IsAttFile
             ExitMarkUP()
+            m_IsAttFile = Not m_IsAttFile
             Me.m_ShowMarkBar = True
             If m_IsAttFile Then
                 SetBrowserType(Me.m_attBrowserType)
