@@ -162,12 +162,17 @@ Public Class CommFunc
         Dim mc As ManagementObject
         GetFirstMacAddress = ""
         ' The first adapter with IPEnabled true is used. If none qualifies, the result stays "".
-        For Each mc In New ManagementClass("Win32_NetworkAdapterConfiguration").GetInstances
-            If CBool(mc("IPEnabled")) Then
-                GetFirstMacAddress = mc("MacAddress").ToString
-                Exit For
-            End If
-        Next
+        Using mgmt As New ManagementClass("Win32_NetworkAdapterConfiguration")
+            Using moc As ManagementObjectCollection = mgmt.GetInstances
+                For Each mc In moc
+                    If CBool(mc("IPEnabled")) Then
+                        GetFirstMacAddress = mc("MacAddress").ToString
+                        Exit For
+                    End If
+                    mc.Dispose()
+                Next
+            End Using
+        End Using
         mc.Dispose()
         ' Separators are dropped, e.g. "AA:BB:CC:DD:EE:FF" becomes "AABBCCDDEEFF".
         GetFirstMacAddress = GetFirstMacAddress.Replace(":", "")
@@ -184,7 +189,7 @@ Public Class CommFunc
         str = Trim(str)
         strTemp = Replace(str, Chr(10), "")
         strTemp = Replace(strTemp, Chr(13), "")
-        Return strTemp
+        Return If(strTemp, "")
     End Function
 
 End Class
