@@ -21,13 +21,14 @@ Public Class FileType
     End Property
 
     Public Function InitFileType() As Boolean
+        Dim reader As Data.BaseDataReader = Nothing
         Try
             Dim sSql As String
             Dim fileType As PDMGlobal.pdmfileType
             Dim i As Integer
             sSql = "select * from FenmeNoFileType "
 
-            Dim reader As Data.BaseDataReader = New Data.BaseDataReader(sSql)
+            reader = New Data.BaseDataReader(sSql)
 
             If reader.HasRows Then
                 While reader.Read()
@@ -87,6 +88,7 @@ Public Class FileType
             ' False is returned.
             InitFileType = True
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Close()
             MsgBox("初始化文件类型错误，错误原因：" & ex.Message)
         End Try
     End Function
@@ -264,7 +266,9 @@ Public Class FileType
         reader = New Data.BaseDataReader(sSql)
         While reader.Read
             tmp = Trim(reader.Item(0))
-            col.Add(tmp, tmp)
+            If (col.Contains(tmp) = False) Then
+                col.Add(tmp, tmp)
+            End If
         End While
         reader.Close()
 
