@@ -250,7 +250,7 @@ Public Class WfMgr
         Do
             id = prefix & CStr(i)
             Dim rows() As DataRow
-            rows = CType(wifs, DataSet).Tables(0).Select("lower(id)='" & SqlText(LCase(id)) & "'")
+            rows = CType(wifs, DataSet).Tables(0).Select("id='" & SqlText(id) & "'")
             If rows.Length = 0 Then
                 Exit Do
             Else

@@ -144,7 +144,7 @@ Public Class WorkFlowInstance
             If wkfInsId <> "" Then
                 .Id = wkfInsId
             Else
-                If IsDBNull(Me.Id) Then
+                If Me.Id = "" Then
                     ' Generated ids are prefixed with the workflow id and "/". Step ids such
                     ' as "/Entry" and "/success" build on the instance id.
                     .Id = WfMgr.FreeWorkflowInstanceId(wkf.Id & "/")
@@ -217,6 +217,7 @@ Public Class WorkFlowInstance
             ' Reset for every follower, so one follower that is not ready does not block the
             ' others.
             flag = IsNextStepReadyToRunEnum.Ready
+            nextStepIns_Name = ""
             '*检查所有非loop前趋的状态
             stpIns = StepInstances.Copy
 
@@ -298,7 +299,7 @@ Public Class WorkFlowInstance
             End If
             ' The system steps Success, Entry and Failure get no approval notice. Entry is
             ' shown to users as "初始化".
-            If (nextStepIns_Name <> "Success") And (nextStepIns_Name <> "Entry") And (nextStepIns_Name <> "Failure") Then
+            If (nextStepIns_Name <> "") And (nextStepIns_Name <> "Success") And (nextStepIns_Name <> "Entry") And (nextStepIns_Name <> "Failure") Then
                 If CurrentStepName = "Entry" Then
                     CurrentStepName = "初始化"
                 End If
@@ -506,7 +507,7 @@ Public Class WorkFlowInstance
         result = 0
 
 
-        sql = "delete from signature where id= '" & SqlQuote(sigID) & "' and wfTplid ='" & SqlQuote(wkftplid) & "'"
+        sql = "delete from signature where wfTplid ='" & SqlQuote(wkftplid) & "'"
         ExecuteNonQuery(CommandType.Text, sql)
 
         '*删除当前工作流模板对象的所有状态记录
@@ -527,7 +528,7 @@ Public Class WorkFlowInstance
 #End Region
     Public Property EndTime() As String Implements Evvovo.FenmeNo.DEL.InterFace.IStateable.EndTime
         Get
-            EndTime = Me.Tables(defDB).Rows(CurrentRow).Item("EndTime")
+            EndTime = Me.Tables(defDB).Rows(CurrentRow).Item("EndTime").ToString
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow).Item("EndTime") = Value
@@ -599,7 +600,7 @@ Public Class WorkFlowInstance
 
         '更新完成时间
         If State = "完成" Then
-            sqlText = "UPDATE WorkflowInstances Set estStartTime='" & DatNow.ToString & "' Where (id='" & SqlQuote(Id) & "')and(workflow='" & SqlQuote(Workflow) & "')"
+            sqlText = "UPDATE WorkflowInstances Set EndTime='" & DatNow.ToString & "' Where (id='" & SqlQuote(Id) & "')and(workflow='" & SqlQuote(Workflow) & "')"
             ExecuteNonQuery(CommandType.Text, sqlText)
         End If
 
