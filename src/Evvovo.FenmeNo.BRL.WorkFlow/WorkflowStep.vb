@@ -586,9 +586,11 @@ Public Class TStepConnection
         '检查是否重复
         Dim rows() As DataRow = Me.DataRowSelect(stepConnection.IndexString)
         If rows.Length > 0 Then
-            ' A link that is already present is not added a second time. It is marked Modified
-            ' whatever its earlier mode, so re-adding a link flagged Deleted brings it back.
-            rows(0).Item("EditMode") = PDMGlobal.EditModeEnum.EditModeModified
+            ' A link that is already present is not added a second time. Unless it was inserted
+            ' in this session, it is marked Modified, so re-adding a link flagged Deleted brings it back.
+            If Not rows(0).Item("EditMode").Equals(CInt(PDMGlobal.EditModeEnum.EditModeInsert)) Then
+                rows(0).Item("EditMode") = PDMGlobal.EditModeEnum.EditModeModified
+            End If
         Else '不重复则
             Me.AddNew()
             Me.StepCopy(stepConnection)
@@ -633,8 +635,10 @@ Public Class TStepConnection
         If Result <> WfMgr.RouterLocationEnum.onOutside Then
             filter = filter & " AND result=" & CType(Result, String)
         End If
-        Dim _parent As TStepConnection = Me
-        _parent.Tables(DefDB).Select(filter)
+        Dim _parent As New TStepConnection
+        For Each row As DataRow In Me.Tables(DefDB).Select(filter)
+            _parent.Tables(DefDB).ImportRow(row)
+        Next
         Return _parent
     End Function
 
@@ -645,8 +649,10 @@ Public Class TStepConnection
         If Result <> WfMgr.RouterLocationEnum.onOutside Then
             Filter = Filter & " AND result=" & CType(Result, String)
         End If
-        Dim _son As TStepConnection = Me.StepClone()
-        _son.Tables(DefDB).Select(Filter)
+        Dim _son As New TStepConnection
+        For Each row As DataRow In Me.Tables(DefDB).Select(Filter)
+            _son.Tables(DefDB).ImportRow(row)
+        Next
         Return _son
     End Function
 
