@@ -413,10 +413,15 @@ Public Class FrmWorkSpace
 
             ' An empty path means the folder dialog was cancelled.
             If path = "" Then Exit Sub
+            Dim allDownloaded As Boolean = (colFile.Count > 0)
             For Each vecTag In colFile
                 meg = ""
-                DocCommFunc.DownLoadDoc(vecTag(0), "", vecTag(3), vecTag(4), meg, path, "")
+                If Not DocCommFunc.DownLoadDoc(vecTag(0), "", vecTag(3), vecTag(4), meg, path, "") Then allDownloaded = False
             Next
+            If Not allDownloaded Then
+                MsgBox(ResourceComm.GetResourceInfo("l") & "[ " & obj & " ] " & ResourceComm.GetResourceInfo("M_downloadfail"), MsgBoxStyle.Information)
+                Exit Sub
+            End If
             BrlCommFunc.SaveToLog(obj, "", "零件", Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
             MsgBox(ResourceComm.GetResourceInfo("l") & "[ " & obj & " ] " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
         Else
@@ -891,9 +896,7 @@ Public Class FrmWorkSpace
                         itemData.ImageIndex = 6
                     End If
                 End If
-                ' Stops at the first entry found in the list, so later entries in colObj are not
-                ' applied in the same call.
-                Exit For
+                ' Every entry in colObj that is found in the list is applied in the same call.
             End If
         Next
 
