@@ -158,14 +158,17 @@ Public Class PDMProject
                 ElseIf msg = "提交" Then
                     '当项目中所有的子任务的状态都为完成时才能进行提交
                     Dim task As PDMTask = New PDMTask()
-                    ' Only direct children of this project in taskBreakdown are checked; any child
-                    ' not in 完成 or 取消 blocks the submit.
-                    task.DbSelect("WHERE state<>'完成' AND state<>'取消' AND id IN(SELECT taskChild FROM taskBreakdown WHERE task='" & Replace(Me.Id, "'", "''") & "')", BaseDataSet.SelectType.Normal)
-                    If task.RecordCount <> 0 Then
-                        MsgBox(ResourceComm.GetResourceInfo("C_Project") & " [" & Me.Name & "] " & ResourceComm.GetResourceInfo("M_HaveUnfinishSubtaskSubmitFailed"), MsgBoxStyle.Information)
+                    Try
+                        ' Only direct children of this project in taskBreakdown are checked; any child
+                        ' not in 完成 or 取消 blocks the submit.
+                        task.DbSelect("WHERE state<>'完成' AND state<>'取消' AND id IN(SELECT taskChild FROM taskBreakdown WHERE task='" & Replace(Me.Id, "'", "''") & "')", BaseDataSet.SelectType.Normal)
+                        If task.RecordCount <> 0 Then
+                            MsgBox(ResourceComm.GetResourceInfo("C_Project") & " [" & Me.Name & "] " & ResourceComm.GetResourceInfo("M_HaveUnfinishSubtaskSubmitFailed"), MsgBoxStyle.Information)
+                            Return False
+                        End If
+                    Finally
                         task.Dispose()
-                        Return False
-                    End If
+                    End Try
                 End If
             End If
             ' The start and end times above are already written to the row; if no transition
@@ -242,6 +245,7 @@ Public Class PDMProject
     ''' </summary>
     Public Sub Delete() Implements IPdmObject.Delete
         Dim task As PDMTask = New PDMTask()
+        Dim row As System.Data.DataRow = Me.Tables(defDB).Rows(CurrentRow)
         StartGlobalTransaction()
         Try
             task.DbSelect(" WHERE project='" & Replace(Me.Id, "'", "''") & "'", BaseDataSet.SelectType.Normal)
@@ -262,6 +266,8 @@ Public Class PDMProject
             CommitGlobalTransaction()
         Catch ex As Exception
             RollbackGlobalTransaction()
+            If row.RowState = System.Data.DataRowState.Deleted Then row.RejectChanges()
+            Throw
         Finally
             task.Dispose()
         End Try
