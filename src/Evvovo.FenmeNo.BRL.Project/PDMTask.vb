@@ -777,7 +777,7 @@ Public Class PDMTask
             Return True
 
         Catch ex As Exception
-            If dr.IsClosed = False Then
+            If dr IsNot Nothing AndAlso dr.IsClosed = False Then
                 dr.Close()
             End If
 
@@ -815,6 +815,7 @@ Public Class PDMTask
                 End If
 
             End If
+            dr.Close()
 
         Catch ex As Exception
             Return False
@@ -897,23 +898,22 @@ Public Class PDMTask
 
         Try
 
-            Tables(defDB).Select(" where project='" & prjID & "'")
+            Dim rows As System.Data.DataRow() = Tables(defDB).Select("project='" & SqlText(prjID) & "'")
 
-            If EOF Then
+            If rows.Length = 0 Then
                 arr = Nothing
                 Exit Sub
             End If
             arr = New System.Collections.ArrayList
 
-            While Not EOF
+            For Each row As System.Data.DataRow In rows
                 taskInfo = New System.Collections.ArrayList
 
-                taskInfo.Add(Id)
-                taskInfo.Add(Name)
+                taskInfo.Add(row("id").ToString())
+                taskInfo.Add(row("name").ToString())
 
                 arr.Add(taskInfo)
-                MoveNext()
-            End While
+            Next
 
             taskInfo = Nothing
         Catch ex As Exception
