@@ -80,7 +80,7 @@ Public Class PDMWBS
 	End Sub
 
 	Public Sub DbSelect(ByVal id As String) Implements DEL.InterFace.IDbObject.DbSelect
-		Dim sql As String = "SELECT * FROM WBS WHERE ID = '" & Replace(m_wbsID, "'", "''") & "'"
+		Dim sql As String = "SELECT * FROM WBS WHERE ID = '" & Replace(id, "'", "''") & "'"
 		Dim dr As BaseDataReader = New BaseDataReader(sql)
 		' When no row is found, only RootID, Level and Creator are reset. CompanyName and
 		' WBSId keep their earlier values.
@@ -167,6 +167,7 @@ Public Class PDMWBS
 			' Returns Nothing when no project uses the dictionary. Otherwise ids fill indexes
 			' 0 to n-1 in read order.
 			If Not dr.HasRows Then
+				dr.Close()
 				GetWBSPrj = Nothing
 				Exit Function
 			End If
@@ -181,9 +182,10 @@ Public Class PDMWBS
 			GetWBSPrj = arr3x
 
 		Catch ex As Exception
-			If Not dr.IsClosed Then
+			If dr IsNot Nothing AndAlso Not dr.IsClosed Then
 				dr.Close()
 			End If
+			Throw
 		End Try
 
 	End Function
@@ -317,7 +319,7 @@ Public Class PDMWBS
 					.State = "就绪"
 					.PreEndTime = m_prj.PreEndTime
 					.PreStartTime = m_prj.PreStartTime
-					.CreateTime = Format(CDate(DelCommFunc.DatNow()), " MM-dd-yyyy")
+					.CreateTime = Format(CDate(DelCommFunc.DatNow()), "MM-dd-yyyy")
 					.Creator = GlobalDefine.Define.g_PdmSystem.CurUser
 					.Status = TaskState.NotBegin
 				End With
