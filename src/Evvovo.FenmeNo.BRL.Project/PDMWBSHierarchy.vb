@@ -51,7 +51,7 @@ Public Class PDMWBSHierarchy
 	End Sub
 
 	Public Sub DbDelete() Implements DEL.InterFace.IDbObject.DbDelete
-		Dim sql As String = "DELETE FROM WBSHierarchy WHERE WBSID = '" & Replace(m_wbsID, "'", "''") & "' and  subitemid='" & Replace(m_superItemID, "'", "''") & "'"
+		Dim sql As String = "DELETE FROM WBSHierarchy WHERE WBSID = '" & Replace(m_wbsID, "'", "''") & "' and  superitemid='" & Replace(m_superItemID, "'", "''") & "' and  subitemid='" & Replace(m_subItemID, "'", "''") & "'"
 		AccessDatabase.ExecuteNonQuery(sql)
 	End Sub
 	Public Sub DbDelete(ByVal itemid As String)
