@@ -12,6 +12,7 @@ Imports Evvovo.FenmeNo.Common.Resource.ResourceComm
 
 Public Class PrjCommfunc
     Public Shared pDateLine As String
+    Private Shared pLastChildId As String = ""
     Public Shared Sub GetOverTimeMessage()
         Dim prjMessage As String = GetPrjNotice()
         Dim strTaskNotice As String = GetTaskNotice()
@@ -469,7 +470,10 @@ Public Class PrjCommfunc
         oldTaskBreken.DbSelect("where task = '" & Replace(oldSuperTaskId, "'", "''") & "'")
         While oldTaskBreken.EOF = False
             temOldTaskId = oldTaskBreken.TaskChild
-            newChildId = "TASK" & Format(GetServerTime(), "yyyyMMddHHmmssfff")
+            Do
+                newChildId = "TASK" & Format(GetServerTime(), "yyyyMMddHHmmssfff")
+            Loop While newChildId = pLastChildId
+            pLastChildId = newChildId
             addSql = "insert into taskbreakdown(task,taskchild) values('" & Replace(newSuperTaskId, "'", "''") & "','" & newChildId & "')"
             ExecuteNonQuery(addSql)
             Dim temOldTask As New PDMTask
@@ -646,7 +650,7 @@ Public Class PrjCommfunc
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -682,7 +686,7 @@ Public Class PrjCommfunc
             ElseIf prop.IsTypeMultiCombox Then
                 arr = Split(prop.DefaultValue.Trim, ".")
                 For Each strs In arr
-                    If strs.StartsWith(branchId) Then
+                    If strs.StartsWith(branchId & "=") Then
                         temValue = Right(strs, Len(strs) - InStr(strs, "="))
                         Exit For
                     End If
@@ -696,6 +700,7 @@ Public Class PrjCommfunc
                 oneBrancheColl.Add(tB)
             Next
         Catch ex As Exception
+            Throw
         End Try
         Return oneBrancheColl
     End Function
@@ -703,9 +708,10 @@ Public Class PrjCommfunc
     ''' 将公司项目统计信息导出到EXCEL表中
     ''' </summary>
     Public Shared Sub ExcelProjectBranch(ByVal fileName As String, ByVal branch As String, ByVal startTime As Date, ByVal endTime As Date, ByVal content As Collection, ByVal prop As ClassProp.ClassProperty)
+        Dim xlApp As Excel.ApplicationClass = Nothing
         Try
             Dim xlBeginRow As Integer = 1
-            Dim xlApp As New Excel.ApplicationClass
+            xlApp = New Excel.ApplicationClass
             xlApp.Visible = False
             Dim xlBooks As Excel.Workbooks = xlApp.Workbooks
             Dim xlBook As Excel._Workbook = xlBooks.Add(Excel.XlWBATemplate.xlWBATWorksheet)
@@ -764,7 +770,8 @@ Public Class PrjCommfunc
             xlApp.Quit()
             GC.Collect()
         Catch ex As Exception
-
+            If xlApp IsNot Nothing Then xlApp.Quit()
+            Throw
         End Try
 
     End Sub
@@ -772,9 +779,10 @@ Public Class PrjCommfunc
     ''' 将所有公司的信息导出到EXCEL表中
     ''' </summary>
     Public Shared Sub ExcelProjectAll(ByVal filePath As String, ByVal startTime As Date, ByVal endTime As Date, ByVal content As Collection)
+        Dim xlApp As Excel.ApplicationClass = Nothing
         Try
             Dim xlBeginRow As Integer = 1
-            Dim xlApp As New Excel.ApplicationClass
+            xlApp = New Excel.ApplicationClass
             xlApp.Visible = False
             Dim xlBooks As Excel.Workbooks = xlApp.Workbooks
             Dim xlBook As Excel._Workbook = xlBooks.Add(Excel.XlWBATemplate.xlWBATWorksheet)
@@ -833,7 +841,8 @@ Public Class PrjCommfunc
             xlApp.Quit()
             GC.Collect()
         Catch ex As Exception
-
+            If xlApp IsNot Nothing Then xlApp.Quit()
+            Throw
         End Try
     End Sub
 
