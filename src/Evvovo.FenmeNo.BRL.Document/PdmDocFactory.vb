@@ -48,7 +48,7 @@ Public Class PdmDocFactories
        ''' 初始化类及其属性
        '''</summary>
        Public Sub ClassprosInitialize(Optional ByVal initClassId As String = "")
-           Dim drClass As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader
+           Dim drClass As Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader = Nothing
            Dim docFactory As PdmDocFactory
            Dim strSQL As String
 
@@ -113,6 +113,8 @@ Public Class PdmDocFactories
                drClass.Close()
 
            Catch ex As Exception
+           Finally
+               If drClass IsNot Nothing Then drClass.Close()
            End Try
 
 	End Sub
