@@ -255,7 +255,7 @@ Public Class PdmDocMaster
             objDocMas.Item("currevision").Value = CInt(objDocMas.Item("currevision").Value) + 1
 
             objDocMas.EditObj()
-            objDocMas.UpdateObj()
+            If objDocMas.UpdateObj() <> "0" Then GoTo err_Renamed
 
         End With
 
@@ -311,12 +311,12 @@ Public Class PdmDocMaster
         If docVaultType = "pdmBinVault" Then
             If Define.g_DocType.Is3DType(docTypeID) Then
                 ' 3D types copy three sets under the new revision: the file named by the oid, the
-                ' "_drw" file, and every file whose name starts with the oid.
+                ' "_drw" file, and every other file whose name starts with the oid.
                 sql = "insert into binaryfiles (filename,orgName,content,docRevision,fileSize) select filename,orgname,content,'" & newVer & "' ,filesize from binaryfiles where filename='" & Replace(oid, "'", "''") & "' and docrevision='" & Replace(revision, "'", "''") & "'"
                 AccessDatabase.ExecuteNonQuery(sql)
                 sql = "insert into binaryfiles (filename,orgName,content,docRevision,fileSize) select filename,orgname,content,'" & newVer & "' ,filesize from binaryfiles where filename='" & Replace(oid, "'", "''") & "_drw' and docrevision='" & Replace(revision, "'", "''") & "'"
                 AccessDatabase.ExecuteNonQuery(sql)
-                sql = "insert into binaryfiles (filename,orgName,content,docRevision,fileSize) select filename,orgname,content,'" & newVer & "' ,filesize from binaryfiles where filename like'" & Replace(oid, "'", "''") & "%' and docrevision='" & Replace(revision, "'", "''") & "'"
+                sql = "insert into binaryfiles (filename,orgName,content,docRevision,fileSize) select filename,orgname,content,'" & newVer & "' ,filesize from binaryfiles where filename like'" & Replace(oid, "'", "''") & "%' and filename<>'" & Replace(oid, "'", "''") & "' and filename<>'" & Replace(oid, "'", "''") & "_drw' and docrevision='" & Replace(revision, "'", "''") & "'"
                 AccessDatabase.ExecuteNonQuery(sql)
             Else
                 sql = "insert into binaryfiles (filename,orgName,content,docRevision,fileSize) select filename,orgname,content,'" & newVer & "' ,filesize from binaryfiles where filename='" & Replace(oid, "'", "''") & "' and docrevision='" & Replace(revision, "'", "''") & "'"
@@ -386,8 +386,7 @@ err_Renamed:    '' 错误处理
             With objDocMas
                 ' The holder match is case-insensitive, so only the user who checked the document
                 ' out can undo it.
-                .GetObjWhere("oid='" & Replace(oid, "'", "''") & "' and upper(holder)='" & Replace(UCase(holder), "'", "''") & "' and doctype='" & Replace(docTypeName, "'", "''") & "'", False)
-                If objDocMas Is Nothing Then
+                If .GetObjWhere("oid='" & Replace(oid, "'", "''") & "' and upper(holder)='" & Replace(UCase(holder), "'", "''") & "' and doctype='" & Replace(docTypeName, "'", "''") & "'", False) Is Nothing Then
 
                     MsgBox(ResourceComm.GetResourceInfo("M_TMainTableNoRecordDataErrorOperationFailure"), MsgBoxStyle.Information)
                     UndoCheckOut = False
@@ -483,6 +482,7 @@ err_Renamed:    '' 错误处理
                     ' The result has the form "status%%%%holder"; "no%%%%no" means no master row
                     ' matched. If an exception occurs, Nothing is returned.
                     GetDocStatus = rs(0).ToString & "%%%%" & rs(1).ToString
+                    rs.Close()
                 Else
                     rs.Close()
                     ' Fallback lookup one revision higher, for a master whose current revision was
@@ -496,6 +496,7 @@ err_Renamed:    '' 错误处理
                 End If
             Else
                 GetDocStatus = "no%%%%no"
+                rs.Close()
             End If
         Catch ex As Exception
         End Try
@@ -551,7 +552,7 @@ err_Renamed:    '' 错误处理
                     .Item("allcustomprop").Value = DocCommFunc.GetCustomProp(objRev)
                     .Item("EvvovoObjectId").Value = objRev.Item("EvvovoObjectId").Value
                     .EditObj()
-                    .UpdateObj()
+                    If .UpdateObj() <> "0" Then Return False
                 End With
 
                 Update = True
@@ -589,7 +590,7 @@ err_Renamed:    '' 错误处理
                     .Item("allcustomprop").Value = BrlCommFunc.GetCustomProp(objRev)
                     .Item("EvvovoObjectId").Value = objRev.Item("EvvovoObjectId").Value
                     .EditObj()
-                    .UpdateObj()
+                    If .UpdateObj() <> "0" Then Return False
                 End With
 
                 Update = True
