@@ -180,9 +180,17 @@ Public Class PdmDocVersion
             '获取元数据中的其他自定义属性
             sqlStr = "select max(version) from " & docTypeID & " where " & docTypeID & ".oid='" & oid & "' and " & docTypeID & ".status='" & CStr(8) & "'"
             Dim r As New BaseDataReader(sqlStr)
-            r.Read()
-            maxRevision = r.Item(0)
-            r.Close()
+            Try
+                r.Read()
+                If IsDBNull(r.Item(0)) Then
+                    r.Close()
+                    r = New BaseDataReader("select max(version) from " & docTypeID & " where " & docTypeID & ".oid='" & oid & "'")
+                    r.Read()
+                End If
+                maxRevision = r.Item(0)
+            Finally
+                r.Close()
+            End Try
 
             sqlStr = "select * from " & docTypeID & " where " & docTypeID & ".oid='" & oid & "' and " & docTypeID & ".version=" & maxRevision
             dbRound = New BaseDataSet
@@ -202,7 +210,7 @@ Public Class PdmDocVersion
                     Case "name"
                     Case Else
                         If Not objProp.IsPredefined() Then
-                            otherPros = otherPros & objProp.PdmAlias & ":" & CStr(dbRound.CurrentDataRow().Item(objProp.Name)) & ";"
+                            otherPros = otherPros & objProp.PdmAlias & ":" & Convert.ToString(dbRound.CurrentDataRow().Item(objProp.Name)) & ";"
                         End If
                 End Select
             Next
@@ -212,8 +220,8 @@ Public Class PdmDocVersion
             'end.
 
             '此时应该更新docmaster表
-            sqlStr = "update pdmdocmaster set currevision='" & maxRevision & "',name = '" & docName & "',creater = '" & creater & _
-                "', createtime='" + createTime + "',filename='" + fileName + "',allcustomprop='" + otherPros + "' where pdmdocmaster.oid='" + oid + "' and pdmdocmaster.doctype ='" + _
+            sqlStr = "update pdmdocmaster set currevision='" & maxRevision & "',name = '" & Replace(docName, "'", "''") & "',creater = '" & Replace(creater, "'", "''") & _
+                "', createtime='" + createTime + "',filename='" + fileName + "',allcustomprop='" + Replace(otherPros, "'", "''") + "' where pdmdocmaster.oid='" + oid + "' and pdmdocmaster.doctype ='" + _
                 g_DocType.GetTypeName(docTypeID) + "'"
             AccessDatabase.ExecuteNonQuery(sqlStr)
 
