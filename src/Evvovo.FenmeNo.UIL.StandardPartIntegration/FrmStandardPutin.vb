@@ -71,6 +71,7 @@ Public Class FrmStandardPutin
         Dim sKey As String
         Dim sValue As String
         Dim sFileName As String
+        If FolderTree1.Tag Is Nothing Then Exit Sub
 
         sItem = "folder" ''''标准件等任务名作为sItem   
         sKey = "name" '''''标准件等里的目录'   
@@ -250,7 +251,7 @@ Public Class FrmStandardPutin
         Dim pdmWks As PdmWorkSpace
         Dim bln As Boolean
         Dim sFile As String
-        standardDoc = New Collection
+        If standardDoc Is Nothing Then standardDoc = New Collection
         IsChechInSuccess = False
         If Me.LVSearch.Items.Count < 1 Then
             MsgBox(ResourceComm.GetResourceInfo("M_nostandpartsubmit"), MsgBoxStyle.Information)
@@ -601,6 +602,8 @@ L2:
                 ' iRtn is never assigned, so this returns 0.
                 Return iRtn
             End If
+        Else
+            Return iRtn
         End If
         Return 1
 L0:
