@@ -362,6 +362,7 @@ Friend Class FrmComponentAccessRight
                         bReport = True
                     Else
                         MsgBox(ResourceComm.GetResourceInfo("M_procedureerror"), MsgBoxStyle.Information)
+                        Me.Cursor = Cursors.Arrow
                         Exit Sub
                     End If
                 End If
