@@ -161,7 +161,7 @@ Label1:
                     ' Document types whose name starts with "change" or "putout", in any case, are
                     ' never offered.
                     If LCase(Microsoft.VisualBasic.Left(aryX(0, j), 6)) <> "change" And LCase(Microsoft.VisualBasic.Left(aryX(0, j), 6)) <> "putout" Then
-                        If Me.bExist(aryX(0, j) + "(" + aryX(1, j) + ")", lstDes) = False Then
+                        If Me.bExist(aryX(1, j), lstDes) = False Then
                             lstSou.Items.Add(aryX(1, j))
                         End If
                     End If
