@@ -523,6 +523,10 @@ Friend Class FrmObjectAccessRight
             End If
         End If
 
+        If (intPower And 4096) = 4096 Then
+            strRightName = strRightName & GetResourceInfo("C_delete") & GetResourceInfo("C_configstatus") & "、"
+        End If
+
         If (intPower And 8192) = 8192 Then
             strRightName = strRightName & GetResourceInfo("C_create") & GetResourceInfo("C_Orders") & "、"
         End If
