@@ -163,6 +163,7 @@ Public Class FrmOrg
         Me.frmDialog.ShowDialog()
         ' frmDialog stays set while ShowDialog runs, because frmDialog_proOkClick reads it. It is
         ' cleared only after the dialog closes.
+        Me.frmDialog.Dispose()
         Me.frmDialog = Nothing
     End Sub
 
@@ -215,6 +216,7 @@ Public Class FrmOrg
         Me.frmDialog.Text = ResourceComm.GetResourceInfo("C_orgAttri") & ResourceComm.GetResourceInfo("C_update")
         Me.Cursor = Cursors.Default
         Me.frmDialog.ShowDialog()
+        Me.frmDialog.Dispose()
         Me.frmDialog = Nothing
     End Sub
 
@@ -565,6 +567,7 @@ Public Class FrmOrg
             MsgBox(ResourceComm.GetResourceInfo("M_notDel") & ResourceComm.GetResourceInfo("M_theorg") & "。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
+        CurrentOrg.OrgId = Mid(no.Name, 2, Len(no.Name) - 1)
 
         If Define.g_FunctionConfig.HasProject Then
             ' Mid with no length drops the "A" prefix, leaving the org id to compare with the
