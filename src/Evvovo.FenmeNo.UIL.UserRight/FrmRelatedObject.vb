@@ -174,12 +174,12 @@ Friend Class FrmRelatedObject
                     arelObj.Remove("objsecuritylevel")
                     arelObj.Add(VB.Trim(item.SubItems.Item(3).Text), "objsecuritylevel")
 
-                    If VB.LCase(clsid) <> "partrevision" Then
+                    If VB.LCase(clsid) = "partrevision" Or IsPrdObj Then
                         arelObj.Remove("creator")
-                        arelObj.Add(VB.Trim(item.SubItems.Item(2).Text), "creator")
+                        arelObj.Add(VB.Trim(item.SubItems.Item(4).Text), "creator")
                         
                         arelObj.Remove("createtime")
-                        arelObj.Add(VB.Trim(item.SubItems.Item(2).Text), "createtime")
+                        arelObj.Add(VB.Trim(item.SubItems.Item(5).Text), "createtime")
                     End If
                     
                     RelObjs.Add(arelObj, VB.Trim(CStr(arelObj.Item("objid"))))
@@ -404,7 +404,7 @@ Friend Class FrmRelatedObject
             End If
         Next
         If VB.LCase(clsid) = "prj" Or VB.LCase(clsid) = "partrevision" Or IsPrdObj Then
-            For Each membercolumn In LvRelObj.Columns
+            For Each membercolumn In LvRelObj0.Columns
                 If ChkSou.CheckState = 1 And IsPartObj Then
                     membercolumn.Width = LvRelObj0.Width / 9
                 ElseIf ChkSou.CheckState = 1 And IsPartObj = False Then
