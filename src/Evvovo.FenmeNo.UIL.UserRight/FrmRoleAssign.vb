@@ -49,10 +49,12 @@ Public Class FrmRoleAssign
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 
-        ' ResetPersonRole catches its own exceptions, so the form closes whether or not the save
-        ' succeeded.
+        ' ResetPersonRole catches its own exceptions and sets blnSaved only after the commit, so
+        ' the form closes only when the save succeeded.
         cmdApply_Click(cmdApply, New System.EventArgs())
-        Me.Close()
+        If blnSaved Then
+            Me.Close()
+        End If
 
     End Sub
 
@@ -95,6 +97,11 @@ Public Class FrmRoleAssign
             lvUser.Items(0).Selected = True
             lvUser.FocusedItem = lvUser.Items(0)
             InitLvDes(lvUser.Items(0).Text)
+            strOldRole = ""
+            For t As Integer = 0 To lvDes.Items.Count - 1
+                strOldRole = strOldRole + "、" + lvDes.Items(t).SubItems(1).Text
+            Next
+            strOldRole = Mid(strOldRole, 2)
         Else
             ' With no staff there is nothing to assign, so the form closes right after the
             ' message.
@@ -315,6 +322,7 @@ Public Class FrmRoleAssign
         Dim strDescription As String = ""
 
         FunRoleTemp = New Evvovo.FenmeNo.BRL.User.FunRole
+        blnSaved = False
         Try
             ' The delete, the re-create and the log entry all run between StartGlobalTransaction
             ' and CommitGlobalTransaction.
@@ -332,7 +340,7 @@ Public Class FrmRoleAssign
                 FunRoleTemp.ObjectTwo = MyItem.Text
                 ' Every entry is followed by "、", so roles A and B build "A、B、", and the last
                 ' character is cut off below to give "A、B".
-                strDescription = strDescription + MyItem.SubItems(0).Text + "、"
+                strDescription = strDescription + MyItem.SubItems(1).Text + "、"
                 FunRoleTemp.CreateRelation()
             Next
             ' With no roles the length would be -1, and Mid would throw.
@@ -344,15 +352,17 @@ Public Class FrmRoleAssign
                                                        Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_staff") + UserName + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_adjbefore") + "【" + strOldRole + "】，" + _
                                                        Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_adjafer") + " 【" + strDescription + "】", True, "")
             Evvovo.FenmeNo.DEL.Common.AccessDatabase.CommitGlobalTransaction()
+            blnSaved = True
             MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_user") + " 【" + UserID + "】 " + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_adjsucess") + "。", MsgBoxStyle.Information)
         Catch ex As Exception
             Evvovo.FenmeNo.DEL.Common.AccessDatabase.CommitGlobalTransaction()
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
 
 
-    Private Sub lvUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvUser.Click
+    Private Sub lvUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvUser.Click, lvUser.KeyUp
 
         If Me.lvUser.FocusedItem Is Nothing Then
             Exit Sub
@@ -377,6 +387,8 @@ Public Class FrmRoleAssign
     ''' </summary>
     ''' <remarks></remarks>
     Private strOldRole As String
+
+    Private blnSaved As Boolean
 
     Private Sub FrmRoleAssign_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.SplitContainer1.Width = Me.Width - 20
