@@ -356,12 +356,13 @@ Public Class FrmRoleDef
             AddToolStripButton.Enabled = True
             DeleteToolStripButton.Enabled = True
             EditToolStripButton.Enabled = True
+            ChangePSNToolStripButton.Enabled = True
             cmdApply.Enabled = True
         Else
             AddToolStripButton.Enabled = False
             DeleteToolStripButton.Enabled = False
             EditToolStripButton.Enabled = False
-            ' With no roles, the staff button is disabled too. It is not re-enabled here when
+            ' With no roles, the staff button is disabled too. It is re-enabled here when
             ' roles exist.
             ChangePSNToolStripButton.Enabled = False
             cmdApply.Enabled = False
