@@ -32,7 +32,7 @@ Partial Public Class FrmSetRight
                 isok = SaveTemplatePower()
             ElseIf SSTab1.SelectedTab.Name = "sys" Then
                 isok = SaveSysPower()
-                isok = SaveViewTypePower()
+                isok = SaveViewTypePower() And isok
             End If
 
             '如果保存成功
@@ -121,7 +121,7 @@ Partial Public Class FrmSetRight
             Call FillTemplate()
         Else
             ' Tabs are removed by index, and each removal shifts every later tab down by one.
-            ' After this removal, index 6 below refers to the tab that was at 7.
+            ' After this removal, the system tab (views and configuration) moves from 6 to 5.
             SSTab1.TabPages.RemoveAt(5)
         End If
 
@@ -131,12 +131,12 @@ Partial Public Class FrmSetRight
         Call FillViewType()
         Call InitViewType()
         If Not Define.g_FunctionConfig.HasView And Not Define.g_FunctionConfig.HasConfigure Then
-            SSTab1.TabPages.RemoveAt(6)
+            SSTab1.TabPages.RemoveAt(If(Define.g_FunctionConfig.HasWorkFlow, 6, 5))
         End If
 
         If Not Define.g_FunctionConfig.HasForm Then
-            ' Index 2 is removed last so that it does not shift the tabs that the removals at 5
-            ' and 6 address.
+            ' Index 2 is removed last so that it does not shift the workflow and system tabs that
+            ' the removals above address.
             SSTab1.TabPages.RemoveAt(2)
         End If
 
@@ -280,7 +280,7 @@ Partial Public Class FrmSetRight
 
     ''' <summary>
     ''' Builds one row per view type with a yes/no cell per right column. The columns depend on
-    ''' isRepower in the same way as in FillViewType, but objRight is reloaded here for "sys".
+    ''' isRepower in the same way as in FillViewType, and objRight is reloaded here for "view".
     ''' </summary>
     Private Sub InitViewType()
         Dim obji As System.Windows.Forms.ListViewItem
@@ -292,7 +292,7 @@ Partial Public Class FrmSetRight
 
         lvView.Columns.Clear()
         If isRepower Then
-            Call Define.g_RightClass.GetRepower(objRight, "sys", "", m_roleId)
+            Call Define.g_RightClass.GetRepower(objRight, "view", "", m_roleId)
         End If
         If isRepower And UBound(objRight) <> 0 Then
             ' Columns 0 and 1 have empty keys. Every right column added after them is keyed
