@@ -41,10 +41,10 @@ Partial Public Class FrmSetRight
         index = 0
         '清空现有内容 
         lvPChild.Columns.Clear()
+        ReDim objRight(1)
         If isRepower Then
             g_RightClass.GetRepower(objRight, "prdcat", "", m_roleId)
         End If
-        ReDim objRight(1)
         ' Hidden field column. It takes the leading 0 in every node's value array, so the visible
         ' name is the second value.
         objLvwColumn = lvPChild.Columns.AddField("Check")
@@ -203,12 +203,12 @@ Partial Public Class FrmSetRight
                         objCol.Clear()
                         If Me.power > 0 Then
                             If isRepower And UBound(objRight) <> 0 Then
-                                For j = 1 To lvPChild.Columns.Count - 1
+                                For j = 1 To lvPChild.Columns.Count - 2
                                     ' The text before the comma in a right column's Name is its
                                     ' bit value; the name column is skipped. Example: Name
                                     ' "8,objdelete" with power 12 gives yes, because 12 And 8 = 8.
                                     strColumn = Split(Trim(lvPChild.Columns.Item(j + 1).Name), ",")
-                                    If (Me.power And CShort(strColumn(0))) = CShort(strColumn(0)) Then
+                                    If (Me.power And CInt(strColumn(0))) = CInt(strColumn(0)) Then
                                         objCol.Add(GetResourceInfo("M_yes"))
                                     Else
                                         objCol.Add(GetResourceInfo("M_no"))
@@ -327,7 +327,15 @@ Partial Public Class FrmSetRight
                         ' configuration plus 6 image-order gives 18, 14, 12 or 8. If objCol holds
                         ' fewer entries than the branch reads, indexing it fails. The leading 0
                         ' and name fill the hidden and name columns.
-                        If g_FunctionConfig.HasConfigure And g_FunctionConfig.HasPhoto Then '影像
+                        If isRepower And UBound(objRight) <> 0 Then
+                            Dim nodeData(lvPChild.Columns.Count - 1) As Object
+                            nodeData(0) = 0
+                            nodeData(1) = strName
+                            For j = 2 To lvPChild.Columns.Count - 1
+                                nodeData(j) = objCol(j - 1)
+                            Next
+                            lvPChild.AppendNode(nodeData, objNodeRoot).Tag = "leaf"
+                        ElseIf g_FunctionConfig.HasConfigure And g_FunctionConfig.HasPhoto Then '影像
                             lvPChild.AppendNode(New Object() {0, strName, objCol(1), objCol(2), objCol(3), objCol(4), objCol(5), objCol(6), objCol(7), objCol(8), objCol(9), objCol(10), objCol(11), objCol(12), objCol(13), objCol(14), objCol(15), objCol(16), objCol(17), objCol(18)}, objNodeRoot).Tag = "leaf"
                         ElseIf Not g_FunctionConfig.HasConfigure And g_FunctionConfig.HasPhoto Then
                             lvPChild.AppendNode(New Object() {0, strName, objCol(1), objCol(2), objCol(3), objCol(4), objCol(5), objCol(6), objCol(7), objCol(8), objCol(9), objCol(10), objCol(11), objCol(12), objCol(13), objCol(14)}, objNodeRoot).Tag = "leaf"
