@@ -356,7 +356,7 @@ Partial Public Class FrmSetRight
                         ElseIf Not Check3.Visible Then
                             Check3.CheckState = CheckState.Unchecked
                         End If
-                    Else
+                    ElseIf Not Check3.Visible Then
                         Check3.Visible = False
                     End If
                     If (objRight(i).objrights And 16) = 16 Then
