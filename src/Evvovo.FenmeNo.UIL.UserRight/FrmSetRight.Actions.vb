@@ -70,9 +70,8 @@ Partial Public Class FrmSetRight
 
             Call BrlCommFunc.SaveToLog(Trim(item.Text), Trim(item.SubItems(1).Text), GetResourceInfo("t") + GetResourceInfo("M_class"), g_PdmSystem.CurUser, GetResourceInfo("M_assRole") + Me.m_roleName + GetResourceInfo("C_for") + GetResourceInfo("C_formDocclass") + "[" + Trim(item.SubItems(1).Text) + "] " + g_RightClass.GetRightName(lngRights) + GetResourceInfo("M_permission"), True, "")
 
-            ' UpdateDocFormPropPower catches and shows its own exceptions. A failure in the field
-            ' rights therefore never reaches the Catch below, and the transaction is still
-            ' executed.
+            ' UpdateDocFormPropPower passes its exceptions on. A failure in the field rights
+            ' therefore reaches the Catch below, and the transaction is cancelled.
             UpdateDocFormPropPower(item.Text, 0, Me.lvFormAttr)
             UpdateDocFormPropPower(item.Text, 2, Me.lvFormFlow)
 
@@ -238,6 +237,7 @@ Partial Public Class FrmSetRight
             End If
         End If
         Try
+            Call AccessDatabase.StartTransTasks()
             ' All three condition boxes empty saves the plain part right. All three filled saves a
             ' right tied to the property condition. Any other mix is refused below.
             If ((cmbpartproplst.Text = "") And (cmbTag.Text = "") And (cmbpartpropvalue.Text = "")) Then
@@ -263,11 +263,13 @@ Partial Public Class FrmSetRight
                     If (Trim(dataType) = "varchar" Or Trim(dataType) = "char" Or Trim(dataType) = "nvarchar") Then
                         If (oper = "<" Or oper = ">") Then
                             MsgBox(GetResourceInfo("M_strno"), MsgBoxStyle.Exclamation)
+                            AccessDatabase.CancelTransTasks()
                             Return False
                         End If
                     ElseIf (Trim(dataType) = "int" Or Trim(dataType) = "float") Then
                         If (oper = "like" Or oper = "not like" Or Not IsNumeric(Trim(Me.cmbpartpropvalue.Text))) Then
                             MsgBox(GetResourceInfo("M_intNolink"), MsgBoxStyle.Exclamation)
+                            AccessDatabase.CancelTransTasks()
                             Return False
                         End If
                     End If
@@ -277,6 +279,7 @@ Partial Public Class FrmSetRight
 
                 Else
                     MsgBox(GetResourceInfoReplace("M_partPronotnull"), MsgBoxStyle.Exclamation)
+                    AccessDatabase.CancelTransTasks()
                     Return False
                 End If
             End If
@@ -293,9 +296,12 @@ Partial Public Class FrmSetRight
                 UpdatePartPropPower(2, Me.lvFlowEdit, propertyName, newValue, oper)
             End If
 
+            AccessDatabase.ExecuteTransTasks()
             Return True
         Catch ex As Exception
-            ' Any failure returns False without a message.
+            ' Any failure shows its message, cancels the transaction and returns False.
+            MsgBox(ex.Message)
+            AccessDatabase.CancelTransTasks()
             Return False
         End Try
 
@@ -329,7 +335,7 @@ Partial Public Class FrmSetRight
                 End If
             Next
         Catch ex As Exception
-            MsgBox(ex.Message)
+            Throw
 
         End Try
 
