@@ -140,6 +140,11 @@ Public Class FrmUsers
 
         blnIsExist = False
 
+        If lvPerson.FocusedItem Is Nothing Then
+            MsgBox(ResourceComm.GetResourceInfo("M_selectAgain"), MsgBoxStyle.Information)
+            Exit Sub
+        End If
+
         ' The sa account is refused before any of the dependency checks run.
         If LCase(lvPerson.FocusedItem().Text) = "sa" Then
             MsgBox("试用版不允许删除sa用户!", MsgBoxStyle.Information)
@@ -222,6 +227,11 @@ Public Class FrmUsers
     End Sub
 
     Private Sub mnuEdit_Click()
+        If lvPerson.FocusedItem Is Nothing Then
+            MsgBox(ResourceComm.GetResourceInfo("M_selectAgain"), MsgBoxStyle.Information)
+            Exit Sub
+        End If
+
         If LCase(lvPerson.FocusedItem().Text) = "sa" Then
             MsgBox("试用版不允许修改sa用户!", MsgBoxStyle.Information)
             Exit Sub
@@ -242,9 +252,10 @@ Public Class FrmUsers
         frmProperty.Tag = Me.Name
         frmProperty.Text = ResourceComm.GetResourceInfo("M_userPerModi")
         Me.Cursor = System.Windows.Forms.Cursors.Default
-        ' The edit window is modeless and frmProperty is kept. frmProperty_proOkClick then writes
-        ' into whichever row is focused when OK is pressed.
-        frmProperty.Show()
+        ' The edit window is modal, so the focused row cannot change before frmProperty_proOkClick
+        ' writes into it. Clearing the field then detaches the WithEvents handler.
+        frmProperty.ShowDialog()
+        frmProperty = Nothing
     End Sub
 
     Private Sub lvPerson_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lvPerson.DoubleClick
@@ -279,7 +290,7 @@ Public Class FrmUsers
             End If
 
         Catch ex As Exception
-            MsgBox(ResourceComm.GetResourceInfo("M_for") + ResourceComm.GetResourceInfo("C_user") + "[" + Trim(lvPerson.FocusedItem().Text) + "]" + ResourceComm.GetResourceInfo("M_operfailed"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfo("M_for") + ResourceComm.GetResourceInfo("C_user") + "[" + Trim(strPsn) + "]" + ResourceComm.GetResourceInfo("M_operfailed"), MsgBoxStyle.Information)
         End Try
     End Sub
 
