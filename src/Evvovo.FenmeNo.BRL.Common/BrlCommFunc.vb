@@ -43,6 +43,7 @@ Public Class BrlCommFunc
             log.OperateResult = ResourceComm.GetResourceInfo("M_fail")
         End If
         log.Update()
+        SaveToLog = True
     End Function
 
     '将客户端发生的事件保存到客户端目录下面的文本文件中
@@ -126,8 +127,9 @@ Public Class BrlCommFunc
             sSql = "select name from " & objType & " where oid = '" & Replace(id, "'", "''") & "' and version = " & ver
         End If
         Dim MyDar As New DEL.Common.Data.BaseDataReader(sSql)
-        MyDar.Read()
-        GetNameFromId = MyDar(0)
+        If MyDar.Read() Then
+            GetNameFromId = MyDar(0)
+        End If
         MyDar.Close()
     End Function
 
@@ -211,10 +213,10 @@ Public Class BrlCommFunc
             Loop
             MyDaRs.Close()
         Else
+            MyDaRs.Close()
             If template Then
                 Return False
             End If
-            MyDaRs.Close()
             sSql = "SELECT * FROM newDictionary  where doctype like '%@default_docclass%'"
             MyDaRs = New BaseDataReader(sSql)
             If MyDaRs.HasRows Then
@@ -359,7 +361,7 @@ Public Class BrlCommFunc
                                 If AccessDatabase.DatabaseType = "sql" Then
                                     sSqlWhere = sSqlWhere & " b." & g_Dictionary.PdmDict(TypeLoop).docName & " like '%" & SqlText(Right(objAttrvalue.Item(i).ToString, CInt(g_Dictionary.PdmDict(TypeLoop).objDigit))) & "' and len('" & SqlText(objAttrvalue.Item(i)) & "')>=" & CInt(g_Dictionary.PdmDict(TypeLoop).objDigit) & " or "
                                 Else
-                                    sSqlWhere = sSqlWhere & "and lower(b." & g_Dictionary.PdmDict(TypeLoop).docName & ") like '%" & SqlText(LCase(Right(objAttrvalue.Item(i), CInt(g_Dictionary.PdmDict(TypeLoop).objDigit)))) & "' and len('" & SqlText(objAttrvalue.Item(i)) & "')>=" & CInt(g_Dictionary.PdmDict(TypeLoop).objDigit) & " or "
+                                    sSqlWhere = sSqlWhere & " lower(b." & g_Dictionary.PdmDict(TypeLoop).docName & ") like '%" & SqlText(LCase(Right(objAttrvalue.Item(i), CInt(g_Dictionary.PdmDict(TypeLoop).objDigit)))) & "' and len('" & SqlText(objAttrvalue.Item(i)) & "')>=" & CInt(g_Dictionary.PdmDict(TypeLoop).objDigit) & " or "
                                 End If
                                 Exit For
                             End If
@@ -462,7 +464,7 @@ Public Class BrlCommFunc
             MyDar1 = New BaseDataReader(sSql)
             Do While MyDar1.Read
                 bCheck = False
-                For AssLoop = 1 To cJ - 1
+                For AssLoop = 1 To cJ
                     If pdmObjAssociated(AssLoop).objAssociatedId = Trim(MyDar1("id").ToString) Then
                         bCheck = True
                         Exit For
@@ -635,6 +637,7 @@ Err000:
                 IsOnlyProp = False
             End If
         End If
+        MyDar.Close()
     End Function
 
     '取得该对象所有唯一的属性
