@@ -24,7 +24,7 @@ Public Class ClassDesign
         tmp = InStrRev(oid, "@")
         ' The identifier must start with "@", have a non-empty class part and have a non-empty id
         ' part. Otherwise a message is shown and clsId and id keep the values they came in with.
-        If Not Left(oid, 1) = "@" Or tmp = 2 Or tmp >= Len(oid) Then
+        If Not Left(oid, 1) = "@" Or tmp <= 2 Or tmp >= Len(oid) Then
             MsgBox(ResourceComm.GetResourceInfo("C_objdaihao") & ":" & oid & ResourceComm.GetResourceInfo("M_Illegal") & "。")
             Exit Sub
         End If
