@@ -81,8 +81,8 @@ Public Class StorageProcess
 
             ' Each update climbs one level and prefixes the parent's id, name, type and product
             ' folder id, joined by the separator *#$&. For folder 7 under 3 under 1, leafpath goes
-            ' 7, then 3*#$&7, then 1*#$&3*#$&7. The loop ends only when no row of this user stays
-            ' below rootId or 1.
+            ' 7, then 3*#$&7, then 1*#$&3*#$&7. The loop ends when no row of this user below
+            ' rootId or 1 can still climb.
             While nCurrentRetCount > 0
                 '回溯找根目录
                 sSqlCmd = "update FenmeNoFolderExpandTemp a ,prdfolder b,prdfolder c " & _
@@ -90,14 +90,16 @@ Public Class StorageProcess
                     "leafnamepath = c.folder_name & '*#$&' &  leafnamepath ," & _
                     "LeafFolderTypePath = c.folderType & '*#$&' & LeafFolderTypePath," & _
                     "LeafProductFolderIdPath =  isnull(c.ProductFolderId,'') & '*#$&' & LeafProductFolderIdPath" & _
-                    " where trim(a.leafid) = trim(str(b.folder_id)) and b.super_id = c.folder_id and a.leafid <> '" & SqlText(rootId) & "'"
+                    " where trim(a.leafid) = trim(str(b.folder_id)) and b.super_id = c.folder_id and a.leafid <> '" & SqlText(rootId) & "'" & _
+                    " and a.userId = '" & SqlText(useId) & "'"
                 AccessDatabase.ExecuteNonQuery(sSqlCmd)
 
                 If nCurrentRetCount = 0 Then
                     Exit While
                 End If
                 sSqlCmd = "select count(leafId) from FenmeNoFolderExpandTemp " & _
-                    "where  (leafid <>'" & SqlText(rootId) & "' and  leafid <> '1') and userId = '" & SqlText(useId) & "'"
+                    "where  (leafid <>'" & SqlText(rootId) & "' and  leafid <> '1') and userId = '" & SqlText(useId) & "'" & _
+                    " and trim(leafid) in (select trim(str(b.folder_id)) from prdfolder b, prdfolder c where b.super_id = c.folder_id)"
                 dRecCheck = New BaseDataReader(sSqlCmd)
                 If dRecCheck.Read = True Then
                     nCurrentRetCount = dRecCheck.Item(0)
@@ -146,7 +148,7 @@ Public Class StorageProcess
 
             ' The snapshot tables V_TempV, V_TempP and V_TempP_2 are rebuilt before they are read
             ' below.
-            DoSqlView()
+            If DoSqlView() = False Then Throw New ApplicationException("DoSqlView")
 
             ' The temp tables have no user column, so every call clears them completely.
             sSqlCmd = "delete from tempA"
@@ -190,7 +192,10 @@ Public Class StorageProcess
             While 1
                 ' Leaving at the level cap jumps straight to naming, so the rows still in TempA
                 ' are not copied to TempB.
-                If lvl > maxlevel Then GoTo SetNames
+                If lvl > maxlevel Then
+                    If dRec2 IsNot Nothing Then dRec2.Close()
+                    GoTo SetNames
+                End If
                 lvl = lvl + 1
 
                 ' The rows now in TempA become the frontier (delflag 1). Their children are
@@ -213,6 +218,7 @@ Public Class StorageProcess
                     AccessDatabase.ExecuteNonQuery(sSqlCmd)
                 End If
                 sSqlCmd = "select subid from tempA where delflag=0 "
+                If dRec2 IsNot Nothing Then dRec2.Close()
                 dRec2 = New BaseDataReader(sSqlCmd)
                 ' When no children were found, the frontier stays in TempA and is copied by the
                 ' insert after the loop.
