@@ -66,10 +66,9 @@ Public Class XMLDataParameter
 
             XmlDoc.Load(My.Application.Info.DirectoryPath & "\XmlDataParameter.xml")
 
-            ' This call reloads XmlDoc from the same file. An element with empty text counts as
-            ' absent, so another element with that name is appended. Later reads find the first
-            ' one.
-            If GetXmlElementValue(elementID) <> "" Then
+            ' An existing element is updated, even one with empty text; otherwise a new element
+            ' with that name is appended.
+            If XmlDoc.SelectSingleNode("//ParamSet").SelectSingleNode(elementID) IsNot Nothing Then
                 xmlNode = XmlDoc.SelectSingleNode("//ParamSet")
                 xmlNodeC = xmlNode.SelectSingleNode(elementID)
                 xmlNodeC.InnerText = elementValue
