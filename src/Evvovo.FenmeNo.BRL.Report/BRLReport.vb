@@ -152,6 +152,7 @@ Public Class BRLReport
                 rds.Close()
                 Return ResourceComm.GetResourceInfo("M_TheModIdHadBeUsedPRename")
             End If
+            rds.Close()
         End If
 
         ''检查ID和Name不能为空
@@ -388,15 +389,9 @@ Public Class BRLReport
             k = 0
         End If
         ReDim arrClsIds(0)
-        If iType = 1 Then
-            sqlcommand = "delete from  reportdotinfo where oid='" & SqlStr(reportId) & "'"
-            AccessDatabase.ExecuteNonQuery(sqlcommand)
-            sqlcommand = "delete from  ReportField where reportid='" & SqlStr(reportId) & "'"
-            AccessDatabase.ExecuteNonQuery(sqlcommand)
-        End If
         sqlcommand = "select oid from reportdotinfo where oid='" & SqlStr(reportId) & "'"
         Dim rs = New BaseDataReader(sqlcommand)
-        If rs.HasRows Then
+        If iType <> 1 AndAlso rs.HasRows Then
             SaveReport = ResourceComm.GetResourceInfo("M_ReportModIdHadExistPRename")
             rs.Close()
         Else
@@ -408,6 +403,12 @@ Public Class BRLReport
                 connection.Open()
                 Dim transaction As DbTransaction = connection.BeginTransaction()
                 Try
+                    If iType = 1 Then
+                        sqlcommand = "delete from  reportdotinfo where oid='" & SqlStr(reportId) & "'"
+                        AccessDatabase.ExecuteNonQuery(sqlcommand, transaction)
+                        sqlcommand = "delete from  ReportField where reportid='" & SqlStr(reportId) & "'"
+                        AccessDatabase.ExecuteNonQuery(sqlcommand, transaction)
+                    End If
                     '添加一条报表定义信息
                     i = 0
                     For j = 0 To UBound(fields)
@@ -1527,9 +1528,9 @@ err_exec:
                         sumPriceStr = CDbl(PriceStr) * CDbl(SumStr)
                         sumWeightStr = CDbl(WeightStr) * CDbl(SumStr)
                     Case "weight"
-                        WeightStr1 = IIf(propValue = "", "0", SumStr)
+                        WeightStr1 = IIf(propValue = "", "0", propValue)
                     Case "price"
-                        PriceStr1 = IIf(propValue = "", "0", SumStr)
+                        PriceStr1 = IIf(propValue = "", "0", propValue)
                 End Select
             Next
         Else
@@ -2249,6 +2250,7 @@ err_end:
         End If
         data = New BaseDataReader(SQLStr)
         If Not data.HasRows Then
+            data.Close()
             GetPartToDocTypes = ""
         Else
             str = "@@"
@@ -2353,7 +2355,7 @@ err_end:
                 Case Else
                     If InStr(1, clsPropName, "(" & ResourceComm.GetResourceInfo("C_defrelpro") & ")") > 0 Then
                         Dim strsql As String
-                        strsql = "select * from classprops where lower(class)='parttopart' and  lower(name)='" & SqlStr(Mid(clsPropName, 1, InStr(1, clsPropName, "(" & ResourceComm.GetResourceInfo("C_defrelpro") & ")") - 1)) & "'"
+                        strsql = "select * from classprops where lower(class)='parttopart' and  lower(name)='" & SqlStr(LCase(Mid(clsPropName, 1, InStr(1, clsPropName, "(" & ResourceComm.GetResourceInfo("C_defrelpro") & ")") - 1))) & "'"
                         newrds = New BaseDataReader(strsql)
                         If Not newrds.Read Then
                             GetClsPropID = ""
@@ -2362,7 +2364,7 @@ err_end:
                         End If
                         newrds.Close()
                     Else
-                        Dim strsql As String = "select * from classprops where lower(class)='" & SqlStr(clsId) & "' and  lower(name)='" & SqlStr(clsPropName) & "'"
+                        Dim strsql As String = "select * from classprops where lower(class)='" & SqlStr(LCase(clsId)) & "' and  lower(name)='" & SqlStr(LCase(clsPropName)) & "'"
                         newrds = New BaseDataReader(strsql)
 
                         If Not newrds.Read Then
