@@ -68,7 +68,7 @@ Public Class OrderPSM
     ''' </summary>
     Public Property SubNum() As Double
         Get
-            SubNum = CInt(CurrentDataRow("SubNum"))
+            SubNum = CDbl(CurrentDataRow("SubNum"))
         End Get
         Set(value As Double)
             CurrentDataRow("SubNum") = value
