@@ -77,12 +77,12 @@ Public Class ConfigurationChildCondition
                     If Left(m_strBracket(i), 1) = "(" Then
                         ' GetSpec and GetCodeValue return blank for ids or codes that TransAll
                         ' has not loaded.
-                        strExp = strExp & m_strLogic(i) & " " & m_strBracket(i) & m_strSpecId(i) & " (" & GetSpec(m_strSpecId(i)) & ") " & m_strOperator(i) & " " & m_strCode(i) & " (" & GetCodeValue(m_strSpecId(i), m_strCode(i)) & ")"
+                        strExp = strExp & m_strLogic(i) & " " & m_strBracket(i) & m_strSpecId(i) & " (" & GetSpec(m_strSpecId(i)) & ") " & m_strOperator(i) & " " & m_strCode(i) & " (" & GetCodeValue(m_strSpecId(i), m_strCode(i)) & ") "
                     Else
                         strExp = strExp & m_strLogic(i) & " " & m_strSpecId(i) & " (" & GetSpec(m_strSpecId(i)) & ") " & m_strOperator(i) & " " & m_strCode(i) & " (" & GetCodeValue(m_strSpecId(i), m_strCode(i)) & ") " & m_strBracket(i) & " "
                     End If
                 Else
-                    strExp = strExp & m_strLogic(i) & " " & m_strSpecId(i) & " (" & GetSpec(m_strSpecId(i)) & ") " & m_strOperator(i) & " " & m_strCode(i) & " (" & GetCodeValue(m_strSpecId(i), m_strCode(i)) & ")"
+                    strExp = strExp & m_strLogic(i) & " " & m_strSpecId(i) & " (" & GetSpec(m_strSpecId(i)) & ") " & m_strOperator(i) & " " & m_strCode(i) & " (" & GetCodeValue(m_strSpecId(i), m_strCode(i)) & ") "
                 End If
             Next
 
@@ -264,8 +264,8 @@ Public Class ConfigurationChildCondition
                     iBalanceNumber = iBalanceNumber + Len(m_strBracket(i))
                 Else
                     If iBalanceNumber < Len(m_strBracket(i)) Then
-                        iBalanceNumber = 0
                         iAddLeft = iAddLeft - Len(m_strBracket(i)) + iBalanceNumber
+                        iBalanceNumber = 0
                     Else
                         iBalanceNumber = iBalanceNumber - Len(m_strBracket(i))
                     End If
@@ -552,8 +552,8 @@ Public Class ConfigurationChildCondition
         NowCondition = False '记录当前条件的真假值
         AllPreCondition = True '记录原来条件的真假值
         ' AllPreCondition starts True, so a first row folded as "and" yields its own value.
-        ' This write stays on row 0 after the call returns.
-        m_strLogic(0) = "并且" '第一个条件设置为“and”
+        ' Row 0 is set back to blank once the loop is done.
+        m_strLogic(0) = Resource.ResourceComm.GetResourceInfo("C_and") '第一个条件设置为“and”
 
         ' Rows fold strictly left to right with no precedence, so "a or b and c" evaluates as
         ' (a or b) and c. Any logic other than the "and" resource text is treated as "or".
@@ -629,6 +629,7 @@ Public Class ConfigurationChildCondition
                 End Select
             End If
         Next i
+        m_strLogic(0) = ""
 
         Succeed = AllPreCondition
     End Function
