@@ -21,12 +21,15 @@ Public Class ConfigurationCommFunc
             sqlStr = "select top 1 listno from cfggroupcondition where superid='" & Replace(superId, "'", "''") & "' and superver=" & superVer & " and name='" & Replace(Name, "'", "''") & "' and subid='" & Replace(subID, "'", "''") & "' and viewtype=" & CStr(viewType) & " order by listno desc"
         End If
         Dim br As New BaseDataReader(sqlStr)
-        If Not br.Read Then
-            GetCfgListNo = 0
-        Else
-            GetCfgListNo = CShort(br("listNo")) + 1
-        End If
-        br.Close()
+        Try
+            If Not br.Read Then
+                GetCfgListNo = 0
+            Else
+                GetCfgListNo = CShort(br("listNo")) + 1
+            End If
+        Finally
+            br.Close()
+        End Try
     End Function
 #End Region
 
@@ -67,7 +70,7 @@ Public Class ConfigurationCommFunc
             If Not bs Is Nothing Then
                 bs = Nothing
             End If
-            Return True
+            Throw
         End Try
 
     End Function
