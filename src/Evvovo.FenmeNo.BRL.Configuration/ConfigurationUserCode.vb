@@ -21,6 +21,7 @@ Public Class ConfigurationUserCode
         Sqlreader = New BaseDataReader(strSql)
         m_iSpecNumber = 0
         If Sqlreader.HasRows = False Then
+            Sqlreader.Close()
             Exit Sub
         End If
 
@@ -48,6 +49,7 @@ Public Class ConfigurationUserCode
 
             sqlreader = New BaseDataReader(strText)
             If sqlreader.HasRows() = False Then
+                sqlreader.Close()
                 arr = Nothing
                 Exit Sub
             End If
@@ -61,9 +63,11 @@ Public Class ConfigurationUserCode
             End While
             sqlreader.Close()
         Catch ex As Exception
+            arr = Nothing
             If sqlreader IsNot Nothing AndAlso sqlreader.IsClosed = False Then
                 sqlreader.Close()
             End If
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
@@ -95,10 +99,12 @@ Public Class ConfigurationUserCode
         Try
 
             DelCFGstatus(innerCode, statusID)
-            DelCFGUserCode(statusID, innerCode, Nothing, Nothing)
+            If Not DelCFGUserCode(statusID, innerCode, Nothing, Nothing) Then
+                AccessDatabase.CancelTransTasks()
+                Return False
+            End If
 
-            AccessDatabase.ExecuteTransTasks()
-            Return True
+            Return AccessDatabase.ExecuteTransTasks() = ""
         Catch ex As Exception
             AccessDatabase.CancelTransTasks()
 
@@ -115,6 +121,7 @@ Public Class ConfigurationUserCode
 
         Catch ex As Exception
 
+            Throw
         End Try
     End Sub
     Public Function DelCFGUserCode(ByVal statusID As String, Optional ByVal innerCode As String = "", Optional ByVal usedCode As ArrayList = Nothing, Optional ByVal unusedCode As ArrayList = Nothing) As Boolean
@@ -138,6 +145,7 @@ Public Class ConfigurationUserCode
                 strSQL = "delete from UserCfgCode where InnerCode='" & SqlText(innerCode.ToString.Trim) & "' and statusid='" & SqlText(statusID) & "'"
                 AccessDatabase.ExecuteNonQuery(strSQL)
             End If
+            Return True
         Catch ex As Exception
             Return False
         End Try
@@ -247,6 +255,7 @@ Public Class ConfigurationUserCode
 
             sqlReader = New BaseDataReader(strSQL)
             If sqlReader.HasRows = False Then
+                sqlReader.Close()
                 arr = Nothing
                 Exit Sub
             End If
@@ -273,9 +282,10 @@ Public Class ConfigurationUserCode
         Try
 
 
-            Dim strSQL As String = "select * from usercfgcode where ProductId='" & SqlText(innerCode.ToString.Trim) & "' and statusid='" & SqlText(statusID.ToString.Trim) & "'"
+            Dim strSQL As String = "select * from usercfgcode where InnerCode='" & SqlText(innerCode.ToString.Trim) & "' and statusid='" & SqlText(statusID.ToString.Trim) & "'"
             sqlReader = New BaseDataReader(strSQL)
             If sqlReader.HasRows = False Then
+                sqlReader.Close()
 
                 arr = Nothing
                 Exit Sub
