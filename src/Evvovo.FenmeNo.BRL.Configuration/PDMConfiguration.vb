@@ -167,7 +167,7 @@ Public Class PDMConfiguration
                                         myArgs3(0) = Right(myArgs3(0), Len(myArgs3(0)) - 1)
                                     End If
                                     If InStr(1, Trim(myArgs3(1)), ")") <> 0 Then
-                                        myArgs3(1) = Right(myArgs3(1), Len(myArgs3(1)) - 1)
+                                        myArgs3(1) = Left(Trim(myArgs3(1)), Len(Trim(myArgs3(1))) - 1)
                                     End If
 
 
@@ -221,7 +221,7 @@ Public Class PDMConfiguration
                                         myArgs2(0) = Right(myArgs2(0), Len(myArgs2(0)) - 1)
                                     End If
                                     If InStr(1, Trim(myArgs2(1)), ")") <> 0 Then
-                                        myArgs2(1) = Right(myArgs2(1), Len(myArgs2(1)) - 1)
+                                        myArgs2(1) = Left(Trim(myArgs2(1)), Len(Trim(myArgs2(1))) - 1)
                                     End If
                                     If Not IsHasObj(myArgs2(0), False, hasObj, arrCondition, myArgs2(1)) Then
                                         If Not hasObj Then
@@ -247,8 +247,8 @@ Public Class PDMConfiguration
                                                 Else
                                                     m_CfgVarvalue(iUsedValueCount).used = False
                                                 End If
+                                                iUsedValueCount += 1
                                             Next
-                                            iUsedValueCount += 1
 
                                         Else
                                             ReDim Preserve m_CfgVarvalue(iUsedValueCount)
@@ -259,7 +259,7 @@ Public Class PDMConfiguration
                                         End If
                                     Else
                                         'not exists,  maybe only one 
-                                        For i = 1 To UBound(m_CfgVarvalue)
+                                        For i = 0 To UBound(m_CfgVarvalue)
                                             If Trim(m_CfgVarvalue(i).Code) = Trim(myArgs2(1)) Then 'no encode
                                                 m_CfgVarvalue(i).used = True
                                                 Exit For
@@ -300,7 +300,7 @@ Public Class PDMConfiguration
                                         myArgs3(0) = Right(myArgs3(0), Len(myArgs3(0)) - 1)
                                     End If
                                     If InStr(1, Trim(myArgs3(1)), ")") <> 0 Then
-                                        myArgs3(1) = Right(myArgs3(1), Len(myArgs3(1)) - 1)
+                                        myArgs3(1) = Left(Trim(myArgs3(1)), Len(Trim(myArgs3(1))) - 1)
                                     End If
 
                                     If Me.IsHasObj(myArgs3(0)) = False Then
@@ -328,7 +328,7 @@ Public Class PDMConfiguration
                                         iUsedCfgCount += 1
                                     Else
                                         'no need add any value
-                                        For i = 1 To UBound(m_CfgVarvalue)
+                                        For i = 0 To UBound(m_CfgVarvalue)
                                             If Trim(m_CfgVarvalue(i).Code) = Trim(myArgs3(1)) Then
                                                 m_CfgVarvalue(i).used = True
                                                 Exit For
@@ -341,7 +341,7 @@ Public Class PDMConfiguration
                                         myArgs2(0) = Right(myArgs2(0), Len(myArgs2(0)) - 1)
                                     End If
                                     If InStr(1, Trim(myArgs2(1)), ")") <> 0 Then
-                                        myArgs2(1) = Right(myArgs2(1), Len(myArgs2(1)) - 1)
+                                        myArgs2(1) = Left(Trim(myArgs2(1)), Len(Trim(myArgs2(1))) - 1)
                                     End If
 
                                     If Me.IsHasObj(myArgs2(0)) = False Then
@@ -362,12 +362,12 @@ Public Class PDMConfiguration
                                                 Else
                                                     m_CfgVarvalue(iUsedValueCount).used = False
                                                 End If
+                                                iUsedValueCount += 1
                                             Next
-                                            iUsedValueCount += 1
                                         End If
                                         iUsedCfgCount += 1
                                     Else
-                                        For i = 1 To UBound(m_CfgVarvalue)
+                                        For i = 0 To UBound(m_CfgVarvalue)
                                             If Trim(m_CfgVarvalue(i).Code) = Trim(myArgs2(1)) Then
                                                 m_CfgVarvalue(i).used = True
                                                 Exit For
@@ -713,6 +713,7 @@ Public Class PDMConfiguration
             While myReader.Read()
                 arr.Add(myReader("condition").ToString().Trim())
             End While
+            myReader.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information)
@@ -748,7 +749,7 @@ Public Class PDMConfiguration
                 While myReader1.Read()
                     sSql = "delete from pdm_bom_cfg where cfgsuperid='" & Trim(myReader("cfgsuperid").ToString()) & _
                     "' and cfgsuperver=" & myReader("cfgsuperver").ToString() & _
-                    " and cfgsubid='" & Trim(myReader("cfgsubid").ToString()) & "' and cfgcondition like '" & Trim(myReader("Cfgcondition").ToString()) & "' and cfgoperation='" & Trim(myReader("cfgoperation").ToString()) & "' and cfgvalue=" & myReader("cfgvalue").ToString() & " and cfgindex=" & myReader("cfgindex").ToString() & ""
+                    " and cfgsubid='" & Trim(myReader("cfgsubid").ToString()) & "' and cfgcondition like '" & Trim(myReader("Cfgcondition").ToString()) & "' and cfgoperation='" & Trim(myReader("cfgoperation").ToString()) & "' and cfgvalue=" & myReader("cfgvalue").ToString() & " and cfgindex=" & myReader1("cfgindex").ToString() & ""
                     AccessDatabase.ExecuteNonQuery(sSql)
                 End While
                 myReader1.Close()
