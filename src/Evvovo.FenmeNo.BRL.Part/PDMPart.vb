@@ -233,6 +233,10 @@ Public Class PDMPart
             For i = 1 To nCount
                 m_colValue.Remove(1)
             Next
+            nCount = m_colAttr.Count
+            For i = 1 To nCount
+                m_colAttr.Remove(1)
+            Next
         End Set
     End Property
     '子零件
@@ -250,7 +254,7 @@ Public Class PDMPart
         Dim cAttr As Collection
         Dim nNumber As Double
         Dim curValue As Object
-        Dim retValue As Integer
+        Dim retValue As Double
 
         Dim sqlString As String = ""
 
@@ -279,7 +283,7 @@ Public Class PDMPart
         While (dsSub.EOF = False)
             nNumber = CType(dsSub.CurrentDataRow.Item("Number"), Double)
             If m_bCfg Then
-                retValue = CType(CheckPart(CType(dsSub.CurrentDataRow.Item("subId"), String)), Integer)
+                retValue = CheckPart(CType(dsSub.CurrentDataRow.Item("subId"), String))
                 If retValue = -1 Then     '不合格处理
                     GoTo Part_next
                 Else
@@ -522,13 +526,17 @@ group_conf:
     Sub SetValue(ByVal f As String, ByVal v As Object)
         '先删除属性值
         Dim i As Integer
-        For i = 1 To m_colValue.Count
-            If (CType(m_colProperty.Item(i), ClassProperty).Name = "number") Then
+        For i = 1 To m_colAttr.Count
+            If (m_colAttr.Item(i).ToString = "number") Then
                 Exit For
             End If
         Next
         m_colValue.Remove("number")
-        m_colValue.Add(CDbl(v), f, i)
+        If i > m_colValue.Count Then
+            m_colValue.Add(CDbl(v), f)
+        Else
+            m_colValue.Add(CDbl(v), f, i)
+        End If
     End Sub
     '获取零件属相和值
     ''' <summary>
@@ -717,6 +725,12 @@ Next_I:
             End If
 
             AccessDatabase.ExecuteNonQuery(sqlString)
+            If AccessDatabase.DatabaseType = "sql" Then     '对master视图
+                sqlString = "delete from cfgcondition where superid='" + SqlStr(m_colValue.Item("id").ToString) + "' and superver=" + CStr(CInt(m_colValue.Item("version"))) & " and subid='" & SqlStr(objGroup.Name) & "'"
+            Else
+                sqlString = "delete from cfgcondition where upper(superid)='" + SqlStr(UCase(m_colValue.Item("id").ToString)) + "' and superver=" + CStr(CInt(m_colValue.Item("version"))) & " and upper(subid)='" & SqlStr(UCase(objGroup.Name)) & "'"
+            End If
+            AccessDatabase.ExecuteNonQuery(sqlString)
             Exit Sub
         End If
 
@@ -797,7 +811,7 @@ Next_I:
 
             If serialNoSet = 0 Then
                 If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                    sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + (CStr(Ver - 1)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+                    sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + (CStr(Ver - 1)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(viewType)
                 Else
                     sqlString = "select serial from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + (CStr(Ver - 1)) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(viewType)
                 End If
@@ -841,9 +855,9 @@ Next_I:
 
         ElseIf (iType = 1 Or iType = 2) Then
             If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                sqlString = "select superid,viewtype,number from parttogroup where superid='" + SqlStr(m_partId) + "' and superver=" + (CStr(Ver)) & " and name='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+                sqlString = "select superid,viewtype,number from parttogroup where superid='" + SqlStr(m_partId) + "' and superver=" + (CStr(Ver)) & " and name='" & SqlStr(subId) & "' and viewtype=" & CStr(viewType)
             Else
-                sqlString = "select superid,viewtype,pdmnumber from parttogroup where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + (CStr(Ver)) & " and upper(name)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(m_viewType)
+                sqlString = "select superid,viewtype,pdmnumber from parttogroup where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + (CStr(Ver)) & " and upper(name)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(viewType)
             End If
 
 
@@ -983,9 +997,9 @@ Next_I:
                     Next
                 End If
                 If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                    sqlString = sqlString & "[number]=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "'"
+                    sqlString = sqlString & "[number]=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
                 Else
-                    sqlString = sqlString & "pdmnumber=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "'"
+                    sqlString = sqlString & "pdmnumber=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
                 End If
                 AccessDatabase.ExecuteNonQuery(sqlString)
                 AddSubWithViewType = True
