@@ -370,9 +370,9 @@ continueend:
         Dim strSQL As String
         If m_viewType = 0 Then
             If Evvovo.FenmeNo.DEL.Common.AccessDatabase.DatabaseType = "sql" Then
-                strSQL = "delete from grouptopart where name='" & SqlText(m_name) & "' and subid='" & SqlText(id) & "'"
+                strSQL = "delete from grouptopart where superid='" & SqlText(m_superId) & "' and superver=" & m_superVer & " and name='" & SqlText(m_name) & "' and subid='" & SqlText(id) & "'"
             Else
-                strSQL = "delete from grouptopart where upper(name)='" & UCase(SqlText(m_name)) & "' and upper(subid)='" & UCase(SqlText(id)) & "'"
+                strSQL = "delete from grouptopart where upper(superid)='" & UCase(SqlText(m_superId)) & "' and superver=" & m_superVer & " and upper(name)='" & UCase(SqlText(m_name)) & "' and upper(subid)='" & UCase(SqlText(id)) & "'"
             End If
         Else
             ' A nonzero view type deletes only rows with exactly that view type.
