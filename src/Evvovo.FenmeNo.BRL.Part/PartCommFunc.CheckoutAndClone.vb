@@ -62,6 +62,7 @@ Partial Public Class PartCommFunc
                 For Each prodoc() As String In cln
                     If Split(PdmDocMaster.GetDocStatus(prodoc(0), 0), "%%%%", -1)(0) = "1" Then
                         sRet = "检出的零件有共图附件被检出，不允许不升版检出。"
+                        AccessDatabase.CancelTransTasks()
                         Return sRet
                     End If
                 Next
@@ -141,11 +142,14 @@ Partial Public Class PartCommFunc
                 dr.Close()
                 Return sErr
             End If
-            sPartName = Trim(dr.Item("Name").ToString())
-            sPartProp = Trim(dr.Item("allcustomprop").ToString())
-            esecuLevel = dr.Item("securityLevel")
-            mattr = dr.Item("Class")
-            dr.Close()
+            Try
+                sPartName = Trim(dr.Item("Name").ToString())
+                sPartProp = Trim(dr.Item("allcustomprop").ToString())
+                esecuLevel = dr.Item("securityLevel")
+                mattr = dr.Item("Class")
+            Finally
+                dr.Close()
+            End Try
 
             If AccessDatabase.DatabaseType = "sql" Then
                 sSql = "where id='" & QuoteText(id) & "' and version=" & ver
@@ -212,7 +216,7 @@ Partial Public Class PartCommFunc
             sSql = "insert into pmaster(id,name,class,attr,securitylevel,holder,allcustomprop)"
             sSql = sSql & " values('" & QuoteText(newId) & "', '" &
                 QuoteText(sPartName) & "'," & mattr & ", 1," & esecuLevel & ",'" &
-                QuoteText(g_PdmSystem.CurUser) & " ','" & QuoteText(sPartProp) & "')"
+                QuoteText(g_PdmSystem.CurUser) & "','" & QuoteText(sPartProp) & "')"
 
             AccessDatabase.ExecuteNonQuery(sSql)
 
@@ -331,7 +335,7 @@ Partial Public Class PartCommFunc
                 If g.GroupType = 0 Then
                     p2.AddSub(1, g.Name, 0, g.Number, g.Remark, 0, g.ViewType)
                 Else
-                    p2.AddSub(2, g.Name, 0, g.Number, g.Remark, g.ViewType, 1)
+                    p2.AddSub(2, g.Name, 0, g.Number, g.Remark, 1, g.ViewType)
                 End If
 
                 pg = New PDMPartGroup
@@ -395,7 +399,7 @@ Partial Public Class PartCommFunc
             dr.Close()
             GetProductPart = mRetCol
         Catch ex As Exception
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             GetProductPart = Nothing
         End Try
     End Function
