@@ -63,7 +63,7 @@ Partial Public Class PartCommFunc
                 If CStr(colValue.Item(intIndex)) = "" Then
                     strSql = strSql & "null,"
                 Else
-                    strSql = strSql & "'" & CDate(colValue.Item(intIndex)) & "',"
+                    strSql = strSql & "'" & CDate(colValue.Item(intIndex)).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',"
                 End If
             Else
                 If CStr(colValue.Item(intIndex)) = "" Then
@@ -354,6 +354,7 @@ Partial Public Class PartCommFunc
 
             DelPart = ""
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
             DelPart = ResourceComm.GetResourceInfo("M_ErrorMessage") & ex.Message
         End Try
     End Function
