@@ -160,12 +160,15 @@ Partial Public Class PartCommFunc
                                         & CInt(drSub("Viewtype")) & ")"
                 AccessDatabase.ExecuteNonQuery(sSql)
             End If
+            drHadExisted.Close()
         Loop
         drSub.Close()
 
         ' Returning here keeps the success path from falling into the error label below.
         Return True
 CloneError:
+        If drSub IsNot Nothing Then drSub.Close()
+        If drHadExisted IsNot Nothing Then drHadExisted.Close()
         Return False
     End Function
 
@@ -196,6 +199,7 @@ CloneError:
                 bSuccess = False
             End If
         Else
+            dr.Close()
             bSuccess = False
         End If
 
@@ -261,8 +265,9 @@ CloneError:
                            & " select superid," & newVer & ",subid,subver,pdmnumber,serial," & strPropertyName & " viewtype " _
                            & " from parttopart where upper(superid)='" & Replace(UCase(partId), "'", "''") & "'"
                 sSql += " and superver=" & partVer
+                AccessDatabase.ExecuteNonQuery(sSql)
 
-                sSql = "insert into parttogroup (superid,superver,name,[number],grouptype,Remark,serial,viewtype)" _
+                sSql = "insert into parttogroup (superid,superver,name,pdmnumber,grouptype,Remark,serial,viewtype)" _
                             & " select superid," & newVer & ",name,pdmnumber,grouptype,remark,serial,viewtype" _
                             & " from parttogroup where upper(superid)='" & Replace(UCase(partId), "'", "''") & "'"
                 sSql += " and superver=" & partVer
@@ -351,8 +356,8 @@ CloneError:
                              & " where id ='" & Replace(partId, "'", "''") & "'"
         Dim dr As New BaseDataReader(sSql)
         ' An aggregate always returns one row. When the part has no revisions, that row holds a
-        ' null, and CInt on it raises an exception.
-        If dr.Read() Then
+        ' null, and the result is then 0.
+        If dr.Read() AndAlso Not IsDBNull(dr(0)) Then
             GetPartMaxVer = CInt(dr(0))
         End If
         dr.Close()
