@@ -217,8 +217,10 @@ Partial Public Class PartCommFunc
                    tableNameO & " o," & tableNameU & " u where o.o_id=u.u_subid " & _
                    " and o.o_superid=u.u_superid and o.o_superver=u.u_superver"
             Else
-                sqlstr = "update " & tableNameO & " set o_number=(select u_number from " & _
-                     tableNameO & " o," & tableNameU & " u where o.o_id=u.u_subid " & _
+                sqlstr = "update " & tableNameO & " o set o_number=(select u_number from " & _
+                     tableNameU & " u where o.o_id=u.u_subid " & _
+                     " and o.o_superid=u.u_superid and o.o_superver=u.u_superver and rownum=1)," & _
+                     "o_remark=(select u_remark from " & tableNameU & " u where o.o_id=u.u_subid " & _
                      " and o.o_superid=u.u_superid and o.o_superver=u.u_superver and rownum=1)"
             End If
             AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
@@ -242,8 +244,22 @@ Partial Public Class PartCommFunc
             ds.DbSelectFullSql(sqlstr, ph)
             AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", ph)
             AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", ph)
+            ph.Commit()
         Catch ex As Exception
+            If AccessDatabase.DatabaseType <> "sql" Then
+                Try
+                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", ph)
+                Catch
+                End Try
+                Try
+                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", ph)
+                Catch
+                End Try
+            End If
+            ph.Rollback()
             Throw (ex)
+        Finally
+            Dc_BaseDc.Close()
         End Try
         Return ds
     End Function
