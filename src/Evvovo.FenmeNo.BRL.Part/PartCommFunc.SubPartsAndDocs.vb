@@ -164,7 +164,7 @@ Partial Public Class PartCommFunc
                 If Not colAttr Is Nothing Then
                     For i = 1 To colAttr.Count
                         If DirectCast(colAttr.Item(i), ClassProperty).DataType = "int" Or DirectCast(colAttr.Item(i), ClassProperty).DataType = "float" Then
-                            strAttr &= DirectCast(colAttr.Item(i), ClassProperty).Name & "=" & IIf(colAttrValue.Item(i).ToString = "", "null", colAttrValue.Item(i)).ToString & ","
+                            strAttr &= DirectCast(colAttr.Item(i), ClassProperty).Name & "=" & IIf(colAttrValue.Item(i).ToString = "", "null", "'" & Replace(colAttrValue.Item(i).ToString, "'", "''") & "'").ToString & ","
                         Else
                             strAttr &= DirectCast(colAttr.Item(i), ClassProperty).Name & "='" & Replace(colAttrValue.Item(i).ToString, "'", "''") & "',"
                         End If
@@ -178,7 +178,7 @@ Partial Public Class PartCommFunc
                 strSQL = strAttr & " and (viewtype=" & viewType & ")"
                 reader.Close()
                 AccessDatabase.ExecuteNonQuery(strSQL)
-                If Define.g_FunctionConfig.HasView Then
+                If Define.g_FunctionConfig.HasView AndAlso Not viewtypeAutoCols Is Nothing Then
                     For i = 1 To viewtypeAutoCols.Count
                         strSQL = strAttr & " and (viewtype=" & viewtypeAutoCols.Item(i).ToString & ")"
                         AccessDatabase.ExecuteNonQuery(strSQL)
@@ -193,7 +193,7 @@ Partial Public Class PartCommFunc
             If AccessDatabase.DatabaseType = "sql" Then
                 strSQL = "select top 1 serial from parttopart where superid='" & Replace(curPart.PartID, "'", "''") & "' and superver=" & curPart.Ver & " and (viewtype=" & viewType & ") order by serial desc"
             Else
-                strSQL = "select max(serial) from parttopart where upper(superid)='" & UCase(Replace(curPart.PartID, "'", "''")) & "' and superver=" & curPart.Ver & " and (viewtype=" & viewType & ") order by serial desc"
+                strSQL = "select max(serial) from parttopart where upper(superid)='" & UCase(Replace(curPart.PartID, "'", "''")) & "' and superver=" & curPart.Ver & " and (viewtype=" & viewType & ")"
             End If
             reader = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(strSQL)
             If Not reader.Read Then
@@ -229,7 +229,7 @@ Partial Public Class PartCommFunc
             End If
             strSQL = Microsoft.VisualBasic.Left(strSQL, Len(strSQL) - 1) & ")"
             AccessDatabase.ExecuteNonQuery(strSQL)
-            If Define.g_FunctionConfig.HasView Then
+            If Define.g_FunctionConfig.HasView AndAlso Not viewtypeAutoCols Is Nothing Then
                 For i = 1 To viewtypeAutoCols.Count
                     If AccessDatabase.DatabaseType = "sql" Then
                         strSQL = "select superid from parttopart where superid='" & Replace(curPart.PartID, "'", "''") & "' and superver=" & curPart.Ver & " and subid='" & Replace(subId, "'", "''") & "' and viewtype=" & viewtypeAutoCols.Item(i).ToString()
