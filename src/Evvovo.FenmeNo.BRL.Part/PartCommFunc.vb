@@ -319,7 +319,7 @@ createerr:
             strSql = "select * from cfgcondition where upper(superid)='" & QuoteSqlText(UCase(oldId)) & "' and superver=" & oldVer
         End If
         cfgReader = New Data.BaseDataReader(strSql)
-        If cfgReader.Read Then
+        Do While cfgReader.Read
             ' The insert names no columns, so the values must match the cfgcondition column
             ' order: superid, superver, subId, listNo, LogicOperation, Value, Condition,
             ' Viewtype. Null LogicOperation and Value are stored as empty strings.
@@ -329,7 +329,7 @@ createerr:
                  QuoteSqlText(IIf(IsDBNull(cfgReader.Item("Value")), "", cfgReader.Item("Value")).ToString) & _
                  "','" & QuoteSqlText(Trim(cfgReader.Item("Condition").ToString())) & "'," & CInt(cfgReader.Item("Viewtype")) & ")"
             AccessDatabase.ExecuteNonQuery(strSql)
-        End If
+        Loop
         cfgReader.Close()
 
         If AccessDatabase.DatabaseType = "sql" Then
@@ -338,7 +338,7 @@ createerr:
             strSql = "select * from cfggroupcondition where upper(superid)='" & QuoteSqlText(UCase(oldId)) & "' and superver=" & oldVer
         End If
         cfgReader = New Data.BaseDataReader(strSql)
-        If cfgReader.Read Then
+        Do While cfgReader.Read
             ' Same positional insert for cfggroupcondition: superid, superver, Name, subId,
             ' listNo, Condition, Viewtype. Viewtype is taken from the source row.
             strSql = "insert into cfggroupcondition values('" & QuoteSqlText(newId) & "'," & newVer & ",'" & _
@@ -346,7 +346,7 @@ createerr:
                     QuoteSqlText(Trim(cfgReader.Item("subId").ToString())) & "'," & CInt(cfgReader.Item("listNo")) & ",'" & _
                     QuoteSqlText(Trim(cfgReader.Item("Condition").ToString())) & "'," & CInt(cfgReader.Item("Viewtype")) & ")"
             AccessDatabase.ExecuteNonQuery(strSql)
-        End If
+        Loop
         cfgReader.Close()
     End Sub
 
@@ -368,7 +368,11 @@ createerr:
         ' returned as their message text.
         Try
 
-            strSql = "select * from pmaster where id='" & QuoteSqlText(partId) & "'"
+            If AccessDatabase.DatabaseType = "sql" Then
+                strSql = "select * from pmaster where id='" & QuoteSqlText(partId) & "'"
+            Else
+                strSql = "select * from pmaster where upper(id)='" & QuoteSqlText(UCase(partId)) & "'"
+            End If
             reader = New Data.BaseDataReader(strSql)
             If Not reader.Read() Then
                 CheckBeforeCheckout = ResourceComm.GetResourceInfoReplace("M_ErrorNotFindPart") & " [ " & partId & " ]。"
@@ -427,6 +431,12 @@ createerr:
             CheckBeforeCheckout = ""
 
         Catch ex As Exception
+            If reader IsNot Nothing Then
+                Try
+                    reader.Close()
+                Catch
+                End Try
+            End If
             CheckBeforeCheckout = ex.Message
         End Try
     End Function
