@@ -13,6 +13,9 @@ Public Class FunRole
     Private m_objectOne As String
     Private m_objectTwo As String
 #End Region
+    Private Shared Function SqlText(ByVal s As String) As String
+        Return Replace(s, "'", "''")
+    End Function
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Dim newEnum As IEnumerator
@@ -217,13 +220,14 @@ Public Class FunRole
             sdr.Close()
             LoadAllObject = True
         Else
+            sdr.Close()
             LoadAllObject = False
         End If
 
     End Function
 
     Public Sub DelFunRoleOfPerson()
-        Dim sql As String = "delete FROM funroleuser where personid='" & m_objectOne & "'"
+        Dim sql As String = "delete FROM funroleuser where personid='" & SqlText(m_objectOne) & "'"
         AccessDatabase.ExecuteNonQuery(sql)
 
     End Sub
@@ -231,25 +235,28 @@ Public Class FunRole
     Public Function DeleteRoleUser() As Boolean
         Dim sql As String
         If (AccessDatabase.DatabaseType = "sql") Then
-            sql = "Delete from funroleuser where funroleid='" & m_objectTwo & "'"
+            sql = "Delete from funroleuser where funroleid='" & SqlText(m_objectTwo) & "'"
         Else
-            sql = "Delete from funroleuser where upper(funroleid)='" & UCase(Trim(m_objectTwo)) & "'"
+            sql = "Delete from funroleuser where upper(funroleid)='" & SqlText(UCase(Trim(m_objectTwo))) & "'"
         End If
         AccessDatabase.ExecuteNonQuery(sql)
+        DeleteRoleUser = True
     End Function
     '创建关系
     Public Sub CreateRelation() Implements IResRelation.CreateRelation
-        Dim sql As String = "insert into funroleuser(personid,funroleid) values('" & m_objectOne & "','" & m_objectTwo & "')"
+        Dim sql As String = "insert into funroleuser(personid,funroleid) values('" & SqlText(m_objectOne) & "','" & SqlText(m_objectTwo) & "')"
         AccessDatabase.ExecuteNonQuery(sql)
 
     End Sub
     '删除关系
     Public Sub DeleteRelation() Implements IResRelation.DeleteRelation
-        Dim strSql As String = "select * FROM funroleuser where personid='" & m_objectOne & "' and funroleid='" & m_objectTwo & "'"
+        Dim strSql As String = "select * FROM funroleuser where personid='" & SqlText(m_objectOne) & "' and funroleid='" & SqlText(m_objectTwo) & "'"
         Dim sdr As BaseDataReader
         sdr = New BaseDataReader(strSql)
-        If sdr.HasRows Then
-            strSql = "delete FROM funroleuser where personid='" & m_objectOne & "' and funroleid='" & m_objectTwo & "'"
+        Dim found As Boolean = sdr.HasRows
+        sdr.Close()
+        If found Then
+            strSql = "delete FROM funroleuser where personid='" & SqlText(m_objectOne) & "' and funroleid='" & SqlText(m_objectTwo) & "'"
             AccessDatabase.ExecuteNonQuery(strSql)
         End If
     End Sub
@@ -257,7 +264,7 @@ Public Class FunRole
 
     Public Function GetOneObject(ByRef arr() As String) As Boolean Implements IResRelation.GetOneObject
         Dim result As Boolean = True
-        Dim sdr As New BaseDataReader("select * FROM funroleuser where funroleid='" & m_objectTwo & "'")
+        Dim sdr As New BaseDataReader("select * FROM funroleuser where funroleid='" & SqlText(m_objectTwo) & "'")
         If (Not sdr.HasRows) Then
             result = False
             GoTo not_exist
@@ -269,6 +276,7 @@ Public Class FunRole
             arr(index) = sdr.Item("personid").ToString()
         End While
 not_exist:
+        sdr.Close()
         Return result
     End Function
     '由第一个对象得到多个第二个对象
@@ -277,7 +285,7 @@ not_exist:
 
         Dim result As Boolean = True
 
-        Dim sdr As New BaseDataReader("select * FROM funroleuser where personid='" & m_objectOne & "'")
+        Dim sdr As New BaseDataReader("select * FROM funroleuser where personid='" & SqlText(m_objectOne) & "'")
 
         If (Not sdr.HasRows) Then
             result = False
@@ -290,17 +298,19 @@ not_exist:
             arr(index) = Trim(sdr.Item("funroleid").ToString())
         End While
 not_exist:
+        sdr.Close()
         Return result
     End Function
     '是否有多少关系对象
     Public Function HasRelation() As Boolean Implements IResRelation.HasRelation
 
-        Dim sdr As New BaseDataReader("select * FROM funroleuser where funroleid='" & m_objectTwo & "' and personid='" & m_objectOne & "'")
+        Dim sdr As New BaseDataReader("select * FROM funroleuser where funroleid='" & SqlText(m_objectTwo) & "' and personid='" & SqlText(m_objectOne) & "'")
         If (Not sdr.HasRows) Then
             HasRelation = False
         Else
             HasRelation = True
         End If
+        sdr.Close()
     End Function
     Public Property ObjectOne() As String Implements IResRelation.ObjectOne
         Get
@@ -323,14 +333,14 @@ not_exist:
         Dim strSql As String
         Dim sdr As BaseDataSet
 
-        strSql = "SELECT * FROM funroleuser where funroleid='" & m_objectTwo & "' and personid='" & m_objectOne & "'"
+        strSql = "SELECT * FROM funroleuser where funroleid='" & SqlText(m_objectTwo) & "' and personid='" & SqlText(m_objectOne) & "'"
         sdr = New BaseDataSet("funroleuser")
         sdr.DbSelectFullSql(strSql, BaseDataSet.SelectType.Normal)
 
         If Not sdr.EOF Then
-            sdr.CurrentDataRow.Item("funroleid") = m_objectOne
+            sdr.CurrentDataRow.Item("funroleid") = m_objectTwo
 
-            sdr.CurrentDataRow.Item("personid") = m_objectTwo
+            sdr.CurrentDataRow.Item("personid") = m_objectOne
             sdr.Update()
         End If
     End Sub
