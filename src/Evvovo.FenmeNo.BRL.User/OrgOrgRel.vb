@@ -196,6 +196,7 @@ Public Class OrgOrgRel
     ''' </summary>
     Public Function GetParentOrgId(ByVal orgId As String) As String
         Dim parentOrgId As String = ""
+        Dim reader As BaseDataReader = Nothing
         Try
 
 
@@ -203,14 +204,15 @@ Public Class OrgOrgRel
                 "select org " & _
                 "From orgHierarchy " & _
                 "where orgChild = '" & SqlText(orgId) & "'"
-            Dim reader As New BaseDataReader(Sql)
+            reader = New BaseDataReader(Sql)
             If reader.HasRows Then
                 reader.Read()
                 parentOrgId = reader!org
-                reader.Close()
             End If
         Catch e As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_GetParentOrgErrorReason") & e.Message, MsgBoxStyle.Information)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
         Return parentOrgId
     End Function
