@@ -149,6 +149,7 @@ Public Class OrgPerRel
         Else
             blnTemp = False
         End If
+        datRead.Close()
         Return blnTemp
     End Function
 
@@ -185,19 +186,23 @@ Public Class OrgPerRel
         Dim allPer As New Collection
         Dim tempOrgOrgRel As New User.OrgOrgRel
         Dim orgs() As String
+        Dim members(,) As String
         Dim i As Integer, j As Integer
         tempOrgOrgRel.ObjectOne = orgId
         ' This sets ObjectOne on this instance, so after the walk ObjectOne holds the last
         ' organization visited.
         ObjectOne = orgId
-        If (Me.GetTwoObject(arr) = True) Then
-            For i = 1 To UBound(arr, 2)
+        If (Me.GetTwoObject(members) = True) Then
+            For i = 1 To UBound(members, 2)
+                allPer.Add(members(1, i))
             Next
         End If
         ' The walk recurses depth first into each child returned by OrgOrgRel.
         If (tempOrgOrgRel.GetOneObject(orgs) = True) Then
             For j = 1 To UBound(orgs)
-                GetRecursiveAllPerson(orgs(j), arr)
+                For Each per As Object In GetRecursiveAllPerson(orgs(j), arr)
+                    allPer.Add(per)
+                Next
             Next
         End If
         Return allPer
