@@ -142,6 +142,7 @@ Public Class Organization
             srl.Close()
             Return True
         Else
+            srl.Close()
             Return False
         End If
 
@@ -177,8 +178,10 @@ Public Class Organization
             Else
                 tempReader = New BaseDataReader("select * FROM orgHierarchy where upper(orgchild)='" & SqlText(UCase(Trim(m_OrgId))) & "'")
             End If
-            parentOrg.OrgId = tempReader.Item("org").ToString
-            Parent = parentOrg
+            If (tempReader.Read) Then
+                parentOrg.OrgId = tempReader.Item("org").ToString
+                Parent = parentOrg
+            End If
             tempReader.Close()
             parentOrg = Nothing
         End Get
@@ -205,6 +208,7 @@ Public Class Organization
             If (tempReader.Read) Then
                 parentId = tempReader.Item("org").ToString
             Else
+                tempReader.Close()
                 Return Nothing
             End If
             tempReader.Close()
