@@ -8,7 +8,7 @@ Public Class DocContentProperties
     Private Shared i As String
 
     Public Sub New()
-        Me.m_colContentProperties.Clear()
+        If m_colContentProperties Is Nothing Then m_colContentProperties = New Collection
     End Sub
 
     Public Shared Function Add(ByVal newContentProperties As ObjProperties) As ObjProperties
@@ -24,7 +24,7 @@ Public Class DocContentProperties
         count = m_colContentProperties.Count()
     End Function
 
-    Public Sub Delete(ByVal index As VB.VariantType)
+    Public Sub Delete(ByVal index As Object)
         m_colContentProperties.Remove(index)
     End Sub
 
@@ -43,7 +43,7 @@ Public Class DocContentProperties
     End Function
 
     Public Function NewEnum() As Object
-        NewEnum = m_colContentProperties.ToString
+        NewEnum = m_colContentProperties.GetEnumerator()
     End Function
 
 End Class
