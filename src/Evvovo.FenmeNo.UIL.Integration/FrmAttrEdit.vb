@@ -271,7 +271,7 @@ Public Class FrmAttrEdit
         Next
 
         ' With no properties, "(" becomes "()".
-        cmdText = cmdText.Substring(0, cmdText.Length - 1) + ")"
+        cmdText = cmdText.TrimEnd("+"c) + ")"
 
         Dim ifOnly As Boolean
         Dim partNumberValue As String = ""
