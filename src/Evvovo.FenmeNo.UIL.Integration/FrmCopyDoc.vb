@@ -40,10 +40,12 @@ Public Class FrmCopyDoc
             souFileNameExt = Mid(SouFilename, nPointIndex)
             txtFileName.SelectionLength = nPointIndex - 1
         Else
-            ' Other names are taken to end in a dot plus three characters, e.g. "a.dwg" gives
-            ' ".dwg" and preselects 1 character.
-            souFileNameExt = Strings.Right(SouFilename, 4)
-            txtFileName.SelectionLength = Len(SouFilename) - 4
+            ' Other names keep everything from the last dot, e.g. "a.dwg" gives ".dwg" and
+            ' preselects 1 character.
+            nPointIndex = InStrRev(SouFilename, ".")
+            If nPointIndex = 0 Then nPointIndex = Len(SouFilename) + 1
+            souFileNameExt = Mid(SouFilename, nPointIndex)
+            txtFileName.SelectionLength = nPointIndex - 1
         End If
 
     End Sub
@@ -146,6 +148,8 @@ Public Class FrmCopyDoc
             Me.Close()
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_CopyPFErrorRsn") & ex.Message)
+        Finally
+            Me.Cursor = Cursors.Arrow
         End Try
 
     End Sub
