@@ -168,6 +168,7 @@ Public Class FrmDocAttrEdit
                 Me.msfgAttr.Rows = lngLen + 1
                 Me.msfgAttr.TextMatrix(lngLen, 0) = proDocTemp.PdmAlias
                 Me.msfgAttr.RowHeight(lngLen) = 345
+                Me.msfgAttr.TextMatrix(lngLen, 1) = ""
                 If proDocTemp.Name = "filetype" Then
                     Me.msfgAttr.TextMatrix(lngLen, 1) = fileTypeId
                 End If
@@ -392,6 +393,10 @@ Public Class FrmDocAttrEdit
                     myWorkSpace.AddNew(docOidTemp, "1", docTypeName, proDoc2("name").Value.ToString, Define.g_PdmSystem.CurUser, "", False)
 
                     DocCommFunc.UpLoadFile(fileName, docOidTemp, "1", docTypeId)
+                Else
+                    AccessDatabase.RollbackGlobalTransaction()
+                    MsgBox(ResourceComm.GetResourceInfo("M_SubmErrorRsn"), vbOKOnly + vbInformation)
+                    Exit Sub
                 End If
 
                 Dim tempPdmFolder As New PDMFolder
@@ -426,6 +431,10 @@ Public Class FrmDocAttrEdit
 
                     DocCommFunc.UpLoadFile(fileName, tbuf, newVer, docTypeId)
 
+                Else
+                    AccessDatabase.RollbackGlobalTransaction()
+                    MsgBox(ResourceComm.GetResourceInfo("M_SubmErrorRsn"), vbOKOnly + vbInformation)
+                    Exit Sub
                 End If
             End If
 
