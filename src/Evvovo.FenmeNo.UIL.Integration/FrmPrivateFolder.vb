@@ -137,6 +137,7 @@ Public Class FrmPrivateFolder
             For n As Integer = 1 To colFile.Count
                 IntegrationCommFunc.DealCadPaste(iId, colFile(n), copyId, 2)
             Next
+            intState = 0
         End If
 
         ' Refreshes the list by replaying a left click on the selected folder.
@@ -527,6 +528,7 @@ ErrorHandler:
                 Exit Sub
             End If
             SearchNext(chnnode)
+            If bSearch Then Exit Sub
         Next
     End Sub
 
