@@ -54,7 +54,7 @@ Partial Public Class FrmPutIn
         Dim jtpath As String = CStr(My.Computer.Registry.GetValue( _
             "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Environment", _
             "UGII_BASE_DIR", ""))
-        If jtpath Is Nothing Then
+        If String.IsNullOrEmpty(jtpath) Then
             Return GetResourceInfo("M_NUGNJT")
         End If
 
@@ -85,6 +85,7 @@ Partial Public Class FrmPutIn
         ' Blocks until the batch file ends, so the converted output is in place before the caller
         ' continues.
         OCRProcess.WaitForExit()
+        OCRProcess.Dispose()
         Return ""
     End Function
 #End Region
@@ -135,6 +136,12 @@ Partial Public Class FrmPutIn
         ElseIf LCase(strExt) = "exb" Then
             strItemFilename = "c:\title123.tle"
             strBomFileName = "c:\bom123.bom"
+            If My.Computer.FileSystem.FileExists(strItemFilename) Then
+                Kill(strItemFilename)
+            End If
+            If My.Computer.FileSystem.FileExists(strBomFileName) Then
+                Kill(strBomFileName)
+            End If
             If UilCommFunc.CatchProcess(strFile, strItemFilename, strBomFileName, "") = "" Then
                 Return True
             Else
