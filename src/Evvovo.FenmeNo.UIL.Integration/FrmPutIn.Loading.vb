@@ -75,6 +75,7 @@ Partial Public Class FrmPutIn
 
         ' 获取需登入的文档文件的属性值
         CatchDocInfos()
+        If Me.IsDisposed Then Exit Sub
 
         If g_FunctionConfig.HasPart Then
             '获取所有部件属性，用于部分模式生成
@@ -255,6 +256,10 @@ L0:
             If partArray(i, 1) = strPartName Then
                 Dim strName As String = partArray(i, 0)
                 If strName <> Nothing Then
+                    If IsInPath(SuperNode, strName) Then
+                        MsgBox(ResourceComm.GetResourceInfoReplace("M_PNmTOrL") & strName, MsgBoxStyle.Information)
+                        Return
+                    End If
                     tempNode = SuperNode.Nodes.Add(strName & "__" & intKey, strName & "," & partArray(i, 2))
                     intKey += 1
                     Call tvExpand(tempNode)
@@ -271,6 +276,10 @@ L0:
                     strName = partArray(j, 0)
                     ' A row repeating the previous row's name is not added again.
                     If strName <> partArray(j - 1, 0) Then
+                        If IsInPath(SuperNode, strName) Then
+                            MsgBox(ResourceComm.GetResourceInfoReplace("M_PNmTOrL") & strName, MsgBoxStyle.Information)
+                            Return
+                        End If
                         tempNode = SuperNode.Nodes.Add(strName & "__" & intKey, strName & "," & partArray(j, 2))
                         intKey += 1
                         Call tvExpand(tempNode)
@@ -284,6 +293,13 @@ L0:
         Next
         tempNode = Nothing
     End Sub
+    Private Function IsInPath(ByVal node As TreeNode, ByVal strName As String) As Boolean
+        Do While node IsNot Nothing
+            If Microsoft.VisualBasic.Left(node.Text, InStr(node.Name, "__") - 1) = strName Then Return True
+            node = node.Parent
+        Loop
+        Return False
+    End Function
     Private Sub InitCboFileType()
         CboFileType.Items.Clear()
         ' The blank first entry allows no selection. ColFileType is read from index 1, so index 0
