@@ -85,6 +85,56 @@ Public Class ProjectReportJobTests
     End Sub
 
     <Fact>
+    Public Sub DeletedTaskLeavesTheTree()
+        NewProject("PJ5", "TK5")
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            tree.Nodes.Find("@prj@PJ5", True).Single().Expand()
+            tree.SelectedNode = tree.Nodes.Find("@task@TK5", True).Single()
+            Answering("", Nothing, Sub() Click(Member(frm, "ToolStripButtonDel")))
+            Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from Tasks where id='TK5'")))
+            Assert.Empty(tree.Nodes.Find("@task@TK5", True))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubmitRefusedForAnOpenSubtaskKeepsTheProgress()
+        NewProject("PJ6", "TK6")
+        AccessDatabase.ExecuteNonQuery("update Tasks set state='运行', completepercent=40 where id='TK6'")
+        AccessDatabase.ExecuteNonQuery("insert into Tasks (id,project,name,actor,state,status,securitylevel) values ('TK6C','PJ6','TC','sa','就绪',0,4)")
+        AccessDatabase.ExecuteNonQuery("insert into TaskBreakdown (task,taskchild) values ('TK6','TK6C')")
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            tree.Nodes.Find("@prj@PJ6", True).Single().Expand()
+            frm.GetType.GetField("rightClickTreeNode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, tree.Nodes.Find("@task@TK6", True).Single())
+            ' 进度改为 100%? 是；转换? 确定；有未完成的子任务，提交失败
+            Answering("", Nothing, Sub() Click(Member(frm, "ToolStripMenuItemSubmit")))
+        End Using
+        Assert.Equal("运行", AccessDatabase.ExecuteScalar("select state from Tasks where id='TK6'").ToString)
+        Assert.Equal(40, CInt(AccessDatabase.ExecuteScalar("select completepercent from Tasks where id='TK6'")))
+    End Sub
+
+    <Fact>
+    Public Sub NewSubtaskFromMyTasksOpensForTheTasksProject()
+        NewProject("PJ7", "TK7")
+        AccessDatabase.ExecuteNonQuery("update Projects set state='运行' where id='PJ7'")
+        AccessDatabase.ExecuteNonQuery("update Tasks set state='运行' where id='TK7'")
+        Dim projectId As String = Nothing
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsMyTask = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            tree.SelectedNode = tree.Nodes.Find("@task@TK7", True).Single()
+            Answering("FrmTaskEdit", Sub(d)
+                                         projectId = CStr(Member(d, "ProjectId"))
+                                         d.Close()
+                                     End Sub, Sub() Click(Member(frm, "ToolStripButtonNew")))
+        End Using
+        Assert.Equal("PJ7", projectId)
+    End Sub
+
+    <Fact>
     Public Sub ViewSettingsChosenInTheDialogAreSavedForTheTree()
         Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
             frm.Show()
