@@ -100,6 +100,25 @@ Public Class FolderJobTests
     End Sub
 
     <Fact>
+    Public Sub RightClickOnAColumnHeaderOpensTheListMenu()
+        Dim partId As String = Nothing
+        Dim id As Integer = FolderWithPart(partId)
+        UilFolderCommFunc.OpenFolder("", "")
+        Dim frm As FrmFolderManage = CType(Application.OpenForms("FrmFolderManage"), FrmFolderManage)
+        Try
+            ' 右键点列表的列头：没点中行，菜单照样打开，只是没有“复制”
+            Dim list As DevExpress.XtraTreeList.TreeList = ShowFolder(frm, id)
+            frm.GetType.GetMethod("TreelistMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {list, New MouseEventArgs(MouseButtons.Right, 1, 40, 2, 0)})
+            Dim menu As ContextMenuStrip = CType(Field(frm, "ContextMenuStripObj"), ContextMenuStrip)
+            Assert.True(menu.Visible)
+            Assert.False(CType(Field(frm, "ToolStripMenuItemCopy"), ToolStripMenuItem).Available)
+            menu.Close()
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheNewFolderDialogRefusesAnEmptyName()
         Dim parent As Integer = New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}.CreateFolder("E" & Guid.NewGuid().ToString("N").Substring(0, 8), 1, 0, "")
         UilFolderCommFunc.OpenFolder("", "")
