@@ -83,6 +83,22 @@ Public Class ConfigAdminTests
         End Using
     End Sub
 
+    ' A form's list tag (a grid column, as DocCommFunc.FormFileDownLoadFromDB hands it on) takes the rows' values in Word.
+    <Fact>
+    Public Sub AFormTemplateListTagInWordTakesTheRowValues()
+        Dim file As String = WordTemplate("grid.docx", "审核:<fenmeno_checker>")
+        Dim word As New Microsoft.Office.Interop.Word.Application
+        BRL.OfficeSign.OfficeCommFunc.wordApp = word
+        BRL.OfficeSign.OfficeCommFunc.wordDoc = word.Documents.Open(file)
+        Dim app As Object = word.Name
+        Dim sign = Threading.Tasks.Task.Run(Function() BRL.OfficeSign.SignProcess.OfficeFormGridSignForNet(file, False, "张三<$$>", "<fenmeno_checker>", "", app, True))
+        Assert.True(sign.Wait(20000))
+        Assert.Equal(1, sign.Result)
+        Using fs As New IO.FileStream(file, IO.FileMode.Open)
+            Assert.Equal("审核:张三", New NPOI.XWPF.UserModel.XWPFDocument(fs).Paragraphs(0).Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CaptureMappingListsTheTitleAndListItemsOfAStructureFile()
         Define.InitFunctionConfig(265)
