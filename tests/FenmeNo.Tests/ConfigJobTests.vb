@@ -159,6 +159,18 @@ Public Class ConfigJobTests
         End Try
     End Sub
 
+    ' The view page of class definition saves an edited remark through UpdateViewInfo with the view's name as shown.
+    <Fact>
+    Public Sub AViewsEditedRemarkIsSaved()
+        AccessDatabase.ExecuteNonQuery("insert into tipdmviewtype (viewtypename,viewtypevalue,viewtypedefault,viewtyperemark) values ('vw79',1024,'n','old')")
+        Try
+            BRL.Viewtype.ViewtypeCommFunc.UpdateViewInfo("vw79", "new")
+            Assert.Equal("new", AccessDatabase.ExecuteScalar("select viewtyperemark from tipdmviewtype where viewtypename='vw79'"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from tipdmviewtype where viewtypename='vw79'")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnAttributesNewLengthIsSaved()
         Assert.Equal("", BRL.Config.ConfigCommFunc.CreateAttr("doc", "document", "len079", "长", 1, "varchar", 20, "", 1, 13, 0))
