@@ -122,7 +122,7 @@ Public Class AdminTests
         Assert.Equal("sa", row("who").Value.ToString)
         Assert.Equal("删除文档", row("opname").Value.ToString)
         Assert.Equal("o048", row("opobjid").Value.ToString)
-        ' The screen pages by the rows the list shows; two full pages make the pager offer a third, empty one.
+        ' The screen pages by the rows the list shows; two full pages make two pages, the last one full.
         Using log As Form = New UIL.SystemLog.FrmSystemLog
             log.Show()
             Dim lv As ListView = CType(log.Controls.Find("LvLog", True)(0), ListView)
@@ -134,8 +134,8 @@ Public Class AdminTests
                                                      CType(log.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("TsbQuery").PerformClick()
                                                      pager.Items("ToolStrip_End").PerformClick()
                                                  End Sub))
-            Assert.Empty(lv.Items)
-            Assert.EndsWith("3页", pager.Items("labelCount").Text)
+            Assert.NotEmpty(lv.Items)
+            Assert.EndsWith("2页", pager.Items("labelCount").Text)
         End Using
     End Sub
 
