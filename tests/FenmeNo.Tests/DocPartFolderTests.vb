@@ -44,6 +44,17 @@ Public Class DocPartFolderTests
     End Sub
 
     <Fact>
+    Public Sub DeletingTheNewestVersionPointsTheMasterAtTheOneLeftThoughItIsNotCheckedIn()
+        Dim oid As String = "D" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('{oid}','n','图纸',2,1,'sa',0,'a.dwg','sa')")
+        ' 剩下的版本 1 在流程中（status 2），不是签入的 8
+        AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('{oid}',1,'O''Neil','2024-01-01','sa','a.dwg',0,'2','{oid}')")
+        AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('{oid}',2,'O''Neil','2024-01-02','sa','a.dwg',0,'1','{oid}')")
+        Assert.True(New PdmDocVersion().DeleteOneVer(oid, "drawing", "2"))
+        Assert.Equal(1, Count($"pdmdocmaster where oid='{oid}' and currevision=1 and name='O''Neil'"))
+    End Sub
+
+    <Fact>
     Public Sub SubPartsTakeTheNextSerialAndANewVersionKeepsTheOrder()
         Dim id As String = "P" & Guid.NewGuid().ToString("N").Substring(0, 10)
         Dim part As New PDMPart With {.PartID = id, .Ver = 1}
