@@ -72,6 +72,37 @@ Public Class ConfigJobTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAnOrganisationDeletesTheSelectedOneNotTheOneExpandedLast()
+        For Each id As String In {"o66a", "o66b"}
+            AccessDatabase.ExecuteNonQuery("insert into orgs (id,name) values ('" & id & "','" & id & "')")
+            AccessDatabase.ExecuteNonQuery("insert into orghierarchy (org,orgchild) values ('rtEnterprise','" & id & "')")
+        Next
+        Using screen As New UIL.UserRight.FrmOrg
+            screen.Show()
+            Dim tree As TreeView = Member(Of TreeView)(screen, "tvOrg")
+            tree.Nodes.Find("Ao66b", True)(0).Expand()
+            ' chosen with the keyboard: no node click
+            tree.SelectedNode = tree.Nodes.Find("Ao66a", True)(0)
+            Answering("", Nothing, Sub() Handler(screen, "DeleteToolStripButton_Click"))
+        End Using
+        Assert.Equal(0L, AccessDatabase.ExecuteScalar("select count(*) from orgs where id='o66a'"))
+        Assert.Equal(1L, AccessDatabase.ExecuteScalar("select count(*) from orgs where id='o66b'"))
+    End Sub
+
+    <Fact>
+    Public Sub TheDetailedRightsScreenDropsOnlyTheViewAndConfigurationTabWithoutThoseModules()
+        Dim tabs = Function(config As Integer) As String
+                       Define.InitFunctionConfig(config)
+                       Using screen As New UIL.UserRight.FrmSetRight With {.m_roleId = "sa", .m_roleName = "sa"}
+                           screen.Show()
+                           Return String.Join(",", Member(Of TabControl)(screen, "SSTab1").TabPages.Cast(Of TabPage).Select(Function(p) p.Name))
+                       End Using
+                   End Function
+        Assert.Equal("doc,sysdoc,part,product,workflow", tabs(265))   ' as the login leaves it: workflow, project, parts
+        Assert.Equal("doc,sysdoc,part,product", tabs(0))
+    End Sub
+
+    <Fact>
     Public Sub ChangingATypesSecurityLevelStartsFromTheLevelItsNodeShows()
         Dim seen As FrmSetSecurityLevelSeen = Nothing
         Using screen As New UIL.UserRight.FrmAccessRight
