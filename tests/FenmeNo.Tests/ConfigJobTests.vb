@@ -203,6 +203,18 @@ Public Class ConfigJobTests
     End Sub
 
     <Fact>
+    Public Sub AConditionsFirstRowDecidesWhetherTheOrderMeetsIt()
+        AccessDatabase.ExecuteNonQuery("insert into usercfgcode (statusid,specificationid,specificationcode,innercode) values ('s079','COLOR079','R','i079')")
+        Dim order As New BRL.Configuration.ConfigurationUserCode
+        order.Init("s079", "i079")
+        Dim rule As New BRL.Configuration.ConfigurationChildCondition With {.OrderSpec = order}
+        rule.Init("COLOR079 = B")
+        Assert.False(rule.Succeed())
+        rule.Init("COLOR079 = R")
+        Assert.True(rule.Succeed())
+    End Sub
+
+    <Fact>
     Public Sub AnAttributesNewLengthIsSaved()
         Assert.Equal("", BRL.Config.ConfigCommFunc.CreateAttr("doc", "document", "len079", "长", 1, "varchar", 20, "", 1, 13, 0))
         Try

@@ -295,6 +295,14 @@ Public Class PartJobTests
     End Sub
 
     <Fact>
+    Public Sub CheckingOutToANewVersionCarriesEveryConfigurationCondition()
+        Dim root As String = NewStructure()
+        AccessDatabase.ExecuteNonQuery($"insert into cfgcondition (superid,superver,subid,listno,logicoperation,value,condition,viewtype) values ('{root}',1,'{root}A',0,'','1','C = 1',1),('{root}',1,'{root}B',0,'','2','C = 2',1)")
+        Assert.Equal("", PartCommFunc.CheckoutPart(root, root, "n", 1, True))
+        Assert.Equal(2, CInt(AccessDatabase.ExecuteScalar($"select count(*) from cfgcondition where superid='{root}' and superver=2")))
+    End Sub
+
+    <Fact>
     Public Sub TheSecondPartChosenInTheListIsComparedWithTheFirst()
         Dim a As String = NewStructure(), b As String = NewStructure()
         Dim list As New FrmPartList With {.strSqlSource = $"select * from partrevision join pmaster on (partrevision.id=pmaster.id) where partrevision.id in ('{a}','{b}')"}
