@@ -203,4 +203,17 @@ Public Class WorkflowJobTests
         Assert.True(ok)
         Assert.Equal(0, ins.SecurityLevel)
     End Sub
+
+    <Fact>
+    Public Sub AnInstanceWithoutAnIdTakesTheTemplatesFirstFreeNumber()
+        Dim wkf As String = WorkflowDeskTests.NewInstance(5).Split("/"c)(0)
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO Workflows (id,name,classApplicable,actor,EstCostTime,status,securityLevel,state) VALUES ('{wkf}','审批','drawing@','@psn@sa',24,0,0,'0')")
+        Dim template As New WorkFlows
+        template.DbSelect($"WHERE id='{wkf}'")
+        Dim ins As New WorkFlowInstance
+        ins.DbSelect("WHERE 1=2")
+        ins.AddNew()
+        ins.InstanceFrom(template, "@drawing@", "@psn@sa")
+        Assert.Equal(wkf & "/2", ins.Id)
+    End Sub
 End Class
