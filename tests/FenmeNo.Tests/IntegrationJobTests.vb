@@ -187,6 +187,22 @@ Public Class IntegrationJobTests
         Assert.Equal("sketch", IO.File.ReadAllText(opened))
     End Sub
 
+    ' A cut file pasted into a folder that holds the same name, overwrite confirmed: it moves, the source keeps no copy.
+    <Fact>
+    Public Sub CutFilePastedOverTheSameNameMovesIt()
+        LogIn()
+        Dim root As Integer = IntegrationCommFunc.GetRootId(), other As Integer
+        IntegrationCommFunc.DealMnuPsnNewFolder("cut-to", root, other)
+        Dim file As String = Work() & "\W-CUT.dwg"
+        IO.File.WriteAllText(file, "sketch")
+        Assert.True(IntegrationCommFunc.FileUploadFileToWk(file, "W-CUT.dwg", 0, "", root, ""))
+        Assert.True(IntegrationCommFunc.FileUploadFileToWk(file, "W-CUT.dwg", 0, "", other, ""))
+        ' The overwrite question is answered Yes.
+        Assert.Equal(1, AdminTests.Answering(Sub() IntegrationCommFunc.DealCadPaste(other, "W-CUT.dwg", root, 2)))
+        Assert.Equal("0", Scalar("select count(*) from cadpsnworkspace where cadfilename='W-CUT.dwg' and pdmpsnfolder=" & root))
+        Assert.Equal("1", Scalar("select count(*) from cadpsnworkspace where cadfilename='W-CUT.dwg' and pdmpsnfolder=" & other))
+    End Sub
+
     <Fact>
     Public Sub HostSendsDocumentStructure()
         Dim api As FenmeNoIface = LogIn()
@@ -194,6 +210,19 @@ Public Class IntegrationJobTests
         Assert.True(api.DealWithDocStructor("D-SUB@->D-SUP@->partId@->true<$@$>D-SUB2@->D-SUP@->partId@->false"))
         Assert.Equal("2", Scalar("select count(*) from swdocassembly where superdocoid='D-SUP'"))
         Assert.Equal("1", Scalar("select isreversed from swdocassembly where subdocoid='D-SUB'"))
+    End Sub
+
+    ' Two parts that list each other as parent: the loop is reported once and the tree stops there.
+    <Fact>
+    Public Sub BomWhosePartsAreEachOthersParentGivesAFiniteTree()
+        Dim form As New FrmPutIn With {.strItemFilename = "P1@->a.prt<$@$>100<$@$>x<$@$><&&>P2@->b.prt<$@$>200<$@$>y<$@$>",
+                                       .strBomFileName = "<$@$>P2@->P1@->3<$@$>P1@->P2@->1"}
+        Dim boxes As Integer
+        Answering(Function() form.GetType.GetMethod("InitTvPSM2", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), boxes)
+        Assert.Equal(1, boxes)
+        Dim root As TreeNode = Ctl(Of TreeView)(form, "TvPSM").Nodes(0)
+        Assert.Equal("200,3", root.Nodes(0).Text)
+        Assert.Equal(0, root.Nodes(0).Nodes.Count)
     End Sub
 
     ' A three-dimensional host hands parts as "key@->file<$@$>number<$@$>fields<$@$>" joined by <&&> and the BOM as
