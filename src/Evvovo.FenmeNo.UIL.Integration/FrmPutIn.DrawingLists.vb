@@ -628,8 +628,8 @@ PROC_ERR:
 
         ' Drops the trailing "+". For columns name and spec:
         ' "(iif(isnull(name),'',trim(cstr(name)))+'@#$%'+iif(isnull(spec),'',trim(cstr(spec)))+'@#$%')",
-        ' matched against "Bolt@#$%M6@#$%". With no unique properties the result is just ")".
-        sqlOnlyBase = sqlOnlyBase.Substring(0, sqlOnlyBase.Length - 1) + ")"
+        ' matched against "Bolt@#$%M6@#$%". With no unique properties the result is "()".
+        sqlOnlyBase = sqlOnlyBase.TrimEnd("+"c) + ")"
         onlyBasePartNo = ""
         onlyBasePartName = ""
 

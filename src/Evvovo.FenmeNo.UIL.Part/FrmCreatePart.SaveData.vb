@@ -291,7 +291,7 @@ Partial Public Class FrmCreatePart
             Next i
 
             '判断限定的属性唯一组的保险值
-            strPro = strPro.Substring(0, strPro.Length - 1) + ")"
+            strPro = strPro.TrimEnd("+"c) + ")"
 
             ' Returns False when another record already has the same combination; outPartId and
             ' outInfo identify that record. An edit may match itself, so that case goes on.
