@@ -328,8 +328,7 @@ Public Class FrmTaskEdit
 
     ''' <summary>
     ''' The default value holds "."-separated entries of the form "branchId=a,b,c". For example,
-    ''' with "B1=a,b.B2=c" and branch B1, the list is "a,b". StartsWith also lets branch "B1" match
-    ''' "B10=..."; the first matching entry wins.
+    ''' with "B1=a,b.B2=c" and branch B1, the list is "a,b".
     ''' </summary>
     Private Function initTypeMultiCombox(tmpStr As String) As Boolean
         Try
@@ -349,7 +348,7 @@ Public Class FrmTaskEdit
             End If
             branchId = GetBranchIDByOrgId(projectOrg)
             For Each aryItem In aryOpt
-                If aryItem.StartsWith(branchId) Then
+                If aryItem.StartsWith(branchId & "=") Then
                     ' This keeps the text after the first "=". If there is no "=", InStr gives 0
                     ' and the whole entry is kept.
                     tmpItem = Strings.Right(aryItem, Len(aryItem) - InStr(aryItem, "="))
@@ -502,9 +501,9 @@ Public Class FrmTaskEdit
                         Case Else
                             tmp = Trim(IIf(DataGridViewAttr.Rows(i).Cells(1).Value Is Nothing, "", DataGridViewAttr.Rows(i).Cells(1).Value).ToString())
                     End Select
-                    ' Every value, not only the actor, is cut at its first "(", so "u01(...)" is
-                    ' saved as "u01" and any text after a "(" in another property is dropped.
-                    If InStr(tmp, "(") > 0 Then
+                    ' The actor is shown as "id(name)" and is cut at its first "(", so
+                    ' "u01(...)" is saved as "u01". Other values are kept as entered.
+                    If LCase(colProp.Name) = "actor" And InStr(tmp, "(") > 0 Then
                         tmp = Strings.Left(tmp, InStr(tmp, "(") - 1)
                     End If
                     ' A VB Collection raises an error on a duplicate key, so property names must
