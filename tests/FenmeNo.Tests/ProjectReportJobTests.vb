@@ -135,6 +135,22 @@ Public Class ProjectReportJobTests
     End Sub
 
     <Fact>
+    Public Sub ASearchListsOnlyTheProjectsItFinds()
+        NewProject("PJ8", "TK8")
+        NewProject("PJ9", "TK9")
+        Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TreeViewProject"), TreeView)
+            ' ProjectQuery 存下的条件，然后重载根节点
+            frm.GetType.GetField("queryCondition", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, "where id='PJ8'")
+            tree.Nodes(0).Nodes.Clear()
+            frm.GetType.GetMethod("TreeViewExpand", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {tree.Nodes(0)})
+            Assert.Single(tree.Nodes.Find("@prj@PJ8", True))
+            Assert.Empty(tree.Nodes.Find("@prj@PJ9", True))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ViewSettingsChosenInTheDialogAreSavedForTheTree()
         Using frm As New Evvovo.FenmeNo.UIL.Project.FrmProjectManager With {.IsProjectManage = True}
             frm.Show()
