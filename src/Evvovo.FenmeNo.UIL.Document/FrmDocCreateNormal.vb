@@ -775,7 +775,7 @@ ExitFunc:
                 MsgBox(GetResourceInfoReplace("M_TNdThirdBrowser"), MsgBoxStyle.Information)
                 Exit Sub
             End If
-            tempDir = g_PdmSystem.TempFolder & "\tempfile" & CStr(Rnd())
+            tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
             If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
                 My.Computer.FileSystem.CreateDirectory(tempDir)
             End If
@@ -833,7 +833,7 @@ ExitFunc:
         tmpClsId = g_DocType.GetTypeId(tmpClsDscr)
         pdmfileTypeId = g_FileType.GetFileTypeId(tmpClsId, tmpId, tmpVer)
         fType = g_FileType.GetFileType(pdmfileTypeId, "fileid")
-        tempDir = g_PdmSystem.TempFolder & "\tempfile" & CStr(Rnd())
+        tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If
@@ -915,7 +915,7 @@ ExitFunc:
         tmpClsId = LvUsedDoc.FocusedItem.Tag.ToString
         pdmfileTypeId = g_FileType.GetFileTypeId(tmpClsId, tmpId, tmpVer)
         fType = g_FileType.GetFileType(pdmfileTypeId, "fileid")
-        tempDir = g_PdmSystem.TempFolder & "\tempfile" & CStr(Rnd())
+        tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If

@@ -519,7 +519,7 @@ Public Class FrmViewCompare
                         fType = Define.g_FileType.GetFileType(fileTypeId, "fileid")
                     End If
                     '为每个文件创建一个临时目录
-                    tempDir(UBound(tempDir)) = Define.g_PdmSystem.TempFolder & "\" & "tempfile" & CStr(Rnd())
+                    tempDir(UBound(tempDir)) = Define.g_PdmSystem.TempFolder & "\" & "tempfile" & Guid.NewGuid().ToString("N")
                     If Not (My.Computer.FileSystem.DirectoryExists(tempDir(UBound(tempDir)))) Then
                         My.Computer.FileSystem.CreateDirectory(tempDir(UBound(tempDir)))
                     End If
