@@ -175,21 +175,9 @@ Public Class IntegrationCommFunc
                 sqlStr = "delete from cadpsnworkspace where caduserid = '" & g_PdmSystem.CurUser & _
                   "' AND  cadfilename = '" & SqlText(colFileItemText) & "' and pdmpsnfolder=" & folderId
                 AccessDatabase.ExecuteNonQuery(sqlStr)
-                ' Overwrite deletes the target row. A cut then moves the file and its status-2
-                ' dependents from folder copyId. Otherwise every row in copyId whose name or
-                ' pdmmainfile matches is copied, so the dependents come along, and the rows in
-                ' copyId stay in place.
-                If nCopyOrCut = 2 Then
-                    AccessDatabase.ExecuteNonQuery("update cadpsnworkspace set pdmpsnfolder=" & folderId & " where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(colFileItemText) & "' and pdmpsnfolder=" & copyId)
-                    AccessDatabase.ExecuteNonQuery("update cadpsnworkspace set pdmpsnfolder=" & folderId & " where caduserid='" & g_PdmSystem.CurUser & "' and pdmmainfile='" & SqlText(colFileItemText) & "' and pdmstatus=2 and pdmpsnfolder=" & copyId)
-                Else
-                    sqlStr = "INSERT INTO cadpsnworkspace(caduserid, cadfilename, cadcontent, cadremark, cadcreatetime, " & _
-                             " pdmdocoid, bSysfile, pdmdocver, pdmstatus, pdmmainfile, pdmpsnfolder) " & _
-                             " SELECT caduserid, cadfilename, cadcontent, cadremark, GETDATE(), pdmdocoid, bSysfile, " & _
-                             " pdmdocver , pdmstatus, pdmmainfile," & folderId & " From cadpsnworkspace WHERE caduserid = '" & g_PdmSystem.CurUser & _
-                             "' AND (cadfilename = '" & SqlText(colFileItemText) & "'" & " or pdmmainfile='" & SqlText(colFileItemText) & "') and pdmpsnfolder=" & copyId
-                    AccessDatabase.ExecuteNonQuery(sqlStr)
-                End If
+                ' Overwrite deletes the target row, then pastes as into a folder without that
+                ' name: a copy takes the file and its dependents, a cut moves them.
+                DealCadPaste(folderId, colFileItemText, copyId, nCopyOrCut)
             End If
         Else
             ' 1 copies and 2 moves; any other value changes nothing. A copy takes rows
