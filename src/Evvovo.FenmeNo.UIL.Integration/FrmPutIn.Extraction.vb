@@ -103,7 +103,7 @@ Partial Public Class FrmPutIn
         CatchFilesInfo = False
         ' Any runtime error, including a failed Kill, shows the extraction-failure message.
         On Error GoTo errhand
-        If LCase(strExt) = "dwg" Then
+        If LCase(strExt) = "dwg" Or LCase(strExt) = "exb" Then
             strBomFileName = "c:\bom123.bom"
             strItemFilename = "c:\title123.tle"
             ' Old output is removed first so a previous run's title and BOM files cannot be read
@@ -122,20 +122,6 @@ Partial Public Class FrmPutIn
         ElseIf LCase(strExt) = "gwd" Then
             strItemFilename = "c:\title123.~mp"
             strBomFileName = "c:\billd123.~mp"
-            If My.Computer.FileSystem.FileExists(strItemFilename) Then
-                Kill(strItemFilename)
-            End If
-            If My.Computer.FileSystem.FileExists(strBomFileName) Then
-                Kill(strBomFileName)
-            End If
-            If UilCommFunc.CatchProcess(strFile, strItemFilename, strBomFileName, "") = "" Then
-                Return True
-            Else
-                GoTo errhand
-            End If
-        ElseIf LCase(strExt) = "exb" Then
-            strItemFilename = "c:\title123.tle"
-            strBomFileName = "c:\bom123.bom"
             If My.Computer.FileSystem.FileExists(strItemFilename) Then
                 Kill(strItemFilename)
             End If
