@@ -10,30 +10,7 @@ Public Class PolicyServer
     Public Shared KeyPolicy As String = ""
 
     Public Function StartPolicyServer() As Integer
-        Try
-            Dim piProcess As Integer
-            Dim piFilter As Integer
-            Dim processStr() As Byte
-            Dim filterStr() As Byte
-            processStr = System.Text.Encoding.Unicode.GetBytes(ProcessPolicy)
-            filterStr = System.Text.Encoding.Unicode.GetBytes(FilterPolicy)
-            ' Both lists reach the driver as addresses of UTF-16 bytes, while String parameters of
-            ' these Declare functions are passed as ANSI.
-            Dim hProcess As System.Runtime.InteropServices.GCHandle
-            Dim hFilter As System.Runtime.InteropServices.GCHandle
-            Try
-                hProcess = System.Runtime.InteropServices.GCHandle.Alloc(processStr, System.Runtime.InteropServices.GCHandleType.Pinned)
-                hFilter = System.Runtime.InteropServices.GCHandle.Alloc(filterStr, System.Runtime.InteropServices.GCHandleType.Pinned)
-                piProcess = hProcess.AddrOfPinnedObject().ToInt32
-                piFilter = hFilter.AddrOfPinnedObject().ToInt32
-                Return startDriver(KeyPolicy, piProcess, piFilter)
-            Finally
-                If hFilter.IsAllocated Then hFilter.Free()
-                If hProcess.IsAllocated Then hProcess.Free()
-            End Try
-        Catch exp As Exception
-            Throw exp
-        End Try
+        Return StartPolicyServer(ProcessPolicy, FilterPolicy)
     End Function
 
     ''' <summary>
@@ -48,6 +25,8 @@ Public Class PolicyServer
             Dim filterStr() As Byte
             processStr = System.Text.Encoding.Unicode.GetBytes(process)
             filterStr = System.Text.Encoding.Unicode.GetBytes(filterPostfix)
+            ' Both lists reach the driver as addresses of UTF-16 bytes, while String parameters of
+            ' these Declare functions are passed as ANSI.
             Dim hProcess As System.Runtime.InteropServices.GCHandle
             Dim hFilter As System.Runtime.InteropServices.GCHandle
             Try
