@@ -58,7 +58,7 @@ Partial Public Class FrmPutIn
 
         '初始化数据字典
         ReDim partTypeArray(500, 2)
-        ' Holds up to 501 parts whose type could not be derived: column 0 is the part number,
+        ' Starts with room for 501 parts whose type could not be derived and grows when full: column 0 is the part number,
         ' column 1 the name.
         partTypeArrayNum = 0
 
@@ -190,11 +190,11 @@ Partial Public Class FrmPutIn
         ' none. The document item takes the same number.
         If Username = "2" Then    '2--工具生成模式
             LvpItem.Text = OrdinalCode.GetCode("3")
-            lvDoc.Items(0).Text = LvpItem.Text
+            If lvDoc.Items.Count > 0 Then lvDoc.Items(0).Text = LvpItem.Text
         ElseIf Username = "3" Then '3--标题存在模式
             If LvpItem.Text = "" Then  '如果标题中不存在，则直接使用编码工具获取编号
                 LvpItem.Text = OrdinalCode.GetCode("3")
-                lvDoc.Items(0).Text = LvpItem.Text
+                If lvDoc.Items.Count > 0 Then lvDoc.Items(0).Text = LvpItem.Text
             End If
         End If
 
@@ -219,6 +219,7 @@ Partial Public Class FrmPutIn
             ' Parts whose type is "" or "error" are recorded, but the result is still written
             ' to the type cell.
             If partType = "" Or partType = "error" Then
+                EnsurePartTypeRoom()
                 partTypeArray(partTypeArrayNum, 0) = Trim(LvpItem.Text)
                 partTypeArray(partTypeArrayNum, 1) = strName
                 partTypeArrayNum = partTypeArrayNum + 1
@@ -230,8 +231,8 @@ Partial Public Class FrmPutIn
         If LvpItem.SubItems(typeTag).Text <> "" Then
             ' Only an empty type skips this, and the document's uniqueness is set only
             ' together with the first part's.
-            SetOnlyValue("1", LvpItem.SubItems(typeTag).Text, LvpItem)
-            SetOnlyValue("2", docTypeId, lvDoc.Items(0))
+            If LvpItem.ListView IsNot Nothing Then SetOnlyValue("1", LvpItem.SubItems(typeTag).Text, LvpItem)
+            If lvDoc.Items.Count > 0 Then SetOnlyValue("2", docTypeId, lvDoc.Items(0))
         End If
 
         ' bomInfo(i) mirrors BOM part i; index 0 is unused.
@@ -308,6 +309,7 @@ Partial Public Class FrmPutIn
                 partType = Define.g_PartTypeProcess.GetPartType(ChaFirstData, ChaSecondData, False)
 
                 If partType = "" Or partType = "error" Then
+                    EnsurePartTypeRoom()
                     partTypeArray(partTypeArrayNum, 0) = Trim(LvpItem.Text)
                     partTypeArray(partTypeArrayNum, 1) = strName
                     partTypeArrayNum = partTypeArrayNum + 1
@@ -345,6 +347,14 @@ Partial Public Class FrmPutIn
                 End If
             End If
         Next k
+    End Sub
+
+    Private Sub EnsurePartTypeRoom()
+        If partTypeArrayNum > UBound(partTypeArray, 1) Then
+            Dim old As Array = partTypeArray
+            ReDim partTypeArray(UBound(old, 1) * 2 + 1, UBound(old, 2))
+            Array.Copy(old, partTypeArray, old.Length)
+        End If
     End Sub
 
     '获得零件清单的项目数据（从零件清单文件）
@@ -425,7 +435,7 @@ Partial Public Class FrmPutIn
                     ' A part is stored only when the next marker arrives. The first marker has
                     ' nothing to store, and the last part is stored after the loop.
                     If Not isFirstRow Then
-                        DocContentProperties.Add(objProperties)
+                        docContentX.DocContentProperties.Add(objProperties)
                     End If
                     objProperties = New ObjProperties
                 End If
@@ -441,7 +451,7 @@ Partial Public Class FrmPutIn
                 row = row + 1
             Loop
             FileClose(intFileNum)
-            DocContentProperties.Add(objProperties)
+            docContentX.DocContentProperties.Add(objProperties)
         Catch ex As Exception
             ' An error, including a non-numeric count, closes the file and keeps the parts
             ' collected so far.
