@@ -169,7 +169,9 @@ Partial Public Class FrmPutIn
                     End If
                 End If
                 ' Column 1 of the row is passed as the document name argument.
-                CreatePartToDoc(strSchPartId, schVer, fileName, docVersion, docTypeName, Define.g_PdmSystem.CurUser, strType)
+                If CreatePartToDoc(strSchPartId, schVer, fileName, docVersion, docTypeName, Define.g_PdmSystem.CurUser, strType) = False Then
+                    GoTo Err_Handle
+                End If
             Next
         End With
         AccessDatabase.CommitGlobalTransaction()
@@ -343,6 +345,8 @@ L2:
                 If FolderTree1.Text <> "" Then
                     m_pdmFolder.InsertObj(partNo, 1, "PartMaster", ResourceComm.GetResourceInfo("l"), FolderTree1.Tag, "", 0)
                 End If
+            Else
+                Return False
             End If
         Else
             Dim strUser As String
