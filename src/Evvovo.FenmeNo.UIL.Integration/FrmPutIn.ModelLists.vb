@@ -115,6 +115,7 @@ Partial Public Class FrmPutIn
             For i = 1 To partSets.Count
 
                 '点击纳入按扭时，检测编号是不是真为标准件编号
+                tagOID = partSets(i)(0)
                 If SoftUseStyle.Soft = "PROENGINEER" And IsStandard(tagOID, docNo) Then
                     partId = docNo
                     partName = docNo
