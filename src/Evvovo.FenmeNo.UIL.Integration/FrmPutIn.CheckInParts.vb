@@ -212,7 +212,7 @@ Partial Public Class FrmPutIn
             End If
 
             If strDocNum <> "" Then strFileTitle = Trim(lvDocItem.SubItems(1).Text)
-            If strFileTitle = "" Then
+            If strDocNum <> "" AndAlso strFileTitle = "" Then
                 tp.EndProgress()
                 MsgBox(GetResourceInfo("M_picturetxt") & " 【" & strDocName & "】 " & GetResourceInfo("M_NmNullNStg"), MsgBoxStyle.Information)
                 GoTo DBError2
@@ -454,6 +454,9 @@ Partial Public Class FrmPutIn
                 ' The document is recorded even when nothing was uploaded, so later parts
                 ' sharing it skip this block.
                 processedDoc.Add(strDocNum)
+            Else
+                strDocName = lvDocItem.Name
+                lDocVer = DocCommFunc.GetDocNewVer(strDocName, bCreateOK)
             End If
 
             ' The relation is written only when the part revision is editable. The part is
@@ -665,8 +668,8 @@ Partial Public Class FrmPutIn
                             Continue For
                         End If
                         ' The group continues only while the next entry's parent equals
-                        ' strParentDocName.
-                        If partnumArray(1, i + 1) <> strParentDocName Then
+                        ' strParentPartNum.
+                        If partnumArray(1, i + 1) <> strParentPartNum Then
                             Continue For
                         End If
                         i = i + 1
