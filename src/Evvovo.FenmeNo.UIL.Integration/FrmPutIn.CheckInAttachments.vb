@@ -63,6 +63,8 @@ Partial Public Class FrmPutIn
         Dim strTranslateFile As String
         Dim strDocMaster As String
         Dim strSubDoc() As String
+        Dim strMainSubDoc() As String
+        Dim strSecondSubDoc() As String
         Dim blnHasNullCode As Boolean
         Dim blnZIPForFolder As Boolean
         Dim blnPartEdited As Boolean
@@ -151,6 +153,7 @@ Partial Public Class FrmPutIn
         ' handled again.
         processedDoc = Nothing
         processedDoc = New Collection
+        Dim processedDocInfo As New System.Collections.Generic.Dictionary(Of String, String())
 
         mystartPath = Strings.Left(strDocfilename, InStrRev(strDocfilename, "\"))
 
@@ -205,7 +208,7 @@ Partial Public Class FrmPutIn
             If strDocMaster <> "" Then
                 strFileName = Trim(ItemNewDoc.SubItems(1).Text)
             End If
-            If strFileName = "" Then
+            If strDocMaster <> "" And strFileName = "" Then
                 taskProg.EndProgress()
                 MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【" & strDocId & "】 " & ResourceComm.GetResourceInfo("M_NmNullNStg"), MsgBoxStyle.Information)
                 GoTo errExit '零件对应的图档的名称不允许为空
@@ -264,6 +267,7 @@ Partial Public Class FrmPutIn
                     If strPartTypeUpdate = "1" Then
                         strPartType = strPartCla
                     Else
+                        taskProg.EndProgress()
                         MsgBox(ResourceComm.GetResourceInfoReplace("M_RenewL") & " [" & strPartCode & "]" & ResourceComm.GetResourceInfoReplace("M_FailRnDiffLTyp"), MsgBoxStyle.Information)
                         GoTo errExit
                     End If
@@ -295,6 +299,9 @@ Partial Public Class FrmPutIn
                 ' A document shared by several parts is created and uploaded only once per
                 ' check-in. The PartRelatedDoc call below still links it to every part.
                 If hasProcessed(strDocMaster, 1) Then '如果是已经处理过的图档，下面两项不必处理
+                    strDocId = processedDocInfo(strDocMaster)(0)
+                    intDocVer = CInt(processedDocInfo(strDocMaster)(1))
+                    strFileName = processedDocInfo(strDocMaster)(2)
                 Else
                     strDocId = ItemNewDoc.Name
 
@@ -420,6 +427,7 @@ Partial Public Class FrmPutIn
                                             blnDocChanged = True
                                             strDocId = strSubDoc(0)
                                             intDocVer = CInt(strSubDoc(3)) + 1
+                                            strMainSubDoc = strSubDoc
                                             strFileName = ""
                                             ItemNewDoc.Name = strDocId
                                             Exit For
@@ -447,6 +455,7 @@ Partial Public Class FrmPutIn
                                                 blnSecondDocChanged = True
                                                 strSecondDocCode = strSubDoc(0)
                                                 strSecondDocVer = CInt(strSubDoc(3)) + 1
+                                                strSecondSubDoc = strSubDoc
                                                 strSecondDocName = ""
                                                 Exit For
                                             End If
@@ -455,6 +464,9 @@ Partial Public Class FrmPutIn
                                             Exit For
                                         End If
                                     Next
+                                    If Not blnSecondFindGreater Then
+                                        blnSecondDocExisted = True
+                                    End If
                                 Else
                                     blnSecondFindGreater = False
                                     blnSecondDocExisted = True
@@ -482,6 +494,9 @@ Partial Public Class FrmPutIn
                                             Exit For
                                         End If
                                     Next
+                                    If Not blnThirdFindGreater Then
+                                        blnThirdDocExisted = True
+                                    End If
                                 Else
                                     blnThirdFindGreater = False
                                     blnThirdDocExisted = True
@@ -501,7 +516,7 @@ Partial Public Class FrmPutIn
                     Else
                         If blnDocChanged Then
                             If blnFindGreater Then
-                                docMaster.CheckOut(strDocId, strSubDoc(4), g_PdmSystem.CurUser, strSubDoc(3), g_DocType.GetTypeName(strSubDoc(4)), "", "", "")
+                                docMaster.CheckOut(strDocId, strMainSubDoc(4), g_PdmSystem.CurUser, strMainSubDoc(3), g_DocType.GetTypeName(strMainSubDoc(4)), "", "", "")
                             End If
 
                             If Not DocCommFunc.UpLoadFile(strDocfilename, strDocId, intDocVer, docTypeId) Then
@@ -512,6 +527,7 @@ Partial Public Class FrmPutIn
                         End If
                     End If
                     processedDoc.Add(strDocMaster) '记录已处理过的图档
+                    processedDocInfo(strDocMaster) = New String() {strDocId, CStr(intDocVer), strFileName}
 
                     If strSecondFileName <> "" Then
                         ' A companion or view file missing from disk is skipped without a message.
@@ -533,7 +549,7 @@ Partial Public Class FrmPutIn
                             Else
                                 If blnSecondDocChanged Then
                                     If blnSecondFindGreater Then
-                                        docMaster.CheckOut(strSecondDocCode, strSubDoc(4), g_PdmSystem.CurUser, strSubDoc(3), g_DocType.GetTypeName(strSubDoc(4)), "", "", "")
+                                        docMaster.CheckOut(strSecondDocCode, strSecondSubDoc(4), g_PdmSystem.CurUser, strSecondSubDoc(3), g_DocType.GetTypeName(strSecondSubDoc(4)), "", "", "")
                                     End If
 
                                     If Not DocCommFunc.UpLoadFile(strSecondFileName, strSecondDocCode, strSecondDocVer, docTypeId) Then
@@ -804,7 +820,7 @@ nextsub:
                         If (i >= UBound(strDocBomArrayCfg, 2)) Then
                             Exit Do
                         End If
-                        If strDocBomArrayCfg(1, i + 1) <> strSecondDocId Then
+                        If strDocBomArrayCfg(1, i + 1) <> strSecondDocMaster Then
                             Exit Do
                         End If
                         i = i + 1
