@@ -74,7 +74,7 @@ Partial Public Class FrmPutIn
         For i = 0 To lvDoc.Items.Count - 1
             ' This counts rows without a document ID. If every row is empty the check-in stops; if
             ' only some are, the user must confirm, and those rows are skipped in the loop below.
-            If Trim(lvDoc.Items(i).Text = "") Then
+            If Trim(lvDoc.Items(i).Text) = "" Then
                 bFound = True
                 iCount = iCount + 1
             End If
