@@ -50,8 +50,7 @@ Partial Public Class FrmPutIn
             Return False
         End If
 
-        ' An error while copying columns is dropped, and the update still runs with the fields set
-        ' so far.
+        ' An error while copying columns stops the update, and False is returned.
         Try
             Dim strKey, strFieldName As String
             ' Column 0 is skipped here; its text goes to EvvovoObjectId after the loop.
@@ -94,6 +93,7 @@ Partial Public Class FrmPutIn
                 End If
             End If
         Catch ex As Exception
+            Return False
         End Try
 
 
@@ -102,17 +102,21 @@ Partial Public Class FrmPutIn
             ' The workspace name is updated only after UpdateDoc succeeds.
             ws.UpdateName(docoid, docVer, docTypeName, strMainFileName)
             blnSuccess = True
+            ' The log entry is written only when the update succeeds.
+            Call SaveToLog(docoid, strMainFileName, docTypeName, g_PdmSystem.CurUser, GetResourceInfo("C_ModifyT"), True)
         Else
             blnSuccess = False
         End If
-        ' The log entry is written whatever the update result was.
-        Call SaveToLog(docoid, strMainFileName, docTypeName, g_PdmSystem.CurUser, GetResourceInfo("C_ModifyT"), True)
         Return blnSuccess
     End Function
 
     Private Function FieldIsChar(ByVal clsname As String, ByVal PropID As String) As Boolean
         Dim strTypeId As String = g_DocType.GetTypeId(clsname)
-        Dim strFieldName As String = g_DocType.GetTypeAttr(strTypeId)
+        Dim propDocument As New PdmDocFactories
+        propDocument.ClsId = strTypeId
+        propDocument.ClassName = clsname
+        propDocument.ClassprosInitialize("")
+        Dim strFieldName As String = propDocument(PropID).DataType
         ' datetime counts as text here, as in ModifyDoc.
         If strFieldName = "varchar" Or strFieldName = "char" Or strFieldName = "text" Or strFieldName = "datetime" Then
             Return True
@@ -179,6 +183,8 @@ Partial Public Class FrmPutIn
                     MsgBox(GetResourceInfo("M_UpLdT") & " 【" & strDocfilename & "】 " & GetResourceInfo("M_fail") & ".", MsgBoxStyle.Information)
                     GoTo CreateNewDocEnd
                 End If
+            Else
+                GoTo CreateNewDocEnd
             End If
 
             ' Names and values are paired by position, so both collections must be filled in the
@@ -271,31 +277,30 @@ CreateNewDocEnd:
             Exit Sub
         End If
 
-        ' Mouse position is converted from pixels to twips before it is compared with column
-        ' widths.
-        Dim x As Single = VB6.PixelsToTwipsX(e.X)
+        ' Mouse position is kept in pixels and compared with the right edges of the columns.
+        Dim x As Single = e.X
         Dim y As Single = VB6.PixelsToTwipsY(e.Y)
         ' Any error while placing the editors is dropped, and lastRow is then left as it was.
         Try
 
-            If x < (lvDoc.Columns("filetype").Width + lvDoc.Columns("filetype").Width) Then '文件类型
+            If x < ColumnRight(lvDoc.Columns("filetype")) Then '文件类型
                 If g_ClientConfig.GaldanixVer Then
                     txtEdit.Visible = False
                 End If
                 CboFileType.Visible = True
-                CboFileType.Top = lvDoc.SelectedItems(1).Position.Y + lvDoc.Left + 50
+                CboFileType.Top = lvDoc.SelectedItems(0).Position.Y + lvDoc.Left + 50
                 CboFileType.Width = lvDoc.Columns("filetype").Width
-                CboFileType.Text = lvDoc.SelectedItems(lvDoc.Columns("filetype").Index - 1).Text
+                CboFileType.Text = lvDoc.SelectedItems(0).SubItems(lvDoc.Columns("filetype").Index).Text
             End If
 
             If g_ClientConfig.GaldanixVer Then
-                If x < (lvDoc.Columns("oid").Width + lvDoc.Columns("oid").Width) Then
+                If x < ColumnRight(lvDoc.Columns("oid")) Then
                     CboFileType.Visible = False
                     txtEdit.Visible = True
-                    txtEdit.Top = lvDoc.SelectedItems(1).Position.Y + lvDoc.Top + 50
+                    txtEdit.Top = lvDoc.SelectedItems(0).Position.Y + lvDoc.Top + 50
                     txtEdit.Left = lvDoc.Columns("oid").Width + lvDoc.Left + 50
                     txtEdit.Width = lvDoc.Columns("oid").Width
-                    txtEdit.Text = lvDoc.SelectedItems(1).Text
+                    txtEdit.Text = lvDoc.SelectedItems(0).Text
                     txtEdit.Focus()
                 End If
             End If
@@ -305,6 +310,14 @@ CreateNewDocEnd:
         Catch ex As Exception
         End Try
     End Sub
+
+    Private Function ColumnRight(ByVal col As System.Windows.Forms.ColumnHeader) As Integer
+        Dim intRight As Integer = 0
+        For Each c As System.Windows.Forms.ColumnHeader In lvDoc.Columns
+            If c.DisplayIndex <= col.DisplayIndex Then intRight += c.Width
+        Next
+        Return intRight
+    End Function
 
     Private Sub LvPart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If g_ClientConfig.GaldanixVer AndAlso e.Button <> MouseButtons.Right Then Exit Sub '只是右键时才提示弹出菜单
@@ -321,8 +334,11 @@ CreateNewDocEnd:
         Dim eb1 As CAXAINFOLib.EBInfo = New CAXAINFOLib.EBInfo
         Dim tempvariant As String '将抓取的Caxa文件头放入临时变量
         Dim aa As String
+        Dim sw2 As IO.StreamWriter = Nothing
+        Dim blnOpened As Boolean = False
         Try
             eb1.OpenFile(Soufile)
+            blnOpened = True
             Dim tempnum As Integer
             eb1.GetHeaderInfo(tempnum, tempvariant)
             ' If the drawing has no parts list, bomcount stays 0 and the BOM file is left empty.
@@ -332,13 +348,13 @@ CreateNewDocEnd:
             End If
             ' The drawing is closed before the text files are written.
             eb1.CloseFile()
+            blnOpened = False
 
             ' Each output file is deleted before it is opened in append mode, so it only holds
             ' this run's content.
             If My.Computer.FileSystem.FileExists(titleFile) Then
                 My.Computer.FileSystem.DeleteFile(titleFile)
             End If
-            Dim sw2 As IO.StreamWriter
             sw2 = My.Computer.FileSystem.OpenTextFileWriter(titleFile, True, Encoding.GetEncoding("gb2312"))
             sw2.WriteLine(Soufile)
             sw2.WriteLine("headb") '使用写头文件的函数
@@ -404,6 +420,9 @@ CreateNewDocEnd:
             sw2.Close()
         Catch ex As Exception
             MsgBox(GetResourceInfo("M_extraerrreson") & ex.Message, MsgBoxStyle.Information)
+        Finally
+            If sw2 IsNot Nothing Then sw2.Close()
+            If blnOpened Then eb1.CloseFile()
         End Try
         Return strDocname
     End Function
