@@ -29,6 +29,7 @@ Partial Class FrmSelFolder
         '
         'tvPsn
         '
+        Me.tvPsn.ImageList = Me.ImageList
         Me.tvPsn.Location = New System.Drawing.Point(8, 10)
         Me.tvPsn.Margin = New System.Windows.Forms.Padding(2)
         Me.tvPsn.Name = "tvPsn"
