@@ -61,7 +61,7 @@ Public Class ObjProperties
 
 #Region "供内部使用的方法"
     '供内部方法使用的方法，返回属性集枚举的属性串，常用于插入记录或更新属性
-    Public Sub InsertString(ByVal strFieldsClause As String, ByRef strValuesClause As String)
+    Public Sub InsertString(ByRef strFieldsClause As String, ByRef strValuesClause As String)
 
         '如果集合中没有ObjProperty则不构成有效的插入语句
         If count() = 0 Then
@@ -79,9 +79,9 @@ Public Class ObjProperties
             ' Names are matched case-insensitively. These three columns take the current user,
             ' the current time or 0, and the stored value is ignored.
             If LCase(objProperty.name) = "creator" Then
-                strValuesClause = strValuesClause & "," & Define.g_PdmSystem.CurUser & ","
+                strValuesClause = strValuesClause & ",'" & Define.g_PdmSystem.CurUser & "'"
             ElseIf LCase(objProperty.name) = "createtime" Then
-                strValuesClause = strValuesClause & "'" & Format(Now(), "MM/dd/yyyy HH:mm:ss") & "'"
+                strValuesClause = strValuesClause & ",'" & Format(Now(), "MM/dd/yyyy HH:mm:ss") & "'"
             ElseIf LCase(objProperty.name) = "securitylevel" Then
                 strValuesClause = strValuesClause & "," & 0
             Else
@@ -128,7 +128,7 @@ Public Class ObjProperties
             ' Only the exact lowercase name "id" is skipped. Each remaining condition starts
             ' with " AND ", so the result has to follow an existing condition.
             If objProperty.name <> "id" Then
-                If objProperty.value <> "" Then
+                If Not IsDBNull(objProperty.value) AndAlso objProperty.value <> "" Then
                     strSetClause = strSetClause + " AND " + objProperty.name + " like " + Trim(objProperty.ValueStrInQuote)
                 End If
             End If
