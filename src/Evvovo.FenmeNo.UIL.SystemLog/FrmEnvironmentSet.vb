@@ -148,7 +148,7 @@ Public Class FrmEnvironmentSet
             File = Define.g_FileType.GetFileViewSoft()
 
             ' The Collection is 1-based and the grid rows are 0-based, so item j fills row j - 1.
-            DgvSoftPath.Rows.Add(File.Count)
+            If File.Count > 0 Then DgvSoftPath.Rows.Add(File.Count)
             For j = 1 To File.Count
 
                 ' A file type with no registry value shows an empty path.
@@ -222,8 +222,9 @@ Public Class FrmEnvironmentSet
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        SaveEnv()
-        Me.Close()
+        If SaveEnv() Then
+            Me.Close()
+        End If
     End Sub
 
     Private Sub CmdApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdApply.Click
