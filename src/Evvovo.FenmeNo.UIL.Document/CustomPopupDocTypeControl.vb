@@ -16,6 +16,7 @@ Public Class CustomPopupDocTypeControl
     Private m_isShowOnlyPart As Boolean
     Private m_objectType As String
     Private m_isAllowSelectRootNode As Boolean
+    Private m_popupControl As DevExpress.XtraEditors.PopupContainerControl
 
     Public Sub New()
         InitializeComponent()
@@ -59,6 +60,17 @@ Public Class CustomPopupDocTypeControl
         popupControl = New DevExpress.XtraEditors.PopupContainerControl
         popupControl.Controls.Add(docTreeView)
         Me.Properties.PopupControl = popupControl
+        If m_popupControl IsNot Nothing Then
+            m_popupControl.Dispose()
+        End If
+        m_popupControl = popupControl
+    End Sub
+
+    Private Sub CustomPopupDocTypeControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If m_popupControl IsNot Nothing Then
+            m_popupControl.Dispose()
+            m_popupControl = Nothing
+        End If
     End Sub
     ''' <summary>
     ''' Only top-level nodes are counted.
