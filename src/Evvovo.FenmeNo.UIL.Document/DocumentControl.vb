@@ -108,7 +108,9 @@ Public Class DocumentControl
                 lblX.Visible = True
                 txtX.Visible = True
                 If PdmProp.Name = "status" Then
+                    Dim statusValue As Object = PdmProp.Value
                     txtX.Text = IIf(CInt(PdmProp.Value) = 1, ResourceComm.GetResourceInfo("C_checkout"), ResourceComm.GetResourceInfo("M_effect")).ToString
+                    PdmProp.Value = statusValue
                 Else
                     txtX.Text = IIf(IsNothing(PdmProp.Value), "", PdmProp.Value).ToString
                 End If
@@ -170,6 +172,8 @@ Public Class DocumentControl
         If (fld.IsFrozen) Then Exit Sub
 
         Me.cobX.Visible = False
+        Me.DtpX.Visible = False
+        Me.cmdCode.Visible = False
 
         fld.Value = Trim(IIf(IsNothing(fld.Value), "", fld.Value).ToString)
         '编码由系统自动生成 
