@@ -166,7 +166,7 @@ LblMoveToNext:
         End If
 
         Cursor = Cursors.WaitCursor
-        strFileName = strCurUser
+        strFileName = lvDoc.FocusedItem.Text
         If bHasSignature = True Then
             ' Only indices 1 to 5 of column 1 are filled.
             Dim strAry(5, 1) As String
@@ -191,13 +191,13 @@ LblMoveToNext:
                     ' message here.
                     BrlCommFunc.SaveToLog(Me.docId, strFileName, clsName, _
                                           Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
-                    MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strCurUser & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
+                    MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strFileName & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
             Else
                 If DocCommFunc.DownLoadDoc(Me.Id, strFileName, version, clsId, strCurUser, strPath, "") Then
                     BrlCommFunc.SaveToLog(Me.docId, strFileName, clsName, _
                                           Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
-                    MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strCurUser & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
+                    MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strFileName & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
             End If
         End If
