@@ -379,7 +379,7 @@ Public Class FrmDocCreateForm
     Private Function CreateCbo(ByVal propId As String, ByVal propName As String, ByVal propValue As String, _
                                ByVal defaultValue As String, ByVal bFrozen As Boolean) As System.Windows.Forms.ComboBox
         '取默认字符串
-        Dim strAry() As String
+        Dim strAry() As String = New String() {}
         If propId = "filetype" Then
             For i As Integer = 0 To UBound(g_FileType.ColFileType)
                 ReDim Preserve strAry(i)
@@ -544,6 +544,7 @@ Public Class FrmDocCreateForm
         For Each ctrl As Control In curTabPage.Controls
             If TypeOf ctrl Is DataGridView Then
                 dgv = ctrl
+                dgv.Rows.Clear()
                 Dim rs As BaseDataSet = DocCommFunc.GetGridData(Me.docTypeID, dgv.Tag.ToString, Me.curOBJ.Item("oid").Value.ToString)
                 For i As Integer = 0 To rs.RecordCount - 1
                     dgv.Rows.Add()
@@ -652,7 +653,7 @@ Public Class FrmDocCreateForm
             colObj = Me.curOBJ.Item(i)
             If colObj.Name <> "filetype" _
                 And colObj.Name <> "filename" Then      '该属性不是附件属性，则去掉filetyp,filename
-                If colObj.IsAllowNull = False And (colObj.Value Is Nothing) Then
+                If colObj.IsAllowNull = False And (colObj.Value Is Nothing OrElse colObj.Value.ToString = "") Then
                     MsgBox(ResourceComm.GetResourceInfo("M_that") & " [" & Me.Text & "] " & ResourceComm.GetResourceInfo("M_IsPro") & " [" & colObj.PdmAlias & "] " & ResourceComm.GetResourceInfo("M_notallowempty"), MsgBoxStyle.Information)
                     Exit Function
                 End If
@@ -778,7 +779,9 @@ errhand:
         On Error Resume Next
         AccessDatabase.RollbackGlobalTransaction()
         MsgBox(ResourceComm.GetResourceInfo("M_SysESvFailRsn") & Err.Description, MsgBoxStyle.Information)
+        Exit Function
 errExit:
+        MsgBox(ResourceComm.GetResourceInfo("M_SysESvFailRsn") & Err.Description, MsgBoxStyle.Information)
     End Function
 
     Private Sub SaveDataGrid()
