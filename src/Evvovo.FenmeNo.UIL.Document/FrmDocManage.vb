@@ -36,6 +36,7 @@ Public Class FrmDocManage
         Dim i As Integer
         Dim j As Integer
         Dim itmX As ListViewItem
+        Dim bUpdating As Boolean
 
         objRsDoc = New PDMObjects()
         Try
@@ -48,6 +49,7 @@ Public Class FrmDocManage
             End If
 
             lvSmartView.BeginUpdate()
+            bUpdating = True
             ' Sorting is switched off while rows are added, so items are not re-sorted on each
             ' insert. It is switched back on after the loop.
             lvSmartView.Sorted = False
@@ -134,6 +136,10 @@ Public Class FrmDocManage
             lvSmartView.EndUpdate()
             FillLv = True
         Catch ex As Exception
+            If bUpdating Then
+                lvSmartView.Sorted = True
+                lvSmartView.EndUpdate()
+            End If
             FillLv = False
         End Try
     End Function
@@ -284,7 +290,7 @@ Public Class FrmDocManage
                 If objId <> docType Then
                     UilCommFunc.LvSaveColumnWidth(lvSmartView, Me.Name & objId)
                     objId = docType
-                    objName = tvObj.SelectedNode.Text
+                    If tvObj.SelectedNode IsNot Nothing Then objName = tvObj.SelectedNode.Text Else objName = ""
                     InitLv(objId)
                 End If
                 strSqlQuery = strSQL
@@ -1065,7 +1071,7 @@ OpFail:
             ' Scrapped rows are skipped and listed at the end. The event is still raised, even if
             ' the collection is empty.
             If itmX.SubItems(lvSmartView.Columns("status").Index).Text = ResourceComm.GetResourceInfo("C_disuse") Then
-                unavail &= itmX.Text
+                unavail &= itmX.Text & vbLf
                 GoTo loopgoon
             End If
             ' ReDim gives each row a new array. The collection holds a reference, so reusing one
