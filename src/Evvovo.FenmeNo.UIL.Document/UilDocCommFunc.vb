@@ -79,6 +79,7 @@ Public Class UilDocCommFunc
                     DocCommFunc.DownLoadDoc(stroid, stroid, frmVersionshow.version2, strObjTypeID, strFile, Define.g_PdmSystem.TempFolder & "\compare", fType.attachView)
                     frmVersionshow.Dispose()
                 Else
+                    frmVersionshow.Dispose()
                     Exit Sub
                 End If
             Else
@@ -93,6 +94,7 @@ Public Class UilDocCommFunc
                     DocCommFunc.DownLoadDoc(stroid, stroid, frmVersionshow.version2, strObjTypeID, strFile, Define.g_PdmSystem.TempFolder & "\compare", fType.attachView)
                     frmVersionshow.Dispose()
                 Else
+                    frmVersionshow.Dispose()
                     Exit Sub
                 End If
             End If
@@ -289,7 +291,7 @@ Public Class UilDocCommFunc
             If fType.viewSoftDir = "" Then
                 MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_NBwPthPSet"))
             Else
-                Shell(fType.viewSoftDir & " " & strFilename, vbNormalFocus)  '1-vbNormalFocus '正常窗体并且有焦点,2最小化窗体并且有焦点,3最大化窗体并有焦点
+                Shell(Chr(34) & fType.viewSoftDir & Chr(34) & " " & Chr(34) & strFilename & Chr(34), vbNormalFocus)  '1-vbNormalFocus '正常窗体并且有焦点,2最小化窗体并且有焦点,3最大化窗体并有焦点
             End If
         Else
 
