@@ -196,6 +196,7 @@ Public Class FullTxtSearchCommFunc
             writer.AddDocument(doc)
         Catch
             MsgBox(Err.Description & "      错误号是:" & Err.Number)
+            Throw
         End Try
         Return
     End Sub
@@ -206,9 +207,10 @@ Public Class FullTxtSearchCommFunc
     ''' </summary>
     ''' <param name="searchConditions">检索条件</param>
     Public Shared Function Search(ByVal searchConditions As String) As Collection
+        Dim searcher As Search.IndexSearcher = Nothing
         Try
             Dim anlyzer As Analysis.Analyzer = New Analysis.Standard.StandardAnalyzer()
-            Dim searcher As New Search.IndexSearcher("IndexDirectory", True)
+            searcher = New Search.IndexSearcher("IndexDirectory", True)
 
             Dim fields(2) As String
             fields(0) = "partid"
@@ -232,12 +234,15 @@ Public Class FullTxtSearchCommFunc
                     ' resultToDb relies on this three-field layout and on the "&&&&" separator.
                     Search.Add(doc.Get("partid") & "&&&&" & doc.Get("title") & "&&&&" & doc.Get("ispart"))
                 Next
-                searcher.Close()
             End If
 
 
         Catch
             MsgBox(Err.Description & "      错误号是:" & Err.Number)
+        Finally
+            If searcher IsNot Nothing Then
+                searcher.Close()
+            End If
         End Try
         ' After an error, the hits added so far are still returned.
         Return Search
@@ -277,7 +282,7 @@ Public Class FullTxtSearchCommFunc
                 If CDbl(Docver) = 1 Then        '零件
                     ' Several index hits can share one object ID, for example several attachments
                     ' of the same part. The existence check keeps one row per ID.
-                    sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "') " _
+                    sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "' and userid='" & QuoteSql(curUser) & "') " _
                           & "insert into  FenmeNoFullTextSearchResult( id,version,type,name,creater,createTime,status,holder,allcustomprop,folderPath,classid,isShortcut,userid,folderId,EvvovoObjectId,supplier,filename,createsoft) " _
                           & "select  p.goodsoid,r.version,r.type,r.name,r.creater,r.createtime,r.status,m.holder,m.allcustomprop,replace(f.leafnamepath,'*#$&','\')" _
                           & ",p.goodsclsid,isshortcut,'" _
@@ -289,7 +294,7 @@ Public Class FullTxtSearchCommFunc
 
                     AccessDatabase.ExecuteNonQuery(sql, 0)
                 ElseIf CDbl(Docver) = 0 Then       '文件
-                    sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "') " _
+                    sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "' and userid='" & QuoteSql(curUser) & "') " _
                     & "insert into FenmeNoFullTextSearchResult(id,version,type,name,creater,createTime,status,holder,allcustomprop,folderPath,classid,isShortcut,userid,folderId,EvvovoObjectId,supplier,filename,createsoft) " _
                     & "select p.goodsoid,d.currevision,d.doctype,d.name,d.creater,d.createtime,d.status,d.holder,d.allcustomprop,replace(f.leafnamepath,'*#$&','\'),p.goodsclsid,isshortcut " _
                     & ",'" & QuoteSql(curUser) & "',f.folderid,d.EvvovoObjectId,'0',d.filename,t.createsoft from pdmfolder p, pdmdocmaster d,FenmeNoFolderExpandTemp f,pdmdoctype t " _
