@@ -86,14 +86,13 @@ Public Class FrmAddSubPart
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
-        bCancel = False
+        bCancel = True
         strId = CommFunc.ReplaceApp(Trim(txtId.Text))
         If Len(strId) = 0 Then
             MsgBox(ResourceComm.GetResourceInfo("M_IdIsNotNull"), MsgBoxStyle.Information)
             Exit Sub
         End If
         Id = PartCommFunc.GetPropValue(strId, "id", 0)
-        txtId.Tag = 0
         If optPart.Checked = True Then
             iType = 0
             ' Quantity is checked only outside group mode or for group type 1; group type 0 hides
@@ -104,6 +103,11 @@ Public Class FrmAddSubPart
                     txtNumber.Focus()
                     Exit Sub
                 Else
+                    If Not IsNumeric(Trim(txtNumber.Text)) Then
+                        MsgBox(ResourceComm.GetResourceInfo("M_InputQanNotInCorr"), MsgBoxStyle.Information)
+                        txtNumber.Focus()
+                        Exit Sub
+                    End If
                     fNumber = CDbl(Trim(txtNumber.Text))
                     ' A part quantity must be strictly positive, so 0 is rejected.
                     If fNumber <= 0 Then
@@ -154,6 +158,10 @@ Public Class FrmAddSubPart
                     Exit Sub
                 Else
                     ' CInt rounds half to even, so "2.5" gives 2 and "3.5" gives 4.
+                    If Not IsNumeric(Trim(txtNumber.Text)) Then
+                        MsgBox(ResourceComm.GetResourceInfo("M_NumberOfErr"), MsgBoxStyle.Information)
+                        Exit Sub
+                    End If
                     fNumber = CInt(Trim(txtNumber.Text))
                     ' Zero is accepted here, and so is -1.
                     If fNumber < 0 And fNumber <> -1 Then
@@ -168,6 +176,8 @@ Public Class FrmAddSubPart
             iType = 2
             intVer = 0
         End If
+        txtId.Tag = 0
+        bCancel = False
         Me.Hide()
     End Sub
 
