@@ -68,6 +68,7 @@ Partial Public Class FrmCreatePart
 
                 ' Cancelling the type dialog leaves without opening the document window.
                 If result <> DialogResult.OK Then
+                    frmSelect.Dispose()
                     GoTo DocExit
                 Else
                     DocTypeID = frmSelect.DocTypeId
@@ -83,6 +84,7 @@ Partial Public Class FrmCreatePart
                     .bIsCallbyPart = True
                     .successSave = True
                     .bCancel = False
+                    .strFileName = strFileName
                     .docTypeID = Me.DocTypeID
                     .operate = OpType.Add
                     ' Shown modeless, so the user can go on editing the part.
@@ -198,7 +200,7 @@ DocExit:
                 ' Modified parts are reported only when the list and a listener both exist.
                 If Not colModifyPart Is Nothing AndAlso Not UilCommFunc.delegateModifyObject Is Nothing Then
                     UilCommFunc.delegateModifyObject(colModifyPart)
-                    colNewpart = Nothing
+                    colModifyPart = Nothing
                 End If
             End If
             Me.Close()
