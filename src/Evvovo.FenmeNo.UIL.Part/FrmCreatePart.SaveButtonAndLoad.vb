@@ -63,7 +63,7 @@ Partial Public Class FrmCreatePart
             If Not colModifyPart Is Nothing Then
                 If Not UilCommFunc.delegateModifyObject Is Nothing Then
                     UilCommFunc.delegateModifyObject(colModifyPart)
-                    colNewpart = Nothing
+                    colModifyPart = Nothing
                 End If
             End If
             If bNew Then
