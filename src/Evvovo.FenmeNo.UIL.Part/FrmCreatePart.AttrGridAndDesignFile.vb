@@ -355,8 +355,8 @@ Partial Public Class FrmCreatePart
             If RecNum < iQTY Then
                 fieldname(RecNum + 1) = strLine
             End If
-            ' RecNum counts lines after the first, so this is the line right after the iQTY field
-            ' names.
+            ' RecNum counts lines after the first, so this is the part count, which follows the
+            ' iQTY field names and one more line.
             If RecNum = 1 + iQTY Then
                 If CInt(strLine) = 0 Then
                     iQTY = 0
@@ -396,6 +396,7 @@ Partial Public Class FrmCreatePart
 
 L0:
         FileClose(fileNum)
+        MsgBox(Err.Description, MsgBoxStyle.Information)
     End Sub
 
     ''' <summary>
@@ -506,6 +507,9 @@ L0:
         End If
 ErrProc:
         Me.Cursor = Cursors.Default
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Information)
+        End If
     End Sub
 
 #End Region
