@@ -38,10 +38,6 @@ Partial Public Class FrmCreatePart
 
         Dim iNoTitleRow As Integer
 
-        ' The grid is reduced to its header row first, so every early exit below leaves no
-        ' component rows.
-        fgdDocContents.Rows = 1
-
         colTemp = New Collection
         colTemp.Clear()
 
@@ -106,6 +102,7 @@ Partial Public Class FrmCreatePart
 
         ' With no BOM the dialog falls back to manual entry.
         If colTemp.Count = 0 Then
+            fgdDocContents.Rows = 1
             bUserDefine = True
             bHasBom = False
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -135,6 +132,8 @@ Partial Public Class FrmCreatePart
         bHasBom = True
         If stbDocInfo.TabPages.Contains(TabPage2) = False Then stbDocInfo.TabPages.Add(TabPage2)
 
+        ' The grid is reduced to its header row before the BOM rows are filled.
+        fgdDocContents.Rows = 1
         ' Row 0 is the header, so data rows run 1..Count.
         fgdDocContents.Rows = colTemp.Count + 1
         If fgdDocContents.Rows <= 1 Then
@@ -384,7 +383,7 @@ NoInsert:
             For i = 0 To UBound(astrType)
                 cbIn.Items.Add(astrType(i))
             Next i
-            If fgdDocContents.Text = "" And cbIn.SelectedIndex > 0 Then
+            If fgdDocContents.Text = "" And cbIn.Items.Count > 0 Then
                 cbIn.SelectedIndex = 0
             Else
                 For i = 0 To cbIn.Items.Count - 1
@@ -413,7 +412,7 @@ NoInsert:
             For i = 0 To UBound(astrClass)
                 cbIn.Items.Add(astrClass(i))
             Next i
-            If fgdDocContents.Text = "" And cbIn.SelectedIndex > 0 Then
+            If fgdDocContents.Text = "" And cbIn.Items.Count > 0 Then
                 cbIn.SelectedIndex = 0
             Else
                 For i = 0 To cbIn.Items.Count - 1
@@ -446,7 +445,7 @@ NoInsert:
             If LCase(colName(fgdDocContents.Col, 0)) = LCase("SubItemID") Or LCase(colName(fgdDocContents.Col, 0)) = LCase("SubDrawingNo") Then
                 cmdSubPartIDCode.Height = CInt(TwipsToPixelsY(fgdDocContents.CellHeight))
                 cmdSubPartIDCode.Top = CInt(TwipsToPixelsY(fgdDocContents.CellTop + PixelsToTwipsY(fgdDocContents.Top)))
-                cmdSubPartIDCode.Left = CInt(TwipsToPixelsX(fgdDocContents.CellLeft + fgdDocContents.CellWidth))
+                cmdSubPartIDCode.Left = CInt(TwipsToPixelsX(fgdDocContents.CellLeft + fgdDocContents.CellWidth + PixelsToTwipsX(fgdDocContents.Left)))
                 cmdSubPartIDCode.Visible = True
             Else
                 cmdSubPartIDCode.Visible = False
