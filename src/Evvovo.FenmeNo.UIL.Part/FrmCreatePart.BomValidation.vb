@@ -77,7 +77,7 @@ Partial Public Class FrmCreatePart
                             MsgBox(ResourceComm.GetResourceInfo("M_DetailD") & "  [" & row & "]  " & ResourceComm.GetResourceInfo("M_LineAppCycleCheDetCont"), MsgBoxStyle.Information)
                             Return False
                         End If
-                        If Trim(.get_TextMatrix(intClassPos, i)) <> ResourceComm.GetResourceInfo("C_OptionPartGroup") Then
+                        If Trim(.get_TextMatrix(row, intClassPos)) <> ResourceComm.GetResourceInfo("C_OptionPartGroup") Then
 
                             If Len(Trim(.get_TextMatrix(row, i))) = 0 Then
                                 MsgBox(ResourceComm.GetResourceInfo("M_DetailD") & "  [" & row & "]  " & ResourceComm.GetResourceInfo("M_LineAppCycleCheDetCont"), MsgBoxStyle.Information)
