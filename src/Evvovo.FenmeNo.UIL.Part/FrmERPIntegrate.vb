@@ -116,9 +116,9 @@ Public Class FrmERPIntegrate
                 writer.WriteString("10")
                 writer.WriteEndElement()
                 writer.WriteStartElement("VersionEffDate")
-                ' Version 3 gives 2000-01-03; the version is put in the day place after a fixed
-                ' "0".
-                writer.WriteString("2000-01-0" & partInfo.Item(2) & "T00:00:00+08:00")
+                ' Version 3 gives 2000-01-03; the version is put in the day place, padded to two
+                ' digits.
+                writer.WriteString("2000-01-" & Format(CInt(partInfo.Item(2)), "00") & "T00:00:00+08:00")
                 writer.WriteEndElement()
                 writer.WriteStartElement("IdentCode")
                 writer.WriteEndElement()
@@ -239,8 +239,8 @@ Public Class FrmERPIntegrate
                     writer.WriteString("false")
                     writer.WriteEndElement()
                     writer.WriteStartElement("OptionsId")
-                    ' OptionsId restarts at 1 for each parent, unlike OpComponentId.
-                    writer.WriteString(j)
+                    ' OptionsId follows OpComponentId, matching the ComponentOpt entries below.
+                    writer.WriteString(componentCount)
                     writer.WriteEndElement()
                     writer.WriteStartElement("AuxUnitCode")
                     writer.WriteEndElement()
