@@ -35,7 +35,7 @@ Friend Class FrmGrpOrFunSEL
         Dim strid As String
         Dim strsuperid As String
         Dim strsuperver As Short
-        If Trim$(txtSuperver.Text) <> "" And Not IsNumeric(txtSuperver.Text) Then
+        If Trim$(txtSuperver.Text) <> "" AndAlso (Not IsNumeric(txtSuperver.Text) OrElse Math.Round(CDbl(txtSuperver.Text)) > Short.MaxValue OrElse Math.Round(CDbl(txtSuperver.Text)) < Short.MinValue) Then
             MsgBox(ResourceComm.GetResourceInfo("M_ParPartVerShouBeNumber"), MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -186,6 +186,7 @@ Friend Class FrmGrpOrFunSEL
         l_oDs.DbSelectFullSql(sqlstr, BaseDataSet.SelectType.Normal)
 
         If l_oDs.RecordCount = 0 Then '如果没有记录
+            LV.Items.Clear()
             MsgBox(ResourceComm.GetResourceInfo("M_Quresultnull"), MsgBoxStyle.Information)
             Exit Function
         End If
@@ -193,7 +194,7 @@ Friend Class FrmGrpOrFunSEL
         LV.Items.Clear()
 
         While (Not l_oDs.EOF)
-            If Trim$(l_oDs.CurrentDataRow.Item("superId")) <> resourceinfo Then
+            If Trim$(l_oDs.CurrentDataRow.Item("superId")) & vbTab & Trim$(l_oDs.CurrentDataRow.Item("GroupName")) <> resourceinfo Then
 
                 If StrType = "grp" Then
                     ItmX = LV.Items.Add(Trim$(l_oDs.CurrentDataRow.Item("GroupName")), "part")
@@ -206,7 +207,7 @@ Friend Class FrmGrpOrFunSEL
                 ItmX.SubItems.Add(CStr(l_oDs.CurrentDataRow.Item("Number")))
 
                 ItmX.SubItems.Add(Trim$(l_oDs.CurrentDataRow.Item("superId")))
-                resourceinfo = Trim$(l_oDs.CurrentDataRow.Item("superId"))
+                resourceinfo = Trim$(l_oDs.CurrentDataRow.Item("superId")) & vbTab & Trim$(l_oDs.CurrentDataRow.Item("GroupName"))
                 ItmX.SubItems.Add(CStr(l_oDs.CurrentDataRow.Item("superVer")))
 
                 If StrType = "fun" Then
