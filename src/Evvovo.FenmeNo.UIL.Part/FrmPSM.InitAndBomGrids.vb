@@ -357,9 +357,10 @@ Err:
 
         dgvDoc.DefaultCellStyle.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(218, 226, 237))
         docs = PartCommFunc.GetPartDocFile(Me.objCurPartClick.PartID, objCurPartClick.Ver)
+        dgvDoc.RowCount = 0
         For Each docItem In docs
-            ' Rows grow one per document. The first document sets RowCount to 1, dropping rows
-            ' beyond it. Cell 0 shows the 1-based ordinal.
+            ' Rows grow one per document, starting from an empty grid. Cell 0 shows the 1-based
+            ' ordinal.
             dgvDoc.RowCount = intIndex + 1
             dgvDoc.Rows(intIndex).Cells(0).Value = intIndex + 1
             dgvDoc.Rows(intIndex).Cells(0).Style.BackColor = cmdSearch.BackColor
