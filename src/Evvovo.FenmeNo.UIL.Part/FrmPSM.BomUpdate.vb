@@ -36,7 +36,7 @@ Partial Public Class FrmPSM
             ' viewValues(i) is read by position, so it stays in step with userAttr only while each
             ' attribute finds exactly one grid row.
             For i = 1 To userAttr.Count
-                For j As Integer = 1 To dgvPart.RowCount
+                For j As Integer = 0 To dgvPart.RowCount - 1
                     If dgvPart.Rows(j).Cells(0).Value.ToString = CType(userAttr(i), ClassProperty).PdmAlias Then
                         viewValues.Add(Trim(dgvPart.Rows(j).Cells(1).Value.ToString))
                         Exit For
@@ -63,14 +63,14 @@ Partial Public Class FrmPSM
                 End If
 
             Next
-            For i = 1 To dgvPart.RowCount
+            For i = 0 To dgvPart.RowCount - 1
                 If dgvPart.Rows(i).Cells(0).Value.ToString = ResourceComm.GetResourceInfoReplace("C_partClassify") Then
                     intPartTypeRowIndex = i
                     Exit For
                 End If
             Next
             ' A DBNull cell is sent as a single space, not as an empty string.
-            Dim _partTypeCodeValue As String = IIf(IsDBNull(dgvPart.Rows(i).Cells(1).Value), " ", dgvPart.Rows(i).Cells(1).Value)
+            Dim _partTypeCodeValue As String = If(i >= dgvPart.RowCount OrElse IsDBNull(dgvPart.Rows(i).Cells(1).Value), " ", dgvPart.Rows(i).Cells(1).Value)
             For i = 1 To dgvPart.RowCount
                 If dgvPart.Rows(i).Cells(0).Value.ToString = ResourceComm.GetResourceInfoReplace("C_LName") Then
 
