@@ -273,10 +273,10 @@ Partial Public Class FrmPSM
             comboBox.Width = dgv.Columns(1).Width
             ' Errors from here on are ignored, such as SelectedIndex = 0 on an empty list.
             On Error Resume Next
-            If dgv.Text = "" Then
+            If Convert.ToString(dgv.CurrentCell.Value) = "" Then
                 comboBox.SelectedIndex = 0
             Else
-                comboBox.Text = dgv.Text
+                comboBox.Text = Convert.ToString(dgv.CurrentCell.Value)
             End If
             comboBox.Visible = True
             comboBox.Enabled = True
@@ -291,7 +291,7 @@ Partial Public Class FrmPSM
             resourceCtrl.Top = dgv.Top + dgv.GetRowDisplayRectangle(e.RowIndex, False).Top + 1
             resourceCtrl.Left = dgv.Left + dgv.GetColumnDisplayRectangle(1, False).Left
             resourceCtrl.Width = dgv.Columns(1).Width
-            resourceCtrl.Text = dgv.Text
+            resourceCtrl.Text = Convert.ToString(dgv.CurrentCell.Value)
             resourceCtrl.Visible = True
             oldRow = dgv.CurrentCell.RowIndex
             oldCol = dgv.CurrentCell.ColumnIndex
