@@ -314,11 +314,13 @@ Partial Public Class FrmPSM
                 ' The settings item is offered only on the root node. Every non-root path hides
                 ' it.
                 mnupopset.Visible = True
-                ' Workflow is hidden at the root only when the feature is off. When it is on, the
-                ' item keeps its previous visibility and bworkflow stays False.
+                ' Workflow is shown at the root when the feature is on and hidden when it is off.
                 If Define.g_FunctionConfig.HasWorkFlow = False Then
                     mnupoppartwkf.Visible = False
                     bworkflow = False
+                Else
+                    mnupoppartwkf.Visible = True
+                    bworkflow = True
                 End If
 
                 ' At the root, a part that is not editable or is checked out gets the read-only
@@ -374,11 +376,10 @@ Partial Public Class FrmPSM
                     mnupoppartUndo.Visible = False
                     bundo = False
 
-                ElseIf bHasRightO = True And Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True And objCurPart.IsEditable = True Then
+                ElseIf bHasRightO = True And Define.g_FunctionConfig.HasView = True And Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True And objCurPart.IsEditable = True Then
 
-                    ' When HasView is False, this branch sets no menu item at all. Items keep
-                    ' their visibility from the previous click, while the local flags stay False,
-                    ' so the toolbar buttons and separators below are disabled or hidden.
+                    ' When HasView is False, this branch is skipped and the next one sets the
+                    ' items, without new, add, serial or paste.
                     If Define.g_FunctionConfig.HasView = True Then
 
                         mnupoppartuser.Visible = True
@@ -719,9 +720,7 @@ Partial Public Class FrmPSM
                                 mnupoppartedit.Visible = True
                                 bEditMenu = True
                                 ' If HasView is True but the view right is missing, new, add,
-                                ' serial and paste are not touched. Their visibility carries over
-                                ' from the previous click, while bNew, bserial and bpaste stay
-                                ' False.
+                                ' serial and paste are hidden.
                                 If Define.g_FunctionConfig.HasView = True Then
                                     If Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True Then
                                         mnupoppartnew.Visible = True
@@ -731,6 +730,14 @@ Partial Public Class FrmPSM
                                         bserial = True
                                         mnupoppartpaste.Visible = True
                                         bpaste = True
+                                    Else
+                                        mnupoppartnew.Visible = False
+                                        bNew = False
+                                        mnupoppartadd.Visible = False
+                                        mnupoppartserial.Visible = False
+                                        bserial = False
+                                        mnupoppartpaste.Visible = False
+                                        bpaste = False
                                     End If
                                 Else
                                     mnupoppartnew.Visible = False
