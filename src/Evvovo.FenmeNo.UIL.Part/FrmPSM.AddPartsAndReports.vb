@@ -290,7 +290,7 @@ Partial Public Class FrmPSM
                     If MsgBox(ResourceComm.GetResourceInfoReplace("M_CurrProStruExistPartC") & vbCrLf & _
                         ResourceComm.GetResourceInfo("M_DetailsIn") & " [" & Define.g_PdmSystem.WorkFolder & ResourceComm.GetResourceInfo("M_BOMCheckoutResutxt") & "]" & vbCrLf & vbCrLf & _
                         ResourceComm.GetResourceInfo("M_WheContinue"), _
-                        MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical) = MsgBoxResult.No Then
+                        MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.No Then
                         ' Answering No stops the report because checked-out parts exist; Yes
                         ' continues anyway.
                         Exit Sub
@@ -329,7 +329,8 @@ Partial Public Class FrmPSM
             If dt.Minute < 59 Then
                 setDate = CStr(dt.Year) & "-" & CStr(dt.Month) & "-" & CStr(dt.Day) & " " & CStr(dt.Hour) & ":" & CStr(dt.Minute + 1) & ":00"
             Else
-                setDate = CStr(dt.Year) & "-" & CStr(dt.Month) & "-" & CStr(dt.Day) & " " & CStr(dt.Hour + 1) & ":00:00"
+                Dim nh As Date = dt.AddHours(1)
+                setDate = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
             End If
 
             oRpt.StrDate = VB6.Format(setDate, "yyyy-MM-dd HH:mm")
