@@ -265,7 +265,7 @@ Partial Public Class FrmPSM
     '替换
     Private Sub mnupoppartreplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupoppartreplace.Click
 
-        If tvPS.SelectedNode Is Nothing Then
+        If tvPS.SelectedNode Is Nothing OrElse tvPS.SelectedNode.Parent Is Nothing Then
             Exit Sub
         End If
 
@@ -358,6 +358,7 @@ Partial Public Class FrmPSM
             ' reloads from stored data.
             tvPS.TvExpand1(tvPS.SelectedNode.Parent)
             FillLv()
+            objSub.Dispose()
         End Try
 
     End Sub
