@@ -29,6 +29,7 @@ Partial Public Class FrmPSM
 
     '创建视图
     Private Sub CmbViewType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbViewType.SelectedIndexChanged
+        Dim bTrans As Boolean = False
         Try
             Dim strID As String
             Dim strNewViewName As String
@@ -76,15 +77,18 @@ Partial Public Class FrmPSM
                         ' The copy runs inside one global transaction. It is committed only when
                         ' CreateProductPsmView reports success and rolled back otherwise.
                         AccessDatabase.StartGlobalTransaction()
+                        bTrans = True
                         '建立新视图(从一个视图拷贝到另一个视图中)
                         ViewtypeCommFunc.createView = "<$$>"
                         If ViewtypeCommFunc.CreateProductPsmView(strPrdID, OldViewTypeName, strNewViewName) Then
                             MsgBox(ResourceComm.GetResourceInfo("C_create") & strNewViewName & ResourceComm.GetResourceInfo("M_sucess") & "。", MsgBoxStyle.Information)
                             AccessDatabase.CommitGlobalTransaction()
+                            bTrans = False
                             '写入日志
                             BrlCommFunc.SaveToLog(strPrdID, "", ResourceComm.GetResourceInfo("M_product"), g_PdmSystem.CurUser,
                                  ResourceComm.GetResourceInfo("M_CreateViewFrom") & " [" & OldViewTypeName & "] " & ResourceComm.GetResourceInfo("C_create") & " [" & strNewViewName & "]", True, "")
                         Else
+                            bTrans = False
                             AccessDatabase.RollbackGlobalTransaction()
                             MsgBox(ResourceComm.GetResourceInfo("C_create") & strNewViewName & ResourceComm.GetResourceInfo("M_fail") & "。", MsgBoxStyle.Information)
                         End If
@@ -149,21 +153,24 @@ Partial Public Class FrmPSM
                         End If
                         Me.Cursor = Cursors.WaitCursor
                         AccessDatabase.StartGlobalTransaction()
+                        bTrans = True
                         '建立新视图(从一个视图拷贝到另一个视图中)
                         strID = "<$$>"
                         If ViewtypeCommFunc.CreatePsmView(strPartID, OldViewTypeName, strNewViewName) Then
                             MsgBox(ResourceComm.GetResourceInfo("C_create") & strNewViewName & ResourceComm.GetResourceInfo("M_sucess") & "。", MsgBoxStyle.Information)
                             AccessDatabase.CommitGlobalTransaction()
+                            bTrans = False
                             '写入日志
                             BrlCommFunc.SaveToLog(strPartID, "", ResourceComm.GetResourceInfo("l"), g_PdmSystem.CurUser,
                                  ResourceComm.GetResourceInfo("M_CreateViewFrom") & " [" & OldViewTypeName & "] " & ResourceComm.GetResourceInfo("C_create") & " [" & strNewViewName & "]", True, "")
                         Else
+                            bTrans = False
                             AccessDatabase.RollbackGlobalTransaction()
                             MsgBox(ResourceComm.GetResourceInfo("C_create") & strNewViewName & ResourceComm.GetResourceInfo("M_fail") & "。", MsgBoxStyle.Information)
                         End If
                         Me.Cursor = Cursors.Arrow
                     Else
-                        MsgBox(ResourceComm.GetResourceInfo("M_ConfigDuringNoDefRule") & OldViewTypeName & ResourceComm.GetResourceInfo("M_ConfigDuringNoDefRule") & strNewViewName & ResourceComm.GetResourceInfo("M_ConfigDuringNoDefRule"), MsgBoxStyle.Exclamation)
+                        MsgBox(ResourceComm.GetResourceInfo("M_SysNoDefineFrom") & OldViewTypeName & ResourceComm.GetResourceInfo("C_to") & strNewViewName & ResourceComm.GetResourceInfo("M_TranRule"), MsgBoxStyle.Exclamation)
                         CmbViewType.Text = OldViewTypeName
                         Exit Sub
                     End If
@@ -189,6 +196,8 @@ Partial Public Class FrmPSM
                 End If
             End If
         Catch ex As Exception
+            If bTrans Then AccessDatabase.RollbackGlobalTransaction()
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message)
         End Try
 
