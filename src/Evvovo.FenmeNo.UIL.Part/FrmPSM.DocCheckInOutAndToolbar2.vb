@@ -252,7 +252,7 @@ Partial Public Class FrmPSM
                 End If
                 Exit Sub
             End If
-            BrlCommFunc.SaveToLog(strdocid, Evvovo.FenmeNo.BRL.Part.PartCommFunc.GetPartName(strdocid, 0), strDocType, _
+            BrlCommFunc.SaveToLog(strdocid, Evvovo.FenmeNo.BRL.Document.DocCommFunc.GetDocName(strdocid), strDocType, _
                                   Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_checkin") & strDocType, True, "")
             ' The log entry above is queued in the same transaction, so it is committed together
             ' with the check-in.
@@ -516,7 +516,8 @@ Partial Public Class FrmPSM
             Else
                 ' At minute 59 the hour is raised and the minutes reset instead. For example,
                 ' 10:59 becomes 11:00:00.
-                Me.setDate = dtp.Year & "-" & dtp.Month & "-" & dtp.Day & " " & dtp.Hour + 1 & ":00" & ":00"
+                Dim dtNext As Date = dtp.Date.AddHours(dtp.Hour + 1)
+                Me.setDate = dtNext.Year & "-" & dtNext.Month & "-" & dtNext.Day & " " & dtNext.Hour & ":00" & ":00"
             End If
             ' The report only gets minute precision, so this string has to be built at whole
             ' minutes, as above.
