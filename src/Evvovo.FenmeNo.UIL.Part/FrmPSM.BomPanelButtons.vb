@@ -135,6 +135,7 @@ Partial Public Class FrmPSM
             checkoutForm.Viewtype = viewType
             checkoutForm.UneffectPartCol = uneffectSubPartCol
             checkoutForm.ShowDialog(Me)
+            checkoutForm.Dispose()
             checkoutForm = Nothing
         Else
             MsgBox(ResourceComm.GetResourceInfoReplace("C_CurrPart") & " [" & objCurPartClick.EvvovoObjectId & "] " & ResourceComm.GetResourceInfo("M_NoEffectSubPart"), MsgBoxStyle.Information)
@@ -242,6 +243,7 @@ Partial Public Class FrmPSM
 
         Dim pTvNode As System.Windows.Forms.TreeNode
         Dim strFile As String
+        Dim fileOpened As Boolean
         If tvPS.SelectedNode Is Nothing Then Exit Sub
 
         ' checkStruct marks that a structure check is running. It is cleared at the end. The
@@ -272,6 +274,7 @@ Partial Public Class FrmPSM
         End If
         iFileNo = FreeFile()
         FileOpen(iFileNo, strFile, OpenMode.Output)
+        fileOpened = True
         PrintLine(iFileNo, "-----------------" & ResourceComm.GetResourceInfo("l") & " [ " & pTvNode.Text & " ] " & ResourceComm.GetResourceInfo("M_ProdStruCheckResult") & "------------")
         PrintLine(iFileNo, "------------------------------------------------------------------------------------")
 
@@ -279,9 +282,17 @@ Partial Public Class FrmPSM
         ' The selected node counts as depth 1 when the recursive walk starts.
         strDeep = 1
         ExpandTv(pTvNode, "")
-' The success path falls through into this label too, so the totals and FileClose run once on
-' every path that reaches here.
+' The success path falls through into this label too. An error is handled and leaves first, so
+' the totals and FileClose below run once, only after a complete walk.
 err_:
+        If Err.Number <> 0 Then
+            Dim errMsg As String = Err.Description
+            If fileOpened Then FileClose(iFileNo)
+            checkStruct = False
+            Me.Cursor = Cursors.Arrow
+            MsgBox(errMsg, MsgBoxStyle.Critical)
+            Exit Sub
+        End If
 
         PrintLine(iFileNo, "")
         PrintLine(iFileNo, "------------------------------------------------------------------------------------")
