@@ -90,9 +90,10 @@ Partial Public Class FrmPSM
            Dim indexFind As Integer = InStr(strName, "__")
            Dim strDocType As String = Strings.Left(strName, indexFind - 1)
            Dim strUser As String = DocCommFunc.GetDocHolder(strPartID, Define.g_DocType.GetTypeName(strDocType))
-           ' The comma position comes from nodeA's text, so this relies on nodeA being the
-           ' selected node.
-           Dim strName1 As String = tvPS.SelectedNode.Text.Substring(0, nodeA.Text.IndexOf(","))
+           ' The name is the selected node's text up to its first comma, or the whole text
+           ' when it has no comma.
+           Dim strNodeText As String = tvPS.SelectedNode.Text
+           Dim strName1 As String = If(strNodeText.IndexOf(",") >= 0, strNodeText.Substring(0, strNodeText.IndexOf(",")), strNodeText)
            If strUser = "" Then
                MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & strName1 & " ] " & ResourceComm.GetResourceInfo("M_NobodyUsing") & "。", MsgBoxStyle.Information)
            Else
@@ -359,7 +360,7 @@ Partial Public Class FrmPSM
                If bSendMsg = True Then
                    PartCommFunc.SendPartBorrowMessage(strType)
                End If
-               If colSubInfo.Count > 1 Then
+               If colSubInfo.Count > 0 Then
                    tvPS.TvExpand1(nodeA)
                End If
            Else
