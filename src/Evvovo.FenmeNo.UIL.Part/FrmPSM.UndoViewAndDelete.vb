@@ -92,10 +92,14 @@ Partial Public Class FrmPSM
 					CancelTransTasks()
 					MsgBox(ResourceComm.GetResourceInfo("M_revfailres") & strError, MsgBoxStyle.Information)
 				End If
+			Else
+				CancelTransTasks()
+				MsgBox(ResourceComm.GetResourceInfo("M_revfailres"), MsgBoxStyle.Information)
 			End If
 		Catch ex As Exception
-			' Any exception rolls back the queued tasks and shows no message.
+			' Any exception rolls back the queued tasks and shows the failure message.
 			CancelTransTasks()
+			MsgBox(ResourceComm.GetResourceInfo("M_revfailres") & ex.Message, MsgBoxStyle.Information)
 		Finally
 			Me.Cursor = Cursors.Default
 		End Try
