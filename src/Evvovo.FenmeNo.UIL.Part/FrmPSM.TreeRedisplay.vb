@@ -112,7 +112,7 @@ Partial Public Class FrmPSM
                 ' The query time is one minute after the picked time, with unpadded fields: 14:30
                 ' becomes "14:31:00", and 14:59 rolls to the next hour as "15:00:00".
                 If effDateV.Minute >= 59 Then
-                    Me.setDate = (effDateV.Year).ToString & "-" & (effDateV.Month).ToString & "-" & (effDateV.Day).ToString & " " & ((effDateV.Hour + 1)).ToString & ":00:00"
+                    Me.setDate = (effDateV.AddHours(1).Year).ToString & "-" & (effDateV.AddHours(1).Month).ToString & "-" & (effDateV.AddHours(1).Day).ToString & " " & ((effDateV.AddHours(1).Hour)).ToString & ":00:00"
                 Else
                     Me.setDate = (effDateV.Year).ToString & "-" & (effDateV.Month).ToString & "-" & (effDateV.Day).ToString & " " & ((effDateV.Hour)).ToString & ":" & ((effDateV.Minute + 1)).ToString & ":00"
                 End If
@@ -150,7 +150,7 @@ Partial Public Class FrmPSM
                     effectTime = VB6.Format(objRootPart.EffectTime, "yyyy-MM-dd HH:mm")
                     effDateV = Me.txtDate.Value
                     If effDateV.Minute >= 59 Then
-                        Me.setDate = (effDateV.Year).ToString & "-" & (effDateV.Month).ToString & "-" & (effDateV.Day).ToString & " " & ((effDateV.Hour + 1)).ToString & ":00:00"
+                        Me.setDate = (effDateV.AddHours(1).Year).ToString & "-" & (effDateV.AddHours(1).Month).ToString & "-" & (effDateV.AddHours(1).Day).ToString & " " & ((effDateV.AddHours(1).Hour)).ToString & ":00:00"
                     Else
                         Me.setDate = (effDateV.Year).ToString & "-" & (effDateV.Month).ToString & "-" & (effDateV.Day).ToString & " " & ((effDateV.Hour)).ToString & ":" & ((effDateV.Minute + 1)).ToString & ":00"
                     End If
