@@ -340,6 +340,16 @@ Partial Public Class FrmPSM
                                             cn = lvInfo.Columns(col)
                                             SplitStr = IIf(IsDBNull(objPDMPart.GetValue(cn.Name)), "", objPDMPart.GetValue(cn.Name))
                                             If cn.Name = "status" Then
+                                                If SplitStr = "1" Or SplitStr = "0" Then
+                                                    SplitStr = GetResourceInfo("M_effect")  '有效
+                                                ElseIf SplitStr = "2" Then
+                                                    SplitStr = GetResourceInfo("C_checkout") '检出
+                                                ElseIf SplitStr = "16" Then
+                                                    SplitStr = GetResourceInfo("C_disuse")   '失效
+                                                End If
+                                                items(i - 1).SubItems.Add(SplitStr)
+                                                items(i - 1).ForeColor = Color.Red
+                                            Else
                                                 items(i - 1).SubItems.Add(SplitStr)
                                                 items(i - 1).ForeColor = Color.Red
 
