@@ -631,6 +631,9 @@ lerr:
                         Else
                             coversionobj = False
                         End If
+                    Else
+                        MsgBox(ResourceComm.GetResourceInfoReplace("M_ThePartNoPerToCheckout") & " [" & sourceId & "]", MsgBoxStyle.Information)
+                        Exit Sub
                     End If
 
                 Else
@@ -854,12 +857,13 @@ lerr:
             End If
 
 
-            ' The query is run again so the deleted part drops out. An empty result returns here
-            ' without refilling the list.
+            ' The query is run again so the deleted part drops out. An empty result clears the
+            ' list and returns here.
             clsparts = New PDMObjects
             clsparts.Init(strSqlSource)
             clsparts.PageSize = CShort(UilCommFunc.GetDisplayLineNum(lvPart))
             If clsparts.Count < 1 Then
+                lvPart.Items.Clear()
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
@@ -1002,7 +1006,7 @@ lb_err:
         For objIndex = 0 To lvPart.SelectedItems.Count - 1
             itmClick = lvPart.SelectedItems.Item(objIndex)
             If itmClick.SubItems(lvPart.Columns("status").Index).Text = ResourceComm.GetResourceInfo("C_disuse") Then
-                disuseStr = disuseStr & itmClick.Text
+                disuseStr = disuseStr & itmClick.Text & vbLf
             Else
                 ' ReDim makes a new array for each row, so every entry added to the collection is
                 ' its own array and not the same reused one. Slots 0 to 7 are filled and slot 8
@@ -1047,6 +1051,7 @@ lb_err:
         clsparts.Init(strSqlSource)
         If clsparts.Count > 0 Then
             clsparts.PageSize = UilCommFunc.GetDisplayLineNum(lvPart)
+            If curPage > clsparts.PageCount Then curPage = clsparts.PageCount
             FillLv()
             SetToolbar()
         End If
