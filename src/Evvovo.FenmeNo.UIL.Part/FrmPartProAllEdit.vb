@@ -113,7 +113,7 @@ Public Class FrmPartProAllEdit
                 ResourceComm.GetResourceInfo("M_LockSucc")
             End If
         Next
-        If LockNums <= 0 Then PartStatus = False
+        PartStatus = (LockNums > 0)
         ' This summary with the count replaces the per-row messages written in the loop.
         LblInfo.Text = ResourceComm.GetResourceInfoReplace("M_StatusLockOpComSucc") & "  [ " & LockNums & " ] " & ResourceComm.GetResourceInfo("M_piece") & "。"
         Me.Cursor = Cursors.Default
@@ -1077,6 +1077,8 @@ Errz:
             objPartCol.Init(queryString)
             i = 1
             Dim bCanLock As Boolean
+            Me.fgPartList.Rows = 1
+            Me.fgPartList.Rows = 2
             Do Until objPartCol.EOF
                 ' Rows grows with each record, so no blank row trails the data.
                 Me.fgPartList.Rows = i + 1
@@ -1158,7 +1160,7 @@ Errz:
             TlBar.Items("subpart").Enabled = False
             TlBar.Items("lock").Enabled = True
             TlBar.Items("unlock").Enabled = False
-            TlBar.Items("save").Enabled = True
+            TlBar.Items("save").Enabled = (i > 1)
             TlBar.Items("tuichu").Enabled = True
             TlBar.Items("cancle").Enabled = False
             If g_FunctionConfig.HasTechnics = True Then
