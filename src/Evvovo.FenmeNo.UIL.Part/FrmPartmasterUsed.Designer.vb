@@ -331,7 +331,7 @@ Partial Class FrmPartmasterUsed
         '
         'frmPartmasterUsed
         '
-        Me.AcceptButton = Me.CmdExit
+        Me.AcceptButton = Me.cmdOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control

@@ -372,8 +372,7 @@ Public Class FrmPartmasterUsed
 
     Private Sub InitText()
         CmdExcel.Text = ResourceComm.GetResourceInfo("C_importexcel")   'EXCEL
-        ' "&O" makes Alt+O the shortcut. CmdExit is also the AcceptButton, so Enter closes the
-        ' form.
+        ' "&O" makes Alt+O the shortcut.
         CmdExit.Text = ResourceComm.GetResourceInfo("C_confirm") + "(&O)"
         LblViewtype.Text = ResourceComm.GetResourceInfo("C_viewtype") & "："      '外观
         LblQueryInfo.Text = ResourceComm.GetResourceInfo("C_UseStatic") & "："
