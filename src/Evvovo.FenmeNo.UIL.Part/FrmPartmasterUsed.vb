@@ -53,7 +53,7 @@ Public Class FrmPartmasterUsed
 
         dsAllVer = PartCommFunc.GetPartAllVer(partId)
         If (dsAllVer.RecordCount = 0) Then '该零件不存在
-            MsgBox(ResourceComm.GetResourceInfo("l") & " [ " & txtSuperID.Text & " ] " & ResourceComm.GetResourceInfo("M_NotExistPCheck"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfo("l") & " [ " & IIf(txtSubID.Text <> "" And partId = subId, txtSubID.Text, txtSuperID.Text) & " ] " & ResourceComm.GetResourceInfo("M_NotExistPCheck"), MsgBoxStyle.Information)
             FindAllVer = False
         Else
             '将所用版本的零件信息暂存入一个数组中
@@ -121,7 +121,7 @@ Public Class FrmPartmasterUsed
                     ' The creator is shown as the person's name followed by the raw id in
                     ' brackets, e.g. an id u01 shows as "name(u01)". A DBNull value gives an empty
                     ' cell.
-                    strCreater = Trim(IIf(IsDBNull(dataRow.Item(lv.Columns(i).Name)), "", g_Person.GetPsnName(Trim(dataRow.Item(lv.Columns(i).Name))) & "(" & Trim(dataRow.Item(lv.Columns(i).Name)) & ")"))
+                    strCreater = Trim(If(IsDBNull(dataRow.Item(lv.Columns(i).Name)), "", g_Person.GetPsnName(Trim(dataRow.Item(lv.Columns(i).Name))) & "(" & Trim(dataRow.Item(lv.Columns(i).Name)) & ")"))
                     Item.SubItems.Add(strCreater)
                 Else
                     Item.SubItems.Add(Trim(IIf(IsDBNull(dataRow.Item(lv.Columns(i).Name)), "", dataRow.Item(lv.Columns(i).Name))))
@@ -286,6 +286,7 @@ Public Class FrmPartmasterUsed
         For i = intAvailCount To lv.Items.Count - 1
             If InStr(lv.Items(i).Text, ResourceComm.GetResourceInfo("C_Cycle")) <> 0 Then
                 lv.Items(i).Selected = True
+                lv.Items(i).Focused = True
                 ' The two EnsureVisible calls aim to keep about 20 rows on each side of the hit in
                 ' view. For example, a hit at row 50 brings rows 30 and 70 into view.
                 If i < 20 Then
@@ -454,6 +455,8 @@ Public Class FrmPartmasterUsed
             subObjectId = txtSubID.Text
             If subObjectId <> "" Then
                 subId = PartCommFunc.GetPropValue(subObjectId, "id", 0)
+            Else
+                subId = Nothing
             End If
             FormLoad()
         Else
@@ -563,7 +566,7 @@ Public Class FrmPartmasterUsed
 
                     ElseIf lv.Columns(j).Name = "creater" Then
                         Dim strCreater As String
-                        strCreater = Trim(IIf(IsDBNull(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name)), "", g_Person.GetPsnName(Trim(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name))) & "(" & Trim(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name)) & ")"))
+                        strCreater = Trim(If(IsDBNull(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name)), "", g_Person.GetPsnName(Trim(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name))) & "(" & Trim(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name)) & ")"))
                         tmpNode.SubItems.Add(strCreater)
                     Else
                         tmpNode.SubItems.Add(Trim(IIf(IsDBNull(objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name)), "", objReturnDs.CurrentDataRow.Item(lv.Columns(j).Name))))
