@@ -356,7 +356,7 @@ Partial Public Class FrmPSM
         Dim iRightValue As Integer
 
         ' Orders can only be created for a node whose parent is a product node.
-        If InStr(1, Trim(tvPS.SelectedNode.Parent.Tag), "prd") <= 0 Then
+        If tvPS.SelectedNode.Parent Is Nothing OrElse InStr(1, Trim(tvPS.SelectedNode.Parent.Tag), "prd") <= 0 Then
             MsgBox(ResourceComm.GetResourceInfo("M_OProdCreaNextlevelofassOrder"), MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -473,6 +473,9 @@ Partial Public Class FrmPSM
     Private Sub ExpandAllChildTreeNode(Optional ByVal id As String = "")
         ' The walk starts at the selected node, so search and Expand All cover only its subtree.
         Dim nodeX As TreeNode = tvPS.SelectedNode
+        If nodeX Is Nothing Then
+            Exit Sub
+        End If
         maxStrDeep = GetUserOption("system", "system", "strudeep")
         strDeep = 1
 
