@@ -133,10 +133,11 @@ Public Class ColProperties
     ' + 分类自己的属性
     Public Sub ClassprosInitialize()
         Dim classprop As ClassProperty
+        Dim Reader As BaseDataReader = Nothing
 
         Try
             Dim strSql As String = "SELECT * FROM classes WHERE id = '" & Replace(m_ClsId, "'", "''") & "'"
-            Dim Reader As New BaseDataReader(strSql)
+            Reader = New BaseDataReader(strSql)
             If Reader.Read Then
                 m_Objsdb = ""
                 m_Objstable = Reader.Item("propTable").ToString
@@ -175,6 +176,9 @@ Public Class ColProperties
             End While
             Reader.Close()
         Catch ex As Exception
+            If Not IsNothing(Reader) Then
+                Reader.Close()
+            End If
             Throw ex
         End Try
 
@@ -210,7 +214,7 @@ Public Class ColProperties
             If Not IsNothing(Reader) Then
                 Reader.Close()
             End If
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -294,7 +298,7 @@ Public Class ColProperties
             If Not IsNothing(Reader) Then
                 Reader.Close()
             End If
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -319,7 +323,7 @@ Public Class ColProperties
                 If classprop.Name = "id" Or classprop.Name = "productid" Then
                     m_OpObjId = CStr(classprop.Value)
                 End If
-                If Len(Trim(classprop.Value.ToString)) = 0 Then
+                If classprop.Value Is Nothing OrElse Len(Trim(classprop.Value.ToString)) = 0 Then
                     Return "2"
                 End If
 
@@ -349,7 +353,7 @@ Public Class ColProperties
                     With column
                         If classprop.IsPassword Then
                             If CStr(classprop.Value) = "" Then
-                                dr(classprop.Name) = "null"
+                                dr(classprop.Name) = System.DBNull.Value
                             Else
                                 dr(classprop.Name) = StringCryptography.JaMi(classprop.Value.ToString)
                             End If
@@ -363,7 +367,7 @@ Public Class ColProperties
                                         If classprop.Value.ToString.Trim = "" Then
                                             dr(classprop.Name) = 0
                                         Else
-                                            dr(classprop.Name) = CSng(classprop.Value)
+                                            dr(classprop.Name) = CDec(classprop.Value)
                                         End If
                                     ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Double) Then
                                         If classprop.Value.ToString.Trim = "" Then
@@ -377,13 +381,13 @@ Public Class ColProperties
                                         If TypeName(classprop.Value) = "Byte()" Then
                                             dr(classprop.Name) = classprop.Value
                                         Else
-                                            dr(classprop.Name) = "null"
+                                            dr(classprop.Name) = System.DBNull.Value
                                         End If
                                     Else
                                         dr(classprop.Name) = CStr(classprop.Value).Trim
                                     End If
                                 Else  'IsDBNull
-                                    dr(classprop.Name) = "null"
+                                    dr(classprop.Name) = System.DBNull.Value
                                 End If
                             Else  'IsNothing
                                 If .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.String) Then
@@ -397,7 +401,7 @@ Public Class ColProperties
                                         dr(classprop.Name) = classprop.Value
                                     End If
                                 ElseIf .DataType.Name = "Byte[]" Then
-                                    dr(classprop.Name) = "null"
+                                    dr(classprop.Name) = System.DBNull.Value
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Int64) Then
                                     dr(classprop.Name) = "0"
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Int32) Then
@@ -407,7 +411,7 @@ Public Class ColProperties
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Double) Then
                                     dr(classprop.Name) = "0"
                                 Else
-                                    dr(classprop.Name) = "null"
+                                    dr(classprop.Name) = System.DBNull.Value
                                 End If
                             End If
                         Else
@@ -539,7 +543,7 @@ Public Class ColProperties
                                         dr(classprop.Name) = classprop.Value
                                     End If
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Int32) Then
-                                    dr(classprop.Name) = CShort(IIf(CStr(classprop.Value) = "", 1, 0))
+                                    dr(classprop.Name) = 0
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Int64) Then
                                     dr(classprop.Name) = "0"
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Int16) Then
@@ -580,7 +584,7 @@ Public Class ColProperties
                                 If .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.DateTime) Then
                                     dr(classprop.Name) = classprop.Value
                                 ElseIf .DataType.Name = System.Enum.GetName(GetType(System.Data.DbType), System.Data.DbType.Decimal) Then
-                                    dr(classprop.Name) = CSng(classprop.Value)
+                                    dr(classprop.Name) = CDec(classprop.Value)
                                 ElseIf .DataType.Name = "Byte[]" Then
                                     dr(classprop.Name) = classprop.Value
                                 Else
@@ -659,6 +663,7 @@ Public Class ColProperties
                 maxCol.Add(Reader.Item("gridname").ToString)
             End If
         End While
+        Reader.Close()
         Return maxCol
     End Function
 
@@ -677,6 +682,7 @@ Public Class ColProperties
                 maxCol.Add(Reader.Item("attrgroup").ToString)
             End If
         End While
+        Reader.Close()
         Return maxCol
     End Function
 
