@@ -423,11 +423,14 @@ Public Class ClassProperty
         ' 得到ObjDB名称
         mySql = "SELECT * FROM classes where upper(id) = '" + UCase(Replace(tbn, "'", "''")) + "'"
         rd = New BaseDataReader(mySql)
-        If rd.Read Then
-            szWhere = ""
-            myTbn = rd("propTable").ToString()
-        End If
-        rd.Close()
+        Try
+            If rd.Read Then
+                szWhere = ""
+                myTbn = rd("propTable").ToString()
+            End If
+        Finally
+            rd.Close()
+        End Try
         ' 得到表
         If InStr(1, dfvalue, "where", CompareMethod.Text) > 0 Then
             strWhere = Right(dfvalue, Len(dfvalue) - InStr(1, dfvalue, "where", CompareMethod.Text) + 1)
@@ -445,16 +448,19 @@ Public Class ClassProperty
         End If
         rd = New BaseDataReader(mySql)
         idx1 = 0
-        While rd.Read
-            idx1 = idx1 + 1
-            ReDim Preserve a(idx1)
-            If tbn = "psn" Then
-                a(idx1) = rd(Trim(fdn)).ToString() + "(" + rd("name").ToString() + ")"
-            Else
-                a(idx1) = rd(Trim(fdn)).ToString()
-            End If
-        End While
-        rd.Close()
+        Try
+            While rd.Read
+                idx1 = idx1 + 1
+                ReDim Preserve a(idx1)
+                If tbn = "psn" Then
+                    a(idx1) = rd(Trim(fdn)).ToString() + "(" + rd("name").ToString() + ")"
+                Else
+                    a(idx1) = rd(Trim(fdn)).ToString()
+                End If
+            End While
+        Finally
+            rd.Close()
+        End Try
     End Sub
 End Class
 
@@ -634,7 +640,7 @@ Public Class ClassSecurityLevel
         End While
         rd.Close()
         m_ClsNum = num
-        Return False
+        Return True
     End Function
     Public Function UpdateAllSecurityLevel(ByVal arrSecurity As String(,)) As Boolean
         Dim mySql, sqlExpr As String
