@@ -13,13 +13,17 @@ Public Class FolderDocType
         Dim DocTypeList As New Collection
         sSQL = "select DocTypeID from FenmeNoFolderDocType where  folderId = " & folderId & " and pdmremark='" & SqlText(type) & "'"
         Dim odr As New BaseDataReader(sSQL)
-        While odr.Read
-            Docid = odr.Item("DocTypeID").ToString()
-            ' Keyed by the type id, so the same id listed twice for one folder raises a duplicate
-            ' key error.
-            DocTypeList.Add(Docid, Docid)
-        End While
-        odr.Close()
+        Try
+            While odr.Read
+                Docid = odr.Item("DocTypeID").ToString()
+                ' Keyed by the type id; an id listed twice for one folder is added only once.
+                If Not DocTypeList.Contains(Docid) Then
+                    DocTypeList.Add(Docid, Docid)
+                End If
+            End While
+        Finally
+            odr.Close()
+        End Try
         Return DocTypeList
     End Function
 
@@ -68,7 +72,7 @@ Public Class FolderDocType
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
