@@ -117,7 +117,7 @@ Public Class FolderType
         Try
             ' Only the name and remark change. The type and the ProductFolder__ class rows are
             ' left as they were.
-            sSQL = "update FolderType set name='" & SqlText(name) & "',remark='" & SqlText(remark) & "'" & " where id='" & SqlText(id) & "'"
+            sSQL = "update FolderType set name='" & SqlText(name) & "',remark='" & SqlText(remark) & "'" & " where id=" & Long.Parse(id, NumberStyles.Integer, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
             AccessDatabase.ExecuteNonQuery(sSQL)
             Return True
         Catch exp As Exception
