@@ -75,11 +75,19 @@ Public Class BrlOrder
 
         Try
             del.DbSelect("where photoid='" & Replace(orderId, "'", "''") & "'")
+            If del.EOF Then
+                Return ResourceComm.GetResourceInfo("M_IdIs") & " 【" & orderId & "】 " & _
+                    ResourceComm.GetResourceInfo("M_OrderNotExistOperationInvalid")
+            End If
 
             del.Locked = 1
             del.LockedTime = DelCommFunc.DatNow
-            del.Update()
-            Return ""
+            If del.Update() > 0 Then
+                Return ""
+            Else
+                Return ResourceComm.GetResourceInfo("M_IdIs") & " 【" & orderId & "】 " & _
+                    ResourceComm.GetResourceInfo("M_OrderNotExistOperationInvalid")
+            End If
         Catch ex As Exception
             Return ex.Message
         End Try
