@@ -81,6 +81,7 @@ Public Class BrlOrderFolder
                 ' anything.
                 MsgBox(ResourceComm.GetResourceInfoReplace("M_TheTHadExist"), MsgBoxStyle.Information)
             Else
+                dr.Close()
                 Dim del As New OrderFolder
                 del.DbSelect("where 1=2")
 
