@@ -136,7 +136,7 @@ Public Class BrlOrderPSM
                             serial, CType(addSubParts(3, i), Integer), viewtype)
 
                         '处理视图类型
-                        ViewtypeCommFunc.AutoChangeViewtypeForPhoto(superId, superVer, addSubParts(0, i), CType(addSubParts(2, i), Long), "", serial, viewtype, viewtypeCol, "add", orderId, 1, 0)
+                        ViewtypeCommFunc.AutoChangeViewtypeForPhoto(superId, superVer, addSubParts(0, i), CType(addSubParts(2, i), Double), "", serial, viewtype, viewtypeCol, "add", orderId, 1, 0)
                     Else
                         '子部件已存在
                         If data.Status = 2 Then
@@ -160,7 +160,7 @@ Public Class BrlOrderPSM
                             0, CType(delSubParts(3, i), Integer), viewtype)
 
                         ' 处理视图类型
-                        ViewtypeCommFunc.AutoChangeViewtypeForPhoto(superId, superVer, delSubParts(0, i), CType(delSubParts(2, i), Long), "", 0, viewtype, viewtypeCol, "add", orderId, 2, 0)
+                        ViewtypeCommFunc.AutoChangeViewtypeForPhoto(superId, superVer, delSubParts(0, i), CType(delSubParts(2, i), Double), "", 0, viewtype, viewtypeCol, "add", orderId, 2, 0)
                     Else
                         ' 子部件已存在
                         If data.Status = 1 Then
