@@ -865,7 +865,7 @@ Public Class CustomProductTreeView
                             keyOrder = keyOrder + 1
                         ElseIf childPart.PartClass = 1 Then
                             subNode = .Nodes.Add("mti" & keyOrder, childPart.PartID & "," & childPart.Ver, "product", "product")
-                            subNode.Tag = "fun__" & childPart.PartID & "__" & childPart.Ver
+                            subNode.Tag = "mti__" & childPart.PartID & "__" & childPart.Ver
                             keyOrder = keyOrder + 1
                         Else
                             MsgBox(ResourceComm.GetResourceInfo("M_WrongSubPart"), MsgBoxStyle.Information)
