@@ -390,6 +390,7 @@ Public Class FileSignature
 
             stp = arrSigPsn(loc).signPath
             sPsn = stp
+            r = 1
 
             ' A signer is processed when it has an image path, or when it has a name and a step
             ' but no image.
@@ -596,6 +597,7 @@ Public Class FileSignature
 
         signSch.ParseMod(strModFile, szSch, baseSgnInfo, filesign, allItemInfo)
         Dim tmpArray As ArrayList = signSch.transLocation(strFile, szSch, baseSgnInfo, filesign, allItemInfo, err_msg)
+        If Not String.IsNullOrEmpty(err_msg) Then Return err_msg & vbCrLf
         Dim i, j As Integer
 
         ' Walks backwards so that RemoveAt does not shift the items that have not been visited
