@@ -49,7 +49,7 @@ Friend Class FrmGwdSign
             ' Only the last file's folder is passed on, including the trailing backslash:
             ' "D:\dwg\a.gwd" gives "D:\dwg\".
             Dim gwdSavePath As String = Microsoft.VisualBasic.Left(strGwdFilePath, InStrRev(strGwdFilePath, "\"))
-            Process.Start(My.Application.Info.DirectoryPath & "\MultiPrint.exe", " -d " & gwdSavePath)
+            Process.Start(My.Application.Info.DirectoryPath & "\MultiPrint.exe", " -d """ & gwdSavePath & "\""")
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
