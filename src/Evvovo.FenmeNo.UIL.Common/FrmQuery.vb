@@ -693,7 +693,7 @@ Partial Friend Class FrmQuery
                     End If
                 Case "varchar", "char"
                     Select Case itemName
-                        Case "createTime"
+                        Case "createtime"
                             CmbValue.Visible = False
                             TxtValue.Visible = False
                             CtrlResource.Visible = False
@@ -915,6 +915,7 @@ Partial Friend Class FrmQuery
 
         clsType.DbSelect("where id='" & m_ClsID & "'")
         If clsType.EOF Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         Else
             tableName = clsType.PropTable
@@ -1029,7 +1030,7 @@ Partial Friend Class FrmQuery
         End If
 
         m_WhereClause = ConversionSQL(m_WhereClause)
-        If Not Trim(m_WhereClause).StartsWith("where") Then
+        If m_Display AndAlso Not Trim(m_WhereClause).StartsWith("where") Then
             m_WhereClause = "where " & m_WhereClause
         End If
         If tableName.ToLower = "workflowinstances" Or tableName.ToLower = "stepinstances" Then
@@ -1196,6 +1197,7 @@ ErrHandler:
                 queryText(1, n) = ""
                 queryText(2, n) = CmbCompare.Text
                 queryText(3, n) = TxtValue.Text
+                If lvwSelectedItem.ToLower.Trim = "status" Then queryText(3, n) = TransStatusToNum(TxtValue.Text.ToString().Trim)
                 queryText(4, n) = CStr(num + 1)
                 For Y = 1 To 16
                     If logicEnum(Y, 2) = CmbCompare.Text Then
@@ -1209,6 +1211,7 @@ ErrHandler:
                     queryText(1, n) = Me.CmbLogic.Text
                     queryText(2, n) = CmbCompare.Text
                     queryText(3, n) = TxtValue.Text
+                    If lvwSelectedItem.ToLower.Trim = "status" Then queryText(3, n) = TransStatusToNum(TxtValue.Text.ToString().Trim)
                     queryText(4, n) = CStr(num + 1)
                     For Y = 1 To 16
                         If logicEnum(Y, 2) = CmbCompare.Text Then
@@ -1384,6 +1387,11 @@ ErrHandler:
                 ElseIf TxtValue.Text <> "" Then
                     MsgBox(ResourceComm.GetResourceInfo("M_procanonlynum"), MsgBoxStyle.Information) '"属性值只能是整数"
                     TxtValue.Refresh()
+                    If X >= 1 Then
+                        myTxt = TxtValue.Text.Remove(X - 1, 1)
+                    Else
+                        myTxt = TxtValue.Text
+                    End If
                     TxtValue.Text = myTxt
                     TxtValue.SelectionStart = IIf(X >= 1, X - 1, 0)
                 End If
@@ -1424,11 +1432,11 @@ ErrHandler:
         Dim X As Integer, Y As Integer, Z As Integer, deleteBegin As Integer, num As Integer
         Dim num1 As Integer
         Try
-            If LBoxCondition.SelectedItem.ToString = "<" & ResourceComm.GetResourceInfo("C_newcondition") & ">" Then Exit Sub
             If LBoxCondition.SelectedItem Is Nothing Then
                 MsgBox(ResourceComm.GetResourceInfo("M_noseleproj"), MsgBoxStyle.Information) ' "没有选择要修改的项目！")
                 Exit Sub
             End If
+            If LBoxCondition.SelectedItem.ToString = "<" & ResourceComm.GetResourceInfo("C_newcondition") & ">" Then Exit Sub
             If MsgBox(ResourceComm.GetResourceInfo("M_delete") + "?", MsgBoxStyle.Question + vbYesNo) = MsgBoxResult.Yes Then '"删除"
                 If CtrlResource.Visible = True And CtrlResource.Controls(2).Text <> "" Then
                     CtrlResource.Controls(2).Text = ""
@@ -1567,7 +1575,7 @@ ErrHandler:
                         Or TxtManualInput.Text.Trim.EndsWith(ResourceComm.GetResourceInfo("C_or")) _
                         Or TxtManualInput.Text.Trim.EndsWith(ResourceComm.GetResourceInfo("C_and")) Then '对于输入  与 或 且结尾的情况 ,自动删除
                     If TxtManualInput.Text.Contains(",") Then
-                        TxtManualInput.Text = TxtManualInput.Text.Substring(0, TxtManualInput.Text.LastIndexOf(",") - 1)
+                        TxtManualInput.Text = TxtManualInput.Text.Substring(0, TxtManualInput.Text.LastIndexOf(","))
                     Else
                         TxtManualInput.Text = TxtManualInput.Text.Substring(0, IIf(InStrRev(TxtManualInput.Text, " ", TxtManualInput.Text.Length - 1) = 0, 0, InStrRev(TxtManualInput.Text, " ", TxtManualInput.Text.Length - 1) - 1))
                     End If
