@@ -168,9 +168,12 @@ Public Class FrmSelRole
                 Exit Sub
             End If
             nodeTemp = node
-            ' Children, including the "virtual" placeholder, are rebuilt on every call.
-            If nodeTemp.Nodes.Count > 0 Then
+            ' Children are fetched only while the "virtual" placeholder is present, so role
+            ' users already loaded keep their check marks.
+            If nodeTemp.Nodes.ContainsKey("virtual") Then
                 nodeTemp.Nodes.Clear()
+            Else
+                Exit Sub
             End If
             strTemp = Split(node.Name, "__")(1)
             colRoles = New Collection
@@ -186,6 +189,9 @@ Public Class FrmSelRole
                         Exit For
                     End If
                 Next
+                If j > UBound(arrPsn, 2) Then
+                    colTemp.Add(colRoles.Item(i).ToString)
+                End If
             Next
 
             '添加角色人员节点
@@ -261,11 +267,12 @@ Public Class FrmSelRole
             If strFold = VROOT Or Strings.Left(node.Name, 5) = "psn__" Then
                 Exit Sub
             End If
-            ' Children, including the "virtual" placeholder, are cleared and fetched again on
-            ' every call, so check marks on the old child nodes are dropped whenever this
-            ' runs.
-            If node.Nodes.Count > 0 Then
+            ' Children are fetched only while the "virtual" placeholder is present, so child
+            ' nodes already loaded keep their check marks.
+            If node.Nodes.ContainsKey("virtual") Then
                 node.Nodes.Clear()
+            Else
+                Exit Sub
             End If
             colChild = Evvovo.FenmeNo.BRL.User.UserCommFunc.GetChildOrgs(strFold) '取组织的子节点
             If colChild.Count > 0 Then
@@ -311,8 +318,8 @@ Public Class FrmSelRole
                 End If
                 TvOrgExpanded(e.Node) '先检查有没有未展开的节点。
                 If e.Node.Checked = True Then '选择
-                    ' Expanding the whole branch loads every level through AfterExpand and
-                    ' makes the descendants visible to the visible-node walk in CmdOk_Click.
+                    ' Expanding the whole branch loads every level through AfterExpand, so
+                    ' the descendants exist for the node walk in CmdOk_Click.
                     e.Node.ExpandAll() '展开所有节点
                     If m_isMessage = True Or e.Node.Name <> VROOT Then
                         ' In permission mode nothing is cascaded, since only person nodes may
@@ -456,6 +463,19 @@ Public Class FrmSelRole
         End Try
     End Sub
 
+    Private Function NextTreeNode(ByVal node As TreeNode) As TreeNode
+        If node.Nodes.Count > 0 Then
+            Return node.Nodes(0)
+        End If
+        While Not (node Is Nothing)
+            If Not (node.NextNode Is Nothing) Then
+                Return node.NextNode
+            End If
+            node = node.Parent
+        End While
+        Return Nothing
+    End Function
+
     '选择"确定"
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim nodeSelRole, nodeSelOrg As TreeNode '找选择节点
@@ -486,10 +506,9 @@ Public Class FrmSelRole
         '循环组织结构
         orgSel = ""
         orgUserName = ""
-        nodeSelOrg = Me.TvOrg.TopNode
-        ' TopNode is the first node shown in the scrolled view and NextVisibleNode skips
-        ' children of collapsed nodes, so only nodes in expanded branches from the view's top
-        ' down are read here.
+        nodeSelOrg = If(Me.TvOrg.Nodes.Count > 0, Me.TvOrg.Nodes(0), Nothing)
+        ' The walk starts at the first root node and visits every loaded node, including
+        ' those scrolled out of view or inside collapsed branches.
         While Not (nodeSelOrg Is Nothing)
             '找到所有挂勾选的节点
             If nodeSelOrg.Checked Then
@@ -522,13 +541,13 @@ Public Class FrmSelRole
                     End If
                 End If
             End If
-            nodeSelOrg = nodeSelOrg.NextVisibleNode
+            nodeSelOrg = NextTreeNode(nodeSelOrg)
         End While
 
         '循环角色，如果从角色中选出用户，先将人员名称记录下来
         roleSel = ""
         roleUserName = ""
-        nodeSelRole = TvRole.TopNode
+        nodeSelRole = If(TvRole.Nodes.Count > 0, TvRole.Nodes(0), Nothing)
         While Not (nodeSelRole Is Nothing)
             '找到所有挂勾选的节点
             If nodeSelRole.Checked Then
@@ -552,7 +571,7 @@ Public Class FrmSelRole
                     End If
                 End If
             End If
-            nodeSelRole = nodeSelRole.NextVisibleNode
+            nodeSelRole = NextTreeNode(nodeSelRole)
         End While
 
         '合并消息接收者
@@ -562,8 +581,8 @@ Public Class FrmSelRole
             strPos = InStr(1, roleSel, ",")
             user = Mid(roleSel, 1, strPos - 1)
 
-            ' A role user is skipped when its id text already occurs in psnSel.
-            If InStr(1, psnSel, user) = 0 Then
+            ' A role user is skipped when its id is already in psnSel.
+            If InStr(1, "," & psnSel, "," & user & ",") = 0 Then
                 psnSel = psnSel & user & ","
             End If
             roleSel = Mid(roleSel, strPos + 1)
