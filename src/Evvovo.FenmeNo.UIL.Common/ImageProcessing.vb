@@ -26,6 +26,9 @@ Public Class ImageProcessing
             ByVal cbfileInfo As Int32, _
             ByVal uFlags As SHGFI) As Int32
 
+    Private Declare Function DestroyIcon Lib "User32.dll" ( _
+            ByVal hIcon As IntPtr) As Boolean
+
     Private Enum SHGFI As Integer
 
         SmallIcon = 1
@@ -57,7 +60,9 @@ Public Class ImageProcessing
 
         SHGetFileInfo(strPath, &H100, info, cbFileInfo, flags)
 
-        Return Icon.FromHandle(info.hIcon)
+        Dim result As Icon = CType(Icon.FromHandle(info.hIcon).Clone(), Icon)
+        DestroyIcon(info.hIcon)
+        Return result
     End Function
 
     '风格由FileName给出，目标文件名称由DesFileName给出
@@ -90,14 +95,17 @@ Public Class ImageProcessing
         Dim image As System.Drawing.Image
         ' A Bitmap built from a stream needs that stream for its lifetime, so it is copied to
         ' let the stream close.
-        Using source As New Bitmap(objfile)
-            image = New Bitmap(source)
-        End Using
-        objfile.Close()
-        objfile.Dispose()
-        ' Deleting works only after the stream is closed, since the open stream holds the
-        ' file.
-        My.Computer.FileSystem.DeleteFile(Define.g_PdmSystem.TempFolder & "\" & fileName & ".jpg")
+        Try
+            Using source As New Bitmap(objfile)
+                image = New Bitmap(source)
+            End Using
+        Finally
+            objfile.Close()
+            objfile.Dispose()
+            ' Deleting works only after the stream is closed, since the open stream holds the
+            ' file.
+            My.Computer.FileSystem.DeleteFile(Define.g_PdmSystem.TempFolder & "\" & fileName & ".jpg")
+        End Try
         Return image
     End Function
 
