@@ -661,6 +661,8 @@ Public Class UilCommFunc
                             Case -3
                                 errInfo = ResourceComm.GetResourceInfo("M_extractionerror")
                         End Select
+                    Else
+                        errInfo = ResourceComm.GetResourceInfo("M_generalerror")
                     End If
                 Case "dwg", "dxf", "exb", "kmg"
                     strTitle = "c:\title123.tle"
@@ -789,57 +791,64 @@ Public Class UilCommFunc
         End If
         m_intPl = FreeFile()
         FileOpen(m_intPl, StructFileName, OpenMode.Input)
-        j = 0
-        titleNum = 0
-        bomNum = 0
-        inputPDM = False : inputBom = False
-        Do While Not EOF(m_intPl)
-            m_strItem = LineInput(m_intPl)
+        Try
+            j = 0
+            titleNum = 0
+            bomNum = 0
+            inputPDM = False : inputBom = False
+            Do While Not EOF(m_intPl)
+                m_strItem = LineInput(m_intPl)
 
-            m_strItem = Trim(m_strItem)
-            If m_strItem = "" Then
-                '不进行任何操作
-            ElseIf m_strItem = "<" & ResourceComm.GetResourceInfo("C_titlebarpro") & ">" Then
-                inputPDM = True
-                inputBom = False
-                j = 0
-            ElseIf m_strItem = "<" & ResourceComm.GetResourceInfo("C_detailpro") & ">" Then
-                inputBom = True
-                inputPDM = False
-                j = 0
-            Else
-                If InStr(m_strItem, ",") = 0 Then
-                    inputPDM = False
+                m_strItem = Trim(m_strItem)
+                If m_strItem = "" Then
+                    '不进行任何操作
+                ElseIf m_strItem = "<" & ResourceComm.GetResourceInfo("C_titlebarpro") & ">" Then
+                    inputPDM = True
                     inputBom = False
+                    j = 0
+                ElseIf m_strItem = "<" & ResourceComm.GetResourceInfo("C_detailpro") & ">" Then
+                    inputBom = True
+                    inputPDM = False
+                    j = 0
                 Else
-                    If Trim(m_strItem) = "<" & ResourceComm.GetResourceInfo("C_end") & ">" Then
-                        ReDim FileArr(0)
-                        FileArr(0) = m_intPl
-                        FileClose(FileArr)
-                        GetAutoCADMod = ""
-                        Exit Function
+                    If InStr(m_strItem, ",") = 0 Then
+                        inputPDM = False
+                        inputBom = False
                     Else
-                        If inputPDM = True Then
-                            j = j + 1
-                            m_strItem = Mid(Trim(m_strItem), 7)
-                            i = InStr(1, m_strItem, ",")
-                            m_strItem = Mid(m_strItem, 1, i - 1)
-                            ReDim Preserve strTitle(j)
-                            strTitle(j) = m_strItem
-                            titleNum = titleNum + 1
-                        ElseIf inputBom = True Then
-                            j = j + 1
-                            m_strItem = Mid(Trim(m_strItem), 7)
-                            i = InStr(1, m_strItem, ",")
-                            m_strItem = Mid(m_strItem, 1, i - 1)
-                            ReDim Preserve strBom(j)
-                            strBom(j) = m_strItem
-                            bomNum = bomNum + 1
+                        If Trim(m_strItem) = "<" & ResourceComm.GetResourceInfo("C_end") & ">" Then
+                            ReDim FileArr(0)
+                            FileArr(0) = m_intPl
+                            FileClose(FileArr)
+                            GetAutoCADMod = ""
+                            Exit Function
+                        Else
+                            If inputPDM = True Then
+                                j = j + 1
+                                m_strItem = Mid(Trim(m_strItem), 7)
+                                i = InStr(1, m_strItem, ",")
+                                m_strItem = Mid(m_strItem, 1, i - 1)
+                                ReDim Preserve strTitle(j)
+                                strTitle(j) = m_strItem
+                                titleNum = titleNum + 1
+                            ElseIf inputBom = True Then
+                                j = j + 1
+                                m_strItem = Mid(Trim(m_strItem), 7)
+                                i = InStr(1, m_strItem, ",")
+                                m_strItem = Mid(m_strItem, 1, i - 1)
+                                ReDim Preserve strBom(j)
+                                strBom(j) = m_strItem
+                                bomNum = bomNum + 1
+                            End If
                         End If
                     End If
                 End If
-            End If
-        Loop
+            Loop
+        Catch ex As Exception
+            ReDim FileArr(0)
+            FileArr(0) = m_intPl
+            FileClose(FileArr)
+            Throw
+        End Try
         ReDim FileArr(0)
         FileArr(0) = m_intPl
         FileClose(FileArr)
@@ -1006,6 +1015,7 @@ Public Class UilCommFunc
             ReDim FileArr(0)
             FileArr(0) = m_intXh
             FileClose(FileArr)
+            TitleNum = 0
         End Try
     End Sub
 
@@ -1087,6 +1097,7 @@ Public Class UilCommFunc
             ReDim FileArr(0)
             FileArr(0) = m_intXh
             FileClose(FileArr)
+            Throw
         End Try
     End Sub
 
@@ -1135,7 +1146,7 @@ Public Class UilCommFunc
             If strMDS <> Nothing Then
                 strMDS = strMDS & "\bin\icad.exe   " & BrlCommFunc.GetUserOption("system", "system", "MDS") & "  "
             End If
-            If strFileName <> "" Then strMDS = strMDS & "  " & strFileName
+            If strFileName <> "" Then strMDS = strMDS & "  """ & strFileName & """"
             Shell(strMDS, AppWinStyle.NormalFocus)
             Return True
         Catch ex As Exception
@@ -1512,7 +1523,7 @@ Public Class UilCommFunc
 
             Throw ex
         Finally
-            writer.Close()
+            If writer IsNot Nothing Then writer.Close()
         End Try
 
     End Sub
@@ -1597,7 +1608,14 @@ Public Class UilCommFunc
         Dim xlsSheet As Excel._Worksheet
         xlsExcel.Visible = False
         xlsExcel.AlertBeforeOverwriting = False
-        Dim workBook As Excel._Workbook = xlsExcel.Workbooks.Open(fileName)
+        Dim workBook As Excel._Workbook = Nothing
+        Try
+            workBook = xlsExcel.Workbooks.Open(fileName)
+        Catch
+            xlsExcel.Quit()
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsExcel)
+            Throw
+        End Try
         xlsSheet = workBook.Sheets(1)
         Dim usedRowNumber As Integer
         usedRowNumber = xlsSheet.UsedRange.Rows.Count
@@ -1838,7 +1856,7 @@ Public Class UilCommFunc
             ctlComponent.Size = CtlSize
 
             TargetControls.Controls.Add(ctlComponent)
-            ctlComponent.Parent = CtlContainer
+            If CtlContainer IsNot Nothing Then ctlComponent.Parent = CtlContainer
 
             If TypeOf ctlComponent Is CheckBox Then
                 CType(ctlComponent, CheckBox).AutoSize = True '真的是自动查，不会自己去定尺寸，需要将控件属性的自动缩放值为TRUE
@@ -2132,15 +2150,18 @@ Public Class UilCommFunc
 
     Public Shared Sub PrintXls(ByVal file As String)
         Dim excelApp As New Excel.Application
-        excelApp.Visible = False
-        excelApp.DisplayAlerts = False
         Dim xlsbook As Excel.Workbook
-        xlsbook = excelApp.Workbooks.Open(file)
-        excelApp.Application.Dialogs(Excel.XlBuiltInDialog.xlDialogPrint).Show()
-        xlsbook.Close(Excel.XlSaveAction.xlDoNotSaveChanges)
-        xlsbook = Nothing
-        excelApp.Quit()
-        excelApp = Nothing
+        Try
+            excelApp.Visible = False
+            excelApp.DisplayAlerts = False
+            xlsbook = excelApp.Workbooks.Open(file)
+            excelApp.Application.Dialogs(Excel.XlBuiltInDialog.xlDialogPrint).Show()
+            xlsbook.Close(Excel.XlSaveAction.xlDoNotSaveChanges)
+            xlsbook = Nothing
+        Finally
+            excelApp.Quit()
+            excelApp = Nothing
+        End Try
     End Sub
 
     Public Shared Function DocAllowDownload() As Boolean
