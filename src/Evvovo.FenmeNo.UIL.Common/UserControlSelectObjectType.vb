@@ -105,7 +105,7 @@ Public Class UserControlSelectObjectType
                 Else
                     node.Checked = checked
                 End If
-                SetNodesChecked(node, checked)
+                SetNodesChecked(node, checked, OnlyLeafNode)
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
