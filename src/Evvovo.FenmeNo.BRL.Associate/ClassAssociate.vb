@@ -135,16 +135,19 @@ Public Class ClassAssociate
 
         strSql = "select p.pdmlclassprop,p.pdmrclassprop from FenmeNoAssociate a,FenmeNoAssociateProp p where a.pdmlclass='" & SqlText(m_leftClass) & "' and a.pdmrclass='" & SqlText(m_rightClass) & "' and a.pdmassid=p.pdmassid"
         rdr = New BaseDataReader(strSql)
-        While rdr.Read()
-            ReDim stockClass(2)
-            stockClass(0) = rdr("pdmlclassprop").ToString()
-            stockClass(1) = rdr("pdmrclassprop").ToString()
-            ' DBNull becomes an empty string. IIf evaluates both arguments, so the attribute is
-            ' looked up twice for each row.
-            stockClass(2) = IIf(IsDBNull(assAttrValue(stockClass(0)).Value), "", assAttrValue(stockClass(0)).Value).ToString
-            assAttrs.Add(stockClass)
-        End While
-        rdr.Close()
+        Try
+            While rdr.Read()
+                ReDim stockClass(2)
+                stockClass(0) = rdr("pdmlclassprop").ToString()
+                stockClass(1) = rdr("pdmrclassprop").ToString()
+                ' DBNull becomes an empty string. IIf evaluates both arguments, so the attribute is
+                ' looked up twice for each row.
+                stockClass(2) = IIf(IsDBNull(assAttrValue(stockClass(0)).Value), "", assAttrValue(stockClass(0)).Value).ToString
+                assAttrs.Add(stockClass)
+            End While
+        Finally
+            rdr.Close()
+        End Try
         Return assAttrs
     End Function
 
@@ -178,7 +181,7 @@ Public Class ClassAssociate
     Public Function UpdateAssociate(ByVal assId As String, ByVal assName As String) As String
         Dim strSql, msg As String
         Try
-            strSql = "update FenmeNoAssociate set pdmassname='" & SqlText(assName) & " ' where pdmassid='" & SqlText(assId) & "'"
+            strSql = "update FenmeNoAssociate set pdmassname='" & SqlText(assName) & "' where pdmassid='" & SqlText(assId) & "'"
             AccessDatabase.ExecuteNonQuery(strSql)
             msg = ""
         Catch ex As Exception
@@ -214,7 +217,7 @@ Public Class ClassAssociate
 
 
         Try
-            strSql = "insert into FenmeNoAssociate (pdmassid,pdmassname,pdmlclass,pdmrclass,pdmremark)  values('" & SqlText(assId) & "','" & SqlText(assName) & "','" & SqlText(lClass) & "','" & SqlText(rClass) & "','')"
+            strSql = "insert into FenmeNoAssociate (pdmassid,pdmassname,pdmlclass,pdmrclass,pdmremark)  values('" & SqlText(assId) & "','" & SqlText(assName) & "','" & SqlText(lClass) & "','" & SqlText(rClass) & "','" & SqlText(remark) & "')"
             AccessDatabase.ExecuteNonQuery(strSql)
             msg = ""
         Catch ex As Exception
