@@ -42,6 +42,7 @@ Public Class FrmBrowser
     Public m_editmode As EditModeEnum
     Private m_ClsID As String
     Private m_whereClause As String
+    Private m_queried As Boolean     ' m_whereClause holds the filter of a query on m_ClsID
     Private objectSelect As String
     Private m_options As Integer
     Private m_bDbclick As Boolean
@@ -354,6 +355,8 @@ ErrHandle:
     End Sub
 
     Private Sub ClassSelect_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ClassSelect.DropDownItemClicked
+        ' A query's filter belongs to its class, so the new class loads without it.
+        If m_queried Then m_whereClause = "" : m_queried = False
         m_ClsID = e.ClickedItem.Name
         Me.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_viewall") & e.ClickedItem.Text
         Me.ClassSelect.Text = e.ClickedItem.Text
@@ -388,11 +391,10 @@ ErrHandle:
         Else
             m_whereClause = strWhere
         End If
+        m_queried = True
         GetData()
         ShowData()
-        ' The filter lasts for this load only. GetData called later from ResizeLvBrowser loads the
-        ' class without it.
-        m_whereClause = ""
+        ' The filter is kept, so GetData called later from ResizeLvBrowser loads the class with it.
         lvBrowser.EndUpdate()
     End Sub
 
@@ -405,16 +407,15 @@ ErrHandle:
 
         ' With no collection supplied by the caller, OK just closes the form.
         If Not (m_SelectedObjects Is Nothing) Then
-            objctitem = lvBrowser.FocusedItem
-            If Not (objctitem Is Nothing) Then
+            For Each objctitem In lvBrowser.SelectedItems
                 ' Person, group and organisation ids are wrapped by MakeOid, while other classes
-                ' add the plain id. Only the focused item is added, even when MultiSelect is on.
+                ' add the plain id. Every selected item is added.
                 If m_ClsID = "psn" Or m_ClsID = "wkg" Or m_ClsID = "org" Then
                     m_SelectedObjects.Add(ClassDesign.MakeOid(m_ClsID, Trim(CType(objctitem.Text, String))))
                 Else
                     m_SelectedObjects.Add(Trim(CStr(objctitem.Text)))
                 End If
-            End If
+            Next
         End If
         Me.Close()
     End Sub
@@ -598,6 +599,10 @@ ErrHandle:
         If indexChar > 0 Then
             strCreator = Mid(strCreator, 1, indexChar - 1)
         End If
+        indexChar = InStrRev(strCreator, "@")
+        If indexChar > 0 Then
+            strCreator = Mid(strCreator, indexChar + 1)
+        End If
         If LCase(Define.g_PdmSystem.CurUser) <> strCreator Then
             MsgBox(ResourceComm.GetResourceInfo("M_wfinsstatracre"), MsgBoxStyle.Information)
             Exit Sub
@@ -689,7 +694,7 @@ ErrHandle:
                 Cursor = System.Windows.Forms.Cursors.WaitCursor
                 AccessDatabase.StartGlobalTransaction()
                 ' Template rows and their class rights go in one transaction. On failure it rolls
-                ' back with no message, and the list item stays.
+                ' back and shows the error, and the list item stays.
                 Try
                     Dim wkfTemplates As New WorkFlows
                     wkfTemplates.DbSelect("where id='" & Replace(strName, "'", "''") & "'")
@@ -699,6 +704,7 @@ ErrHandle:
                     lvBrowser.Items.Remove(lvBrowser.FocusedItem)
                 Catch ex As System.Exception
                     AccessDatabase.RollbackGlobalTransaction()
+                    MsgBox(ex.Message, MsgBoxStyle.Information)
                 Finally
                     Cursor = System.Windows.Forms.Cursors.Default
                 End Try
