@@ -223,6 +223,7 @@ Friend Class FrmPostil
         Select Case Button.Name
             Case "write"
                 '/*edit*/
+                If Apos Is Nothing Then Exit Sub
                 m_Cursor = 1
                 SetShow(m_Cursor)
                 Me.Toolbar1.Items("save").Enabled = True
@@ -251,7 +252,7 @@ Friend Class FrmPostil
                 objpos.Content = Apos(1).content
                 objpos.Person = g_PdmSystem.CurUser
                 objpos.PosDate = DelCommFunc.DatNow
-                objpos.Popedom = CInt(bPopeDom)
+                objpos.Popedom = IIf(bPopeDom, 1, 0)
             Else
                 objpos.AddNew()
                 objpos.Id = Apos(1).id
@@ -261,7 +262,7 @@ Friend Class FrmPostil
                 objpos.PosDate = DelCommFunc.DatNow
                 objpos.WkfIns = m_WkfIns
                 objpos.WkfStepIns = Apos(1).stpID
-                objpos.Popedom = CInt(bPopeDom)
+                objpos.Popedom = IIf(bPopeDom, 1, 0)
             End If
             objpos.Update()
             '上传参考文档 2006-7-5加
@@ -272,6 +273,7 @@ Friend Class FrmPostil
             End If
             MsgBox(ResourceComm.GetResourceInfo("M_annosavesucc"), MsgBoxStyle.Information)
         Catch ex As Exception
+            m_isDirty = True
             MsgBox(ex.Message)
         Finally
             Me.Cursor = Cursors.Default
@@ -315,11 +317,11 @@ Friend Class FrmPostil
 
     Private Sub txtPos_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtPos.TextChanged
         With txtPos
-            ' MaxLength is 900, so this fires once the box is full, and that change is not copied
-            ' into Apos(1).
+            ' MaxLength is 900, so this fires once the box is full; text of exactly 900 characters
+            ' is still copied into Apos(1).
             If Len(.Text) >= 900 Then
                 MsgBox(ResourceComm.GetResourceInfo("M_annocontlenless900"), MsgBoxStyle.Information)
-                Exit Sub
+                If Len(.Text) > 900 Then Exit Sub
             End If
             If Trim(.Tag) = "" Then Exit Sub
             If CStr(.Tag) = "True" And Not m_preDirty Then
