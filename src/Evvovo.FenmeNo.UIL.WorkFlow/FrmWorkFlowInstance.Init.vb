@@ -40,7 +40,7 @@ Partial Public Class FrmWorkFlowInstance
                 Case 9
                     Me.OptModule.Checked = True
                     chkStepSel.Checked = True
-                Case keyMsgForWksFinishProcess
+                Case 10
                     Me.OptSel.Checked = True
                     chkStepSel.Checked = True
             End Select
