@@ -130,6 +130,7 @@ Partial Public Class FrmWorkFlowInstance
             ' A failed save still closes the form without an OK result. FormClosing will then ask
             ' for confirmation, because btnOK.Tag is still unset.
             If SaveData() = False Then
+                Me.Cursor = Cursors.Default
                 Me.Close()
                 Exit Sub
             End If
@@ -183,6 +184,7 @@ Partial Public Class FrmWorkFlowInstance
             ' The "@psn@" and "@org@" prefixes are 5 characters, so the id starts at position 6.
             ' "@role@" is 6 characters, so its id starts at position 7. Only a person gets a
             ' display name in column 4.
+            lvStepIns.FocusedItem.SubItems(4).Text = ""
             If InStr(sSelSend, "@psn@") > 0 Then
                 btnSelectStepActor.Text = Mid(sSelSend, 6) & "(" & ResourceComm.GetResourceInfo("M_staff") & ")"
                 lvStepIns.FocusedItem.SubItems(4).Text = Define.g_Person.GetPsnName(Mid(sSelSend, 6))
@@ -215,8 +217,13 @@ Partial Public Class FrmWorkFlowInstance
             sCondition = sCondition + " classApplicable like '%" + Replace(CStr(IIf(CStr(lv.Tag) = "PartMaster", lv.SubItems(3).Text, lv.Tag)), "'", "''") + "@%' and"
         Next
 
-        ' This drops the trailing "and" left by the last loop pass.
-        sCondition = Mid(sCondition, 1, sCondition.Length - 3)
+        ' This drops the trailing "and" left by the last loop pass. With no object every
+        ' template is listed; the browser in select mode needs a whole WHERE clause.
+        If CustomListViewObject.Items.Count > 0 Then
+            sCondition = Mid(sCondition, 1, sCondition.Length - 3)
+        Else
+            sCondition = "WHERE 1=1"
+        End If
         colWorkFlow = WorkFlowEditor.SelectObjects("WHERE id='wkf'", sCondition, PDMGlobal.BrowserFormOptions.WorkFlow, True, PDMGlobal.EditModeEnum.Browse, True, False, True, Nothing, Nothing)
         If colWorkFlow.Count > 0 Then
             objIDReturn = colWorkFlow.Item(1).ToString
