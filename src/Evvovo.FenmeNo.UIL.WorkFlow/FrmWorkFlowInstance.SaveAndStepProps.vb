@@ -93,8 +93,8 @@ Partial Public Class FrmWorkFlowInstance
 
         '保存工作流相关聚合的对象信息和参考文档信息
         '这些内容保存在Pdm_Relationship中，保存时的相关工作流信息为工作流实例Id
-        Call SaveWorkFlowObject(strWkfInsId) '保存工作流关联的聚合对象信息
-        Call SaveReferencedObject(strWkfInsId) '保存工作流参考的文档信息
+        If Not SaveWorkFlowObject(strWkfInsId) Then Exit Function '保存工作流关联的聚合对象信息
+        If Not SaveReferencedObject(strWkfInsId) Then Exit Function '保存工作流参考的文档信息
 
         '以相对应的工作流步骤定义，生成相关的步骤实例
         objStepIns = New StepInstance
@@ -308,6 +308,7 @@ Partial Public Class FrmWorkFlowInstance
 
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             Return False
         Finally
             Cursor = System.Windows.Forms.Cursors.Default
@@ -348,6 +349,7 @@ Partial Public Class FrmWorkFlowInstance
 
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             Return False
         Finally
             Cursor = System.Windows.Forms.Cursors.Default
