@@ -201,7 +201,11 @@ Public Class FrmWorkFlowInstanceView
         If TreeViewObj.SelectedNode Is Nothing Then
             ' Used when no node matched the current object; it falls back to the first object
             ' node.
-            TreeViewObj.SelectedNode = TreeViewObj.Nodes.Find("object", True)(0).Nodes(0)
+            If nodeObject.Nodes.Count > 0 Then
+                TreeViewObj.SelectedNode = nodeObject.Nodes(0)
+            Else
+                TreeViewObj.SelectedNode = nodeObject
+            End If
         End If
         TvNodeMouseClick(TreeViewObj.SelectedNode)
 
@@ -301,7 +305,9 @@ Public Class FrmWorkFlowInstanceView
             DispalyTextPostil(treeNode.Tag)
 
             ' Button states follow the first step row, whatever row the user had selected before.
-            ListViewItemClick(CustomListViewStepInfo.Items(0))
+            If CustomListViewStepInfo.Items.Count > 0 Then
+                ListViewItemClick(CustomListViewStepInfo.Items(0))
+            End If
 
             ' 文档类型不带不可浏览属性(4)时允许浏览批注
             If stDocType <> "PartMaster" AndAlso (Define.g_DocType.GetTypeAttr(stDocType) And 4) <> 4 Then
