@@ -687,8 +687,6 @@ Public Class FrmWorkFlowManager
                 Exit Sub
             End If
 
-            '删除相关的签字数据
-            WorkFlowCommFunc.DeleteSignature(physicalFile, wkfIns, stepIns, clsId, fileName)
             '显示提示对话框
             Dim stepInstance As New StepInstance
             stepInstance.DbSelect("WHERE id= '" + Replace(stepIns, "'", "''") + "'")
@@ -704,6 +702,8 @@ Public Class FrmWorkFlowManager
                 wkfStep = frmChooseDestStep.BackStepId
             End If
             frmChooseDestStep.Dispose()
+            '删除相关的签字数据
+            WorkFlowCommFunc.DeleteSignature(physicalFile, wkfIns, stepIns, clsId, fileName)
             '退回到这个任务之前的任务 所有还没有完成的任务的对象 相当于删除
             Dim uds As New PdmWorkSpace
             Dim colObj As Collection
@@ -843,8 +843,12 @@ Public Class FrmWorkFlowManager
             frmSend = New FrmSendPackTo
             frmSend.currentPsn = g_PdmSystem.CurUser
             dr = frmSend.ShowDialog()
-            If dr = DialogResult.Cancel Then Exit Sub
+            If dr = DialogResult.Cancel Then
+                frmSend.Dispose()
+                Exit Sub
+            End If
             newPsn = frmSend.SendPsn
+            frmSend.Dispose()
             stepInstance.Actor = ClassDesign.MakeOid("psn", newPsn)
             stepInstance.Update()
             MsgBox(ResourceComm.GetResourceInfo("M_stepsucctrans") + newPsn, MsgBoxStyle.Information)
@@ -984,6 +988,7 @@ Public Class FrmWorkFlowManager
                 Me.ToolStripMenuItemLookSignatureStep.Visible = True
                 If tln.ImageIndex = 14 Then
                     Me.ToolStripMenuItemSubmit.Visible = True
+                    Me.ToolStripMenuItemChangeObject.Visible = True
                     Me.ToolStripMenuItemUndo.Visible = True
                 Else
                     Me.ToolStripMenuItemSubmit.Visible = False
@@ -1213,7 +1218,7 @@ Public Class FrmWorkFlowManager
         Cursor = Cursors.WaitCursor
         If Me.TreeListWkf.FocusedNode.ImageIndex = PartImageIndex Then '零件
             clsName = CType(Me.TreeListWkf.FocusedNode.Item(2), String)
-            UilDataObjectCommFunc.OpenDataObject(clsName, id, verId, PDMGlobal.OpType.Browse, Me, True)
+            UilDataObjectCommFunc.OpenDataObject("PartMaster", id, verId, PDMGlobal.OpType.Browse, Me, True)
         ElseIf Not Me.delegateDoc Is Nothing Then
             clsName = CType(Me.TreeListWkf.FocusedNode.Item(2), String)
             clsId = BrlCommFunc.GetObjIdFromName(clsName)
