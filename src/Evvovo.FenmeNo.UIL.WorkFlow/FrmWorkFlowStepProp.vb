@@ -335,7 +335,7 @@ Friend Class FrmWorkFlowStepProp
                 .MsgId = work_Step.Id
                 .MsgType = "1"
                 .MsgContent = ""
-                .MsgProcess = CboFinishMsgProcess.Tag.ToString
+                .MsgProcess = If(IsNothing(CboFinishMsgProcess.Tag), "", CboFinishMsgProcess.Tag.ToString)
                 .MsgInceptor = Trim(TxtFinishMsgRec.Text)
                 .MsgSource = "0"
             Else
