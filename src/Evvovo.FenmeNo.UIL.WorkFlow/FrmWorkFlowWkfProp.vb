@@ -23,8 +23,13 @@ Public Class FrmWorkFlowWkfProp
         Else
             Dim intvalue As Integer
             ' Overdue time is stored in hours as days * 24 + hours. For example, 2 days and 5
-            ' hours gives 53. Text that is not a number makes CInt or CShort throw here.
-            intvalue = (CInt(VB.IIf(txtOverTimeDay.Text = "", 0, txtOverTimeDay.Text)) * 24) + CShort(VB.IIf(txtOverTimeHour.Text = "", 0, txtOverTimeHour.Text))
+            ' hours gives 53. Text that is not a number is answered with a message.
+            Try
+                intvalue = (CInt(VB.IIf(txtOverTimeDay.Text = "", 0, txtOverTimeDay.Text)) * 24) + CShort(VB.IIf(txtOverTimeHour.Text = "", 0, txtOverTimeHour.Text))
+            Catch ex As Exception
+                MsgBox(ResourceComm.GetResourceInfo("M_overtimeonehreset"))
+                Exit Sub
+            End Try
             If intvalue < 1 Then
                 MsgBox(ResourceComm.GetResourceInfo("M_overtimeonehreset"))
                 Exit Sub
@@ -150,6 +155,18 @@ Public Class FrmWorkFlowWkfProp
             If .EstCostTime <> IntTimeOver Then
                 DataChanged = True
                 Exit Function
+            End If
+            Dim objMsg As TMsgCustom
+            objMsg = .WorkFlowMsg(1)
+            If (objMsg.EditMode <> 0) <> (chkMsgType.CheckState = 1) Then
+                DataChanged = True
+                Exit Function
+            End If
+            If chkMsgType.CheckState = 1 Then
+                If objMsg.MsgProcess <> CStr(ComBoxMsgProcess.Tag) Or objMsg.MsgInceptor <> Trim(txtMsgRec.Text) Then
+                    DataChanged = True
+                    Exit Function
+                End If
             End If
             DataChanged = False
             Exit Function
@@ -298,6 +315,7 @@ Public Class FrmWorkFlowWkfProp
             txtMsgRec.Text = selPerson.SelSend
         End If
         selPerson.Close()
+        selPerson.Dispose()
     End Sub
 
     Private Sub ComBoxMsgProcess_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComBoxMsgProcess.SelectedIndexChanged
@@ -391,5 +409,9 @@ Public Class FrmWorkFlowWkfProp
 
 
         Me.Text = ResourceComm.GetResourceInfo("T_workflowpro")
+        If IsSaveAs Then
+            Me.Text = ResourceComm.GetResourceInfo("M_workflowsaveas")
+            cmdOK.Text = ResourceComm.GetResourceInfo("C_save")
+        End If
     End Sub
 End Class
