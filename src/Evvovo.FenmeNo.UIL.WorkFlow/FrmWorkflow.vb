@@ -779,12 +779,14 @@ Public Class FrmWorkflow
             ' An id that is already open is ignored, so opening never creates a second copy.
             If m_Workflows(wkfId) Is Nothing = False Then Exit Sub
 
+            Dim newWorkflow As New TWorkFlow
+            newWorkflow.dbOpen(wkfId)
+
             If Not (m_curWorkflow Is Nothing) Then
                 m_curWorkflow.UnBindToForm() ' Release previous
             End If
 
-            m_curWorkflow = New TWorkFlow
-            m_curWorkflow.dbOpen(wkfId)
+            m_curWorkflow = newWorkflow
             m_Workflows.AddItem(m_curWorkflow)
             With m_curWorkflow
                 .BindToForm(Me)
@@ -873,6 +875,7 @@ Public Class FrmWorkflow
         Dim hWorkDC As System.Drawing.Graphics
         hWorkDC = picWorkplace.CreateGraphics
         hWorkDC.Clear(picWorkplace.BackColor)
+        hWorkDC.Dispose()
         If Not m_curWorkflow Is Nothing Then
             m_curWorkflow.Paint()
         End If
