@@ -343,6 +343,7 @@ Public Class TStep
             If frm Is Nothing Then
                 UnBindToForm()
             Else
+                UnBindToForm()
                 BindToForm(frm)
             End If
         End Set
