@@ -256,7 +256,7 @@ Public Class TWorkFlow
                         If Value Is Nothing Then
                             .SelectedNode = .Nodes(Oid)
                         Else
-                            .SelectedNode = .Nodes(Value.Oid)
+                            .SelectedNode = .Nodes(Oid).Nodes(Value.Oid)
                         End If
                     End If
                 End With
@@ -998,7 +998,7 @@ Public Class TWorkFlow
                 End If
             End If
             If (.WorkFlowStep <> "") And (.StepFollowing <> "") Then
-                StepConnection_Paint(StepConnection, True)
+                StepConnection_Paint(StepConnection, False)
             End If
         End With
     End Sub
@@ -1028,7 +1028,7 @@ Public Class TWorkFlow
             PDMOr = CLng(dbl1) Or CLng(dbl2)
         Else
             For i = 79 To 0 Step -1
-                If dbl1 > 2 ^ CDbl(i) Then
+                If dbl1 >= 2 ^ CDbl(i) Then
                     bytFirst(i + 1) = 1
                     dbl1 = dbl1 - 2 ^ CDbl(i)
                 Else
@@ -1036,7 +1036,7 @@ Public Class TWorkFlow
                 End If
             Next
             For i = 79 To 0 Step -1
-                If dbl2 > 2 ^ CDbl(i) Then
+                If dbl2 >= 2 ^ CDbl(i) Then
                     bytSecond(i + 1) = 1
                     dbl2 = dbl2 - 2 ^ CDbl(i)
                 Else
@@ -1064,7 +1064,7 @@ Public Class TWorkFlow
             PDMAnd = CLng(dbl1) And CLng(dbl2)
         Else
             For i = 79 To 0 Step -1
-                If dbl1 > 2 ^ CDbl(i) Then
+                If dbl1 >= 2 ^ CDbl(i) Then
                     bytFirst(i + 1) = 1
                     dbl1 = dbl1 - 2 ^ CDbl(i)
                 Else
@@ -1072,7 +1072,7 @@ Public Class TWorkFlow
                 End If
             Next
             For i = 79 To 0 Step -1
-                If dbl2 > 2 ^ CDbl(i) Then
+                If dbl2 >= 2 ^ CDbl(i) Then
                     bytSecond(i + 1) = 1
                     dbl2 = dbl2 - 2 ^ CDbl(i)
                 Else
@@ -1207,17 +1207,19 @@ Public Class TWorkFlow
                 End If
         End Select
 
+        drawPen.Dispose()
+        drawingSurface.Dispose()
     End Sub
 
     Private Function IsPointAtLine(ByVal X As Single, ByVal Y As Single, ByVal xLineStart As Single, ByVal yLineStart As Single, ByVal xLineEnd As Single, ByVal yLineEnd As Single) As Boolean
         Dim s As Single, lLine As Single
 
-        ' Points outside the line's bounding box are rejected first, so points near the line's
-        ' extension never count.
-        If IIf(xLineStart >= xLineEnd, (X > xLineStart) Or (X < xLineEnd), (X < xLineStart) Or (X > xLineEnd)) Then
+        ' Points more than 10 px outside the line's bounding box are rejected first, so points far
+        ' along the line's extension never count.
+        If IIf(xLineStart >= xLineEnd, (X > xLineStart + 10) Or (X < xLineEnd - 10), (X < xLineStart - 10) Or (X > xLineEnd + 10)) Then
             Exit Function 'The point X,Y isn't between xLinEnd and xLineBegin
         End If
-        If IIf(yLineStart >= yLineEnd, (Y > yLineStart) Or (Y < yLineEnd), (Y < yLineStart) Or (Y > yLineEnd)) Then
+        If IIf(yLineStart >= yLineEnd, (Y > yLineStart + 10) Or (Y < yLineEnd - 10), (Y < yLineStart - 10) Or (Y > yLineEnd + 10)) Then
             Exit Function 'The point X,Y isn't between ylinEnd and yLineBegin.
         End If
 
@@ -1363,7 +1365,7 @@ Public Class TWorkFlow
         Dim iStep As TStep
         Dim workflowStepConnection As TStepConnection
 
-        workflowStepConnection = StepConnections
+        workflowStepConnection = StepConnections.Copy
         workflowStepConnection.Filter("stepFollowing='" & stepIdFrom & "' AND tag=1")
         Do While Not workflowStepConnection.EOF
             iStep = Me.Steps.Item(workflowStepConnection.WorkFlowStep)
@@ -1386,7 +1388,7 @@ Public Class TWorkFlow
         Dim steporder As Integer
         Dim step_stepconn As TStepConnection
 
-        step_stepconn = StepConnections
+        step_stepconn = StepConnections.Copy
         steporder = 0
         step_stepconn.Filter("stepFollowing='" & workStep.id() & "' AND editMode<>" & Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.DEL)
         Do While Not step_stepconn.EOF
@@ -1399,6 +1401,7 @@ Public Class TWorkFlow
         If step_stepconn.EOF Then
             IsKeyLoopStep = True ' 是关键步骤
         Else
+            steporder = 0
             step_stepconn.Filter("step='" & workStep.id() & "' AND editMode<>" & Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.DEL)
             Do While Not step_stepconn.EOF
                 If step_stepconn.LoopFlag And loopNum Then
@@ -1487,7 +1490,7 @@ Public Class TWorkFlow
         stepconns = StepConnections.StepClone()
         Do While Not stepconns.EOF
             With stepconns
-                If .EditMode <> Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.DEL Then
+                If .EditMode <> Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.DEL AndAlso steps.Item(.WorkFlowStep) IsNot Nothing AndAlso steps.Item(.StepFollowing) IsNot Nothing Then
                     .LoopFlag = Me.PDMOr(.LoopFlag, loopNum)
                 End If
             End With
@@ -1515,6 +1518,7 @@ Public Class TWorkFlow
         Next
 
         workflowStepConnection = StepConnections
+        workflowStepConnection.MoveFirst()
 
         Do While Not workflowStepConnection.EOF
             With workflowStepConnection
