@@ -304,13 +304,14 @@ Public Class WorkFlowEditor
     ''' 更新工作流、步骤的"流程步骤状态"。
     ''' </remarks>
     Public Shared Function Mark(ByVal wkfInsId As String, ByVal stepInsId As String) As Boolean
+        Dim claimed As Boolean = False
         Try
             Dim errMsg As String = ""
             Dim stepIns As New Evvovo.FenmeNo.BRL.WorkFlow.StepInstance
             stepIns.DbSelect("WHERE id= '" & SqlValue(stepInsId) & "'")
             ' Only one actor may advance an instance at a time. An empty current user lets
             ' this step's actor claim it, and any other actor gets a notice and False. The
-            ' claim is released at the end of a successful pass.
+            ' claim is released when the pass ends, whether it succeeds, is cancelled or fails.
             Dim CurrentUser As String = Evvovo.FenmeNo.BRL.WorkFlow.WorkFlowCommFunc.GetWorkFlowCurrentUser(wkfInsId)
             If CurrentUser = "" Then
                 Evvovo.FenmeNo.BRL.WorkFlow.WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, stepIns.Actor)
@@ -320,6 +321,7 @@ Public Class WorkFlowEditor
                     Return False
                 End If
             End If
+            claimed = True
 
             ' 获取该步骤的随后步骤！
             Dim followStep As Collection = Evvovo.FenmeNo.BRL.WorkFlow.WorkFlowCommFunc.GetFollowStep(stepIns.Id)
@@ -334,6 +336,7 @@ Public Class WorkFlowEditor
                 DialogChoose.ShowDialog()
                 If CStr(DialogChoose.Tag) = "cancel" Then
                     DialogChoose.Dispose()
+                    Evvovo.FenmeNo.BRL.WorkFlow.WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, "")
                     Return False
                 Else
                     DialogChoose.Dispose()
@@ -426,10 +429,10 @@ Public Class WorkFlowEditor
                             ' when there is none, because LastIndexOf gives -1 and Substring
                             ' then starts at 0. For example, "W1/S3" gives "S3".
                             followName = j.Substring(j.LastIndexOf("/") + 1)
-                            ' A match needs "." plus followName after the first character of
-                            ' the object's step. Only the first matching following step is
-                            ' used.
-                            If stepObj(4).LastIndexOf("." & followName) > 0 Then
+                            ' A match needs the object's step to end with "." plus followName,
+                            ' after its first character. Only the first matching following
+                            ' step is used.
+                            If stepObj(4).LastIndexOf("." & followName) > 0 AndAlso stepObj(4).EndsWith("." & followName) Then
                                 If stepObj(3) = "1" Then
                                     ClsNameId = ResourceComm.GetResourceInfo("l") '依附零件 "文件实例"
                                 Else
@@ -449,6 +452,9 @@ Public Class WorkFlowEditor
             Mark = True
         Catch ex As Exception
             Mark = False
+            If claimed Then
+                Evvovo.FenmeNo.BRL.WorkFlow.WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, "")
+            End If
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Function
@@ -591,7 +597,10 @@ Public Class WorkFlowEditor
         Dim InitOk As Boolean
         InitOk = InitDlg.Init(checkInObj, wkfInsId)
         ' If Init fails, the dialog is never shown and the result is False.
-        If InitOk = False Then Exit Function
+        If InitOk = False Then
+            InitDlg.Dispose()
+            Exit Function
+        End If
         InitDlg.ShowDialog()
         Dim CancelSetWith As Windows.Forms.DialogResult = InitDlg.DialogResult
         ' Any result other than Cancel counts as created. Closing the modal dialog with its
@@ -702,6 +711,7 @@ Public Class WorkFlowEditor
             End If
         Else
             Call DialogBrowse.ShowDialog()
+            DialogBrowse.Dispose()
         End If
         SelectObjects = selectedObjs
 
