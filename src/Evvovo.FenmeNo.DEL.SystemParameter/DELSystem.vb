@@ -132,7 +132,7 @@ Public Class DELSystem
 
         Get
             ' "1" is the default when the value is absent, so a missing entry reads as 3D.
-            m_viewIs3D = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "PdmView3D", "1").ToString()
+            m_viewIs3D = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "PdmView3D", "1"), "1").ToString()
             ' Only the exact text "0" gives False. Any other stored text reads as True.
             If m_viewIs3D = "0" Then
                 Return False
@@ -169,7 +169,7 @@ Public Class DELSystem
     ''' </summary>
     Public Property FingerpintCheckTime() As String
         Get
-            Return My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "FingerpintCheckTime", "90").ToString()
+            Return If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "FingerpintCheckTime", "90"), "90").ToString()
         End Get
         Set(ByVal Value As String)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM", "FingerpintCheckTime", Value)
