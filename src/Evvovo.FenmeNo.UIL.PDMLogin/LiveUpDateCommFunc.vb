@@ -113,7 +113,7 @@ Public Class LiveUpDateCommFunc
                 MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_NotInstallNetWorkcard"), MsgBoxStyle.Information)
                 Return False
             ElseIf Define.g_AutoUpdateFTP.ftpAddress <> "" And Define.g_AutoUpdateFTP.ftpUser <> "" And Define.g_AutoUpdateFTP.ftpUserPassword <> "" Then
-                Dim tempPath As String = System.IO.Path.GetTempFileName()
+                Dim tempPath As String = System.IO.Path.GetTempPath()
                 Dim needUpdate As Boolean = False
                 Try
                     needUpdate = PLLiveUpdate.IsNeedLiveUpdate(Define.g_AutoUpdateFTP.ftpAddress, Define.g_AutoUpdateFTP.ftpPort, _
