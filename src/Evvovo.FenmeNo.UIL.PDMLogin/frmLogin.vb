@@ -80,6 +80,7 @@ Public Class FrmLogin
         If (tmpPort = 0) Then
             MsgBox(ResourceComm.GetResourceInfo("M_severContactsa"), MsgBoxStyle.Information)
             Me.Close()
+            Exit Sub
         End If
 
         If userId = "" Then
@@ -375,6 +376,7 @@ Public Class FrmLogin
             allKindInfoLen = Split(nAccoutInfoLen(1), "<$@$>", Compare:=CompareMethod.Binary)
 
             Dim tmpFtpIndex As Integer = 0
+            m_isNeedAutoUpdate = False
 
             For i = 0 To UBound(allKindInfoLen)
 
@@ -382,6 +384,7 @@ Public Class FrmLogin
                     accounterInfoLen = Split(allKindInfoLen(i), "@", Compare:=CompareMethod.Binary)
 
                     If (accounterInfoLen(8) = "True") Then
+                        m_isNeedAutoUpdate = True
                         BRL.GlobalDefine.Define.g_AutoUpdateFTP.name = accounterInfoLen(0)
                         BRL.GlobalDefine.Define.g_AutoUpdateFTP.ftpAddress = accounterInfoLen(1)
                         BRL.GlobalDefine.Define.g_AutoUpdateFTP.ftpPort = accounterInfoLen(2)
@@ -406,9 +409,6 @@ Public Class FrmLogin
                         tmpFtpIndex = tmpFtpIndex + 1
 
                     End If
-                    m_isNeedAutoUpdate = True
-                Else
-                    m_isNeedAutoUpdate = False
                 End If
 
             Next
