@@ -75,7 +75,7 @@ Public Class PDMViewtype
         Dim nextViewName As String
         sqlRelation = "select viewtypename, viewtypevalue,viewtyperemark from tipdmviewtype order by viewtypevalue"
         Using reader As New Common.Data.BaseDataReader(sqlRelation)
-            ReDim m_colViewtype(6, 1)
+            ReDim m_colViewtype(6, 0)
             Dim i As Integer = 1
             While reader.Read
                 ReDim Preserve m_colViewtype(6, i)
@@ -94,7 +94,7 @@ Public Class PDMViewtype
                 m_AutoViewtypeCol = New Collection
                 m_colViewtype(4, i) = GetAutoChange(m_colChange, m_colViewtype(0, i))
                 m_colViewtype(5, i) = m_AutoViewtypeCol
-                m_colViewtype(6, i) = Trim(CType(reader("viewtyperemark"), String))
+                m_colViewtype(6, i) = Trim(Convert.ToString(reader("viewtyperemark")))
                 i = i + 1
             End While
             reader.Close()
