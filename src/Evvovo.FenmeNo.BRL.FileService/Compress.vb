@@ -20,6 +20,8 @@ Public Class Compress
         comexp_exe = Trim(My.Application.Info.DirectoryPath)
         If Right(comexp_exe, 1) <> "\" Then
             comexp_exe = comexp_exe + "\comexp.exe "
+        Else
+            comexp_exe = comexp_exe + "comexp.exe "
         End If
 
         If doWhat = 0 Then
