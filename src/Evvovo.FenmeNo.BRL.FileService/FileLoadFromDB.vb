@@ -117,6 +117,11 @@ Public Class FileLoadFromDB
                         dsBinary.DeleteCurrentDataRow()
                         dsBinary.Update()
                     Else
+                        If Not DEL.Common.AccessDatabase.IsExistGlobalTransaction Then
+                            transaction.Rollback()
+                            conn.Close()
+                        End If
+                        Kill(g_PdmSystem.TempFolder & "\~bigFile0.tmp")
                         Return False
                     End If
                 End If
@@ -152,6 +157,7 @@ Public Class FileLoadFromDB
                 Catch ex As Exception
                     If Not DEL.Common.AccessDatabase.IsExistGlobalTransaction Then
                         transaction.Rollback()
+                        conn.Close()
                     End If
                     Return False
                 Finally
@@ -287,6 +293,10 @@ Public Class FileLoadFromDB
             If BinFile_DownLoad(dbReader, orgName, tmpLocalDir) Then
 
                 tmpOrgFileName = tmpLocalDir + orgName
+            Else
+                dbReader.Close()
+                strFileDocName = ""
+                Return False
             End If
 
             ' If the requested name differs from the extracted one, ignoring case, the file is
@@ -304,6 +314,7 @@ Public Class FileLoadFromDB
             ' The result reflects whether the final file is actually on disk.
             Return My.Computer.FileSystem.FileExists(strFileDocName)
         Catch ex As Exception
+            dbReader.Close()
             strFileDocName = ""
             Return False
         End Try
