@@ -68,9 +68,8 @@ Public Class FtpCommfunc
                 If Not encryptKey = "" Then 'need Encrypt
                     'copy压缩提取后的文件扩展名和原始文档信息扩展名一致
                     encryptLocalPath = g_PdmSystem.TempFolder & "\temp" & ext
-                    ' File.Copy does not overwrite, so a leftover temp file makes this throw
-                    ' and the outer Catch return False.
-                    System.IO.File.Copy(localPath, encryptLocalPath)
+                    ' File.Copy overwrites, so a temp file left by an earlier upload is replaced.
+                    System.IO.File.Copy(localPath, encryptLocalPath, True)
                     '加密后的文件
                     remoteOid = localPath.Substring(0, localPath.LastIndexOf("\") + 1) & "Encrypted"
                     Dim crypto As New FtpCryptography(encryptKey, encryptType)
@@ -87,7 +86,7 @@ Public Class FtpCommfunc
                 encryptLocalPath = localPath.Substring(0, localPath.LastIndexOf("\") + 1) & oid & sep & ver & ".tmp"
                 ' An existing file for this id and version is deleted so the upload replaces
                 ' it; if the delete fails the upload stops.
-                If GetDetailFile(docType, oid, ftpWebsite, ver, tempOid, tempSecondDir, tempThirdDir) Then
+                If GetDetailFile(docType, oid, ftpServerName, ver, tempOid, tempSecondDir, tempThirdDir) Then
                     Try
                         If ftpClient.ChangeDirectory("/" & g_PdmSystem.AppServer & "-" & g_PdmSystem.DbName & "/" & docType & "/" & tempSecondDir & "/" & tempThirdDir & "/") Then
                             ftpClient.DeleteFile(tempOid(0))
@@ -157,14 +156,15 @@ Public Class FtpCommfunc
                     Return False
                 End Try
             End If
-            ' The connection is closed only on this success path.
-            ftpClient.CloseConnection()
             Return True
         Catch ex As Exception
             ' Removes the encrypted intermediate, which is written beside the source file and
             ' would otherwise be left there.
             If remoteOid.EndsWith("Encrypted") Or File.Exists(remoteOid) Then System.IO.File.Delete(remoteOid)
             Return False
+        Finally
+            ' The connection is closed on every path.
+            ftpClient.CloseConnection()
         End Try
     End Function
 
@@ -529,7 +529,7 @@ Public Class FtpCommfunc
                         isIDEqual = True
                     End If
                 Else
-                    If orgFileName.StartsWith(oid & sep & ver) Then
+                    If orgFileName.StartsWith(oid & sep & ver & sep) Then
                         isIDEqual = True
                     End If
                 End If
@@ -560,6 +560,7 @@ Public Class FtpCommfunc
     ''' </summary>
     Public Shared Function GetFTPInfo(ByVal ftpServerName As String) As Boolean
         '界面传入服务器名，从缓存中获取账号和密码
+        ftpWebsite = String.Empty
         For i As Integer = 0 To UBound(g_FtpServers)
             If g_FtpServers(i).name.ToLower = ftpServerName.ToLower Then
                 If g_FtpServers(i).ftpAddress.Trim.StartsWith("ftp://") Then
@@ -688,6 +689,7 @@ Public Class FtpCommfunc
             End If
             ftpClient.ChangeDirectory(dirArray(i))
         Next
+        bSucceeded = True
         ftpClient.CloseConnection()
         Return bSucceeded
     End Function
@@ -705,6 +707,7 @@ Public Class FtpCommfunc
         Next
         Dim bSucceeded As Boolean
         ftpClient.RenameFile(oldName, newName)
+        bSucceeded = True
         ftpClient.CloseConnection()
         Return bSucceeded
     End Function
@@ -721,7 +724,7 @@ Public Class FtpCommfunc
 
         Dim fileName, tmpName, baseDir As String
         fileName = fileNameWithFullPath.Substring(fileNameWithFullPath.LastIndexOf("\") + 1, fileNameWithFullPath.LastIndexOf(".") - fileNameWithFullPath.LastIndexOf("\") - 1)
-        baseDir = fileNameWithFullPath.Substring(0, fileNameWithFullPath.IndexOf(fileName))
+        baseDir = fileNameWithFullPath.Substring(0, fileNameWithFullPath.LastIndexOf("\") + 1)
 
         Dim ext As String = fileNameWithFullPath.Substring(fileNameWithFullPath.LastIndexOf(".") + 1)
         tmpName = oid & "__" & ver & "__" & fileName
@@ -759,7 +762,7 @@ Public Class FtpCommfunc
             ftpClient.DownloadFile(fileArray(0), filePath & "\" & fileName)
             ftpClient.CloseConnection()
         Catch ex As Exception
-
+            Return False
         End Try
         DownloadFile = True
     End Function
@@ -792,8 +795,9 @@ Public Class FtpCommfunc
                 ftpClient.DeleteFile(fileArray(i))
             Next
             ftpClient.CloseConnection()
-        Catch ex As Exception
             bSucceeded = True
+        Catch ex As Exception
+            bSucceeded = False
         End Try
         Return bSucceeded
     End Function
