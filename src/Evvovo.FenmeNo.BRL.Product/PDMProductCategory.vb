@@ -41,17 +41,21 @@ Public Class PDMProductCategory
     ''' </summary>
     Public Function DelProductCategory(ByVal catname As String) As Boolean
         Dim cn As System.Data.Common.DbConnection = AccessDatabase.CreateConnection
+        transaction = Nothing
         Try
             cn.Open()
             transaction = cn.BeginTransaction()
             DelCatTree(catname)
             transaction.Commit()
             transaction.Dispose()
+            transaction = Nothing
             cn.Close()
             BrlCommFunc.SaveToLog(catname, "", ResourceComm.GetResourceInfo("M_ProductSubclass"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_DelProductClass"), True, "")
             Return True
         Catch ex As Exception
-            transaction.Rollback()
+            If transaction IsNot Nothing Then
+                transaction.Rollback()
+            End If
             cn.Close()
             Return False
         End Try
@@ -160,7 +164,7 @@ Public Class PDMProductCategory
     Public Function UpdateProductCategory(ByVal oldName As String, ByVal newName As String) As Boolean
 
         Dim strSql As String
-        strSql = "select categoryname from productcategory where upper(categoryname)='" & SqlText(UCase(newName)) & "'"
+        strSql = "select categoryname from productcategory where upper(categoryname)='" & SqlText(UCase(Trim(newName))) & "'"
         Dim rs As BaseDataReader = New BaseDataReader(strSql)
 
         If rs.HasRows Then
