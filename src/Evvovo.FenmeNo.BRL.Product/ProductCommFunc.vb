@@ -39,6 +39,7 @@ Public Class ProductCommFunc
         ' A duplicate link throws before the insert.
         If myReader.HasRows Then
             '零件已经存在
+            myReader.Close()
             Throw (New Exception(ResourceComm.GetResourceInfoReplace("M_ThePartHadExist")))
         End If
         myReader.Close()
@@ -216,6 +217,7 @@ Public Class ProductCommFunc
                 NewInnercode = GetNextInnercode(mySubReader("a").ToString())
             End If
         End If
+        mySubReader.Close()
     End Function
 
 End Class
