@@ -93,7 +93,10 @@ Public Class FtpCryptography
             fout.Close()
         Catch ex As Exception
             MsgBox("   加密失败。", MsgBoxStyle.Information)
+            If fin IsNot Nothing Then fin.Close()
+            If fout IsNot Nothing Then fout.Close()
             If File.Exists(outPath) Then File.Delete(outPath)
+            Throw
         End Try
     End Sub
 
@@ -122,7 +125,7 @@ Public Class FtpCryptography
             ReDim data(CInt(fin.Length - 1))
             While nLength < fin.Length
                 readLen = fin.Read(data, 0, data.Length)
-                csDecrypt.Write(data, 0, data.Length)
+                csDecrypt.Write(data, 0, readLen)
                 nLength = nLength + readLen
             End While
             csDecrypt.Close()
@@ -130,7 +133,10 @@ Public Class FtpCryptography
             fout.Close()
         Catch ex As Exception
             MsgBox("   解密失败。", MsgBoxStyle.Information)
+            If fin IsNot Nothing Then fin.Close()
+            If fout IsNot Nothing Then fout.Close()
             If File.Exists(outPath) Then File.Delete(outPath)
+            Throw
         End Try
     End Sub
 End Class
