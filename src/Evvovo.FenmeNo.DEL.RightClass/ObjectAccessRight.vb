@@ -83,6 +83,7 @@ Public Class ObjectAccessRight
         End If
 
         AccessDatabase.ExecuteNonQuery(strSql)
+        SetAccessRight = True
     End Function
     '撤消权限
     Public Function CancelAccessRight(ByVal psn As String) As Boolean
@@ -91,5 +92,6 @@ Public Class ObjectAccessRight
                                    "' and manageableobj='" & SqlText(m_ObjId) & _
                                    "' and actorobj='" & SqlText(psn) & "'"
         AccessDatabase.ExecuteNonQuery(strSql)
+        CancelAccessRight = True
     End Function
 End Class
