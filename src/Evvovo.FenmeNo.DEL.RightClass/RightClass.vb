@@ -136,9 +136,11 @@ Partial Public Class RightGet
                 rsTemp.Close()
                 Return True
             Else
+                rsTemp.Close()
                 Return False
             End If
         Catch Excep As Exception
+            If rsTemp IsNot Nothing Then rsTemp.Close()
             Return False
         End Try
     End Function
@@ -246,6 +248,8 @@ Partial Public Class RightGet
             ' On error a message box is shown and the rules collected so far are still
             ' returned.
             MsgBox(objException.Message())
+        Finally
+            If rsRight IsNot Nothing Then rsRight.Close()
         End Try
         Return col
     End Function
@@ -269,6 +273,7 @@ Partial Public Class RightGet
             ' 0 is returned when no row exists, the same as no rights granted.
             GetRoleRight = 0
         End If
+        rsRight.Close()
     End Function
 
     '更新角色对类的权限值
@@ -343,6 +348,7 @@ Partial Public Class RightGet
         Else
             IsRepowered = False
         End If
+        rs.Close()
     End Function
 
 
@@ -367,6 +373,7 @@ Partial Public Class RightGet
             strarr(5) = Trim(rs.Item("pdmobjpower").ToString)
             propcol.Add(strarr)
         Loop
+        rs.Close()
 
         Return propcol
     End Function
@@ -391,16 +398,24 @@ Partial Public Class RightGet
             dtrTemp.Close()
             dtrTemp = New Common.Data.BaseDataReader(tSql)
             If dtrTemp.Read Then
-                ' Lowering the power to a nonzero value is allowed, but lowering it to 0 is
-                ' refused while a role member owns such a workspace. With a stored power of 6,
-                ' a new power of 2 gives True and 0 gives False. Raising or keeping the power
-                ' gives True.
-                If newPower < dtrTemp.Item("Power") Then
-                    If newPower <> 0 Then Return True
-                    Return False
-                End If
-                Return True
+                Try
+                    ' Lowering the power to a nonzero value is allowed, but lowering it to 0 is
+                    ' refused while a role member owns such a workspace. With a stored power of 6,
+                    ' a new power of 2 gives True and 0 gives False. Raising or keeping the power
+                    ' gives True.
+                    If newPower < dtrTemp.Item("Power") Then
+                        If newPower <> 0 Then Return True
+                        Return False
+                    End If
+                    Return True
+                Finally
+                    dtrTemp.Close()
+                End Try
+            Else
+                dtrTemp.Close()
             End If
+        Else
+            dtrTemp.Close()
         End If
         Return True
     End Function
