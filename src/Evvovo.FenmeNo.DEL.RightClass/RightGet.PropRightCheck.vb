@@ -66,9 +66,9 @@ Partial Public Class RightGet
                         Else
                             If CType(PartPropCol.Item(i), ObjpropRights).PropOperate = "<" Then
 
-                                ' This is a string comparison, not a numeric one, and neither side
-                                ' is lower-cased. For example, "10" < "9" is True.
-                                If Trim(rdr.Item(CType(PartPropCol.Item(i), ObjpropRights).PropId).ToString()) < CType(PartPropCol.Item(i), ObjpropRights).PropValue Then
+                                ' Numeric values are compared as numbers, other values as strings,
+                                ' and neither side is lower-cased.
+                                If ComparePartPropValue(Trim(rdr.Item(CType(PartPropCol.Item(i), ObjpropRights).PropId).ToString()), CType(PartPropCol.Item(i), ObjpropRights).PropValue) < 0 Then
                                     blnHit = True
                                     For j As Integer = 1 To PropRightCol.Count
                                         If LCase(CType(PropRightCol.Item(j), RightsProp2).PropType) = LCase(strType) And LCase(CType(PropRightCol.Item(j), RightsProp2).Prop) = LCase(prop) And CType(PropRightCol.Item(j), RightsProp2).PropRight = right And CType(PropRightCol.Item(j), RightsProp2).PropId = CType(PartPropCol.Item(i), ObjpropRights).PropId And CType(PropRightCol.Item(j), RightsProp2).PropValue = CType(PartPropCol.Item(i), ObjpropRights).PropValue And CType(PropRightCol.Item(j), RightsProp2).PropOperate = CType(PartPropCol.Item(i), ObjpropRights).PropOperate Then
@@ -96,9 +96,9 @@ Partial Public Class RightGet
                                 Else
 
                                     If CType(PartPropCol.Item(i), ObjpropRights).PropOperate = ">" Then
-                                        ' As with "<", the values are compared as strings, so "9"
-                                        ' > "10" is True.
-                                        If Trim(rdr.Item(CType(PartPropCol.Item(i), ObjpropRights).PropId).ToString()) > CType(PartPropCol.Item(i), ObjpropRights).PropValue Then
+                                        ' As with "<", numeric values are compared as numbers and
+                                        ' other values as strings.
+                                        If ComparePartPropValue(Trim(rdr.Item(CType(PartPropCol.Item(i), ObjpropRights).PropId).ToString()), CType(PartPropCol.Item(i), ObjpropRights).PropValue) > 0 Then
                                             blnHit = True
                                             For j As Integer = 1 To PropRightCol.Count
                                                 If LCase(CType(PropRightCol.Item(j), RightsProp2).PropType) = LCase(strType) And LCase(CType(PropRightCol.Item(j), RightsProp2).Prop) = LCase(prop) And CType(PropRightCol.Item(j), RightsProp2).PropRight = right And CType(PropRightCol.Item(j), RightsProp2).PropId = CType(PartPropCol.Item(i), ObjpropRights).PropId And CType(PropRightCol.Item(j), RightsProp2).PropValue = CType(PartPropCol.Item(i), ObjpropRights).PropValue And CType(PropRightCol.Item(j), RightsProp2).PropOperate = CType(PartPropCol.Item(i), ObjpropRights).PropOperate Then
@@ -165,6 +165,17 @@ Partial Public Class RightGet
             ' then False.
             rdr.Close()
         End If
+    End Function
+
+    Private Function ComparePartPropValue(ByVal value As String, ByVal condition As String) As Integer
+        Dim dblValue As Double
+        Dim dblCondition As Double
+        If Double.TryParse(value, dblValue) AndAlso Double.TryParse(condition, dblCondition) Then
+            Return dblValue.CompareTo(dblCondition)
+        End If
+        If value < condition Then Return -1
+        If value > condition Then Return 1
+        Return 0
     End Function
 
 End Class
