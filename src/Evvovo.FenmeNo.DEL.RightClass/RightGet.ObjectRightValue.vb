@@ -117,7 +117,10 @@ Partial Public Class RightGet
                 strSql = "select securitylevel from  " & m_clsTable & " where upper(ViewTypeName)='" & UCase(Replace(objId, "'", "''")) & "'"
             End If
         Else
-            OpenTable(strClsId)
+            If Not OpenTable(strClsId) Then
+                GetObjARight = 0
+                Exit Function
+            End If
             If AccessDatabase.DatabaseType = "sql" Then
                 ' Val gives 0 for a non-numeric version, and the invariant culture keeps "." as
                 ' the decimal separator in the SQL text.
@@ -191,7 +194,7 @@ Partial Public Class RightGet
         ' These classes take rights only from GetWkpRight, so folder rights are not added; product
         ' "P01" gives key "prdP01".
         If Left(Trim(LCase(strClsId)), 3) = "prd" Or Trim(strClsId) = "prdcat" Or Trim(strClsId) = "wkf" Then
-            If Left(Trim(LCase(strClsId)), 3) = "prd" And Trim(strClsId) <> "prdcat" Then
+            If Left(Trim(LCase(strClsId)), 3) = "prd" And Trim(LCase(strClsId)) <> "prdcat" Then
                 wkpId = "prd" & Trim(objId)
             Else
                 wkpId = Trim(strClsId) & Trim(objId)
