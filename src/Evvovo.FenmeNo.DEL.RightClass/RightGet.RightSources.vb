@@ -49,11 +49,11 @@ Partial Public Class RightGet
                                    ' a partrevision column or name.
                                    If LCase(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString)) = LCase(Trim(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
                                        CounterCondition = CounterCondition + 1
-                                       ' Zero means no condition has matched yet. The first
+                                       ' A count of one means this is the first match. The first
                                        ' matching rule sets the result, and later matches are
                                        ' ANDed with it. For example, rights 7 and then 5 give 7
                                        ' And 5 = 5.
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -65,7 +65,7 @@ Partial Public Class RightGet
                                    ' correctly when both sides have the same number of digits.
                                    If Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString) < Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
                                        CounterCondition = CounterCondition + 1
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -74,7 +74,7 @@ Partial Public Class RightGet
                                ElseIf Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropOperate)) = "like" Then
                                    If LCase(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString)) Like LCase(Trim(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
                                        CounterCondition = CounterCondition + 1
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -83,7 +83,7 @@ Partial Public Class RightGet
                                ElseIf Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropOperate)) = ">" Then
                                    If Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString) > Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
                                        CounterCondition = CounterCondition + 1
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -92,7 +92,7 @@ Partial Public Class RightGet
                                ElseIf Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropOperate)) = "<>" Then
                                    If LCase(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString)) <> LCase(Trim(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
                                        CounterCondition = CounterCondition + 1
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -104,7 +104,7 @@ Partial Public Class RightGet
                                    ' above, which uses the VB Like pattern (*, ?, #).
                                    If InStr(1, LCase(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString)), LCase(Trim(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue))) <= 0 Then
                                        CounterCondition = CounterCondition + 1
-                                       If GetObjPropRight = 0 Then
+                                       If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
                                        Else
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight And GetObjPropRight
@@ -117,6 +117,7 @@ Partial Public Class RightGet
 			Else
 				GetObjPropRight = 0
 			End If
+			dReader.Close()
 			' hasCondition is True only when at least one rule actually matched, not merely
 			' when rules exist.
 			If CounterCondition = 0 Then
