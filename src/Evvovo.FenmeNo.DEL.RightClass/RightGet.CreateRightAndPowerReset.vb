@@ -23,7 +23,7 @@ Partial Public Class RightGet
                             pcr1 = PartPropCol.Item(j)
                             If LCase(Trim(propCol(i).PropValue)) = LCase(Trim(pcr1.PropValue)) Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
@@ -40,7 +40,7 @@ Partial Public Class RightGet
                             ' "9".
                             If Trim(propCol(i).PropValue) < Trim(pcr.PropValue) Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
@@ -57,7 +57,7 @@ Partial Public Class RightGet
                             ' as wildcards.
                             If (LCase(Trim(propCol(i).PropValue)) Like LCase(Trim(pcr.PropValue))) = True Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
@@ -72,7 +72,7 @@ Partial Public Class RightGet
                             pcr = PartPropCol.Item(j)
                             If Trim(propCol(i).PropValue) > Trim(pcr.PropValue) Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
@@ -87,7 +87,7 @@ Partial Public Class RightGet
                             pcr = PartPropCol.Item(j)
                             If LCase(Trim(propCol(i).PropValue)) <> LCase(Trim(pcr.PropValue)) Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
@@ -104,7 +104,7 @@ Partial Public Class RightGet
                             ' matches when the property value does not contain it.
                             If InStr(1, LCase(Trim(propCol(i).PropValue)), LCase(Trim(pcr.PropValue))) <= 0 Then
                                 NofPro = NofPro + 1
-                                If RetRight = 0 Then
+                                If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
                                     RetRight = pcr1.PropRight
                                 Else
