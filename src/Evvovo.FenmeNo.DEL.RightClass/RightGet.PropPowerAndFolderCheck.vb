@@ -49,10 +49,10 @@ Partial Public Class RightGet
                 ' always filters on partproid, even when propId is empty.
                 If AccessDatabase.DatabaseType = "sql" Then
                     strSql = "delete from partproright where pdmtype = '" & objType & "' and roleid='" & roleId & "' and partproid='" & propId & "' and isalledit=" & isAllEdit _
-                    & "and (pdmobjpropid = '' or pdmobjpropid is null) "
+                    & " and (pdmobjpropid = '' or pdmobjpropid is null) "
                 Else
                     strSql = "delete from partproright where upper(pdmtype) = '" & UCase(objType) & "' and upper(roleid)='" & UCase(roleId) _
-                    & "' and upper(partproid)='" & UCase(propId) & "' and isalledit=" & isAllEdit & "and (pdmobjpropid = '' or pdmobjpropid is null) "
+                    & "' and upper(partproid)='" & UCase(propId) & "' and isalledit=" & isAllEdit & " and (pdmobjpropid = '' or pdmobjpropid is null) "
                 End If
             End If
             ' Deleting zero rows still returns True; any exception is swallowed and returns False.
@@ -292,10 +292,13 @@ Partial Public Class RightGet
             rsName = New Data.BaseDataReader(strSql)
             ' When no row is found, objSecLevel stays 0, so the level check below never denies a
             ' missing object.
-            If rsName.Read Then
-                objSecLevel = rsName.Item("securitylevel")
-            End If
-            rsName.Close()
+            Try
+                If rsName.Read Then
+                    objSecLevel = rsName.Item("securitylevel")
+                End If
+            Finally
+                rsName.Close()
+            End Try
 
             ' A user whose level equals the object's level passes this check.
             If userSeclevel < objSecLevel Then    '如果用户密级小于对象密级，则没有权限
