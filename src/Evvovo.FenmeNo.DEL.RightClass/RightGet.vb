@@ -108,6 +108,7 @@ Partial Public Class RightGet
         Else
             ' A single empty slot makes UBound return 0, so the 1-based loops below do nothing.
             ReDim anObjType(0)
+            tempRs.Close()
         End If
 
         Dim isHas As Boolean
@@ -144,6 +145,7 @@ Partial Public Class RightGet
                     End If
                     j = j + 1
                 Loop
+                tempRs.Close()
 
             Else
                 tempRs.Close()
@@ -237,7 +239,7 @@ Partial Public Class RightGet
                         tempDt.MoveNext()
                     Loop
                 End If
-            Else
+            ElseIf j <= 1 Then
                 ' Leaves one empty slot so the later UBound calls have an allocated array.
                 ReDim aPropRight2(0)
             End If
@@ -327,7 +329,8 @@ Partial Public Class RightGet
                                     isHas = True
                                     Exit For
                                 Else
-                                    isHas = False
+                                    isHas = True
+                                    Exit For
                                 End If
                             End If
 
