@@ -184,7 +184,7 @@ Public Class UserOption
 
 	''' <summary>
 	''' Replaces all stored rows for this user and type with the cache, in one transaction. An
-	''' empty cache deletes them all. On error the old rows stay and nothing is reported.
+	''' empty cache deletes them all. On error the old rows stay and the error is passed on.
 	''' </summary>
 	Public Sub Update()
 		Dim dbTrans As System.Data.Common.DbTransaction
@@ -207,6 +207,7 @@ Public Class UserOption
 				dbTrans.Commit()
 			Catch ex As Exception
 				dbTrans.Rollback()
+				Throw
 			End Try
 			dbconn.Close()
 		End Using
