@@ -396,7 +396,7 @@ Partial Public Class FrmClassDefine
         If (docTypeProper And 2) = 2 Then
             cboDocType.SelectedIndex = 0
         ElseIf (docTypeProper And 64) = 64 Then
-            If Define.g_FunctionConfig.HasForm = True Then cboDocType.SelectedIndex = 2
+            If Define.g_FunctionConfig.HasForm = True Then cboDocType.SelectedIndex = 1
             ' The extract page is removed for form types only. EmptyControls re-adds it separately
             ' for that reason.
             TabControl.TabPages.Remove(TabPageCatch)
