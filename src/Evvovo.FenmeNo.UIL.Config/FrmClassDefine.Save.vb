@@ -331,7 +331,7 @@ Partial Public Class FrmClassDefine
         Dim Name As String = CommFunc.FilterStr(txtName.Text)
         Dim Remark As String = CommFunc.FilterStr(txtRemark.Text) '描述
         If Name = "" Then
-            MsgBox(ResourceComm.GetResourceInfo("M_ProBCsavesucc"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfo("M_errProSCNnotnull"), MsgBoxStyle.Information)
             Exit Sub
         End If
         If Len(Name) > 64 Then '分类名称不能超过64位
