@@ -75,7 +75,7 @@ Partial Public Class FrmClassDefine
         Dim templateName As String = PDMView.BrowserFileName
         If templateName = "" Then Exit Sub
         Dim dictTemplate() As pdmDict
-        Dim attrInfo(,) As String
+        Dim attrInfo(2, -1) As String
         Dim icount As Integer
         Dim dictOid As String = "@" & classId & "@"
         Dim dictName As String = classId & "__template"
@@ -428,6 +428,7 @@ Partial Public Class FrmClassDefine
             ' Column 2 is a bit mask. Bit 2 gives the drawing label, with bit 16 appended.
             ' Otherwise bits 4, 32 and 64 are tested in that order, and only the first match
             ' counts.
+            tui = ""
             If (CInt(ColDocType(2, i)) And 2) = 2 Then '如果是能上传图文档的则建立图文档文件夹
                 tui = ResourceComm.GetResourceInfo("C_generTu")
                 If (CInt(ColDocType(2, i)) And 16) = 16 Then
