@@ -446,16 +446,17 @@ Public Class FrmFolderConfig
             Next
             ' Left drops the trailing comma before the closing parenthesis. Example: ticked rows a
             ' and b give "('a','b')".
-            attrStrings = Microsoft.VisualBasic.Left(attrStrings, attrStrings.Length - 1) + ")"
-            ConfigCommFunc.InsertProductFolderClassAttr(classId, attrStrings)
+            If attrStrings.Length > 1 Then
+                attrStrings = Microsoft.VisualBasic.Left(attrStrings, attrStrings.Length - 1) + ")"
+                ConfigCommFunc.InsertProductFolderClassAttr(classId, attrStrings)
+            End If
 
             AccessDatabase.CommitGlobalTransaction()
             MsgBox(ResourceComm.GetResourceInfo("M_setclaprosucc"), MsgBoxStyle.Information)
         Catch ex As Exception
-            ' The message box is modal, so the transaction stays open until the user dismisses it
-            ' and the rollback runs.
-            MsgBox(ResourceComm.GetResourceInfo("M_setclaprosuccRes") + ex.Message)
+            ' The rollback runs before the modal message box is shown.
             AccessDatabase.RollbackGlobalTransaction()
+            MsgBox(ResourceComm.GetResourceInfo("M_setclaprosuccRes") + ex.Message)
         End Try
     End Sub
 
