@@ -47,8 +47,8 @@ Partial Public Class FrmPutIn
         Dim errMsg As String
 
         ' These buffers are rebuilt on every call, so rows from an earlier fill are dropped. They
-        ' hold 1001 blank-id entries and 501 untyped parts. One more raises an exception, which
-        ' the Catch below turns into a message that ends the fill.
+        ' hold 1001 blank-id entries (one more raises an exception, which the Catch below turns
+        ' into a message that ends the fill) and start with room for 501 untyped parts, growing when full.
         ReDim strNullDoc(1000)
         nNullDocNum = 0
         ReDim partTypeArray(500, 2)
@@ -274,6 +274,7 @@ SKIP:
 
                     '零件名称有空的也要列到这张表
                     If partType = "" Or partType = "error" Then
+                        EnsurePartTypeRoom()
                         partTypeArray(partTypeArrayNum, 0) = tagOID
                         partTypeArray(partTypeArrayNum, 1) = tagName
                         partTypeArrayNum += 1
