@@ -210,4 +210,18 @@ Public Class AdminTests
             Define.InitDictionary()
         End Try
     End Sub
+
+    ' OK with an empty day count: the settings are not saved, so the window stays open for the user to correct it.
+    <Fact>
+    Public Sub EnvironmentSettingsStayOpenWhenOKFindsAnEmptyDayCount()
+        Define.g_PdmSystem.CurUser = "sa"
+        Assert.True(BRL.Integration.IntegrationCommFunc.PDMSystemInit())
+        Using form As New UIL.SystemLog.FrmEnvironmentSet
+            form.Show()
+            form.Controls.Find("TxtDate", True)(0).Text = ""
+            CType(form.Controls.Find("CmdOk", True)(0), Button).PerformClick()
+            Assert.False(form.IsDisposed)
+            Assert.True(form.Visible)
+        End Using
+    End Sub
 End Class

@@ -99,14 +99,14 @@ Public Class IntegrationJobTests
         Assert.Equal(1, boxes)
     End Sub
 
-    Private Shared Function WriteDrawing(ByVal name As String, ByVal bomParts As String()) As String
+    Private Shared Function WriteDrawing(ByVal name As String, ByVal bomParts As String(), Optional ByVal bomPartType As String = "通用零件") As String
         ' A Windows path, as a CAD program hands it over (Mono maps "\" in absolute paths).
         Dim dwg As String = Work() & "\" & name & ".dwg"
         File.WriteAllText(dwg, "AC1015")
         File.WriteAllLines(Path.ChangeExtension(dwg, "tle"), {"title", "", "3", "图号", name, "名称", "支架", "零件类型", "通用零件"})
         Dim bom As New List(Of String) From {"4", "图号", "名称", "数量", "零件类型", "", CStr(bomParts.Length)}
         For i As Integer = 0 To bomParts.Length - 1
-            bom.AddRange({"---->" & (i + 1), bomParts(i), "件" & i, "4", "通用零件"})
+            bom.AddRange({"---->" & (i + 1), bomParts(i), "件" & i, "4", bomPartType})
         Next
         File.WriteAllLines(Path.ChangeExtension(dwg, "bom"), bom)
         Return dwg
@@ -138,6 +138,27 @@ Public Class IntegrationJobTests
         Assert.Equal("2", Scalar("select count(*) from parttopart where superid='" & partId & "' and number=4"))
         Assert.Equal("1", Scalar("select count(*) from drawing where EvvovoObjectId='T-100'"))
         Assert.Equal("1", Scalar("select count(*) from parttodoc where partid='" & partId & "'"))
+    End Sub
+
+    ' A BOM of more than 501 parts whose type can't be derived: all are listed and the structure tree is built.
+    <Fact>
+    Public Sub DrawingWhoseBomHoldsMoreThan501UntypedPartsIsListedWhole()
+        LogIn()
+        Dim parts As String() = Enumerable.Range(1, 510).Select(Function(i) "TU-" & i).ToArray()
+        Dim dwg As String = WriteDrawing("TU-0", parts, "")
+        Dim form As New FrmPutIn With {.docTypeSelName = "图纸", .strDocfilename = dwg,
+            .strBomFileName = Path.ChangeExtension(dwg, "bom"), .strItemFilename = Path.ChangeExtension(dwg, "tle")}
+        Dim boxes As Integer
+        Try
+            Answering(Function()
+                          form.Show()
+                          Return True
+                      End Function, boxes)
+            Assert.Equal(511, Ctl(Of ListView)(form, "LvPart").Items.Count)
+            Assert.Equal(510, Ctl(Of TreeView)(form, "TvPSM").Nodes(0).Nodes.Count)
+        Finally
+            form.Dispose()
+        End Try
     End Sub
 
     <Fact>
