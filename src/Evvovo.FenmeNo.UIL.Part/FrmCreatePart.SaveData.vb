@@ -291,11 +291,15 @@ Partial Public Class FrmCreatePart
             Next i
 
             '判断限定的属性唯一组的保险值
+            If strPro.Length > 1 Then
             strPro = strPro.TrimEnd("+"c) + ")"
 
             ' Returns False when another record already has the same combination; outPartId and
             ' outInfo identify that record. An edit may match itself, so that case goes on.
             createPart = PropValueIsOnly("1", PartClass, strPro, strValue, outPartId, outInfo)
+            Else
+                createPart = True
+            End If
 
             If Not createPart Then
                 If (bNew) Then
@@ -475,7 +479,7 @@ Partial Public Class FrmCreatePart
 
             If bNew Then
                 objCurPart.PartID = newPartId
-                objCurPart.Ver = partVersion
+                objCurPart.Ver = 1
                 objCurPart.PartProperty = define.g_GetPartProp
                 objCurPart.IsCfg = False
                 objCurPart.BDate = False
@@ -615,6 +619,7 @@ Partial Public Class FrmCreatePart
                     ' colObjAssociated is read from index 1 up to UBound, so its slot 0 is never
                     ' used.
                     If GetAssociatedObj(cNames, cOIDS, "partrevision", colObjAssociated) Then
+                        Call StartGlobalTransaction()
                         For i = 1 To UBound(colObjAssociated)
 
                             If Trim(colObjAssociated(i).objAssociatedId) <> "" Then
@@ -627,7 +632,6 @@ Partial Public Class FrmCreatePart
                                                colObjAssociated(i).objAssociatedName, 1) Then
                                     GoTo RelFailed
                                 End If
-                            End If
 
                             strPartRel += colObjAssociated(i).objAssociatedId + "、"
 
@@ -636,8 +640,10 @@ Partial Public Class FrmCreatePart
                                     GetResourceInfo("l"), _
                                     define.g_PdmSystem.CurUser, _
                                     GetResourceInfoReplace("M_AddPartImgDoc") + colObjAssociated(i).objAssociatedId + "", True, "")
+                            End If
 
                         Next i
+                        Call CommitGlobalTransaction()
                         ' Drops the trailing "、" before the list is shown.
                         If strPartRel.Length > 0 Then
                             strPartRel = Mid(strPartRel, 1, strPartRel.Length - 1)
@@ -668,6 +674,7 @@ Partial Public Class FrmCreatePart
                             cOIDS.Add(objCurPart.PartID, , 1)
 
                             If GetAssociatedObj(cNames, cOIDS, "partrevision", colObjAssociated2) Then
+                                Call StartGlobalTransaction()
                                 For i = 1 To UBound(colObjAssociated2)
 
                                     If Trim(colObjAssociated2(i).objAssociatedId) <> "" Then
@@ -680,7 +687,6 @@ Partial Public Class FrmCreatePart
                                               colObjAssociated2(i).objAssociatedName, 1) Then
                                             GoTo RelFailed
                                         End If
-                                    End If
 
                                     strPartRel += colObjAssociated2(i).objAssociatedId + "、"
                                     SaveToLog(Trim(objCurPart.PartID), _
@@ -688,8 +694,10 @@ Partial Public Class FrmCreatePart
                                             GetResourceInfo("l"), _
                                             define.g_PdmSystem.CurUser, _
                                             GetResourceInfoReplace("M_AddPartImgDoc") + colObjAssociated2(i).objAssociatedId + "", True, "")
+                                    End If
 
                                 Next i
+                                Call CommitGlobalTransaction()
                                 If strPartRel.Length > 0 Then
                                     strPartRel = Mid(strPartRel, 1, strPartRel.Length - 1)
                                     MsgBox(ResourceComm.GetResourceInfo("M_AccSysSetAutoRel") + "：" + strPartRel + ResourceComm.GetResourceInfo("M_CreaAutoRel"), MsgBoxStyle.Information)
