@@ -325,4 +325,41 @@ Public Class PartJobTests
         frm.Dispose()
         list.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub TheAddSubPartDialogClosedAfterARefusedOkCountsAsCancelled()
+        Using dlg As New FrmAddSubPart
+            dlg.Show()
+            ' 代号为空：提示后留在对话框，再关掉窗口
+            WithDialogs(Sub() Find(Of Button)(dlg, "cmdOk").PerformClick(), Sub(d) Return)
+            dlg.Close()
+            Assert.True(dlg.bCancel)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePartDialogReadsEveryPartOfTheDrawingsBom()
+        ' 抽取写出的明细表：属性个数、属性名、一行空行、零件个数，然后每个零件一行 "---->" 及其值
+        Dim bom As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(bom, {"2", "DrawingNo", "Qty", "", "2", "---->1", "EX-002", "4", "---->2", "EX-003", "1"}, New Text.UTF8Encoding(False))
+        Using frm As New FrmCreatePart
+            GetType(FrmCreatePart).GetField("strFileName", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, "EX-001.dwg")
+            Dim rows As New Collection
+            WithDialogs(Sub() frm.BomGet(bom, rows), Sub(d) Return)
+            Assert.Equal(2, rows.Count)
+            Assert.Equal("EX-003", CType(rows(2), Evvovo.FenmeNo.DEL.ClassProp.ColProperties).Item(1).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheUsageReportListsAVersionThatHasNoCreator()
+        Dim root As String = NewStructure()
+        AccessDatabase.ExecuteNonQuery($"update partrevision set creater=null where id='{root}A'")
+        Using frm As New FrmPartmasterUsed
+            frm.Show()
+            Find(Of TextBox)(frm, "txtSubID").Text = root & "A"
+            Find(Of Button)(frm, "cmdOK").PerformClick()
+            Assert.Contains(root & "A", Find(Of ListView)(frm, "lv").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+        End Using
+    End Sub
 End Class
