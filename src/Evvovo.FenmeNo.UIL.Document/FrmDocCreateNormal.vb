@@ -50,6 +50,7 @@ Public Class FrmDocCreateNormal
     Private isFileDirty As Boolean       '源文件标记位
     Private fType As pdmfileType
     Private tempDir As String
+    Private tempDirs As New Collection
 
     ''' <summary>
     ''' The preview background colour is written back on every close. On Error Resume Next covers
@@ -60,10 +61,13 @@ Public Class FrmDocCreateNormal
         oleColor = ColorTranslator.ToOle(browserBackColor)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "BackColor", oleColor)
         On Error Resume Next
-        ' Only the latest tempDir is removed; each preview replaces the path held in tempDir.
-        If My.Computer.FileSystem.DirectoryExists(tempDir) Then
-            My.Computer.FileSystem.DeleteDirectory(tempDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
-        End If
+        ' Every temp folder created by a preview is removed.
+        Dim tmpDir As Object
+        For Each tmpDir In tempDirs
+            If My.Computer.FileSystem.DirectoryExists(CStr(tmpDir)) Then
+                My.Computer.FileSystem.DeleteDirectory(CStr(tmpDir), FileIO.DeleteDirectoryOption.DeleteAllContents)
+            End If
+        Next
     End Sub
 
     Private Sub FrmDocCreateNormal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -289,6 +293,7 @@ Public Class FrmDocCreateNormal
                 GetFileToLocal(docTypeID + "__template", FileOld, "1111", True, "", "", "")
                 If FileOld = "" Then
                     MsgBox(GetResourceInfo("M_SLdFailSa"), MsgBoxStyle.Information)  '"加载模板失败!")
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
 
@@ -301,6 +306,7 @@ Public Class FrmDocCreateNormal
                     '名称中不允许出现的字符"\" "/"
                     If CStr(curOBJ.ObjId).Contains("\") Or CStr(curOBJ.ObjId).Contains("/") Then
                         MsgBox(GetResourceInfo("M_ImgDocNameNotContainBackslashCharacter"), MsgBoxStyle.Information)   '"图档代号不能包含反斜线符号！")
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
 
@@ -624,17 +630,11 @@ Public Class FrmDocCreateNormal
             PartRelatedDoc(leftObjId, CStr(leftObjVer), CStr(objId), CStr(1), curOBJ.ClassName, g_PdmSystem.CurUser, objName, g_View.CurViewValue)
         End If
         SaveDocToDoc(CStr(objId), CInt(ver))
-        ' Commit happens before any file upload and before SaveOBJ is set True. A later upload
-        ' failure exits with the record already committed and SaveOBJ returning True, so callers
-        ' cannot tell from the result that files were not sent.
-        If bIsCallbyPart = False Then
-            AccessDatabase.CommitGlobalTransaction()
-        End If
-        SaveOBJ = True
 
         If isFileDirty Then
             Dim viewdoc As String
             Dim attachDoc As String
+            fType = g_FileType.GetFileType(Trim(curOBJ.Item("filetype").Value.ToString()), "fileid")
             If fType.attachView <> "" Then
                 ' Keeps the dot and swaps the extension. For "C:\w\a.dwg" with attachView "pdf"
                 ' this gives "C:\w\a.pdf". Without a dot InStrRev returns 0, and the result is
@@ -643,10 +643,12 @@ Public Class FrmDocCreateNormal
                 If My.Computer.FileSystem.FileExists(viewdoc) = True Then
                     If Not UpLoadFile(viewdoc, objId & "__" & fType.attachView, ver, docTypeID) Then
                         MsgBox(GetResourceInfo("M_SubordinateViewDocUploadFail"))
+                        If bIsCallbyPart = False Then AccessDatabase.RollbackGlobalTransaction()
                         Exit Function
                     End If
                 Else
                     If MsgBox(GetResourceInfo("M_SubordinateViewDocNotExist"), vbQuestion Or vbYesNo) = vbNo Then
+                        If bIsCallbyPart = False Then AccessDatabase.RollbackGlobalTransaction()
                         Exit Function
                     End If
                 End If
@@ -667,12 +669,19 @@ Public Class FrmDocCreateNormal
                     If viewdoc <> "" Then
                         If Not UpLoadFile(viewdoc, attachDoc, ver, docTypeID) Then
                             MsgBox(GetResourceInfo("M_imgdocuploadfail"))
+                            If bIsCallbyPart = False Then AccessDatabase.RollbackGlobalTransaction()
                             Exit Function
                         End If
                     End If
                 Next
             End If
         End If
+        ' Commit happens after the file uploads; an upload failure exits with SaveOBJ False and
+        ' the record rolled back unless the caller owns the transaction.
+        If bIsCallbyPart = False Then
+            AccessDatabase.CommitGlobalTransaction()
+        End If
+        SaveOBJ = True
 
         If g_FunctionConfig.HasWorkFlow Then
             Dim op As MsgBoxResult
@@ -776,21 +785,23 @@ ExitFunc:
                 Exit Sub
             End If
             tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
+            tempDirs.Add(tempDir)
             If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
                 My.Computer.FileSystem.CreateDirectory(tempDir)
             End If
             Dim strFileType As String = LvFile.FocusedItem.Name
             Dim strOid As String = curOBJ.Item("oid").Value.ToString()
+            Dim strDownFile As String = ""
             ' The oid and oid "_drw" rows download without the view extension; other rows download
             ' with fType.attachView.
             If (strFileType = strOid) Or (strFileType = strOid + "_drw") Then
-                DownLoadDoc(Trim(strOid), curOBJ.Item("name").Value.ToString(), curOBJ.Item("version").Value.ToString(), docTypeID, strFileName, tempDir, "")
+                DownLoadDoc(Trim(strOid), curOBJ.Item("name").Value.ToString(), curOBJ.Item("version").Value.ToString(), docTypeID, strDownFile, tempDir, "")
             Else
-                DownLoadDoc(Trim(strOid), curOBJ.Item("name").Value.ToString(), curOBJ.Item("version").Value.ToString(), docTypeID, strFileName, tempDir, fType.attachView)
+                DownLoadDoc(Trim(strOid), curOBJ.Item("name").Value.ToString(), curOBJ.Item("version").Value.ToString(), docTypeID, strDownFile, tempDir, fType.attachView)
 
             End If
             If strFileType = strOid Then
-                browser.BrowserFileName = strFileName
+                browser.BrowserFileName = strDownFile
                 browser.BrowserTypeSelect = CType(fType.viewOcx, BrowserType)
             ElseIf strFileType = strOid + "_drw" Then
                 browser.BrowserFileName = tempDir & "\" & CStr(LvFile.FocusedItem.Text)
@@ -825,7 +836,7 @@ ExitFunc:
         Dim tmpClsId As String
         Dim tmpClsDscr As String
         Dim pdmfileTypeId As String
-        tmpId = LvDoc.FocusedItem.Text
+        tmpId = LvDoc.FocusedItem.Name
         tmpVer = LvDoc.FocusedItem.SubItems(1).Text
         tmpClsDscr = LvDoc.FocusedItem.SubItems(3).Text
         ' LvDoc resolves the class from the type text in column 3, while LvUsedDoc uses the class
@@ -834,6 +845,7 @@ ExitFunc:
         pdmfileTypeId = g_FileType.GetFileTypeId(tmpClsId, tmpId, tmpVer)
         fType = g_FileType.GetFileType(pdmfileTypeId, "fileid")
         tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
+        tempDirs.Add(tempDir)
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If
@@ -909,13 +921,14 @@ ExitFunc:
         Dim tmpClsId As String
         Dim tmpClsDscr As String
         Dim pdmfileTypeId As String
-        tmpId = LvUsedDoc.FocusedItem.Text
+        tmpId = LvUsedDoc.FocusedItem.Name
         tmpVer = LvUsedDoc.FocusedItem.SubItems(1).Text
         tmpClsDscr = LvUsedDoc.FocusedItem.SubItems(3).Text
         tmpClsId = LvUsedDoc.FocusedItem.Tag.ToString
         pdmfileTypeId = g_FileType.GetFileTypeId(tmpClsId, tmpId, tmpVer)
         fType = g_FileType.GetFileType(pdmfileTypeId, "fileid")
         tempDir = g_PdmSystem.TempFolder & "\tempfile" & Guid.NewGuid().ToString("N")
+        tempDirs.Add(tempDir)
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If
