@@ -79,13 +79,13 @@ Public Class PDMView
                 FrmSelect.Dispose()
             End If
             If DocType = "First" Then
-                ' The file path is wrapped in quotes so a path with spaces reaches the viewer as
+                ' The program and file paths are wrapped in quotes so a path with spaces stays
                 ' one argument.
-                viewDir = fType.viewSoftDir & " """ & localFile & """"
+                viewDir = """" & fType.viewSoftDir & """ """ & localFile & """"
                 Shell(viewDir, AppWinStyle.NormalFocus)
 
             Else
-                viewDir = fType.plugViewSoftDir & " """ & attachFile & """"
+                viewDir = """" & fType.plugViewSoftDir & """ """ & attachFile & """"
                 Shell(viewDir, AppWinStyle.NormalFocus)
 
             End If
@@ -329,13 +329,13 @@ Public Class PDMView
         End If
 
         If DocType = "First" Then
-            viewDir = fType.viewSoftDir & " """ & docFilename & """"
+            viewDir = """" & fType.viewSoftDir & """ """ & docFilename & """"
             Shell(viewDir, AppWinStyle.NormalFocus)
 
         Else
             ' The attachment name is joined to the folder of the downloaded main file.
             attacheFile = Microsoft.VisualBasic.Left(docFilename, Microsoft.VisualBasic.InStrRev(docFilename, "\", -1)) & attacheFile
-            viewDoc = fType.plugViewSoftDir & " """ & attacheFile & """"
+            viewDoc = """" & fType.plugViewSoftDir & """ """ & attacheFile & """"
             Shell(viewDoc, AppWinStyle.NormalFocus)
         End If
 
@@ -400,7 +400,7 @@ Public Class PDMView
             End If
         End If
         '浏览文件
-        viewDir = view_shell & " """ & attachFileName & """"
+        viewDir = """" & view_shell & """ """ & attachFileName & """"
         Shell(viewDir, AppWinStyle.NormalFocus)
 
     End Sub
