@@ -216,6 +216,46 @@ Public Class DocumentJobTests
     End Sub
 
     <Fact>
+    Public Sub ARelatedDrawingIsPreviewedByItsObjectIdNotItsCode()
+        Dim file As String = TempFile("v1")
+        Dim oid As String = CreateDrawing("被关联", file)
+        Dim code As String = CStr(AccessDatabase.ExecuteScalar($"select EvvovoObjectId from pdmdocmaster where oid='{oid}'"))
+        Dim frm As FrmDocCreateNormal = CType(UilDocCommFunc.CreateNewDoc("drawing", "图纸"), FrmDocCreateNormal)
+        Try
+            ' 关联图档的行如“关联图档”菜单所加：显示代号，Name 存对象内码
+            Dim lv As ListView = CType(frm.Controls.Find("LvDoc", True)(0), ListView)
+            Dim page As TabPage = CType(lv.Parent.Parent.Parent, TabPage)
+            CType(page.Parent, TabControl).SelectedTab = page
+            Dim item As ListViewItem = lv.Items.Add(code)
+            item.SubItems.AddRange({"1", "被关联", "图纸", "sa"})
+            item.Tag = "drawing"
+            item.Name = oid
+            lv.FocusedItem = item
+            Assert.Empty(Answer(Sub() Raise(lv, "OnDoubleClick")))
+            Dim browser As Evvovo.FenmeNo.UIL.Browser.PDMBrowser = CType(frm.Controls.Find("SplitContainer3", True)(0), SplitContainer).Panel2.Controls.OfType(Of Evvovo.FenmeNo.UIL.Browser.PDMBrowser).Single()
+            Assert.EndsWith(IO.Path.GetFileName(file), browser.BrowserFileName)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheCodeButtonHidesWhenAnotherFieldIsEntered()
+        Dim frm As FrmDocCreateNormal = CType(UilDocCommFunc.CreateNewDoc("drawing", "图纸"), FrmDocCreateNormal)
+        Try
+            Dim panel As Control = frm.Controls.Find("picPanel", True)(0)
+            Dim cmd As Control = frm.Controls.Find("cmdCode", True)(0)
+            Raise(panel.Controls.OfType(Of TextBox).Single(Function(t) "EvvovoObjectId".Equals(t.Tag)), "OnEnter")
+            Assert.True(cmd.Visible)
+            ' 进入文件类型框：代号按钮不再留着，免得新编号写进文件类型
+            Raise(panel.Controls.OfType(Of TextBox).Single(Function(t) "filetype".Equals(t.Tag)), "OnEnter")
+            Assert.False(cmd.Visible)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThePropertyDialogOfANewUserComesBackFromTheSealDialog()
         Using frm As New Evvovo.FenmeNo.UIL.ClassProp.FrmProperty
             frm.InObj.ClsId = "psn"
