@@ -88,6 +88,24 @@ Public Class DocumentJobTests
         Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(oid, name, dir, "3"))
         Assert.Equal("round trip", IO.File.ReadAllText(name))
     End Sub
+    <Fact>
+    Public Sub ARefusedRepeatUploadLeavesLaterUploadsCommitted()
+        Dim oid As String = "B" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_UpLoadtoDB(TempFile("first"), oid, "1"))
+        ' The same name and revision again, not as a replacement: refused.
+        Assert.False(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_UpLoadtoDB(TempFile("again"), oid, "1"))
+        Assert.True(Evvovo.FenmeNo.Brl.FileService.FileLoadFromDB.File_UpLoadtoDB(TempFile("next"), oid, "2"))
+        ' A second connection to the same file sees only what was committed.
+        Dim file As String = CStr(AccessDatabase.ExecuteScalar("select file from pragma_database_list where name='main'"))
+        Dim other As System.Data.Common.DbConnection = System.Data.Common.DbProviderFactories.GetFactory("Microsoft.Jet.OLEDB.4.0").CreateConnection()
+        other.ConnectionString = "Data Source=" & IO.Path.GetDirectoryName(file) & "/./" & IO.Path.GetFileName(file)
+        other.Open()
+        Using cmd As System.Data.Common.DbCommand = other.CreateCommand()
+            cmd.CommandText = "select count(*) from binaryfiles where filename='" & oid & "'"
+            Assert.Equal(2L, CLng(cmd.ExecuteScalar()))
+        End Using
+        other.Close()
+    End Sub
     Friend Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String)
         GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
