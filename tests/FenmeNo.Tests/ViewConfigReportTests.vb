@@ -66,6 +66,18 @@ Public Class ViewConfigReportTests
     End Sub
 
     <Fact>
+    Public Sub AViewTypeWithoutARemarkStillLoads()
+        AccessDatabase.ExecuteNonQuery("insert into tipdmviewtype (viewtypename,viewtypevalue,viewtypedefault,securitylevel,creater) values ('无备注视图',64,'n',3,'sa')")
+        Try
+            Dim view As New Evvovo.FenmeNo.DEL.Viewtype.PDMViewtype
+            view.GetAutoChangeViewtype()
+            Assert.Equal(64, view.GetValueFromName("无备注视图"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from tipdmviewtype where viewtypename='无备注视图'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DefineConfigAddsAGroupThroughTheEditDialog()
         ' The administrator's rights on configuration variables (FrmSetRight writes them): add group 1 … modify group 32.
         AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','cfgvar',63)")
