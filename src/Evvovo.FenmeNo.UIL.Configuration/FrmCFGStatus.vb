@@ -387,7 +387,7 @@ Public Class FrmCFGStatus
 
                 ' The stored text comes from Boolean.ToString in CmdOK_Click, so only "True" ticks
                 ' the box.
-                strSelectedValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "SelectedCfgValue", "false").ToString
+                strSelectedValue = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM\Forms\", "SelectedCfgValue", "false"), "false").ToString
 
                 If strSelectedValue = "True" Then
                     Me.ChkRecord.Checked = True
