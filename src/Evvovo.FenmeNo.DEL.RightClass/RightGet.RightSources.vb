@@ -60,10 +60,9 @@ Partial Public Class RightGet
                                        End If
                                    End If
                                ElseIf Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropOperate)) = "<" Then
-                                   ' "<" and ">" compare the trimmed values as text, not as
-                                   ' numbers, so "10" < "9" is true; a numeric column only orders
-                                   ' correctly when both sides have the same number of digits.
-                                   If Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString) < Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
+                                   ' "<" and ">" compare numeric values as numbers and other
+                                   ' values as text.
+                                   If ComparePartPropValue(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString), Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue))) < 0 Then
                                        CounterCondition = CounterCondition + 1
                                        If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
@@ -81,7 +80,7 @@ Partial Public Class RightGet
                                        End If
                                    End If
                                ElseIf Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropOperate)) = ">" Then
-                                   If Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString) > Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue)) Then
+                                   If ComparePartPropValue(Trim(dReader.Item(CType(PartPropCol.Item(PropCounter), ObjpropRights).PropId).ToString), Trim((CType(PartPropCol.Item(PropCounter), ObjpropRights).PropValue))) > 0 Then
                                        CounterCondition = CounterCondition + 1
                                        If CounterCondition = 1 Then
                                            GetObjPropRight = CType(PartPropCol.Item(PropCounter), ObjpropRights).PropRight
