@@ -36,9 +36,8 @@ Partial Public Class RightGet
                         pcr = PartPropCol.Item(j)
                         If LCase(Trim(propCol(i).PropId)) = LCase(Trim(pcr.PropId)) Then
                             pcr = PartPropCol.Item(j)
-                            ' Values are compared as text, not as numbers, so "10" is less than
-                            ' "9".
-                            If Trim(propCol(i).PropValue) < Trim(pcr.PropValue) Then
+                            ' Numeric values are compared as numbers, other values as text.
+                            If ComparePartPropValue(Trim(propCol(i).PropValue), Trim(pcr.PropValue)) < 0 Then
                                 NofPro = NofPro + 1
                                 If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
@@ -70,7 +69,7 @@ Partial Public Class RightGet
                         pcr1 = PartPropCol.Item(j)
                         If LCase(Trim(propCol(i).PropId)) = LCase(Trim(pcr1.PropId)) Then
                             pcr = PartPropCol.Item(j)
-                            If Trim(propCol(i).PropValue) > Trim(pcr.PropValue) Then
+                            If ComparePartPropValue(Trim(propCol(i).PropValue), Trim(pcr.PropValue)) > 0 Then
                                 NofPro = NofPro + 1
                                 If NofPro = 1 Then
                                     pcr1 = PartPropCol.Item(j)
