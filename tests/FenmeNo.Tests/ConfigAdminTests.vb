@@ -126,6 +126,27 @@ Public Class ConfigAdminTests
         End Using
     End Sub
 
+    ' With forms on, a form type (flag 64) opens in class definition with the form kind chosen.
+    <Fact>
+    Public Sub AFormDocumentTypeOpensInClassDefinition()
+        Define.InitFunctionConfig(2)
+        AccessDatabase.ExecuteNonQuery("insert into pdmdoctype (oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft) values ('f45','F45',64,'1','none','none','none','none','pdmBinVault','DocCode','')")
+        AccessDatabase.ExecuteNonQuery("insert into FenmeNoClassHierachy (pdmclassid,pdmsuperclassid,pdmtype,pdmlevel,pdmremark) values ('f45','','pdmdoctype',0,'')")
+        Try
+            Define.InitDocType()
+            Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
+                screen.Show()
+                Dim tree As TreeView = ConfigJobTests.Member(Of TreeView)(screen, "tvModel")
+                screen.GetType.GetMethod("tvModel_NodeMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, New Object() {tree, New TreeNodeMouseClickEventArgs(tree.Nodes.Find("doc__f45", True)(0), MouseButtons.Left, 2, 0, 0)})
+                Assert.Equal(Common.Resource.ResourceComm.GetResourceInfo("C_form"), ConfigJobTests.Member(Of ComboBox)(screen, "cboDocType").Text)
+            End Using
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from FenmeNoClassHierachy where pdmclassid='f45'")
+            AccessDatabase.ExecuteNonQuery("delete from pdmdoctype where oid='f45'")
+            Define.InitDocType()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub DeletingAPartClassTakesJustItsNameOutOfThePartTypeList()
         Const sql As String = "select defaultvalue from classprops where class='partrevision' and prop='type'"
@@ -150,6 +171,31 @@ Public Class ConfigAdminTests
             Assert.Equal("ProductFolder__" & id, ConfigJobTests.Member(Of TreeView)(screen, "tvModel").SelectedNode.Name)
             ConfigJobTests.Handler(screen, "ToolStripMenuItemDelFolderClass_Click")
             Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from foldertype where id=" & id)))
+        End Using
+    End Sub
+
+    ' Unticking every attribute of a category and applying takes all its attributes away.
+    <Fact>
+    Public Sub AProductFolderCategoryWithNoAttributeTickedKeepsNone()
+        Using screen As New UIL.Config.FrmFolderConfig
+            screen.Show()
+            ConfigJobTests.Handler(screen, "ToolStripMenuItemNewFolderClass_Click")
+            Dim id As String = ConfigJobTests.Member(Of TextBox)(screen, "TextBoxTypeId").Text
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxTypeName").Text = "fc45"
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonOK_Click"))
+            Dim count As Func(Of Integer) = Function() CInt(AccessDatabase.ExecuteScalar("select count(*) from classprops where class='ProductFolder__" & id & "'"))
+            Try
+                Assert.True(count() > 0)
+                screen.GetType.GetMethod("TvDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, New Object() {ConfigJobTests.Member(Of TreeView)(screen, "tvModel").SelectedNode})
+                For Each item As ListViewItem In ConfigJobTests.Member(Of ListView)(screen, "CustomListViewChildClassAttr").Items
+                    item.SubItems(2).Text = "□"
+                Next
+                Answer(Sub() ConfigJobTests.Handler(screen, "ButtonSelectAttr_Click"))
+                Assert.Equal(0, count())
+            Finally
+                ConfigJobTests.Handler(screen, "ToolStripMenuItemDelFolderClass_Click")
+                AccessDatabase.ExecuteNonQuery("delete from classprops where class='ProductFolder__" & id & "'")
+            End Try
         End Using
     End Sub
 

@@ -225,4 +225,16 @@ Public Class ConfigJobTests
             BRL.Config.ConfigCommFunc.DeleteAttr("doc", "document", "len079")
         End Try
     End Sub
+
+    ' Taking back a role's plain edit right on a part property, as FrmSetRight does, deletes its row.
+    <Fact>
+    Public Sub ARolesPartPropertyEditRightIsTakenBack()
+        AccessDatabase.ExecuteNonQuery("insert into partproright (roleid,partproid,partproname,isalledit,pdmobjpropid,pdmobjpropvalue,pdmobjpropoperate,pdmtype) values ('sa','p45','P45',2,'','','','part')")
+        Try
+            Assert.True(New DEL.RightClass.RightGet().DeletePropEdit("part", "sa", "p45", "", "", "", 2))
+            Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from partproright where partproid='p45'")))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from partproright where partproid='p45'")
+        End Try
+    End Sub
 End Class

@@ -240,6 +240,26 @@ Public Class PartJobTests
         Assert.False(Define.g_RightClass.IfHasPropRight("part", "type", RoleRight.Browse, root, 1))
     End Sub
 
+    ' Value rules on a numeric attribute compare numbers: weight 10 is over 9.
+    <Fact>
+    Public Sub AValueRuleOnANumericAttributeComparesNumbers()
+        Dim root As String = NewStructure()
+        Dim rights As New DEL.RightClass.RightGet
+        rights.PartPropCol.Add(New ObjpropRights With {.PropType = "partprop", .PropId = "weight", .PropOperate = ">", .PropValue = "9", .PropRight = 6})
+        rights.PropRightCol.Add(New RightsProp2 With {.PropType = "part", .Prop = "name", .PropRight = RoleRight.Browse, .PropId = "weight", .PropOperate = ">", .PropValue = "9"})
+        Assert.True(rights.IfHasPropRight("part", "name", RoleRight.Browse, root, 1))
+        Assert.Equal(6, rights.GetPartCreateRight("partmaster", {Nothing, New ProCol With {.PropId = "weight", .PropValue = "10"}}))
+    End Sub
+
+    ' A matching rule that grants nothing keeps a later matching rule from granting anything.
+    <Fact>
+    Public Sub AMatchingCreateRuleOfNoRightIsNotOverriddenByALaterOne()
+        Dim rights As New DEL.RightClass.RightGet
+        rights.PartPropCol.Add(New ObjpropRights With {.PropType = "partprop", .PropId = "name", .PropOperate = "=", .PropValue = "n", .PropRight = 0})
+        rights.PartPropCol.Add(New ObjpropRights With {.PropType = "partprop", .PropId = "name", .PropOperate = "like", .PropValue = "n*", .PropRight = 7})
+        Assert.Equal(0, rights.GetPartCreateRight("partmaster", {Nothing, New ProCol With {.PropId = "name", .PropValue = "n"}}))
+    End Sub
+
     <Fact>
     Public Sub ThePartListAsksForItsConditionsFirstAndListsTheirResult()
         NewStructure()
