@@ -89,4 +89,25 @@ Public Class DatabaseTests
         Assert.Equal(1, CInt(count(0)))
         count.Close()
     End Sub
+
+    <Fact>
+    Public Sub APersonAddedWithAnEmptyPasswordLogsInWithAnEmptyPassword()
+        Dim psn As New ColProperties
+        psn.ClsId = "psn"
+        psn.ClassprosInitialize()
+        psn.NewObj()
+        psn("id").Value = "dbnopw"
+        psn("name").Value = "无密码"
+        psn("password").Value = ""
+        psn("securitylevel").Value = 1
+        Assert.Equal("0", psn.UpdateObj())
+
+        ' frmLogin.cmdOk_Click compares JaMi of the typed password with the stored one, a database null read as "".
+        Dim read As New ColProperties
+        read.ClsId = "psn"
+        read.ClassprosInitialize()
+        Assert.NotNull(read.GetObj("dbnopw"))
+        Dim stored As String = IIf(IsDBNull(read("password").Value), "", read("password").Value.ToString).ToString
+        Assert.Equal(StringCryptography.JaMi(""), stored)
+    End Sub
 End Class

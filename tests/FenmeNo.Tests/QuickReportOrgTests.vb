@@ -130,6 +130,34 @@ Public Class QuickReportOrgTests
     End Sub
 
     <Fact>
+    Public Sub RecipientPickerListsEveryRoleUserAndKeepsThoseTickedInACollapsedRole()
+        AccessDatabase.ExecuteNonQuery("insert into functionrole (id,name) values ('RGHOST','RGHOST')")
+        AccessDatabase.ExecuteNonQuery("insert into funroleuser (personid,funroleid) values ('ghost','RGHOST'),('sa','RGHOST')")
+        Try
+            Using frm As New Evvovo.FenmeNo.UIL.Common.FrmSelRole With {.IsMessage = True}
+                frm.Show()
+                Dim role As TreeNode = CType(ProjectReportJobTests.Member(frm, "TvRole"), TreeView).Nodes("pdmrole").Nodes("role__RGHOST")
+                ' A role user missing from the person list keeps its login as its name, and the others keep theirs.
+                Assert.Equal(0, AdminTests.Answering(Sub() role.Expand()))
+                Assert.Equal("ghost", role.Nodes("psn__ghost").Text)
+                Assert.Equal(Define.g_Person.GetPsnName("sa"), role.Nodes("psn__sa").Text)
+                ' A ticked role user keeps its tick when the role is collapsed and expanded again, and still counts
+                ' once the role is collapsed.
+                role.Nodes("psn__sa").Checked = True
+                role.Collapse()
+                role.Expand()
+                Assert.True(role.Nodes("psn__sa").Checked)
+                role.Collapse()
+                CType(ProjectReportJobTests.Member(frm, "CmdOk"), Button).PerformClick()
+                Assert.Equal("sa", frm.SelSend)
+            End Using
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from funroleuser where funroleid='RGHOST'")
+            AccessDatabase.ExecuteNonQuery("delete from functionrole where id='RGHOST'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GanttHeaderShowsTheWeekStartDates()
         AccessDatabase.ExecuteNonQuery("insert into Projects (id,name,manager,creator,createtime,prestarttime,preendtime,state,status,securitylevel,proorg) values ('GP1','PJ','sa','sa','2026-01-05','2026-01-05','2026-01-20','就绪',0,4,'admin')")
         AccessDatabase.ExecuteNonQuery("insert into Tasks (id,project,name,actor,creator,createtime,pristarttime,priendtime,state,status,securitylevel,completepercent) values ('GT1','GP1','TK','sa','sa','2026-01-05','2026-01-06','2026-01-16','就绪',0,4,0)")
