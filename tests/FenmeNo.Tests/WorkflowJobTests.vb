@@ -179,8 +179,10 @@ Public Class WorkflowJobTests
             ' 模板的“打开”在设计器中打开该模板
             Dim wkf As String = done.Split("/"c)(0)
             AccessDatabase.ExecuteNonQuery($"INSERT INTO Workflows (id,name,classApplicable,actor,EstCostTime,status,securityLevel,state,createTime) VALUES ('{wkf}','审批','drawing@','@psn@sa',24,0,0,'0','2099-01-01')")
+            ' 设计器存模板时总写步骤的位置（NewInstance 直接插的步骤没有）；读不全的模板不留在设计器里
+            AccessDatabase.ExecuteNonQuery($"UPDATE Steps SET xLoc=10,yLoc=10 WHERE workflow='{wkf}'")
             WorkflowDeskTests.Answering(AddressOf classSelect.DropDownItems("wkf").PerformClick)
-            Menu(wkf, "ToolStripMenuItemWkfOpen")
+            Assert.Empty(Menu(wkf, "ToolStripMenuItemWkfOpen"))
             Dim designer As FrmWorkflow = main.MdiChildren.OfType(Of FrmWorkflow)().Single()
             Assert.Equal(wkf, CType(Field(designer, "m_curWorkflow"), TWorkFlow).Id)
         End Using
