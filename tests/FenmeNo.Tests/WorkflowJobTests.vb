@@ -73,6 +73,27 @@ Public Class WorkflowJobTests
     End Sub
 
     <Fact>
+    Public Sub TheDesignerRenamesAStepAndItsTreeNode()
+        Dim id As String = "wkf" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim wkf As New TWorkFlow
+        wkf.ChangeId(id)
+        wkf.Name = "改名" : wkf.Actor = "@psn@sa" : wkf.ClassApplicable = "drawing@"
+        wkf.AddStep("S1", "校对", "", 150, 150)
+        Assert.Empty(WorkflowDeskTests.Answering(AddressOf wkf.dbSave))
+        Using frm As New FrmWorkflow
+            frm.Show()
+            frm.LoadWorkflow(id)
+            Dim cur As TWorkFlow = CType(Field(frm, "m_curWorkflow"), TWorkFlow)
+            ' 设计器里改步骤标识（步骤属性或标签编辑所走的 ChangeStepShortId），树节点随之改名
+            Dim ok As Boolean
+            Assert.Empty(WorkflowDeskTests.Answering(Sub() ok = cur.ChangeStepShortId(cur.Steps.Item(id & ".S1"), "S9")))
+            Assert.True(ok)
+            Dim tv As TreeView = CType(WorkflowDeskTests.Member(frm, "tvHierarchyView"), TreeView)
+            Assert.Equal("S9", tv.Nodes(cur.Oid).Nodes(cur.Steps.Item(id & ".S9").Oid).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheClientsDeskOpensAStepsDrawingForAnnotationAndTheInstanceProperties()
         Dim wkfIns As String = WorkflowDeskTests.NewInstance(5)
         Dim oid As String = AddDrawing(wkfIns)
