@@ -460,13 +460,14 @@ Public Class FrmWorkFlowManager
     '签字
     Private Function Mark(ByVal wkfInsId As String, ByVal stepInsId As String) As Boolean
         Dim physicalFile As String = ""
+        Dim claimed As Boolean = False
 
         Try
             Dim stepInstance As New StepInstance
             stepInstance.DbSelect("WHERE id= '" + Replace(stepInsId, "'", "''") + "'")
             ' The workflow's current user acts as a claim. If it is empty, this step's actor takes
-            ' it. If another actor holds it, signing is refused. It is cleared again only after a
-            ' successful signature.
+            ' it. If another actor holds it, signing is refused. It is released when the pass ends,
+            ' whether it succeeds, is cancelled or fails.
             Dim curSignatureActor As String = WorkFlowCommFunc.GetWorkFlowCurrentUser(wkfInsId)
             If curSignatureActor <> "" Then
                 If curSignatureActor = stepInstance.Actor Then
@@ -478,6 +479,7 @@ Public Class FrmWorkFlowManager
             Else
                 WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, stepInstance.Actor)
             End If
+            claimed = True
 
 
             Dim collStep As Collection = WorkFlowCommFunc.GetFollowStep(stepInstance.Id)
@@ -494,6 +496,7 @@ Public Class FrmWorkFlowManager
 
                 If CStr(frmChoose.Tag) = "cancel" Then
                     frmChoose.Dispose()
+                    WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, "")
                     Return False
                 End If
 
@@ -597,6 +600,9 @@ Public Class FrmWorkFlowManager
             Return True
         Catch ex As Exception
             Mark = False
+            If claimed Then
+                WorkFlowCommFunc.SetWorkFlowCurrentUser(wkfInsId, "")
+            End If
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Function
