@@ -571,11 +571,10 @@ Public Class FrmWorkFlowManager
                         WorkFlowDoc = ""
                         ' Each following step is matched by the text after its last "/". Example:
                         ' "w1/StepB" gives "StepB", and a row(4) of "w1.StepB" matches because
-                        ' ".StepB" occurs after position 0. This is a substring test, so ".StepBX"
-                        ' matches as well.
+                        ' it ends with ".StepB" after position 0; ".StepBX" does not match.
                         For Each str As String In collStep
                             WorkFlowDoc = str.Substring(str.LastIndexOf("/") + 1)
-                            If row(4).LastIndexOf("." + WorkFlowDoc) > 0 Then
+                            If row(4).LastIndexOf("." + WorkFlowDoc) > 0 AndAlso row(4).EndsWith("." + WorkFlowDoc) Then
                                 If row(3) = "1" Then '零件
                                     appName = ResourceComm.GetResourceInfo("l")
                                 Else
@@ -726,7 +725,7 @@ Public Class FrmWorkFlowManager
                                         PDMGlobal.CheckStates.Unlocked, _
                                         False, _
                                         PDMGlobal.CheckStates.Unlocked Or PDMGlobal.CheckStates.Committed)
-                    ElseIf row(4).LastIndexOf("." + wkfStep) > 0 Then
+                    ElseIf row(4).LastIndexOf("." + wkfStep) > 0 AndAlso row(4).EndsWith("." + wkfStep) Then
                         uds.UpdateStatus( _
                                         row(0), _
                                         IIf(row(3) = "1", ResourceComm.GetResourceInfo("l"), row(2)), _
