@@ -126,6 +126,42 @@ Public Class WorkflowDeskTests
     End Sub
 
     <Fact>
+    Public Sub CancellingTheNextStepChoiceLeavesTheInstanceFreeForOtherActors()
+        ' S2 之后有两条成功连线（Success、Failure），签字时弹出后续步骤选择框；在框里取消
+        Dim wkfIns As String = NewInstance(5)
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO StepInstanceConnections VALUES ('{wkfIns}/S2',1,'{wkfIns}/Failure',0,4)")
+        Dim cancelling As New Timer With {.Interval = 200}
+        AddHandler cancelling.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms
+                                            If f.GetType.Name = "MessageBoxForm" Then
+                                                f.DialogResult = DialogResult.Yes
+                                                Exit For
+                                            ElseIf TypeOf f Is FrmWorkFlowChooseDest AndAlso f.Visible Then
+                                                CType(f.Controls.Find("btnCancel", True)(0), Button).PerformClick()
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub
+        cancelling.Start()
+        Try
+            ' 审批台签字
+            Using desk As New FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}
+                desk.Show()
+                Dim tree As TreeList = CType(Member(desk, "TreeListWkf"), TreeList)
+                tree.FocusedNode = tree.Nodes.Cast(Of Nodes.TreeListNode)().Single(Function(n) CStr(n.Item(1)) = wkfIns & "/S2")
+                CType(Member(desk, "ToolStripMenuItemMark"), ToolStripMenuItem).PerformClick()
+            End Using
+            Assert.Equal("", WorkFlowCommFunc.GetWorkFlowCurrentUser(wkfIns))
+            ' 其它入口（WorkFlowEditor.Mark）
+            Assert.False(WorkFlowEditor.Mark(wkfIns, wkfIns & "/S2"))
+            Assert.Equal("", WorkFlowCommFunc.GetWorkFlowCurrentUser(wkfIns))
+        Finally
+            cancelling.Dispose()
+        End Try
+        Assert.Equal("就绪", State(wkfIns & "/S2"))
+    End Sub
+
+    <Fact>
     Public Sub ReturningFromTheDeskSendsTheTaskBackToTheChosenStep()
         Dim wkfIns As String = NewInstance(5)
         Using desk As New FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}
