@@ -174,6 +174,26 @@ Public Class WorkflowDeskTests
     End Sub
 
     <Fact>
+    Public Sub ReturningToS1LeavesTheObjectsOfStepS10Alone()
+        ' 实例挂着模板步骤 S10 的一张图纸（工作区状态 1）；从 S2 退回到 S1 只动 S1 的对象
+        Dim wkfIns As String = NewInstance(5)
+        Dim oid As String = "J" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,EvvovoObjectId) VALUES ('{oid}','图{oid}','图纸',1,1,'sa',0,'D{oid}')")
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO pdmrelationship VALUES ('{wkfIns}',1,'工作流','{oid}',1,'图纸',2,0,'{wkfIns.Split("/"c)(0)}.S10','sa')")
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO pdmworkspace (oid,rev,type,name,owner,status) VALUES ('{oid}',1,'图纸','图{oid}','sa',1)")
+        Try
+            Using desk As New FrmWorkFlowManager With {.ManagerType = "ExamineWkf"}
+                Assert.Contains("FrmWorkFlowChooseDest", Click(desk, wkfIns & "/S2", "ToolStripMenuItemBack"))
+            End Using
+            Assert.Equal("就绪", State(wkfIns & "/S1"))
+            Assert.Equal(1L, AccessDatabase.ExecuteScalar($"SELECT status FROM pdmworkspace WHERE oid='{oid}'"))
+        Finally
+            ' 工作区窗口的测试列出 sa 的全部工作区对象
+            AccessDatabase.ExecuteNonQuery($"DELETE FROM pdmworkspace WHERE oid='{oid}'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ADesignedTemplateIsSavedWithItsStepsAndConnectionsAndLoadsBack()
         ' 设计器（FrmWorkflow）所做：新模板带入口/成功/失败步骤，加步骤、连线，保存
         Dim id As String = "wkf" & Guid.NewGuid().ToString("N").Substring(0, 6)
