@@ -104,6 +104,28 @@ Public Class PartJobTests
     End Sub
 
     <Fact>
+    Public Sub TheBomPanelOfAPartWithoutDocumentsListsNoneAfterOneWithADocument()
+        Dim root As String = NewStructure()
+        Dim oid As String = CStr(New Random().Next(100000000, 999999999))
+        AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('{oid}','n','零件图',1,8,'',0,'a.prt','sa')")
+        AccessDatabase.ExecuteNonQuery($"insert into binaryfiles (filename,docrevision,orgname,filesize) values ('{oid}','1','a.prt',2048)")
+        AccessDatabase.ExecuteNonQuery($"insert into parttodoc (PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) values ('{root}',1,'{oid}',1,'零件图','sa','n',1)")
+        Dim frm As FrmPSM = OpenPsm(root)
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        Dim bom As ToolStripItem = Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1bom")
+        Dim docs As DataGridView = Find(Of DataGridView)(frm, "dgvDoc")
+        tv.SelectedNode = tv.Nodes(0)
+        bom.PerformClick()
+        Assert.Equal("a.prt", docs.Rows(0).Cells(2).Value)
+        Find(Of Button)(frm, "cmdCancel").PerformClick()
+        ' 子件 A 没有图档
+        tv.SelectedNode = tv.Nodes(0).Nodes(1)
+        bom.PerformClick()
+        Assert.Equal(0, docs.RowCount)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TheStructureCheckWritesItsReportIntoTheWorkFolder()
         Dim root As String = NewStructure()
         ' 登录给的工作目录，不带末尾的分隔符
