@@ -189,7 +189,8 @@ Partial Public Class FrmProductStructureCompare
         If dat.Minute < 59 Then
             cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour) & ":" & CStr(dat.Minute + 1) & ":00"
         Else
-            cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour + 1) & ":00:00"
+            Dim nh As Date = dat.AddHours(1)
+            cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
         End If
         ' The root text's first segment is used as the id when looking up the effective version.
         intIndex = InStr(1, Me.Tv2.TopNode.Text, "__")
@@ -1529,7 +1530,8 @@ NextNode2:
         If dat.Minute < 59 Then
             cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour) & ":" & CStr(dat.Minute + 1) & ":00"
         Else
-            cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour + 1) & ":00:00"
+            Dim nh As Date = dat.AddHours(1)
+            cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
         End If
         Dim intIndex As Integer = InStr(1, Me.Tv1.TopNode.Text, "__")
         Dim partId As String = Mid(Me.Tv1.TopNode.Text, 1, intIndex - 1)
