@@ -126,6 +126,20 @@ Public Class PartJobTests
     End Sub
 
     <Fact>
+    Public Sub TheStructureAsOfAPickedTimeOf2359ShowsItsSubParts()
+        Dim root As String = NewStructure()
+        AccessDatabase.ExecuteNonQuery($"update partrevision set status=1,effecttime='2020-05-05 10:00:00' where id like '{root}%'")
+        AccessDatabase.ExecuteNonQuery($"update pmaster set holder='' where id like '{root}%'")
+        Dim frm As FrmPSM = OpenPsm(root)
+        Find(Of CheckBox)(frm, "chkDate").Checked = True
+        Find(Of DateTimePicker)(frm, "txtDate").Value = New Date(2024, 3, 5, 23, 59, 0)
+        CType(Find(Of ToolStrip)(frm, "Toolbar1").Items("Toolbar1Refresh"), ToolStripItem).PerformClick()
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        Assert.Equal(3, tv.Nodes(0).Nodes.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TheStructureCheckWritesItsReportIntoTheWorkFolder()
         Dim root As String = NewStructure()
         ' 登录给的工作目录，不带末尾的分隔符
