@@ -140,6 +140,39 @@ Public Class PartJobTests
     End Sub
 
     <Fact>
+    Public Sub DecliningTheUndoOfAReferencedSubPartLeavesLaterWritesToTheDatabase()
+        Dim root As String = NewStructure()
+        Dim frm As FrmPSM = OpenPsm(root)
+        Dim tv As TreeView = Find(Of TreeView)(frm, "tvPS")
+        tv.SelectedNode = tv.Nodes(0).Nodes(1)
+        ' 撤销？是；子件被部件引用，仍撤销？否；其余的消息框关掉
+        Dim boxes As Integer = 0
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType.Name = "MessageBoxForm" Then
+                                           boxes += 1
+                                           Dim answer As String = If(boxes = 1, "Yes", "No")
+                                           Dim button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = answer)
+                                           If button IsNot Nothing Then button.PerformClick() Else f.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            CType(Member(frm, "mnupoppartUndo"), ToolStripMenuItem).PerformClick()
+            AccessDatabase.ExecuteNonQuery($"update partrevision set price=9 where id='{root}'")
+        Finally
+            timer.Dispose()
+            AccessDatabase.CancelTransTasks()
+        End Try
+        Assert.Equal(9, CInt(AccessDatabase.ExecuteScalar($"select price from partrevision where id='{root}'")))
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar($"select count(*) from partrevision where id='{root}A'")))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TheStructureCheckWritesItsReportIntoTheWorkFolder()
         Dim root As String = NewStructure()
         ' 登录给的工作目录，不带末尾的分隔符
