@@ -347,13 +347,9 @@ Partial Public Class FrmPSM
                                                 ElseIf SplitStr = "16" Then
                                                     SplitStr = GetResourceInfo("C_disuse")   '失效
                                                 End If
-                                                items(i - 1).SubItems.Add(SplitStr)
-                                                items(i - 1).ForeColor = Color.Red
-                                            Else
-                                                items(i - 1).SubItems.Add(SplitStr)
-                                                items(i - 1).ForeColor = Color.Red
-
                                             End If
+                                            items(i - 1).SubItems.Add(SplitStr)
+                                            items(i - 1).ForeColor = Color.Red
                                         Next
                                         i = i + 1
                                     Next
