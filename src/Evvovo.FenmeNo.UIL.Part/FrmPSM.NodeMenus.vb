@@ -378,63 +378,60 @@ Partial Public Class FrmPSM
 
                 ElseIf bHasRightO = True And Define.g_FunctionConfig.HasView = True And Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True And objCurPart.IsEditable = True Then
 
-                    ' When HasView is False, this branch is skipped and the next one sets the
+                    ' Without the view feature this branch is skipped and the next one sets the
                     ' items, without new, add, serial or paste.
-                    If Define.g_FunctionConfig.HasView = True Then
-
-                        mnupoppartuser.Visible = True
-                        bUser = True
-                        mnupoppartstatus.Visible = True
-                        mnupoppartfolder.Visible = True
-                        mnupoppartedit.Visible = True
-                        bEditMenu = True
-                        mnupoppartnew.Visible = True
-                        bNew = True
-                        mnupoppartadd.Visible = True
+                    mnupoppartuser.Visible = True
+                    bUser = True
+                    mnupoppartstatus.Visible = True
+                    mnupoppartfolder.Visible = True
+                    mnupoppartedit.Visible = True
+                    bEditMenu = True
+                    mnupoppartnew.Visible = True
+                    bNew = True
+                    mnupoppartadd.Visible = True
 
 
-                        mnupoppartcfg.Visible = False
-                        bCfgMenu = False
+                    mnupoppartcfg.Visible = False
+                    bCfgMenu = False
 
-                        If Define.g_FunctionConfig.HasConfigure = True Then
-                            mnupoppartcfgcol.Visible = True
-                            bcfgcol = True
+                    If Define.g_FunctionConfig.HasConfigure = True Then
+                        mnupoppartcfgcol.Visible = True
+                        bcfgcol = True
 
-                            mnupoppartcfgManual.Visible = True
+                        mnupoppartcfgManual.Visible = True
 
-                        Else
-                            mnupoppartcfgcol.Visible = False
-                            bcfgcol = False
+                    Else
+                        mnupoppartcfgcol.Visible = False
+                        bcfgcol = False
 
-                            mnupoppartcfgManual.Visible = False
+                        mnupoppartcfgManual.Visible = False
 
-                        End If
-                        mnupoppartstruc.Visible = False
-                        bstruc = False
-                        mnupoppartserial.Visible = True
-                        bserial = True
-                        mnupoppartdel.Visible = False
-                        bDel = False
-                        mnupoppartcopy.Visible = False
-                        bcopy = False
-                        mnupoppartcut.Visible = False
-                        mnupoppartpaste.Visible = True
-                        bpaste = True
-                        mnupoppartreplace.Visible = False
-                        mnupoppartcheckin.Visible = True
-                        bcheckin = True
-                        mnupoppartcheckout.Visible = False
-                        bcheckout = False
-                        ' Undo is hidden on the root by comparing node Text, not node identity.
-                        ' Any node whose text matches the first root node's text also loses undo.
-                        If Not (nodeA.Text = tvPS.Nodes(0).Text) Then
+                    End If
+                    mnupoppartstruc.Visible = False
+                    bstruc = False
+                    mnupoppartserial.Visible = True
+                    bserial = True
+                    mnupoppartdel.Visible = False
+                    bDel = False
+                    mnupoppartcopy.Visible = False
+                    bcopy = False
+                    mnupoppartcut.Visible = False
+                    mnupoppartpaste.Visible = True
+                    bpaste = True
+                    mnupoppartreplace.Visible = False
+                    mnupoppartcheckin.Visible = True
+                    bcheckin = True
+                    mnupoppartcheckout.Visible = False
+                    bcheckout = False
+                    ' Undo is hidden on the root by comparing node Text, not node identity.
+                    ' Any node whose text matches the first root node's text also loses undo.
+                    If Not (nodeA.Text = tvPS.Nodes(0).Text) Then
 
-                            mnupoppartUndo.Visible = True
-                            bundo = True
-                        Else
-                            mnupoppartUndo.Visible = False
-                            bundo = False
-                        End If
+                        mnupoppartUndo.Visible = True
+                        bundo = True
+                    Else
+                        mnupoppartUndo.Visible = False
+                        bundo = False
                     End If
 
                 ElseIf bHasRightO = True And objCurPart.IsEditable = True Then
@@ -719,26 +716,15 @@ Partial Public Class FrmPSM
                                 mnupoppartfolder.Visible = True
                                 mnupoppartedit.Visible = True
                                 bEditMenu = True
-                                ' If HasView is True but the view right is missing, new, add,
-                                ' serial and paste are hidden.
-                                If Define.g_FunctionConfig.HasView = True Then
-                                    If Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True Then
-                                        mnupoppartnew.Visible = True
-                                        bNew = True
-                                        mnupoppartadd.Visible = True
-                                        mnupoppartserial.Visible = True
-                                        bserial = True
-                                        mnupoppartpaste.Visible = True
-                                        bpaste = True
-                                    Else
-                                        mnupoppartnew.Visible = False
-                                        bNew = False
-                                        mnupoppartadd.Visible = False
-                                        mnupoppartserial.Visible = False
-                                        bserial = False
-                                        mnupoppartpaste.Visible = False
-                                        bpaste = False
-                                    End If
+                                ' Without the view feature or the view right, new, add, serial and paste are hidden.
+                                If Define.g_FunctionConfig.HasView = True AndAlso Define.g_RightClass.IfHasObjRight("view" & Trim(CmbViewType.Text), Trim(CmbViewType.Text), 1024, "1") = True Then
+                                    mnupoppartnew.Visible = True
+                                    bNew = True
+                                    mnupoppartadd.Visible = True
+                                    mnupoppartserial.Visible = True
+                                    bserial = True
+                                    mnupoppartpaste.Visible = True
+                                    bpaste = True
                                 Else
                                     mnupoppartnew.Visible = False
                                     bNew = False
@@ -747,7 +733,6 @@ Partial Public Class FrmPSM
                                     bserial = False
                                     mnupoppartpaste.Visible = False
                                     bpaste = False
-
                                 End If
                                 frmCfgConditionbCan = True
                                 mnupoppartcfgManual.Visible = True
