@@ -275,9 +275,9 @@ Public Class FrmPartConfig
             classId = node.Text
             className = node.Text
             Operate = OpType.isModify
-            ' Tabs are rebuilt only when coming from the root view. Moving between subclasses
-            ' keeps the current tab pages.
-            If (TabControl.Contains(TabPageClassAttr)) Then
+            ' Tabs are rebuilt only when the subclass attribute page is missing. Moving between
+            ' subclasses keeps the current tab pages.
+            If (Not TabControl.Contains(TabPageChildClassAttr)) Then
                 TabControl.TabPages.Clear()
                 TabControl.TabPages.Insert(0, TabPageChildClassAttr)
                 TabControl.TabPages.Insert(0, TabPagePartChildClass)
@@ -636,6 +636,7 @@ Public Class FrmPartConfig
         End If
 
         Dim isDefault As Boolean = CheckBoxIsDefault.Checked
+        Dim clearedType As String = ""
         ' Only one type may be default. The old default is cleared after confirmation, before this
         ' one is saved with the flag set.
         If isDefault = True Then
@@ -646,6 +647,7 @@ Public Class FrmPartConfig
                     Exit Sub
                 Else
                     Define.g_PartTypeProcess.UpdateDefaultTag(sType, 0)
+                    clearedType = sType
                 End If
             End If
         End If
@@ -655,6 +657,7 @@ Public Class FrmPartConfig
         If newOrder <> oldOrder Then
             errMsg = Define.g_PartTypeProcess.ChangeOrder(oldOrder, newOrder)
             If errMsg <> "" Then
+                If clearedType <> "" Then Define.g_PartTypeProcess.UpdateDefaultTag(clearedType, 1)
                 MsgBox(errMsg, MsgBoxStyle.Information)
                 Exit Sub
             End If
@@ -669,6 +672,7 @@ Public Class FrmPartConfig
         End If
 
         If errMsg <> "" Then
+            If clearedType <> "" Then Define.g_PartTypeProcess.UpdateDefaultTag(clearedType, 1)
             MsgBox(errMsg, MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -690,8 +694,8 @@ Public Class FrmPartConfig
             End If
             MsgBox(ResourceComm.GetResourceInfoReplace("M_partclaaddsucc"), MsgBoxStyle.Information)
             tvModel.SelectedNode = node
-            ' The tab set holds only the class page here, so TvDoubleClick would not rebuild the
-            ' tabs. The attribute page is therefore added by hand.
+            ' The attribute page is added by hand here, so TvDoubleClick keeps the current
+            ' tabs.
             TabControl.TabPages.Add(TabPageChildClassAttr)
             TvDoubleClick(node)
         End If
@@ -929,12 +933,12 @@ Public Class FrmPartConfig
         ' Takes the text between the first "(" and the final character. For example "备注(remark)":
         ' "(" is at 3, length is 10, so Mid(s, 4, 6) gives "remark".
         i = Microsoft.VisualBasic.InStr(sText, "(")
-        sText = Microsoft.VisualBasic.Mid(sText, i + 1, Microsoft.VisualBasic.Len(sText) - i - 1)
+        sText = Microsoft.VisualBasic.Mid(sText, i + 1, Math.Max(0, Microsoft.VisualBasic.Len(sText) - i - 1))
 
         Dim sSubText As String
         sSubText = ComboBoxSecondCharacter.Text
         i = Microsoft.VisualBasic.InStr(sSubText, "(")
-        sSubText = Microsoft.VisualBasic.Mid(sSubText, i + 1, Microsoft.VisualBasic.Len(sSubText) - i - 1)
+        sSubText = Microsoft.VisualBasic.Mid(sSubText, i + 1, Math.Max(0, Microsoft.VisualBasic.Len(sSubText) - i - 1))
 
         Dim pdmDictionary As Evvovo.FenmeNo.DEL.Dictionary.DELDictionary = New Evvovo.FenmeNo.DEL.Dictionary.DELDictionary("PartTypeCharacter")
         ' All rules are deleted first and both are added again, so the two mappings are always
