@@ -90,10 +90,9 @@ Public Class FrmPolicySet
         For Each filePath In filePathArray
             policyData = IO.File.ReadAllText(filePath)
             filePath = Replace(filePath, "/", "\") '下面按 "\" 取文件名（Mono 的对话框给出 "/" 路径）
-            ' The name is the file name without its extension. For "C:\t\abc.xml", the last "\" is
-            ' at 4 and the "." at 8, so Mid starts at 6 (1-based, the "a") and takes 8-4-1=3
-            ' characters, giving "abc".
-            policyName = Mid(filePath, filePath.LastIndexOf("\") + 2, filePath.LastIndexOf(".") - filePath.LastIndexOf("\") - 1)
+            ' The name is the file name without its extension. For "C:\t\abc.xml" this gives
+            ' "abc".
+            policyName = IO.Path.GetFileNameWithoutExtension(filePath)
             If Me.ListViewPolicy.Items.ContainsKey(policyName) Then
                 If MsgBox(ResourceComm.GetResourceInfo("M_alreadyexist") + "【" + policyName + "】" + ResourceComm.GetResourceInfo("M_templaCover") + "？", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                     ' Only the content is replaced; the name and serial number stay. Answering No
@@ -166,8 +165,8 @@ Public Class FrmPolicySet
                     Else
                         MsgBox(ResourceComm.GetResourceInfo("M_delfalirestem") + temp.SubItems(1).Text + ResourceComm.GetResourceInfo("M_beorg") + mo + ResourceComm.GetResourceInfo("M_useorgdelpol"), MsgBoxStyle.Information)
                         ' Items removed earlier in this loop stay removed, and the renumbering
-                        ' below does not run.
-                        Exit Sub
+                        ' below still runs.
+                        Exit For
                     End If
                 Next
 
