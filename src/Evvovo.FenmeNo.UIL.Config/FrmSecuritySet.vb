@@ -201,11 +201,18 @@ Public Class FrmSecuritySet
                 Exit Sub
             End If
 
-            diskSize = CUInt(Me.TextBoxDiskSize.Text)
+            Try
+                diskSize = CUInt(Me.TextBoxDiskSize.Text)
+            Catch ex As OverflowException
+                MsgBox(ResourceComm.GetResourceInfo("M_virdisksizeincrre"), MsgBoxStyle.Information)
+                Exit Sub
+            End Try
 
             Dim UserOption As New UserOption("system", "system")
             UserOption.SetSingleValue("StartSecurityDisk", "1")
             UserOption.SetSingleValue("SecurityDiskSize", CStr(diskSize))
+            diskPath = Me.TextBoxDiskPath.Text
+            UpdateSecurityFile(diskSize, diskPath)
         Else
             Dim UserOption As New UserOption("system", "system")
             UserOption.SetSingleValue("StartSecurityDisk", "0")
