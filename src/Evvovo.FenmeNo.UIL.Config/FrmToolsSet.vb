@@ -16,7 +16,7 @@ Public Class FrmToolsSet
         Dim strFile As String
         ' Whitespace only counts as no file chosen.
         strFile = Trim(Me.TextBoxFilePath.Text)
-        If strFile = "" Then
+        If strFile = "" Or strFile = Trim(ResourceComm.GetResourceInfo("C_have")) Then
             MsgBox(ResourceComm.GetResourceInfo("M_firchointefile"), MsgBoxStyle.Information)
             Exit Sub
         End If
