@@ -102,6 +102,7 @@ Public Class FrmCfgCollection
                             nodecfgused = Me.TlCfg.AppendNode(New Object() {ccsed.cfgvarid & " 【" & ccsed.cfgvarname & "】", Resource.ResourceComm.GetResourceInfo("M_yes"), Resource.ResourceComm.GetResourceInfo("C_confidim")}, nodegrp)
                             ' Values attach to a variable by id, also trimmed and
                             ' case-insensitive.
+                            If Not (Me.CfgValue Is Nothing) Then
                             For Each cvalue As PDMGlobal.CfgVarvalue In Me.CfgValue
                                 If cvalue.cfgvarid.Trim.ToString.ToLower = ccsed.cfgvarid.Trim.ToString.ToLower Then
                                     nodeValue = Me.TlCfg.AppendNode(New Object() {cvalue.Code, IIf(cvalue.used, Resource.ResourceComm.GetResourceInfo("M_yes"), Resource.ResourceComm.GetResourceInfo("M_no")).ToString, Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarValue")}, nodecfgused)
@@ -117,6 +118,7 @@ Public Class FrmCfgCollection
 
                                 End If
                             Next
+                            End If
                         End If
                     Next
                 Next
@@ -132,12 +134,14 @@ Public Class FrmCfgCollection
                             nodecfgused = Me.TlCfg.AppendNode(New Object() {cUnused.cfgvarid & " 【" & cUnused.cfgvarname & "】", Resource.ResourceComm.GetResourceInfo("M_no"), Resource.ResourceComm.GetResourceInfo("C_confidim")}, nodegrp)
                             nodecfgused.Selected = True '2011-5-12，未使用的配置项，及其对应的配置变量值用红色表示
                             Me.TlCfg.Appearance.SelectedRow.ForeColor = Color.Red '2011-5-12，未使用的配置项，及其对应的配置变量值用红色表示
+                            If Not (Me.CfgValue Is Nothing) Then
                             For Each cvalue As PDMGlobal.CfgVarvalue In Me.CfgValue
                                 If cvalue.cfgvarid.Trim.ToString.ToLower = cUnused.cfgvarid.Trim.ToString.ToLower Then
                                     nodeValue = Me.TlCfg.AppendNode(New Object() {cvalue.Code, IIf(cvalue.used, Resource.ResourceComm.GetResourceInfo("M_yes"), Resource.ResourceComm.GetResourceInfo("M_no")).ToString, Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarValue")}, nodecfgused)
 
                                 End If
                             Next
+                            End If
                         End If
                     Next
                 Next
@@ -208,6 +212,8 @@ Public Class FrmCfgCollection
                 MsgBox(Resource.ResourceComm.GetResourceInfo("M_NoHadUsedConfigurationVar"))
                 Me.Cursor = Cursors.Default
                 objExcel.Visible = False
+                objBook.Close(False)
+                objExcel.Quit()
                 objExcel = Nothing
                 objBook = Nothing
                 objSheet = Nothing
@@ -234,6 +240,8 @@ Public Class FrmCfgCollection
                 MsgBox(Resource.ResourceComm.GetResourceInfo("M_NoNotUsedConfigurationVar"))
                 Me.Cursor = Cursors.Default
                 objExcel.Visible = False
+                objBook.Close(False)
+                objExcel.Quit()
                 objExcel = Nothing
                 objBook = Nothing
                 objSheet = Nothing
@@ -333,7 +341,14 @@ Public Class FrmCfgCollection
 
         ' The workbook is saved before it is opened again from the saved path in the visible Excel
         ' instance.
+        Err.Clear()
         objBook.SaveAs(file)
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description)
+            Me.Cursor = Cursors.Default
+            objExcel.Cursor = Excel.XlMousePointer.xlDefault
+            Exit Sub
+        End If
         objExcel.Visible = True
         objExcel.Workbooks.Open(file)
 
@@ -350,9 +365,9 @@ Public Class FrmCfgCollection
     End Sub
     '2011-5-12，未使用的配置项，及其对应的配置变量值用红色表示start
     Private Sub TlCfg_CustomDrawNodeCell(ByVal sender As System.Object, ByVal e As DevExpress.XtraTreeList.CustomDrawNodeCellEventArgs) Handles TlCfg.CustomDrawNodeCell
-        ' Any cell whose trimmed text equals the M_yes resource string is drawn in red, whatever
+        ' Any cell whose trimmed text equals the M_no resource string is drawn in red, whatever
         ' its column.
-        If e.CellText.ToString.Trim = Resource.ResourceComm.GetResourceInfo("M_yes") Then
+        If e.CellText.ToString.Trim = Resource.ResourceComm.GetResourceInfo("M_no") Then
             e.Appearance.ForeColor = Color.Red
         End If
     End Sub
