@@ -199,11 +199,10 @@ Public Class FrmCfgCondition
                                     strValue = GridSource.Item(3, m).Value.ToString().Trim
                                 End If
 
-                                LboxCondition.Items.Add(strCondition)
                                 ' n is the 1-based position of "(" and Left(s, n - 2) also drops
                                 ' the character before it. For example, "Color (1,1)" gives n = 7
                                 ' and keeps "Color". If there is no "(", n is 0, Left gets -2 and
-                                ' throws, and the outer Catch ends the loop with no message.
+                                ' throws, and the outer Catch ends the loop and shows the message.
                                 n = InStr(1, GridSource.Item(0, m).Value.ToString().Trim, "(") '求出"(1,1)"的位置
                                 strPropName = Strings.Left(Trim(GridSource.Item(0, m).Value.ToString().Trim), n - 2)
                                 k = InStr(1, GridSource.Item(2, m).Value.ToString().Trim, "(")
@@ -213,19 +212,20 @@ Public Class FrmCfgCondition
                                 ' without the "(..)" suffixes. The list receives the full display
                                 ' text.
                                 clsCondition.Add(strConditionForCls, strOperation, strValue)
+                                LboxCondition.Items.Add(strCondition)
                             Else
                                 If GridSource.Item(3, m).Value.ToString().Trim = ResourceComm.GetResourceInfo("C_SelectUse") Then
                                     strCondition = ResourceComm.GetResourceInfo("M_If") & " " & GridSource.Item(0, m).Value.ToString().Trim & " " & GridSource.Item(1, m).Value.ToString().Trim & " " & GridSource.Item(2, m).Value.ToString().Trim & " " & ResourceComm.GetResourceInfo("M_Then") & " " & ResourceComm.GetResourceInfo("C_SelectUse")
                                     strOperation = ""
                                     strValue = ""
                                 End If
-                                LboxCondition.Items.Add(strCondition)
                                 n = InStr(1, GridSource.Item(0, m).Value.ToString().Trim, "(") '求出"(1,1)"的位置
                                 strPropName = Strings.Left(GridSource.Item(0, m).Value.ToString().Trim, n - 2)
                                 k = InStr(1, GridSource.Item(2, m).Value.ToString().Trim, "(")
                                 value2 = Strings.Left(GridSource.Item(2, m).Value.ToString().Trim, k - 2)
                                 strConditionForCls = strPropName & " " & GridSource.Item(1, m).Value.ToString().Trim & " " & value2
                                 clsCondition.Add(strConditionForCls, strOperation, strValue)
+                                LboxCondition.Items.Add(strCondition)
                             End If
                         End If
                     End If
@@ -233,11 +233,13 @@ Public Class FrmCfgCondition
             End If
 
             GridSource = Nothing
+            frmSimpleAdd.Dispose()
             frmSimpleAdd = Nothing
             Me.Cursor = Cursors.Arrow
         Catch ex As Exception
-            ' Errors are swallowed here. Only the cursor is restored.
+            ' The cursor is restored and the error is shown.
             Me.Cursor = Cursors.Arrow
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -432,16 +434,22 @@ Public Class FrmCfgCondition
                 If frmEditConditionForModify.ConditionName <> "" Then
                     clsCondition.ReplaceCondition(iselectedIndex, frmEditConditionForModify.Condition, frmEditConditionForModify.operation, frmEditConditionForModify.Value)
                     ' Operation and value are joined without a space, the same as the complex add.
-                    LboxCondition.Items.Item(iselectedIndex) = ResourceComm.GetResourceInfo("M_If") & " " & frmEditConditionForModify.ConditionName & " " & ResourceComm.GetResourceInfo("M_Then") & " " & frmEditConditionForModify.operation & frmEditConditionForModify.Value
+                    If frmEditConditionForModify.operation = "" Then
+                        LboxCondition.Items.Item(iselectedIndex) = ResourceComm.GetResourceInfo("M_If") & " " & frmEditConditionForModify.ConditionName & " " & ResourceComm.GetResourceInfo("M_Then") & " " & ResourceComm.GetResourceInfo("C_SelectUse")
+                    Else
+                        LboxCondition.Items.Item(iselectedIndex) = ResourceComm.GetResourceInfo("M_If") & " " & frmEditConditionForModify.ConditionName & " " & ResourceComm.GetResourceInfo("M_Then") & " " & frmEditConditionForModify.operation & frmEditConditionForModify.Value
+                    End If
                 Else
                     LboxCondition.Items.RemoveAt(iselectedIndex)
                     clsCondition.Remove(iselectedIndex)
 
                 End If
             End If
+            frmEditConditionForModify.Dispose()
             frmEditConditionForModify = Nothing
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -471,10 +479,11 @@ Public Class FrmCfgCondition
     End Sub
     Private Sub LboxCondition_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LboxCondition.MouseDown
         Try
-            ' With no selection, SelectedIndex is -1 and the lookup throws, which is reported by
-            ' the message box below.
-            Tip.SetToolTip(Me.LboxCondition, Me.LboxCondition.Items.Item(Me.LboxCondition.SelectedIndex).ToString)
-            Tip.Show(Me.LboxCondition.Items.Item(Me.LboxCondition.SelectedIndex).ToString, Me)
+            ' With no selection, SelectedIndex is -1 and no tip is shown.
+            If Me.LboxCondition.SelectedIndex >= 0 Then
+                Tip.SetToolTip(Me.LboxCondition, Me.LboxCondition.Items.Item(Me.LboxCondition.SelectedIndex).ToString)
+                Tip.Show(Me.LboxCondition.Items.Item(Me.LboxCondition.SelectedIndex).ToString, Me)
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
