@@ -145,9 +145,10 @@ Public Class FrmCfgResult
             Call LoadLV()
             Me.Cursor = Cursors.Default
         Catch ex As Exception
-            ' Any failure is swallowed here, so the list keeps whatever was loaded before the
-            ' error and no message is shown.
+            ' Any failure is reported here, and the list keeps whatever was loaded before the
+            ' error.
             Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -253,23 +254,23 @@ Public Class FrmCfgResult
             CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, 2) = Me.GroupBox1.Text.ToString + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationResultExport")
             If m_PrdID = "" Then
                 For i = 0 To LvResult.Columns.Count - 1
-                    ' Excel cells are 1-based. Headers go in row 1, and ListView column i goes to
-                    ' sheet column i + 1.
-                    CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, i + 1) = LvResult.Columns(i).Text
+                    ' Excel cells are 1-based. Headers go in row 2, below the title, and ListView
+                    ' column i goes to sheet column i + 1.
+                    CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(2, i + 1) = LvResult.Columns(i).Text
                 Next
                 For j = 0 To LvResult.Items.Count - 1
                     For i = 0 To LvResult.Columns.Count - 1
                         ' SubItems(0) is the item text, so this loop copies every column,
-                        ' including the first. Data starts at row 2.
-                        CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(j + 2, i + 1) = LvResult.Items(j).SubItems(i).Text
+                        ' including the first. Data starts at row 3.
+                        CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(j + 3, i + 1) = LvResult.Items(j).SubItems(i).Text
                     Next
                 Next
             Else
-                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, 1) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confidim")
-                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, 2) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarName")
-                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, 3) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarGetValueId")
-                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(1, 4) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarGetValue")
-                j = 2
+                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(2, 1) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confidim")
+                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(2, 2) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarName")
+                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(2, 3) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarGetValueId")
+                CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(2, 4) = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationVarGetValue")
+                j = 3
                 For k = 0 To LvResult.Items.Count - 1
                     CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(j, 1) = LvResult.Items(k).Text
                     CType(myApp.Sheets("sheet1"), Excel.Worksheet).Cells(j, 2) = LvResult.Items(k).SubItems(1).Text
