@@ -68,8 +68,8 @@ Public Class FrmDefineConfig
         Dim alCfgCode As ArrayList
         Dim pdmConfig As New PDMConfiguration
         Dim pdmConfigCode As New ConfigurationUserCode
-        ' Any exception is swallowed here. An Exit Sub on a missing result leaves the new columns
-        ' over an empty list.
+        ' Any exception is shown in a message box here. An Exit Sub on a missing result leaves
+        ' the new columns over an empty list.
         Try
             '开始初始化
             Me.LvValue.Items.Clear()
@@ -152,6 +152,7 @@ Public Class FrmDefineConfig
                 UilCommFunc.LvGetColumnWidth(Me.LvValue, Me.Name & "_3")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -217,7 +218,9 @@ Public Class FrmDefineConfig
     Private Sub TvType_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TvType.MouseClick
         Try
             If e.Button = MouseButtons.Right Then
-                Dim curnod As TreeNode = Me.TvType.SelectedNode
+                Dim curnod As TreeNode = Me.TvType.GetNodeAt(e.X, e.Y)
+                If curnod IsNot Nothing Then Me.TvType.SelectedNode = curnod
+                curnod = Me.TvType.SelectedNode
                 If curnod Is Nothing Then Exit Sub
                 'cfg_set20000526 恢复成有选中结点的时候显示
                 Me.TsmAdd.Visible = True
@@ -261,13 +264,13 @@ Public Class FrmDefineConfig
             ' tag differs, so clicking the node already shown keeps the list and its focus.
             If Not Me.nodCur.Tag.ToString.Trim = e.Node.Tag.ToString.Trim Then
                 If e.Node.Tag.ToString = "TreeRoot" Then
-                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, Me.Name & "_1")
+                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, LvLayoutKey())
                     InitLV(e.Node)
                 ElseIf e.Node.Parent.Name = "TreeRoot" Then
-                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, Me.Name & "_2")
+                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, LvLayoutKey())
                     InitLV(e.Node)
                 Else
-                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, Me.Name & "_3")
+                    UilCommFunc.LvSaveColumnWidth(Me.LvValue, LvLayoutKey())
                     InitLV(e.Node)
                 End If
                 Me.nodCur = e.Node
@@ -296,6 +299,20 @@ Public Class FrmDefineConfig
             MsgBox(ex.Message)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Returns the width key of the layout the list shows now, told apart by its column count.
+    ''' </summary>
+    Private Function LvLayoutKey() As String
+        Select Case Me.LvValue.Columns.Count
+            Case 4
+                Return Me.Name & "_2"
+            Case 3
+                Return Me.Name & "_3"
+            Case Else
+                Return Me.Name & "_1"
+        End Select
+    End Function
 
 #End Region
 
@@ -409,6 +426,7 @@ Public Class FrmDefineConfig
             fm.ShowDialog()
             If fm.HasContent Then
                 InitTree()
+                InitLV(nodCur)
             End If
         Catch ex As Exception
             MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_RefreshConfigurationVarFailed"), MsgBoxStyle.Information)
@@ -502,6 +520,7 @@ Public Class FrmDefineConfig
 
     Private Sub ModGroupName(ByVal groupName As String)
         Dim fm As New FrmEditConfig
+        Dim blnInTrans As Boolean
         Dim pdmConfig As New PDMConfiguration
         Try
             ' The right is checked again here, so the rename is refused without right 32 whichever
@@ -521,10 +540,12 @@ Public Class FrmDefineConfig
                 ' The group record and the argument records are renamed in one transaction, both
                 ' keyed by the old name.
                 AccessDatabase.StartTransTasks()
+                blnInTrans = True
                 pdmConfig.ModifyCFGGrp(Trim(fm.OutPut1), groupName)    'cfg_set20000818 增加组号的修改  
                 '安全性设计
                 pdmConfig.ModifyCFGArgument(Trim(fm.OutPut1), groupName)
                 AccessDatabase.ExecuteTransTasks()
+                blnInTrans = False
                 Dim nodtemp As TreeNode = Me.TvType.SelectedNode
                 nodtemp.Text = Trim(fm.OutPut1)
                 nodtemp.Tag = Trim(fm.OutPut1)
@@ -538,11 +559,12 @@ Public Class FrmDefineConfig
                 ' Reloading from the parent, which is the root, shows the group list with the new
                 ' name.
                 InitLV(nodtemp.Parent)
+                ' This log entry is written only when the dialog saved a change.
+                Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confdimgrou"), Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_ModifyConfigurationVarGroup"), True, "")
             End If
-            ' This log entry is written whether or not the dialog saved a change.
-            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confdimgrou"), Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_ModifyConfigurationVarGroup"), True, "")
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_ModifyFailed"), MsgBoxStyle.Information)
+            If blnInTrans Then AccessDatabase.CancelTransTasks()
         End Try
 
     End Sub
@@ -552,8 +574,10 @@ Public Class FrmDefineConfig
         Dim algroup As New ArrayList
         Dim pdmConfig2 As New PDMConfiguration
         Dim fm As New FrmEditConfig
+        Dim blnInTrans As Boolean
         Try
             AccessDatabase.StartTransTasks()
+            blnInTrans = True
             ' In state 4 the variable comes from the tree node; otherwise it comes from the
             ' focused list item.
             If state = 4 Then
@@ -563,7 +587,7 @@ Public Class FrmDefineConfig
             End If
 
 
-            If algroup Is Nothing Then Exit Sub
+            If algroup Is Nothing Then AccessDatabase.CancelTransTasks() : Exit Sub
             fm.Style = 4 '变量号，在菜单的操作一级得到
             fm.IsNew = True
             fm.OutPut1 = CType(algroup.Item(0), ArrayList)(0).ToString.Trim
@@ -585,9 +609,11 @@ Public Class FrmDefineConfig
                 InitLV(Me.TvType.SelectedNode)
             End If
             AccessDatabase.ExecuteTransTasks()
+            blnInTrans = False
             Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confidim"), Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_update"), True, "")
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_ModifyOccurError") & Err.Description, MsgBoxStyle.Information)
+            If blnInTrans Then AccessDatabase.CancelTransTasks()
         End Try
 
     End Sub
@@ -676,6 +702,7 @@ Public Class FrmDefineConfig
         If MsgBox(ResourceComm.GetResourceInfo("M_TheOperationWillDelConfigurationVarGroupAndItsContainConfigurationVarIfContinue"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
         Dim pdmConfig As New PDMConfiguration
         Dim curnode As TreeNode
+        Dim blnInTrans As Boolean
         Try
             '20040302 Add
             If Not Define.g_RightClass.IfHasObjClassRight("cfgvar", 2) Then
@@ -702,6 +729,7 @@ Public Class FrmDefineConfig
             ' Option values of each variable, then the group's variables, then the group itself
             ' are deleted in one transaction.
             AccessDatabase.StartTransTasks()
+            blnInTrans = True
             If alSpec IsNot Nothing Then
                 For Each item As ArrayList In alSpec
                     pdmConfig2.DelCFGCode(item(0).ToString.Trim, "", "")
@@ -712,6 +740,7 @@ Public Class FrmDefineConfig
             pdmConfig2.DelCFGArgument("", gname)
             pdmConfig2.DelCFGGrp(gname)
             AccessDatabase.ExecuteTransTasks()
+            blnInTrans = False
 
             ' State 3 removes the tree node and then shows the root's group list. State 5 removes
             ' the list item and then rebuilds the tree.
@@ -730,7 +759,7 @@ Public Class FrmDefineConfig
             ElseIf state = 5 Then
                 InitTree()
             End If
-            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", ResourceComm.GetResourceInfo("C_confdimgrou"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "") 'cfg_set20072006
+            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(gname, "", ResourceComm.GetResourceInfo("C_confdimgrou"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "") 'cfg_set20072006
             ' With n rows left, index i keeps focus only while i < n-1; otherwise focus goes to
             ' i-1. Deleting index 2 of five rows leaves four and focuses index 2, while deleting
             ' index 3 or 4 focuses index 2 or 3. In state 3, i1 stays 0, so the first row gets
@@ -745,6 +774,7 @@ Public Class FrmDefineConfig
             Me.nodCur = Me.TvType.SelectedNode
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_DelOccurError") & Err.Description, MsgBoxStyle.Information)
+            If blnInTrans Then AccessDatabase.CancelTransTasks()
         End Try
     End Sub
 
@@ -785,8 +815,9 @@ Public Class FrmDefineConfig
                 InitLV(nodeCur)
             ElseIf state = 6 Then
                 InitTree()
+                InitLV(nodCur)
             End If
-            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", ResourceComm.GetResourceInfo("C_confidim"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "")   'cfg_set20072006
+            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(speName, "", ResourceComm.GetResourceInfo("C_confidim"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "")   'cfg_set20072006
             If Me.LvValue.Items.Count > 0 Then
                 If Me.LvValue.Items.Count - 1 > i3 Then
                     Me.LvValue.FocusedItem = Me.LvValue.Items(i3)
@@ -828,7 +859,7 @@ Public Class FrmDefineConfig
     ''' <summary>
     ''' Callers lower cGroupNumber, cSpecNumber or cCodeNumber themselves.
     ''' </summary>
-    Private Sub DelItem(ByVal strarray() As String, ByVal str As String)
+    Private Sub DelItem(ByRef strarray() As String, ByVal str As String)
         Dim UbStr As Integer 'cfg_set 之前删除功能功能函数
         Dim strNew() As String
         Dim i As Integer
@@ -849,6 +880,7 @@ Public Class FrmDefineConfig
             If bo = False Then
                 If strNew(i) = str Then
                     bo = True
+                    strarray(i) = strNew(i + 1)
                 Else
                     strarray(i) = strNew(i)
                 End If
