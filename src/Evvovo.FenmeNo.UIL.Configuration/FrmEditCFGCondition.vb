@@ -498,6 +498,7 @@ Friend Class FrmEditCFGCondition
                     If LboxSubCondition.Items(ii).ToString.Trim = StrC _
                         Or LboxSubCondition.Items(ii).ToString.Trim.EndsWith(StrC.ToString.Trim) _
                         Or StrC.ToString.Trim.EndsWith(LboxSubCondition.Items(ii).ToString.Trim) Then
+                        objChild.DelItem(iCurPos)
                         Exit Sub
                     End If
                 Next
@@ -542,10 +543,11 @@ Friend Class FrmEditCFGCondition
         ReDim Code(0)
         iNumber = 0
         iCurSpecCode = -1
+        iCurSpecDefault = 0
         For iCur = 0 To iCodeNumber - 1
             If AllCodeId(iCur) = specId(iCurSpec) Then
-                ' iCurSpecDefault is only set here, so a specification without a "Y" code keeps
-                ' the last value that was stored.
+                ' iCurSpecDefault starts at 0, so a specification without a "Y" code selects its
+                ' first code.
                 If Trim(AllCodeDefault(iCur)) = "Y" Then
                     iCurSpecDefault = iNumber
                 End If
@@ -695,10 +697,10 @@ Friend Class FrmEditCFGCondition
             CheckNew()
             BOperation = False
             '对LboxSubCondition中的刚才选择的行消除选择
-            For iii = 0 To objCCC.Number - 1
+            For iii = 0 To objChild.Number - 1
                 LboxSubCondition.SelectedIndex = -1
             Next
-            LboxSubCondition.SelectedIndex = objCCC.Number
+            LboxSubCondition.SelectedIndex = objChild.Number - 1
             CmbSpec.Enabled = True
             CmbCfgGroup.Enabled = True
             CmbValue.Enabled = True
@@ -803,12 +805,12 @@ Friend Class FrmEditCFGCondition
             CheckNew()
             BOperation = False
 
-            LboxSubCondition.Items(objChild.Number) = ""
+            LboxSubCondition.SelectedIndex = iCur
             iCurPos = iCur
             ShowSpec()
 
         Catch Ex As Exception
-
+            MsgBox(Ex.Message)
         End Try
     End Sub
 
@@ -925,10 +927,13 @@ Friend Class FrmEditCFGCondition
         If LboxSubCondition.SelectedItem Is Nothing Then Exit Sub
 
         arrStr = Split(LboxSubCondition.SelectedItem.ToString, " ")
-        ' Only rows with more than three space-separated words carry a logic word. The text up to
-        ' the first space is replaced with the chosen logic.
+        ' Only rows with more than three space-separated words carry a logic word. The row's
+        ' logic in objChild is replaced with the chosen one, and the row shows it again.
         If arrStr.Length > 3 Then
-            LboxSubCondition.Text = CmbLogic.Text.ToString.Trim + LboxSubCondition.SelectedItem.ToString.Substring(LboxSubCondition.SelectedItem.ToString.IndexOf(" "))
+            Dim strLogic, strId, strOperator, strCode As String
+            objChild.getValue(LboxSubCondition.SelectedIndex, strLogic, strId, strOperator, strCode)
+            objChild.ReplaceItem(LboxSubCondition.SelectedIndex, CmbLogic.Text.ToString.Trim, strId, strOperator, strCode)
+            LboxSubCondition.Items(LboxSubCondition.SelectedIndex) = objChild.GetChild(LboxSubCondition.SelectedIndex)
         End If
     End Sub
 End Class
