@@ -325,7 +325,7 @@ Public Class FrmEditConfig
                         ' run only when m_groupNum is 0 or less.
                         If m_groupNum > 0 Then
                             If m_configNum > 0 Then
-                                If Among(Me.textbox1.Text, "spec") Then
+                                If Among(Trim(Me.textbox1.Text), "spec") Then
                                     Return 2
                                 End If
                             End If
