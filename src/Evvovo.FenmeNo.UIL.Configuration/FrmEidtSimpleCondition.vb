@@ -142,8 +142,8 @@ Friend Class FrmEidtSimpleCondition
         Dim intCurIndex As Integer
         Try
             'if speccode is same
-            For i = 0 To Me.GridCFG.RowCount - 2
-                If GridCFG.Rows.Count > 0 Then
+            For i = 0 To Me.GridCFG.RowCount - 1
+                If GridCFG.Rows.Count > 0 AndAlso Not GridCFG.Rows(i).IsNewRow Then
                     ' A row with an empty first cell ends the whole handler, so nothing is added.
                     If GridCFG(0, i).Value Is Nothing Then
                         Exit Sub
@@ -246,7 +246,7 @@ Friend Class FrmEidtSimpleCondition
             Me.CmbSpec.Items.Add("")
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
