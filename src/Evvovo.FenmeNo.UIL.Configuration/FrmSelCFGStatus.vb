@@ -128,6 +128,7 @@ Public Class FrmSelCFGStatus
                 GroupBox2.Text = ""
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
