@@ -120,7 +120,10 @@ Public Class FrmExcelExport
         Dim frmSel As New FrmSelAttr
         frmSel.attrCol = Me.colProp
         frmSel.ShowDialog()
-        If Not frmSel.IsOk Then Exit Sub
+        If Not frmSel.IsOk Then
+            frmSel.Dispose()
+            Exit Sub
+        End If
         col = New Collection
         col = frmSel.attrSel
         frmSel.Dispose()
@@ -153,7 +156,11 @@ Public Class FrmExcelExport
                 Next
             Next
         Next
+        Err.Clear()
         book.SaveAs(strFile)
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Information)
+        End If
         xls.Cursor = Excel.XlMousePointer.xlDefault
         ' These references are dropped and a collection is forced so the interop wrappers can be
         ' released.
@@ -178,6 +185,7 @@ Public Class FrmExcelExport
                 Me.LvData.Items.Clear()
                 db.Init(sql)
                 If db.EOF Then
+                    Me.LblCount.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_RDataRecords") & "：" & LvData.Items.Count & Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_tiao")
                     MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_Quresultnull"), MsgBoxStyle.Information)
                     Exit Sub
                 End If
@@ -194,6 +202,7 @@ Public Class FrmExcelExport
                 Me.LblCount.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_RDataRecords") & "：" & LvData.Items.Count & Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_tiao")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
