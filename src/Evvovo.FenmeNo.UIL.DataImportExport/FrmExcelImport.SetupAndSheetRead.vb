@@ -443,16 +443,18 @@ Partial Public Class FrmExcelImport
                         lvi.SubItems.Add("")
                     Next
                     For k = 1 To UBound(propRel, 1)
+                        If propRel(k, 2) = "id" Then lvi.SubItems(CInt(propRel(k, 5))).Text = CType(xsheet.Cells(i + 1, CInt(propRel(k, 4))), Excel.Range).Text.ToString.Trim
+                    Next
+                    For k = 1 To UBound(propRel, 1)
                         'i +1 是为了跳过标题行
-                        objdata = CType(xlApp.Sheets("sheet1"), Excel.Worksheet).Cells(i + 1, CInt(propRel(k, 4)))
+                        objdata = CType(xsheet.Cells(i + 1, CInt(propRel(k, 4))), Excel.Range)
                         ' Rows of propRel with no property name (row 0 and any unfilled rows) are
                         ' skipped.
                         If propRel(k, 2) <> "" Then
                             '取partid，检查是否用户输入
                             If propRel(k, 2) = "type" Then
                                 ' Automatic classification reads the id sub-item of this row. It
-                                ' is filled only if the id column lies left of the type column in
-                                ' the sheet, or the type entry is the one appended last.
+                                ' is filled before the other columns of the row are read.
                                 If bType Then
                                     '1、用户没有输入部件分类
                                     If objdata.Text.ToString.Trim = "" Then
