@@ -76,9 +76,8 @@ Partial Public Class FrmExcelImport
                         ' Both sides are upper-cased so the match ignores case, and single
                         ' quotes are doubled to keep the value inside the SQL literal.
                         TmpObjCol = org.GetObjColWhere("upper(id)='" & Replace(UCase(LogInfo), "'", "''") & "'")
-                        ' Only an empty collection rejects the row here. A Nothing result
-                        ' passes this check.
-                        If Not TmpObjCol Is Nothing AndAlso TmpObjCol.Count = 0 Then
+                        ' A Nothing result or an empty collection rejects the row here.
+                        If TmpObjCol Is Nothing OrElse TmpObjCol.Count = 0 Then
                             ReDim Preserve InTmp(3, TmpRowCount)
                             InTmp(1, TmpRowCount) = ResourceComm.GetResourceInfo("M_di") + "  " + CType(row + 1, String) + "  " + ResourceComm.GetResourceInfo("C_LHIdNull") + LogInfo
                             InTmp(2, TmpRowCount) = ""
@@ -136,9 +135,11 @@ Partial Public Class FrmExcelImport
                     End If
                 Next
                 '属性赋值
-                org.Item("status").Value = 0
-                org.Item("creator").Value = Define.g_PdmSystem.CurUser
-                org.Item("createTime").Value = DelCommFunc.DatNow()
+                If TmpObjCol Is Nothing Then
+                    org.Item("status").Value = 0
+                    org.Item("creator").Value = Define.g_PdmSystem.CurUser
+                    org.Item("createTime").Value = DelCommFunc.DatNow()
+                End If
                 AccessDatabase.StartTransTasks()
                 org.UpdateObj()
                 ' The vice-manager block below reuses this relation object, reassigning both
@@ -170,9 +171,10 @@ GotoNextRow:
             PerORGRela = Nothing
             CanImport = True
         Catch ex As Exception
-            ' An exception also returns True. ImportLog is not reached in that case, so the
+            ' An exception returns False. ImportLog is not reached in that case, so the
             ' file from the previous run stays in place.
-            CanImport = True
+            MsgBox(ResourceComm.GetResourceInfo("M_ImpFltOR") & vbLf & ResourceComm.GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
+            CanImport = False
         End Try
         Return CanImport
     End Function
@@ -279,7 +281,11 @@ GotoNextRow:
                 Progress.Increment(1)
                 TmpObjCol = New Collection
                 Prd = Me.LvData.Items(row).SubItems(propId).Text.Trim()
-                CatName = Me.LvData.Items(row).SubItems(proporgid).Text.Trim()
+                If proporgid > 0 Then
+                    CatName = Me.LvData.Items(row).SubItems(proporgid).Text.Trim()
+                Else
+                    CatName = String.Empty
+                End If
                 ' The type list is fetched again for every row. A row whose category equals a
                 ' type name in slot 2 is logged and skipped.
                 Call PrdClass.GetPrdType(Set_prdInfo)
@@ -396,7 +402,7 @@ GotoNextRow:
             prdIncat = Nothing
             CanImport = True
         Catch ex As Exception
-            ' Unlike OrgToDb, a failure returns False.
+            ' As in OrgToDb, a failure returns False.
             CanImport = False
 
         End Try
