@@ -111,6 +111,7 @@ Partial Public Class FrmExcelImport
                 DownLoadMod(Trim(CmbModel.Text))
             End If
         Else
+            If TvObj.SelectedNode Is Nothing AndAlso objType.ToLower <> "partrevision" Then Exit Sub
             colProp = New ColProperties
             ' Parts use the fixed class id "partrevision", and other types use the name of the
             ' selected node.
@@ -406,6 +407,7 @@ Partial Public Class FrmExcelImport
             ' Any exception rolls back pending transaction work and skips ImportLog, so rows
             ' already processed in this run get no log entries.
             Call AccessDatabase.CancelTransTasks()
+            MsgBox(GetResourceInfo("M_ImpFltOR") & vbLf & GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
             PartToDb = False
         End Try
     End Function
@@ -413,7 +415,7 @@ Partial Public Class FrmExcelImport
 
     Private Sub TsbInput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsbInput.Click
         Dim r As Boolean
-        Dim prog As Evvovo.FenmeNo.UIL.Common.TaskProgress
+        Dim prog As Evvovo.FenmeNo.UIL.Common.TaskProgress = Nothing
         Try
             If LvData.Items.Count = 0 Then
                 MsgBox(GetResourceInfo("M_ImpDNullSlcE"), MsgBoxStyle.Information)
@@ -421,7 +423,7 @@ Partial Public Class FrmExcelImport
             End If
             If TvObj.SelectedNode Is Nothing = True Then Exit Sub
 
-            Me.Cursor = Cursors.Default
+            Me.Cursor = Cursors.WaitCursor
 
             prog = New Evvovo.FenmeNo.UIL.Common.TaskProgress
             prog.title = GetResourceInfo("M_ImpingPW")
@@ -445,6 +447,7 @@ Partial Public Class FrmExcelImport
             End If
 
             prog.EndProgress()
+            prog = Nothing
             Me.Cursor = Cursors.Default
             If r Then
                 ' The result log is offered only when the importer returned True. It opens with
@@ -457,6 +460,7 @@ Partial Public Class FrmExcelImport
             ' loaded rows cannot be imported twice from this button.
             TsbInput.Enabled = False
         Catch ex As Exception
+            If prog IsNot Nothing Then prog.EndProgress()
             PnlProgress.Visible = False
             Me.Cursor = Cursors.Default
             ' Rolls back outstanding transaction work before the failure is reported.
