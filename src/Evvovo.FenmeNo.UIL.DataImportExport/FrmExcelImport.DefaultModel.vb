@@ -55,6 +55,7 @@ Partial Public Class FrmExcelImport
                     xlApp.Visible = True
                     Exit Sub
                 Case MsgBoxResult.Cancel
+                    xlApp.Quit()
                     Exit Sub
             End Select
         End If
@@ -95,7 +96,14 @@ Partial Public Class FrmExcelImport
         ElseIf objType.StartsWith("prd") Then
             If xlSheet.Cells.Find(ResourceComm.GetResourceInfo("M_ProductClsss"), , Excel.XlFindLookIn.xlFormulas, Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext, False).Address = "" Then xlSheet.Cells(1, icolNum) = ResourceComm.GetResourceInfo("M_ProductClsss")
         End If
+        Err.Clear()
         xlBook.SaveAs(selFilePath & TvObj.SelectedNode.Text.ToString.Trim & ResourceComm.GetResourceInfo("C_DefaultStructure") & ".xls")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description)
+            xlBook.Close(False)
+            xlApp.Quit()
+            Exit Sub
+        End If
         ' Answering No closes the workbook and quits Excel, so no hidden Excel process stays open.
         If MsgBox(TvObj.SelectedNode.Text.ToString.Trim & ResourceComm.GetResourceInfo("C_DfHFOrD"), MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             xlSheet = Nothing
