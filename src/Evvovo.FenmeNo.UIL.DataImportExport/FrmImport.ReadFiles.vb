@@ -158,10 +158,17 @@ Partial Public Class FrmImport
 
         For i = 0 To ImportFile.Length - 1
             sFile = ImportFile(i)
-            If FileSystem.GetAttr(sFile) = FileAttribute.Directory Then
+            If (FileSystem.GetAttr(sFile) And FileAttribute.Directory) = FileAttribute.Directory Then
                 Dim fileItem As String
 
                 For Each fileItem In My.Computer.FileSystem.GetFiles(sFile, FileIO.SearchOption.SearchAllSubDirectories)
+                    If Define.g_FunctionConfig.HasSecurity Then
+                        Dim objFolderPolicyServer As New PolicyServer
+                        If objFolderPolicyServer.FileIsEncrypt(fileItem) = 1 Then
+                            MsgBox(ResourceComm.GetResourceInfo("M_file") & "：" & fileItem & ResourceComm.GetResourceInfo("C_SafeNImp"), MsgBoxStyle.Information)
+                            Continue For
+                        End If
+                    End If
                     ' The array grows by one per accepted file. It stays Nothing when no file is
                     ' accepted, which the check below relies on.
                     ReDim Preserve rows(Count)
@@ -327,7 +334,7 @@ Partial Public Class FrmImport
         Dim i As Integer
         For i = 0 To ImportFile.Length - 1
             Dim sFile As String = ImportFile(i)
-            If FileSystem.GetAttr(sFile) = FileAttribute.Directory Then
+            If (FileSystem.GetAttr(sFile) And FileAttribute.Directory) = FileAttribute.Directory Then
                 Dim fileItem As String
                 For Each fileItem In My.Computer.FileSystem.GetFiles(sFile, FileIO.SearchOption.SearchAllSubDirectories)
                     Call CatchAndWriteDatagrid(fileItem)
