@@ -450,7 +450,7 @@ Partial Public Class FrmImport
         If UilCommFunc.delegateQueryFolder IsNot Nothing Then
             UilCommFunc.delegateQueryFolder.Invoke("PartMaster", True, "")
         End If
-        If partIdCollection IsNot Nothing Then
+        If partIdCollection IsNot Nothing AndAlso partIdCollection.Count > 0 Then
             ' Only the first id of the first entry seeds the counter.
             For Each partId In partIdCollection(1)
                 firstPartId = partId
