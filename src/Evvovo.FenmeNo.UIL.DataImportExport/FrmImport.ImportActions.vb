@@ -27,82 +27,92 @@ Partial Public Class FrmImport
         Me.Cursor = Cursors.WaitCursor
 
         Dim excelApp As New Excel.Application
-        Dim excelBk As Excel.Workbook
-        excelBk = excelApp.Workbooks.Open(Trim(FilePath)) '打开指定路径的Excel文件
-        Dim excelSheet As Excel.Worksheet '显示工作表
-        excelSheet = excelBk.Worksheets.Item(1)
+        Dim excelBk As Excel.Workbook = Nothing
+        Try
+            excelBk = excelApp.Workbooks.Open(Trim(FilePath)) '打开指定路径的Excel文件
+            Dim excelSheet As Excel.Worksheet '显示工作表
+            excelSheet = excelBk.Worksheets.Item(1)
 
-        Dim hasSheetProtected As Boolean '工作表是否作了保护
-        Dim numRowsInSheet As Integer
-        ' The sheet is unprotected before it is read. Only the opened copy is affected, since the
-        ' workbook is closed afterwards.
-        If excelSheet.ProtectContents Then
-            excelSheet.Unprotect()
-            hasSheetProtected = True
-        End If
-        ' UsedRange counts the header row, so one is subtracted. For example, 11 used rows give 10
-        ' data rows, which are read from sheet rows 2 to 11.
-        numRowsInSheet = excelSheet.UsedRange().Rows.Count() - 1 '获取实际的行数
-        If numRowsInSheet < 1 Then '没有数据
+            Dim hasSheetProtected As Boolean '工作表是否作了保护
+            Dim numRowsInSheet As Integer
+            ' The sheet is unprotected before it is read. Only the opened copy is affected, since the
+            ' workbook is closed afterwards.
+            If excelSheet.ProtectContents Then
+                excelSheet.Unprotect()
+                hasSheetProtected = True
+            End If
+            ' UsedRange counts the header row, so one is subtracted. For example, 11 used rows give 10
+            ' data rows, which are read from sheet rows 2 to 11.
+            numRowsInSheet = excelSheet.UsedRange().Rows.Count() - 1 '获取实际的行数
+            If numRowsInSheet < 1 Then '没有数据
+                excelSheet = Nothing
+                excelBk.Close()
+                excelApp.Quit()
+                MsgBox(ResourceComm.GetResourceInfo("C_ExcelNoD"), MsgBoxStyle.Information)
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
+
+            ' The range starts at row 2 to skip the header and is exactly as wide as the grid, so each
+            ' sheet column lands in the grid column at the same position.
+            Dim xlRange = excelSheet.Range(excelSheet.Cells.Item(2, 1), excelSheet.Cells.Item(numRowsInSheet + 1, Me.DataGridViewDoc.ColumnCount))
+
+
+            ' A multi-cell range gives a 2-D array whose indexes start at 1, which is why both loops
+            ' count from 1.
+            Dim aryContent As Array = xlRange.Value
+            Dim dgr_new(numRowsInSheet - 1) As DataGridViewRow
+            Dim i, j As Integer
+            Dim drow As DataGridViewRow
+            For i = 1 To numRowsInSheet
+                dgr_new(i - 1) = New DataGridViewRow
+                dgr_new(i - 1).CreateCells(DataGridViewDoc)
+                dgr_new(i - 1).HeaderCell.Value = CStr(i)
+                For j = 1 To Me.DataGridViewDoc.ColumnCount '这个个数一定要跟上面定义数组个数一样，否则就超界了
+                    ' Trim turns an empty cell into "", so later blank checks compare against "".
+                    dgr_new(i - 1).Cells(j - 1).Value = Trim(CStr(aryContent.GetValue(i, j)))
+                Next
+                If ClsType = "doc" Then
+                    dgr_new(i - 1).Cells(0).Tag = OrdinalCode.GetCode("2")
+                ElseIf ClsType = "partrevision" Then
+                    dgr_new(i - 1).Cells(0).Tag = OrdinalCode.GetCode("1")
+                End If
+                ' Part-to-part and psn rows keep the code from the sheet. Otherwise, "2" always
+                ' replaces column 0 with a generated code, and "3" fills it only when it is blank.
+                If (ClsType <> "parttopart" And ClsType <> "psn") Then
+                    If partIdSet = "2" Then
+                        dgr_new(i - 1).Cells(0).Value = OrdinalCode.GetCode("3")
+                    ElseIf partIdSet = "3" Then
+                        If CStr(dgr_new(i - 1).Cells(0).Value) = "" Then
+                            dgr_new(i - 1).Cells(0).Value = OrdinalCode.GetCode("3")
+                        End If
+                    End If
+                End If
+            Next
+            ' All rows are built first and then added in a single call.
+            DataGridViewDoc.Rows.AddRange(dgr_new)
+
+            ' Excel is closed before the numbering pass below, because that pass only reads the grid.
             excelSheet = Nothing
             excelBk.Close()
             excelApp.Quit()
-            MsgBox(ResourceComm.GetResourceInfo("C_ExcelNoD"), MsgBoxStyle.Information)
-            Me.Cursor = Cursors.Default
-            Exit Sub
-        End If
-
-        ' The range starts at row 2 to skip the header and is exactly as wide as the grid, so each
-        ' sheet column lands in the grid column at the same position.
-        Dim xlRange = excelSheet.Range(excelSheet.Cells.Item(2, 1), excelSheet.Cells.Item(numRowsInSheet + 1, Me.DataGridViewDoc.ColumnCount))
-
-
-        ' A multi-cell range gives a 2-D array whose indexes start at 1, which is why both loops
-        ' count from 1.
-        Dim aryContent As Array = xlRange.Value
-        Dim dgr_new(numRowsInSheet - 1) As DataGridViewRow
-        Dim i, j As Integer
-        Dim drow As DataGridViewRow
-        For i = 1 To numRowsInSheet
-            dgr_new(i - 1) = New DataGridViewRow
-            dgr_new(i - 1).CreateCells(DataGridViewDoc)
-            dgr_new(i - 1).HeaderCell.Value = CStr(i)
-            For j = 1 To Me.DataGridViewDoc.ColumnCount '这个个数一定要跟上面定义数组个数一样，否则就超界了
-                ' Trim turns an empty cell into "", so later blank checks compare against "".
-                dgr_new(i - 1).Cells(j - 1).Value = Trim(CStr(aryContent.GetValue(i, j)))
-            Next
-            If ClsType = "doc" Then
-                dgr_new(i - 1).Cells(0).Tag = OrdinalCode.GetCode("2")
-            ElseIf ClsType = "partrevision" Then
-                dgr_new(i - 1).Cells(0).Tag = OrdinalCode.GetCode("1")
-            End If
-            ' Part-to-part and psn rows keep the code from the sheet. Otherwise, "2" always
-            ' replaces column 0 with a generated code, and "3" fills it only when it is blank.
-            If (ClsType <> "parttopart" And ClsType <> "psn") Then
-                If partIdSet = "2" Then
-                    dgr_new(i - 1).Cells(0).Value = OrdinalCode.GetCode("3")
-                ElseIf partIdSet = "3" Then
-                    If CStr(dgr_new(i - 1).Cells(0).Value) = "" Then
-                        dgr_new(i - 1).Cells(0).Value = OrdinalCode.GetCode("3")
-                    End If
+            excelApp = Nothing
+            '如果需要按编码生成规则生成编号
+            For Each drow In Me.DataGridViewDoc.Rows
+                If ClsType = "doc" Then
+                    Call SetOnlyValue("2", ClsId, drow)
                 End If
+            Next
+            Me.Cursor = Cursors.Default
+            cmdImport.Enabled = True
+        Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                If excelBk IsNot Nothing Then excelBk.Close(False)
+                excelApp.Quit()
             End If
-        Next
-        ' All rows are built first and then added in a single call.
-        DataGridViewDoc.Rows.AddRange(dgr_new)
-
-        ' Excel is closed before the numbering pass below, because that pass only reads the grid.
-        excelSheet = Nothing
-        excelBk.Close()
-        excelApp.Quit()
-        '如果需要按编码生成规则生成编号
-        For Each drow In Me.DataGridViewDoc.Rows
-            If ClsType = "doc" Then
-                Call SetOnlyValue("2", ClsId, drow)
-            End If
-        Next
-        Me.Cursor = Cursors.Default
-        cmdImport.Enabled = True
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
     End Sub
 #End Region
 #Region " cmdExit_Click "
@@ -139,6 +149,7 @@ Partial Public Class FrmImport
             LvInfo.Refresh()
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             ' This runs even when the import throws, so the progress window always closes.
             frmProgress.EndProgress()
