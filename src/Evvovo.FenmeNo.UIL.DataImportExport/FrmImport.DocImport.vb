@@ -184,7 +184,7 @@ Partial Public Class FrmImport
                 End If
 
                 n = Replace(fName, "/", "\").LastIndexOf("\")
-                If n = Len(fName) Or Trim(fName) = "" Then
+                If n = Len(fName) - 1 Or Trim(fName) = "" Then
                     LvInfo.Items.Add("")
                     LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("M_LTTypeNNOp"))
                     LvInfo.Items(LvInfo.Items.Count - 1).ForeColor = Color.Red
@@ -205,7 +205,8 @@ Partial Public Class FrmImport
                 End If
                 ' The extension is the text after the last dot. For example, "D:\d\a.b.dwg"
                 ' gives "dwg".
-                If fName.LastIndexOf(".") <> 0 Then
+                strExt = String.Empty
+                If fName.LastIndexOf(".") <> -1 Then
                     strExt = fName.Substring(fName.LastIndexOf(".") + 1)
                 End If
 
@@ -277,6 +278,12 @@ Partial Public Class FrmImport
                     End If
                 Else
                     optype = PDMGlobal.OpType.opaddDoc
+                    pdmdoc = New PdmDocFactories
+                    pdmdoc.ClsId = ClsId
+                    pdmdoc.ClassName = ClsName
+                    pdmdoc.ClassprosInitialize("")
+                    pdmdoc("oid").Value = oid
+                    pdmdoc("name").Value = IIf(IsNothing(DataGridViewDoc.Rows(i).Cells("name").Value), "", DataGridViewDoc.Rows(i).Cells("name").Value).ToString.Trim
                     LvInfo.Items.Add("")
                     LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("M_LNewT") & " 【" & strSourceid & "】。")
                     LvInfo.Refresh()
