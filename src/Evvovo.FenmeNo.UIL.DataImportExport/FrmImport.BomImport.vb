@@ -173,7 +173,16 @@ Partial Public Class FrmImport
                     End If
                 Else
                     ' An empty serial cell gives serial 0.
-                    strserial = IIf(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value.ToString = "", 0, Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value.ToString)
+                    Try
+                        strserial = IIf(CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value) = "", 0, CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value))
+                    Catch exSerial As Exception
+                        Me.LvInfo.Items.Add("")
+                        Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & exSerial.Message)
+                        Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).ForeColor = Color.Red
+                        Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
+                        Me.LvInfo.Refresh()
+                        Continue For
+                    End Try
                 End If
 
                 '部件ID
@@ -362,7 +371,7 @@ Partial Public Class FrmImport
             ' order and layout, so the two can be compared.
             strFields &= "iif(isnull(" & objPro & "),'',trim(cstr(" & objPro & ")))+'@#$%'+"
             If dataGridViewRow.DataGridView.Columns.Contains(objPro) Then
-                strValues = strValues & dataGridViewRow.Cells(objPro).Value & "@#$%"
+                strValues = strValues & Trim(CStr(dataGridViewRow.Cells(objPro).Value)) & "@#$%"
             Else
                 ' A missing column still adds a separator, so later values stay in their
                 ' positions.
