@@ -292,8 +292,15 @@ Partial Public Class FrmImport
                                 End If
                             End If
 
-                            ' CDbl of Nothing gives 0, but CDbl of an empty or non-numeric
-                            ' string throws and rolls back the whole import.
+                            ' CDbl of Nothing gives 0. A row whose quantity is an empty or
+                            ' non-numeric string is logged and skipped.
+                            If DataGridViewPart.Rows(j).Cells("number").Value IsNot Nothing AndAlso IsNumeric(DataGridViewPart.Rows(j).Cells("number").Value) = False Then
+                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("l") + " 【" & partID & "】 数量无效。")
+                                lvInfo.Items(lvInfo.Items.Count - 1).ForeColor = Color.Red
+                                lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
+                                lvInfo.Refresh()
+                                Continue For
+                            End If
                             number = CDbl(DataGridViewPart.Rows(j).Cells("number").Value)
 
                             If DataGridViewPart.Columns.Contains("serial") = True Then
@@ -320,7 +327,7 @@ Partial Public Class FrmImport
                                 lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                 lvInfo.Refresh()
                             Else
-                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 " + ResourceComm.GetResourceInfo("M_BOMScs"))
+                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 建立BOM关系失败。")
                                 lvInfo.Items(lvInfo.Items.Count - 1).ForeColor = Color.Red
                                 lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                 lvInfo.Refresh()
@@ -435,10 +442,9 @@ Partial Public Class FrmImport
                                         pdmDocIn("status").Value = 1
                                         Dim fileNameNew As String = docPath.Substring(docPath.LastIndexOf("\") + 1)
                                         pdmDocIn("filename").Value = fileNameNew
-                                        ' A file name without a dot makes LastIndexOf return
-                                        ' -1, so Substring throws. For "plate.v2.dwg" the name
-                                        ' becomes "plate.v2".
-                                        pdmDocIn("name").Value = fileNameNew.Substring(0, fileNameNew.LastIndexOf("."))
+                                        ' A file name without a dot is used whole. For
+                                        ' "plate.v2.dwg" the name becomes "plate.v2".
+                                        pdmDocIn("name").Value = If(fileNameNew.LastIndexOf(".") >= 0, fileNameNew.Substring(0, fileNameNew.LastIndexOf(".")), fileNameNew)
                                         pdmDocIn("version").Value = docVer
                                         ' A security level of -1 falls back to 4.
                                         If secLev = -1 Then
