@@ -41,6 +41,7 @@ Public Class UilImportCommFunc
                     ' existing one.
                     My.Computer.FileSystem.DeleteFile(strPath & clsName & ResourceComm.GetResourceInfo("M_importTemp") & ".xls")
                 Case MsgBoxResult.Cancel
+                    App.Quit()
                     Exit Sub
             End Select
         End If
