@@ -206,6 +206,7 @@ Partial Public Class FrmImport
             objSheet.SaveAs(strFilePath)
             objAppl.Workbooks.Open(strFilePath)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try
