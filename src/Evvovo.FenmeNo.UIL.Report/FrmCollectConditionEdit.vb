@@ -118,10 +118,10 @@ Friend Class FrmCollectConditionEdit
     End Sub
 #End Region
     Private Sub InitData()
-        ' Operate, ConditionName and ConditionDescription must be set before the form loads. Only
-        ' update mode fills the list, and the name is locked there because it identifies the saved
+        ' Operate, ConditionName and ConditionDescription must be set before the form loads. Update
+        ' and read modes fill the list, and the name is locked there because it identifies the saved
         ' condition.
-        If Operate = OpType.Update Then
+        If Operate = OpType.Update Or Operate = OpType.Read Then
             Me.TextBoxConditionName.Text = ConditionName
             Me.TextBoxConditionName.Enabled = False
             SetDescription(ConditionDescription)
