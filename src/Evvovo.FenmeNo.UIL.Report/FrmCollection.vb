@@ -71,7 +71,7 @@ Friend Class FrmCollection
 
 
     Private objCls As New Collection
-    Private m_Collection As Collection
+    Private m_Collection As New Collection
     '/*******************************************************************************************
     ' 功能描述：绑定类名称/中文描述和类ID；
     '*******************************************************************************************/
@@ -246,21 +246,22 @@ Friend Class FrmCollection
 
         If Me.txtORCmb = "txt" Then
             ' Only these five type names count as numeric here. IsNumeric follows the current
-            ' culture, so a value accepted here can still be quoted later by FormatConditionValue.
+            ' culture, so an accepted value is rewritten in invariant form for FormatConditionValue.
             If propertyName = "int" Or propertyName = "float" Or propertyName = "tinyint" Or propertyName = "decimal" Or propertyName = "numeric" Then
                 If Not IsNumeric(TxtValue.Text) Then
                     MsgBox(ResourceComm.GetResourceInfo("C_property") & Trim(CmbPartName.Text.Trim.ToString) & ResourceComm.GetResourceInfo("M_valueisnumber"), MsgBoxStyle.Information)
                     Return
                 End If
+                propertyValue = CDbl(TxtValue.Text).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
+            Else
+                propertyValue = CommFunc.ConversionSQL(Trim(TxtValue.Text))
             End If
-
-            propertyValue = CommFunc.ConversionSQL(Trim(TxtValue.Text))
         ElseIf Me.txtORCmb = "cmb" Then
             propertyValue = CommFunc.ConversionSQL(Trim(CmbValue.Text))
         ElseIf Me.txtORCmb = "dtp" Then
-            ' Dates are written as text in this fixed pattern. In a .NET custom format the slash
-            ' is replaced by the current culture's date separator.
-            propertyValue = Format(DtpValue.Value, "yyyy/MM/dd HH:mm:ss")
+            ' Dates are written as text in this fixed pattern. The invariant culture keeps the
+            ' slash as the date separator.
+            propertyValue = DtpValue.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Else
             ' With no field chosen yet, txtORCmb is unset and the clause gets the value "%".
             propertyValue = "%"
@@ -321,13 +322,14 @@ Friend Class FrmCollection
                     MsgBox(ResourceComm.GetResourceInfo("C_property") + CmbPartName.Text.Trim + ResourceComm.GetResourceInfo("M_valueisnumber"), MsgBoxStyle.Information)
                     Return
                 End If
+                propertyValue = CDbl(TxtValue.Text).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
+            Else
+                propertyValue = CommFunc.ConversionSQL(TxtValue.Text.Trim)
             End If
-
-            propertyValue = CommFunc.ConversionSQL(TxtValue.Text.Trim)
         ElseIf Me.txtORCmb = "cmb" Then
             propertyValue = CommFunc.ConversionSQL(CmbValue.Text.Trim)
         ElseIf Me.txtORCmb = "dtp" Then
-            propertyValue = Format(DtpValue.Value, "yyyy/MM/dd HH:mm:ss")
+            propertyValue = DtpValue.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Else
             propertyValue = "%"
         End If
