@@ -48,7 +48,7 @@ Friend Class FrmReportDotAdd
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
