@@ -70,10 +70,10 @@ Friend Class FrmReportOutPut
 
         Try
             ColReportFields = ReportParameter.ReportBrl.GetReportFields(ReportId.Trim())
-            ' An empty field set leaves ColReportFields as Nothing and returns before LstFields is
-            ' cleared.
+            ' An empty field set leaves ColReportFields as Nothing, clears LstFields and returns.
             If ColReportFields.Count = 0 Then
                 ColReportFields = Nothing
+                LstFields.Items.Clear()
                 Exit Sub
             End If
             LstFields.Items.Clear()
@@ -128,9 +128,10 @@ Friend Class FrmReportOutPut
                 ClsOffice.RunExcel(LvData, StatusId, ChkConPrint.Checked, ReportFileName, ObjectID, ColReportFields, PrdOrPart, PrdInnercode, "")
                 GC.Collect()
                 Me.Cursor = Cursors.Default
-            Catch
+            Catch ex As Exception
                 GC.Collect()
                 Me.Cursor = Cursors.Default
+                MsgBox(ResourceComm.GetResourceInfo("M_exporterror") & ex.Message, MsgBoxStyle.Information)
             End Try
 
         Catch ex As Exception
@@ -512,6 +513,7 @@ Friend Class FrmReportOutPut
                 If ErrMsg <> "" Then
                     MsgBox(ResourceComm.GetResourceInfo("M_reperrorcheck") & Chr(10) & ResourceComm.GetResourceInfo("M_ErrorReason") & ErrMsg, MsgBoxStyle.Information)
                     Cursor.Current = Cursors.Default
+                    Me.Cursor = Cursors.Default
                     GbProcess.Visible = False
                     Exit Sub
                 End If
@@ -564,7 +566,9 @@ Friend Class FrmReportOutPut
             CmdTech.Visible = False
             FormResize()
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            GbProcess.Visible = False
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
 
     End Sub
