@@ -152,7 +152,7 @@ Friend Class FrmReportOutPutDoc
                     strPrdKey = GetEvvovoObjectId(objId)
                     ' The value from GetEvvovoObjectId is split on a comma into rows 4 and 5.
                     ' Without a comma the second index throws, and control goes to DownDocError,
-                    ' which shows no message.
+                    ' which shows the error message.
                     docValue(4, i + 1) = Split(strPrdKey, ",")(0)
                     docValue(5, i + 1) = Split(strPrdKey, ",")(1)
                 End If
@@ -273,7 +273,7 @@ Friend Class FrmReportOutPutDoc
         Exit Sub
 
 ' Both the signing and the download paths land here on any error. The writer is closed so the file
-' is released, but the user sees no message.
+' is released, and the error is shown to the user.
 DownDocError:
         Me.Cursor = Cursors.Default
         If sReadFile IsNot Nothing Then
@@ -283,6 +283,7 @@ DownDocError:
         success = Nothing
         fail = Nothing
         withoutAuthority = Nothing
+        MsgBox(ResourceComm.GetResourceInfo("M_exporterror") & Err.Description, MsgBoxStyle.Information, Nothing)
     End Sub
 
     ''' <summary>
@@ -610,6 +611,7 @@ LoadFinish:
         ' Extension keeps the leading dot, so "a.dwg" gives ".dwg". The extension is also the
         ' Collection key, and VB Collection keys ignore case, so ".DWG" and ".dwg" are kept once,
         ' under the first spelling seen.
+        If Trim(fileName) = "" Then Exit Sub
         Dim fileExt As String = My.Computer.FileSystem.GetFileInfo(fileName).Extension
         If Not colExt.Contains(fileExt) Then
             colExt.Add(fileExt, fileExt)
@@ -639,9 +641,9 @@ LoadFinish:
         Dim selfStrTmp As String = ""
         Dim Inc As Integer
         ' An empty selection clears every check. The select-all entry checks every item. Any other
-        ' type runs two passes: the first tests whether the chosen text starts with the item's
-        ' category Tag, and the second, by substring, decides the final state for the current add,
-        ' reduce or plain mode.
+        ' type runs two passes (the first is skipped in reduce mode): the first tests whether the
+        ' chosen text starts with the item's category Tag, and the second, by substring, decides
+        ' the final state for the current add, reduce or plain mode.
         If CmbDocType.Text = "" Then
             For Inc = 0 To LvData.Items.Count - 1
                 LvData.Items(Inc).Checked = False
@@ -651,15 +653,17 @@ LoadFinish:
                 LvData.Items(Inc).Checked = True
             Next Inc
         Else
-            For Inc = 0 To LvData.Items.Count - 1
-                If CmbDocType.Text.Trim.StartsWith(LvData.Items(Inc).Tag.ToString.Trim) Then
-                    LvData.Items(Inc).Checked = True
-                Else
-                    If Not CheckBoxAddSelect.Checked Then
-                        LvData.Items(Inc).Checked = False
+            If Not CheckBoxReduceSelect.Checked Then
+                For Inc = 0 To LvData.Items.Count - 1
+                    If CmbDocType.Text.Trim.StartsWith(LvData.Items(Inc).Tag.ToString.Trim) Then
+                        LvData.Items(Inc).Checked = True
+                    Else
+                        If Not CheckBoxAddSelect.Checked Then
+                            LvData.Items(Inc).Checked = False
+                        End If
                     End If
-                End If
-            Next Inc
+                Next Inc
+            End If
 
             For Inc = 0 To LvData.Items.Count - 1
                 If CheckBoxReduceSelect.Checked Then
@@ -805,6 +809,7 @@ LoadFinish:
                             dataTmp = ReportParameter.GetAttribute(msCollection(1).ToString, msCollection(2).ToString, CInt(msCollection(3).ToString.Trim))
                             itemTemp = LvData.Items.Add(CType(dataTmp(1), Collection)(5).ToString.Trim)
                             itemTemp.Name = msCollection(1).ToString.Trim & "__" & msCollection(2).ToString.Trim & "__" & msCollection(3).ToString.Trim
+                            itemTemp.Tag = CType(dataTmp(1), Collection)(4).ToString.Trim
 
                             For ColInc = 1 To LvData.Columns.Count - 1
                                 For Inc = 2 To dataTmp.Count
@@ -831,6 +836,7 @@ LoadFinish:
                                     If ((CType(dataTmp(i), Collection)(1).ToString.Trim = CatalogDt.Rows(Inc).Item("CategoryID").ToString().Trim) And (CType(dataTmp(i), Collection)(2).ToString.Trim = CatalogDt.Rows(Inc).Item(LvData.Columns(0).Text.Trim.ToString()).ToString.Trim)) Then
                                         itemTemp = LvData.Items.Add(CatalogDt.Rows(Inc).Item(LvData.Columns(0).Text.Trim.ToString()).ToString.Trim)
                                         itemTemp.Name = CType(dataTmp(i), Collection)(1).ToString.Trim & "__" & CType(dataTmp(i), Collection)(2).ToString.Trim & "__" & CType(dataTmp(i), Collection)(3).ToString.Trim
+                                        itemTemp.Tag = CType(dataTmp(i), Collection)(1).ToString.Trim
                                         For colIdx = 1 To LvData.Columns.Count - 1
                                             itemTemp.SubItems.Add(CatalogDt.Rows(Inc).Item(LvData.Columns(colIdx).Text.Trim.ToString()).ToString.Trim)
                                         Next
@@ -904,7 +910,9 @@ LoadFinish:
     ''' <remarks></remarks>
     Private Sub InitComboBoxExt(ByVal ext As Collection)
         ' With no collected extensions the box is disabled instead of left empty.
+        ComboBoxExt.Items.Clear()
         If ext.Count() > 0 Then
+            ComboBoxExt.Enabled = True
             ComboBoxExt.Items.Add("")
             For i As Integer = 1 To ext.Count
                 ComboBoxExt.Items.Add(ext(i))
