@@ -490,7 +490,7 @@ NextProp:
                 End If
                 ' After the removal, the item that followed takes the old index. When the last
                 ' item was taken, the selection moves back one.
-                If index < Me.LAll.Items.Count - 1 Then
+                If index < Me.LAll.Items.Count Then
                     Me.LAll.SelectedIndex = index
                 Else
                     Me.LAll.Refresh()
