@@ -134,6 +134,7 @@ Public Class PDMIntergrateERP
 errline:
         ' Only the two table collections are cleared; the filter collections keep whatever was
         ' added before the error.
+        FileClose(fn)
         ColERP = Nothing
         ColItemERP = Nothing
         Return (ResourceComm.GetResourceInfo("M_readintconfailcheck"))
@@ -165,14 +166,14 @@ errline:
         ' commit or rollback would replace it.
         TransERP = cnnERP.BeginTransaction()
         If GDBtype = "sql" Then
-            ' The key is parent_child_qty. SQL Server STR() gives a 10-character right-aligned
-            ' number with no decimals, so quantities 2.4 and 2 both become "         2" and count
-            ' as the same line. The Oracle branch's to_char keeps the decimals.
+            ' The key is parent_child_qty. On SQL Server the quantity is converted through float
+            ' to 16-digit scientific text, so its decimals are kept, as the Oracle branch's
+            ' to_char keeps them.
             mysqlstring2 = "delete from " & ColERP.Item(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim & ".zbomtmp " &
-                " where superno +'_'+ subno +'_'+ str(qty) not in  " &
+                " where superno +'_'+ subno +'_'+ convert(varchar, cast(qty as float), 2) not in  " &
                 "(select " & ColERP.Item(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "+'_'+" &
-                        ColERP.Item(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & "+'_'+str(" &
-                        ColERP.Item(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ") from " &
+                        ColERP.Item(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & "+'_'+convert(varchar, cast(" &
+                        ColERP.Item(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & " as float), 2) from " &
                         ColERP.Item(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim &
                         " where (" & FltrBomString & "))"
         Else
@@ -300,7 +301,7 @@ errline:
 
         If GDBtype = "sql" Then
             mysqlstring = "insert into zbomtmp1 (superid,subid,qty,status) " _
-            & "SELECT superno,subno,qty,'bomdel' FROM bomtmp  WHERE ( ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno)) NOT IN " _
+            & "SELECT superno,subno,qty,'bomdel' FROM zbomtmp  WHERE ( ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno)) NOT IN " _
             & "(SELECT ltrim(rtrim(superid)) +'_'+ ltrim(rtrim(subid)) FROM zbomtmp1)) and  " _
             & "(superno in (select distinct superid from zitemsup)) "
         Else
@@ -353,9 +354,9 @@ errline:
             ' A line is 'bommod' when its parent/child pair exists on the ERP side with a
             ' different quantity.
             mysqlstring = "update zbomtmp1 set status='bommod'  WHERE " _
-           & "( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid)) IN (SELECT ltrim(rtrim(superno)) +'_'+ltrim(rtrim(subno)) FROM bomtmp)) and " _
+           & "( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid)) IN (SELECT ltrim(rtrim(superno)) +'_'+ltrim(rtrim(subno)) FROM zbomtmp)) and " _
            & " ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid))+'_'+ltrim(rtrim(str(qty))) " _
-           & "not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+ltrim(rtrim(str(qty))) from bomtmp)) "
+           & "not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+ltrim(rtrim(str(qty))) from zbomtmp)) "
         Else
             mysqlstring = "update  " & ColERP.Item(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim & ".zbomtmp1 a " _
             & " set a.status = 'bommod' " _
@@ -369,7 +370,7 @@ errline:
 
         '修改zitemtmp1中物料描述的内容，将回车符去掉
         mysqlstring = "update " & ColERP.Item(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim &
-            ".zitemtmp1 set Wuliaomiaoshu=replace( Wuliaomiaoshu,chr(13)||chr(10),'')"
+            ".zitemtmp1 set Wuliaomiaoshu=replace( Wuliaomiaoshu," & If(GDBtype = "sql", "char(13)+char(10)", "chr(13)||chr(10)") & ",'')"
         AccessDatabase.ExecuteNonQuery(mysqlstring)
 
         '修改zitemtmp1中的PC
