@@ -140,7 +140,8 @@ Public Class PDMIntergrateSAP
         Dim strCommand, strwhere1, strwhere2 As String
         strwhere1 = ""
         strwhere2 = ""
-        InitErpCol()
+        Result = InitErpCol()
+        If Result <> "" Then MsgBox(Result, MsgBoxStyle.Information) : Exit Sub
         ' The seven mapped columns are appended in a fixed order that must match the itemtmp1
         ' insert column list below. An empty mapping drops its column and shifts every later
         ' value into the wrong target column. With all seven present, pmaster.id plus seven
@@ -186,8 +187,10 @@ Public Class PDMIntergrateSAP
         strwhere1 = Left(strwhere1, Len(strwhere1) - 1)
         strwhere2 = Left(strwhere2, Len(strwhere2) - 1)
         Try
-            cnnPDM = AccessDatabase.CreateConnection()
-            cnnPDM.Open()
+            If cnnPDM Is Nothing OrElse cnnPDM.State = ConnectionState.Closed Then
+                cnnPDM = AccessDatabase.CreateConnection()
+                cnnPDM.Open()
+            End If
             TransPDM = cnnPDM.BeginTransaction
             ' The staging table is created on first use and emptied on every run. The delete
             ' has no user filter, so one user's run clears another's staged rows.
@@ -227,6 +230,7 @@ Public Class PDMIntergrateSAP
             TransPDM.Commit()
         Catch exp As Exception
             TransPDM.Rollback()
+            MsgBox(ResourceComm.GetResourceInfo("M_updpdmAerpbomtmperr") & exp.Message, MsgBoxStyle.Information)
             Exit Sub
         End Try
     End Sub
@@ -341,8 +345,7 @@ NextLine:
         strErpWhereItem = " " & TmpArray(0) & "='" & TmpArray(1) & "' "
         Try
             'PDM：更新新增BOM关系，'返回：零件（齐套、不齐套、分配库位、其它）
-            cnnERP = AccessDatabase.CreateConnection()
-            cnnERP.Open()
+            If cnnERP.State = ConnectionState.Closed Then cnnERP.Open()
             TransERP = cnnERP.BeginTransaction
             TransPDM = cnnPDM.BeginTransaction
             ' bomtmp is emptied completely before the reload; nothing is merged.
@@ -352,10 +355,10 @@ NextLine:
             StrSQL = "SELECT distinct " & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "," & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & "," & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & "  FROM " & ColERP(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim & "." & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " where " & strErpWhere & ""
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "insert into bomtmp (superno,subno,number,inputdate) values ('" & SqlText(DReader(0).ToString.Trim) & "','" & SqlText(DReader(1).ToString.Trim) & "'," & DReader(2).ToString.Trim & ",getdate())"
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
                 ' An empty ERP result returns before any commit, with the return value still
                 ' Nothing. VB's = treats Nothing like "".
@@ -368,10 +371,10 @@ NextLine:
             StrSQL = "SELECT distinct " & ColItemERP(ResourceComm.GetResourceInfo("C_partid")).ToString.Trim & " FROM " & ColItemERP(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim & "." & ColItemERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " WHERE " & strErpWhereItem & ""
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "insert into itemtmp (matnr,inputdate) values ('" & SqlText(DReader(0).ToString.Trim) & "',getdate())"
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
                 DReader.Close()
                 Exit Function
@@ -424,14 +427,14 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     If DBType = "sql" Then
                         StrSQL = "insert into bomtmp (superno,subno,number,inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "'," & DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim & ",getdate())"
                     Else
                         StrSQL = "insert into bomtmp (superno,subno,number,inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "'," & DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim & ",sysdate())"
                     End If
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
                 If DBType = "sql" Then
                     ' Runs after the loop, so parents the loop already staged are excluded by
                     ' the NOT IN. The insert has no column list, so the select's four values
@@ -448,26 +451,25 @@ NextLine:
             DReader.Close()
             '插入增加的二层物料的BOM数据
             If DBType = "sql" Then
-                ' Second pass: ERP children of staged parents whose child id is not yet in
-                ' bomtmp.
-                StrSQL = "SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",getdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & " not in (select subno from bomtmp )"
+                ' Second pass: ERP links of staged parents that are not yet in bomtmp.
+                StrSQL = "SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",getdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND not exists (select 1 from bomtmp t where t.superno=p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & " and t.subno=p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ")"
             Else
-                StrSQL = "SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",sysdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & " not in (select subno from bomtmp )"
+                StrSQL = "SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",sysdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND not exists (select 1 from bomtmp t where t.superno=p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & " and t.subno=p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ")"
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     If DBType = "sql" Then
                         StrSQL = "insert into bomtmp (superno,subno,number,inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "'," & DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim & ",getdate())"
                     Else
                         StrSQL = "insert into bomtmp (superno,subno,number,inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "'," & DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim & ",sysdate())"
                     End If
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
                 If DBType = "sql" Then
-                    StrSQL = "insert into bomtmp SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",getdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & " <> s.subno"
+                    StrSQL = "insert into bomtmp SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",getdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND not exists (select 1 from bomtmp t where t.superno=p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & " and t.subno=p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ")"
                 Else
-                    StrSQL = "insert into bomtmp SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",sysdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & " <> s.subno"
+                    StrSQL = "insert into bomtmp SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",sysdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND not exists (select 1 from bomtmp t where t.superno=p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & " and t.subno=p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ")"
                 End If
                 AccessDatabase.ExecuteNonQuery(StrSQL)
             Else
@@ -484,14 +486,14 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     If DBType = "sql" Then
                         StrSQL = "insert into bomtmp (superno,subno,[number],inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim) & "',getdate())"
                     Else
                         StrSQL = "insert into bomtmp (superno,subno,[number],inputdate) values ('" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim).ToString.Trim) & "','" & SqlText(DReader(ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim).ToString.Trim) & "'," & DReader(ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim).ToString.Trim & ",sysdate())"
                     End If
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
                 If DBType = "sql" Then
                     StrSQL = "insert into bomtmp SELECT distinct p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & ",p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & ",getdate() FROM " & ColERP(ResourceComm.GetResourceInfo("C_tablename")).ToString.Trim & " p ,BOMTMP  s  where p." & ColERP(ResourceComm.GetResourceInfo("C_parentpartID")).ToString.Trim & "=s.superno  AND p." & ColERP(ResourceComm.GetResourceInfo("C_childpartID")).ToString.Trim & " = s.subno  and p." & ColERP(ResourceComm.GetResourceInfo("C_quantity")).ToString.Trim & "=s.number"
                 Else
@@ -550,15 +552,14 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "delete from bomtmp where superno='" & SqlText(DReader("superno").ToString.Trim) & "' and subno='" & SqlText(DReader("subno").ToString.Trim) & "' and number=" & DReader("qty").ToString.Trim
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
                 DReader.Close()
-                ' If no snapshot row is missing from ERP, the method returns here and none of
-                ' the later addition or item steps run.
-                Exit Function
+                ' If no snapshot row is missing from ERP, the later addition and item steps
+                ' still run.
             End If
             DReader.Close()
 
@@ -582,13 +583,12 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "insert into bomtmp (superno,subno,[number],inputdate) values ('" & SqlText(DReader(0).ToString.Trim) & "','" & SqlText(DReader(1).ToString.Trim) & "'," & DReader(2).ToString.Trim & ",getdate())"
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
-                ' Unlike the other steps, an empty result here does not return; the snapshot
-                ' insert still runs.
+                ' An empty result here does not return; the snapshot insert still runs.
                 DReader.Close()
 
             End If
@@ -612,10 +612,10 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "insert into itemtmp (matnr,inputdate) values ('" & SqlText(DReader(0).ToString.Trim) & "',getdate())"
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
                 ' No new parts returns here, so item deletions are skipped on that run.
                 DReader.Close()
@@ -639,10 +639,10 @@ NextLine:
             End If
             DReader = New BaseDataReader(StrSQL)
             If DReader.Read() Then
-                Do While DReader.Read()
+                Do
                     StrSQL = "delete from itemtmp where matnr='" & SqlText(DReader("matnr").ToString.Trim) & "'"
                     AccessDatabase.ExecuteNonQuery(StrSQL)
-                Loop
+                Loop While DReader.Read()
             Else
                 DReader.Close()
             End If
@@ -734,6 +734,7 @@ NextLine:
                 StrSQL = "update bomtmp1 set jibendanwei='PC' where jibendanwei='' or jibendanwei is null"
             End If
             AccessDatabase.ExecuteNonQuery(StrSQL)
+            TransPDM.Commit()
             getPDMDiff = ""
         Catch ex As Exception
             getPDMDiff = ResourceComm.GetResourceInfo("M_updpdmAerpbomtmperr") & ex.Message
