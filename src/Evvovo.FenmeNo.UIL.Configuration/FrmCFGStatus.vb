@@ -201,8 +201,9 @@ Public Class FrmCFGStatus
                     objNode = Me.TlCfgStatus.AppendNode(New Object() {strConfigCode.ToString.Trim, "", "", CheckState.Unchecked}, -1)
                 Next
             Else
-                ' Children are rebuilt on every call, so repeated expands or clicks add no
-                ' duplicate rows. Any ticks under this node go back to what arrUsedCode gives.
+                ' Children are rebuilt on every call, so repeated clicks add no duplicate rows.
+                ' Any ticks under this node go back to what arrUsedCode gives, which is why
+                ' AfterExpand reloads only children that have no rows yet.
                 supernode.Nodes.Clear()
                 If supernode.Level = 0 Then
                     '2、加载子节点
@@ -333,7 +334,7 @@ Public Class FrmCFGStatus
                     ' shows as blank.
                     Me.TxtStatusID.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(1).ToString
                     Me.TxtStatusName.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(2).ToString
-                    Me.TxtRemark.Text = CStr(IIf((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
+                    Me.TxtRemark.Text = CStr(If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
                     Me.TxtStatusID.Enabled = False
                 Else
                     ' Copy is handled only when IsNew is also True; with IsNew False the form
@@ -350,7 +351,7 @@ Public Class FrmCFGStatus
 
                         Me.TxtStatusID.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(1).ToString
                         Me.TxtStatusName.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(2).ToString
-                        Me.TxtRemark.Text = CStr(IIf((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
+                        Me.TxtRemark.Text = CStr(If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
                         Me.TxtStatusID.Enabled = False
 
                     Else                                                '新建
@@ -453,9 +454,8 @@ Public Class FrmCFGStatus
 
             If Not m_isView Then
                 '判断状态Id和状态名称是否为空
-                If (Me.TxtStatusID.Text.Length = 0) Then
-                    ' The ID is checked on its raw length, while the name is trimmed before its
-                    ' check.
+                If (Trim(Me.TxtStatusID.Text).Length = 0) Then
+                    ' The ID is trimmed before its check, as the name is.
                     MsgBox(ResourceComm.GetResourceInfo("M_NoticeConfigurationStateIdCannotNull"), MsgBoxStyle.Information)
                     Me.TxtStatusID.Focus()
                     Exit Sub
@@ -485,9 +485,10 @@ Public Class FrmCFGStatus
                     End If
                 End If
 
-                ' Walks visible nodes by moving the focus. Values under a collapsed item are not
-                ' visited, so this relies on the tree being expanded. The loop stops when no
+                ' Walks visible nodes by moving the focus. The tree is expanded first, so values
+                ' under a collapsed item are visited too. The loop stops when no
                 ' visible node follows.
+                TlCfgStatus.ExpandAll()
                 fatherNode = TlCfgStatus.MoveFirst
                 Do
                     ' Only value rows with a label count. Ticked rows go to aryConfigValue as
@@ -511,11 +512,9 @@ Public Class FrmCFGStatus
                             End If
                             arrID.Add(strConfigCode)
                             ' Recovers the value code from a "name(code)" label: "Red(R)" splits
-                            ' to "R)", and the next line drops the last character, leaving "R".
-                            ' This relies on the label holding one "(", as LoadStatusList builds
-                            ' it.
-                            strUserCode = (fatherNode(2)).ToString.Split("("c)(1)
-                            strUserCode = strUserCode.Remove((fatherNode(2)).ToString.Split("("c)(1).Length - 1)
+                            ' to "R)", and GetLabelCode drops the last character, leaving "R".
+                            ' A bare name label, built for an empty code, gives an empty code.
+                            strUserCode = GetLabelCode((fatherNode(2)).ToString)
                             arrID.Add(strUserCode)
                             arrID.Add(m_InnerCode)
                             '追加状态Id，配置项，配置值，内码数组
@@ -533,8 +532,7 @@ Public Class FrmCFGStatus
 
                             arrUserCode.Add(strConfigCode)
 
-                            strUserCode = (fatherNode(2)).ToString.Split("("c)(1)
-                            strUserCode = strUserCode.Remove((fatherNode(2)).ToString.Split("("c)(1).Length - 1)
+                            strUserCode = GetLabelCode((fatherNode(2)).ToString)
                             arrUserCode.Add(strUserCode)
                             '追加配置项名，配置值数组
                             aryUserCode.Add(arrUserCode)
@@ -562,6 +560,7 @@ Public Class FrmCFGStatus
                 m_Remark = Me.TxtRemark.Text.ToString.Trim()
             Else
                 '查看配置，保存配置出代码值
+                TlCfgStatus.ExpandAll()
                 fatherNode = TlCfgStatus.MoveFirst
 
                 Do
@@ -580,8 +579,7 @@ Public Class FrmCFGStatus
                                 strConfigCode = Split(strConfigCode, "(")(0).ToString.Trim
                             End If
                             arrID.Add(strConfigCode)
-                            strUserCode = (fatherNode(2)).ToString.Split("("c)(1)
-                            strUserCode = strUserCode.Remove((fatherNode(2)).ToString.Split("("c)(1).Length - 1)
+                            strUserCode = GetLabelCode((fatherNode(2)).ToString)
                             arrID.Add(strUserCode)
                             arrID.Add(m_InnerCode)
 
@@ -599,8 +597,7 @@ Public Class FrmCFGStatus
                                 strConfigCode = Split(strConfigCode, "(")(0).ToString.Trim
                             End If
                             arrUserCode.Add(strConfigCode)
-                            strUserCode = (fatherNode(2)).ToString.Split("("c)(1)
-                            strUserCode = strUserCode.Remove((fatherNode(2)).ToString.Split("("c)(1).Length - 1)
+                            strUserCode = GetLabelCode((fatherNode(2)).ToString)
                             arrUserCode.Add(strUserCode)
 
                             '追加配置项名，配置值数组
@@ -676,15 +673,29 @@ Public Class FrmCFGStatus
     End Sub
 
     ''' <summary>
-    ''' Expanding a node reloads each child. Only children at level 0 or 1 get rows, because
-    ''' LoadStatusList builds nothing under level 2 nodes.
+    ''' Returns the code from a "name(code)" value label, or "" for a bare name label.
+    ''' </summary>
+    Private Function GetLabelCode(ByVal strLabel As String) As String
+        If Not strLabel.Contains("(") Then
+            Return ""
+        End If
+        Dim strCode As String = strLabel.Split("("c)(1)
+        Return strCode.Remove(strCode.Length - 1)
+    End Function
+
+    ''' <summary>
+    ''' Expanding a node loads each child that has no rows yet, so ticks made under loaded
+    ''' children stay. Only children at level 0 or 1 get rows, because LoadStatusList builds
+    ''' nothing under level 2 nodes.
     ''' </summary>
     Private Sub TlCfgStatus_AfterExpand(ByVal sender As Object, ByVal e As DevExpress.XtraTreeList.NodeEventArgs) Handles TlCfgStatus.AfterExpand
         Dim iLoop As Integer
 
         Try
             For iLoop = 0 To e.Node.Nodes.Count - 1
-                 LoadStatusList(e.Node.Nodes(iLoop))
+                If Not e.Node.Nodes(iLoop).HasChildren Then
+                    LoadStatusList(e.Node.Nodes(iLoop))
+                End If
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
