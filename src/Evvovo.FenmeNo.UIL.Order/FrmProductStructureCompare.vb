@@ -179,7 +179,7 @@ Partial Public Class FrmProductStructureCompare
         Dim intIndex As Integer
         Dim partId As String
         Dim partVer As Integer
-        If Me.Tv2.TopNode Is Nothing Then
+        If Me.Tv2.Nodes.Count = 0 Then
             Return
         End If
         ' The picked time is moved one minute forward with seconds dropped, so 9:15 becomes
@@ -192,10 +192,11 @@ Partial Public Class FrmProductStructureCompare
             Dim nh As Date = dat.AddHours(1)
             cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
         End If
-        ' The root text's first segment is used as the id when looking up the effective version.
-        intIndex = InStr(1, Me.Tv2.TopNode.Text, "__")
-        partId = Mid(Me.Tv2.TopNode.Text, 1, intIndex - 1)
-        partVer = PartCommFunc.GetPartEffVer(partId, cfgDay)
+        ' The root text's first segment is the object id; the effective version is looked up by
+        ' the part id.
+        intIndex = InStr(1, Me.Tv2.Nodes(0).Text, "__")
+        partId = Mid(Me.Tv2.Nodes(0).Text, 1, intIndex - 1)
+        partVer = PartCommFunc.GetPartEffVer(Me.PartId2, cfgDay)
         ' A result of 0 means no version was effective by then, and the root stays unchanged.
         If partVer = 0 Then
             MsgBox(ResourceComm.GetResourceInfo("l") + " [ " + partId + " ] " + ResourceComm.GetResourceInfo("M_BeforeTimeNotFoundPResetTime"), MsgBoxStyle.Exclamation)
@@ -203,9 +204,9 @@ Partial Public Class FrmProductStructureCompare
         End If
         ' The root is collapsed so the next expansion reloads its children for the new version.
         ' The tag's number after "@" is left empty.
-        Me.Tv2.TopNode.Collapse()
-        Me.Tv2.TopNode.Text = partId & "__" & CStr(partVer)
-        Me.Tv2.TopNode.Tag = "prt__" & partId & "__" & CStr(partVer) & "@"
+        Me.Tv2.Nodes(0).Collapse()
+        Me.Tv2.Nodes(0).Text = partId & "__" & CStr(partVer)
+        Me.Tv2.Nodes(0).Tag = "prt__" & Me.PartId2 & "__" & CStr(partVer) & "@"
         Me.cfgDate2 = cfgDay
     End Sub
 #End Region
@@ -691,7 +692,7 @@ Partial Public Class FrmProductStructureCompare
                     Else
                         MsgBox(ResourceComm.GetResourceInfo("M_WrongSubPart") + "。", MsgBoxStyle.Information)
                     End If
-                    nodE.Nodes.Add("tt" & CStr(intKey), "")
+                    If nodE IsNot Nothing Then nodE.Nodes.Add("tt" & CStr(intKey), "")
 
                     intKey = intKey + 1
                 Next objSub
@@ -1111,7 +1112,7 @@ NextNode1:
                                             nodeRoot2.Tag = Strings.Left(changeBom(0, n2), 3) & "__" & _
                                                         Strings.Right(group2(m), Len(group2(m)) - intI) & "__" & _
                                                         Strings.Right(changeBom(0, n2), Len(changeBom(0, n2)) - 3) & "@" & _
-                                                        changeBom(1, n1)
+                                                        subBom2(1, n1)
                                         End If
                                     Else
                                         nodeRoot2.Tag = Strings.Left(changeBom(0, n2), 3) & "__" & changeBom(3, n2) & _
@@ -1149,7 +1150,7 @@ NextNode1:
                                             nodeRoot2.Tag = Strings.Left(changeBom(0, n2), 3) & "__" & _
                                                         Strings.Right(group2(m), Len(group2(m)) - intI) & "__" & _
                                                         Strings.Right(changeBom(0, n2), Len(changeBom(0, n2)) - 3) & "@" & _
-                                                        changeBom(1, n1)
+                                                        subBom2(1, n1)
                                         End If
                                     Else
                                         nodeRoot2.Tag = Strings.Left(changeBom(0, n2), 3) & "__" & changeBom(3, n2) & _
@@ -1187,7 +1188,7 @@ NextNode2:
             ' by the shared Name, is emptied and turned red so it cannot be expanded.
             If nodeRoot.Nodes.Count > 0 Then
                 For Each nodeRoot1 In nodeRoot.Nodes
-                    If nodeRoot1.Text = "（" & "空" & "）" Then
+                    If nodeRoot1.Text = "（" & ResourceComm.GetResourceInfo("C_null") + "）" Then
                         strNodeRoot3 = nodeRoot1.Name
                         nodeRoot1.Nodes.Clear()
                         Me.Tv2.Nodes.Find(strNodeRoot3, True)(0).Nodes.Clear()
@@ -1520,7 +1521,7 @@ NextNode2:
     End Sub
 #End Region
     Private Sub DateTimePickerCtrl1_EditValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DTPicker1.EditValueChanged
-        If Me.Tv1.TopNode Is Nothing Then
+        If Me.Tv1.Nodes.Count = 0 Then
             Return
         End If
 
@@ -1533,8 +1534,8 @@ NextNode2:
             Dim nh As Date = dat.AddHours(1)
             cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
         End If
-        Dim intIndex As Integer = InStr(1, Me.Tv1.TopNode.Text, "__")
-        Dim partId As String = Mid(Me.Tv1.TopNode.Text, 1, intIndex - 1)
+        Dim intIndex As Integer = InStr(1, Me.Tv1.Nodes(0).Text, "__")
+        Dim partId As String = Mid(Me.Tv1.Nodes(0).Text, 1, intIndex - 1)
         Dim partVer As Integer = CType(PartCommFunc.GetPartEffVer(partId, cfgDay), Integer)
         ' A result of 0 means no version was effective by that time; the root is left as it was.
         If partVer = 0 Then
@@ -1542,9 +1543,9 @@ NextNode2:
             Return
         End If
         ' Collapsing makes the next expansion reload the children for the new version.
-        Me.Tv1.TopNode.Collapse()
-        Me.Tv1.TopNode.Text = partId + "__" + CType(partVer, String)
-        Me.Tv1.TopNode.Tag = "prt__" + partId + "__" + CType(partVer, String) + "@"
+        Me.Tv1.Nodes(0).Collapse()
+        Me.Tv1.Nodes(0).Text = partId + "__" + CType(partVer, String)
+        Me.Tv1.Nodes(0).Tag = "prt__" + partId + "__" + CType(partVer, String) + "@"
         Me.cfgDate1 = cfgDay
     End Sub
 
