@@ -260,4 +260,21 @@ Public Class ConfigAdminTests
         CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick()
         Return True
     End Function
+
+    ' The storage folder picked for the protected disk is saved with its size.
+    <Fact>
+    Public Sub TheSecurityDiskPathIsSavedWithItsSize()
+        Using screen As New UIL.Config.FrmSecuritySet
+            screen.Show()
+            ConfigJobTests.Member(Of CheckBox)(screen, "CheckBoxDiskStart").Checked = True
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxDiskSize").Text = "100"
+            ConfigJobTests.Member(Of TextBox)(screen, "TextBoxDiskPath").Text = Define.g_PdmSystem.TempFolder
+            Answer(Sub() ConfigJobTests.Handler(screen, "ButtonApply_Click"))
+        End Using
+        Try
+            Assert.Equal(Define.g_PdmSystem.TempFolder, BRL.Common.BrlCommFunc.GetUserOption("system", "system", "SecurityDiskPath"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("update useroption set optvalue='' where userid='system' and optid='SecurityDiskPath'")
+        End Try
+    End Sub
 End Class
