@@ -277,4 +277,22 @@ Public Class ConfigAdminTests
             AccessDatabase.ExecuteNonQuery("update useroption set optvalue='' where userid='system' and optid='SecurityDiskPath'")
         End Try
     End Sub
+
+    ' With no feature mapping stored, an id feature picked alone is applied.
+    <Fact>
+    Public Sub AnIdFeaturePickedWhileNoFeatureIsStoredIsApplied()
+        AccessDatabase.ExecuteNonQuery("delete from pdmdictionary where dictoid='PartTypeCharacter'")
+        Try
+            Using screen As New UIL.Config.FrmPartConfig
+                screen.Show()
+                Dim first As ComboBox = ConfigJobTests.Member(Of ComboBox)(screen, "ComboBoxFirstCharacter")
+                first.SelectedItem = first.Items.Cast(Of Object).First(Function(item) item.ToString.EndsWith("(name)"))
+                Answer(Sub() ConfigJobTests.Handler(screen, "ButtonSubClassCharacterApply_Click"))
+            End Using
+            Assert.Equal("name", AccessDatabase.ExecuteScalar("select systemname from pdmdictionary where dictoid='PartTypeCharacter' and customername='FirstCharacter'"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from pdmdictionary where dictoid='PartTypeCharacter'")
+            AccessDatabase.ExecuteNonQuery("insert into pdmdictionary (dictoid,customerName,systemname,remark,oper) values ('PartTypeCharacter','FirstCharacter','EvvovoObjectId','',''),('PartTypeCharacter','SecondCharacter','remark','','')")
+        End Try
+    End Sub
 End Class
