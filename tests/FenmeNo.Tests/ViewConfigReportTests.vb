@@ -203,4 +203,34 @@ Public Class ViewConfigReportTests
         Assert.False(IO.File.Exists(file))
     End Sub
 
+    <Fact>
+    Public Sub AValueTickedUnderAGroupTheUserCollapsesIsSavedWithTheChoice()
+        AccessDatabase.ExecuteNonQuery("insert into cfgspecgroup (groupname) values ('GRPS')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecification (groupname,cfgspecificationsid,cfgspecificationname,cfgtype,cfgnote) values ('GRPS','VS','Size','字符','')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecificationCode (cfgspecificationid,value,code,note) values ('VS','Small','S','')")
+        Try
+            ' the configuration choice as FrmPSM's ButtonCfg opens it
+            Dim frm As New Evvovo.FenmeNo.UIL.Configuration.FrmCFGStatus
+            frm.IsView = True
+            frm.Show()
+            Dim tree As DevExpress.XtraTreeList.TreeList = CType(Member(frm, "TlCfgStatus"), DevExpress.XtraTreeList.TreeList)
+            Dim group As DevExpress.XtraTreeList.Nodes.TreeListNode = tree.Nodes.Cast(Of DevExpress.XtraTreeList.Nodes.TreeListNode).Single(Function(n) CStr(n(0)) = "GRPS")
+            Assert.Equal("Small(S)", CStr(group.Nodes(0).Nodes(0)(2)))
+            ' tick Small, fold the group away, then OK
+            group.Nodes(0).Nodes(0).SetValue(3, True)
+            group.Expanded = False
+            Answering(New Dictionary(Of String, Action(Of Form)), Sub() Click(frm, "CmdOK"))
+            Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from usercfgcode where statusid='sa' and specificationid='VS' and specificationcode='S'")))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from usercfgcode where specificationid='VS'")
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecificationCode where cfgspecificationid='VS'")
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecification where cfgspecificationsid='VS'")
+            AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname='GRPS'")
+            ' OK keeps the "keep choices" box in the user's registry; a later view would read it
+            Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PDMS\PDM\Forms", True)
+                If key IsNot Nothing Then key.DeleteValue("SelectedCfgValue", False)
+            End Using
+        End Try
+    End Sub
+
 End Class
