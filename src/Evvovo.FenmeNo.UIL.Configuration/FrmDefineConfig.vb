@@ -404,9 +404,10 @@ Public Class FrmDefineConfig
             fm.SuperID = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confdimgrou")
             fm.GroupNum = cGroupNumber
             fm.ShowDialog()
-            ' The tree is rebuilt only when the dialog reports saved content.
+            ' The tree and the list are rebuilt only when the dialog reports saved content.
             If fm.HasContent Then
                 InitTree()
+                InitLV(nodCur)
             End If
         Catch ex As Exception
             MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_RefreshFailed"), MsgBoxStyle.Information)
