@@ -611,7 +611,7 @@ Public Class FrmDefineConfig
             End If
             AccessDatabase.ExecuteTransTasks()
             blnInTrans = False
-            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confidim"), Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_update"), True, "")
+            If fm.HasContent Then Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(Me.TvType.SelectedNode.Tag.ToString, "", Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_confidim"), Evvovo.FenmeNo.BRL.GlobalDefine.Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_update"), True, "")
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_ModifyOccurError") & Err.Description, MsgBoxStyle.Information)
             If blnInTrans Then AccessDatabase.CancelTransTasks()
@@ -644,9 +644,9 @@ Public Class FrmDefineConfig
             If fm.HasContent Then
                 pdmConfig.ModifyCFGCode(fm.OutPut3.ToString.Trim, fm.OutPut1.ToString)
                 InitLV(Me.TvType.SelectedNode)
+                ' This log entry is written only when the dialog saved a change.
+                Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(codeID, "", ResourceComm.GetResourceInfo("M_ConfigurationVarOptional"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_ModifyConfigurationVarOptional"), True, "") 'cfg_set20072006
             End If
-            ' This log entry is written whether or not the dialog saved a change.
-            Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(codeID, "", ResourceComm.GetResourceInfo("M_ConfigurationVarOptional"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_ModifyConfigurationVarOptional"), True, "") 'cfg_set20072006
         Catch ex As Exception
             MsgBox(ResourceComm.GetResourceInfo("M_ModifyOccurError") & Err.Description, MsgBoxStyle.Information)
         End Try
