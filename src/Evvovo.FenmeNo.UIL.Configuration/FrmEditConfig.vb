@@ -309,7 +309,7 @@ Public Class FrmEditConfig
                     Return 1
                 Else
                     If m_groupNum > 0 Then
-                        If Among(Me.textbox1.Text, "group") Then
+                        If Among(Trim(Me.textbox1.Text), "group") Then
                             Return 2
                         End If
                     End If
@@ -366,7 +366,7 @@ Public Class FrmEditConfig
                                         ' Unlike "group" and "spec", the "code" lookup gets a
                                         ' ready filter fragment, so the quoting and SqlText are
                                         ' done here. For example, id a'b becomes  code='a''b'.
-                                        If Among(" code='" & SqlText(Me.textbox1.Text) & "'", "code") Then
+                                        If Among(" code='" & SqlText(Trim(Me.textbox1.Text)) & "'", "code") Then
                                             Return 2
                                         End If
                                     End If
