@@ -233,4 +233,29 @@ Public Class ViewConfigReportTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ModifyingAVariableDeletedMeanwhileLeavesLaterWritesToTheDatabase()
+        AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','cfgvar',63)")
+        Define.InitRightClass()
+        AccessDatabase.ExecuteNonQuery("insert into cfgspecgroup (groupname) values ('GRPM')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecification (groupname,cfgspecificationsid,cfgspecificationname,cfgtype,cfgnote) values ('GRPM','M1','Colour','字符','')")
+        Dim frm As New Evvovo.FenmeNo.UIL.Configuration.FrmDefineConfig
+        Try
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TvType"), TreeView)
+            Dim node As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "GRPM").Nodes(0)
+            tree.SelectedNode = node
+            frm.GetType.GetMethod("TvType_NodeMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {tree, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+            ' another administrator deletes the variable before Modify is clicked
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecification where cfgspecificationsid='M1'")
+            Answering(New Dictionary(Of String, Action(Of Form)), Sub() Click(frm, "TsbModify"))
+            Call New Evvovo.FenmeNo.BRL.Configuration.PDMConfiguration().AddCFGGroup("'GRPM2'")
+            Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from cfgspecgroup where groupname='GRPM2'")))
+        Finally
+            AccessDatabase.CancelTransTasks()
+            frm.Close()
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecification where groupname='GRPM'")
+            AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname in ('GRPM','GRPM2')")
+        End Try
+    End Sub
 End Class
