@@ -258,4 +258,31 @@ Public Class ViewConfigReportTests
             AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname in ('GRPM','GRPM2')")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DeletingARightClickedGroupDeletesThatGroupNotTheSelectedOne()
+        AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','cfgvar',63)")
+        Define.InitRightClass()
+        AccessDatabase.ExecuteNonQuery("insert into cfgspecgroup (groupname) values ('GRPA'),('GRPB')")
+        Dim frm As New Evvovo.FenmeNo.UIL.Configuration.FrmDefineConfig
+        Try
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TvType"), TreeView)
+            Dim onNode As MethodInfo = GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim a As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "GRPA")
+            Dim b As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "GRPB")
+            ' GRPA is clicked, then GRPB is right-clicked and Delete is chosen from its menu
+            tree.SelectedNode = a
+            onNode.Invoke(tree, {New TreeNodeMouseClickEventArgs(a, MouseButtons.Left, 1, 0, 0)})
+            Dim at As Point = New Point(b.Bounds.X + b.Bounds.Width \ 2, b.Bounds.Y + b.Bounds.Height \ 2)
+            onNode.Invoke(tree, {New TreeNodeMouseClickEventArgs(b, MouseButtons.Right, 1, at.X, at.Y)})
+            GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tree, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
+            Answering(New Dictionary(Of String, Action(Of Form)), Sub() Click(frm, "TsmDel"))
+            Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar("select count(*) from cfgspecgroup where groupname='GRPB'")))
+            Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar("select count(*) from cfgspecgroup where groupname='GRPA'")))
+        Finally
+            frm.Close()
+            AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname in ('GRPA','GRPB')")
+        End Try
+    End Sub
 End Class
