@@ -195,4 +195,15 @@ Public Class ImportJobTests
         Assert.Equal("1", IntegrationJobTests.Scalar($"select containerid from pdmfolder where goodsoid=(select id from partrevision where EvvovoObjectId='{code}')"))
     End Sub
 
+    <Fact>
+    Public Sub AChosenHiddenDirectoryIsImportedAsTheFilesItHolds()
+        ' a name starting with a dot: Mono gives the directory the Hidden flag beside Directory
+        Dim dir As String = Path.Combine(work, ".D" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(dir)
+        Dim name As String = "H" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        File.WriteAllText(Path.Combine(dir, name & ".txt"), "x")
+        Import(0, "drawing", "图纸", "doc", {dir})
+        Assert.Equal(name & ".txt", IntegrationJobTests.Scalar($"select filename from drawing where EvvovoObjectId='{name}'"))
+    End Sub
+
 End Class
