@@ -206,4 +206,21 @@ Public Class ImportJobTests
         Assert.Equal(name & ".txt", IntegrationJobTests.Scalar($"select filename from drawing where EvvovoObjectId='{name}'"))
     End Sub
 
+    <Fact>
+    Public Sub ClosingThePartPickerOfTheCodeMenuLeavesTheCapturedCodes()
+        Dim top As String = "K" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim file As String = Dxf(top, {"图号", top, "名称", "支架", "零件类型", "通用零件"},
+                                 {"图号", top & "-1", "名称", "螺钉", "数量", "4", "零件类型", "通用零件"})
+        ' the picker the main window joins to the menu 编码
+        Evvovo.FenmeNo.UIL.Common.UilCommFunc.delegateQueryFolder = AddressOf Evvovo.FenmeNo.UIL.Folder.UilFolderCommFunc.QueryFolder
+        Using frm As New FrmImport With {.ImportFile = {file}, .ImportType = 1, .ClsId = "drawing", .ClsName = "图纸", .ClsType = "doc", .FolderId = 1}
+            frm.Show()
+            Dim parts As DataGridView = PartJobTests.Find(Of DataGridView)(frm, "DataGridViewPart")
+            Dim seen As List(Of String) = ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)) From {{"FrmFolderManage", Sub(d) d.Close()}},
+                                                                          Sub() ViewConfigReportTests.Click(frm, "ToolStripMenuItemCode"))
+            Assert.Contains("FrmFolderManage", seen)
+            Assert.Equal({top, top & "-1"}, parts.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+        End Using
+    End Sub
+
 End Class
