@@ -223,4 +223,16 @@ Public Class ImportJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ACapturedBomRowWithATextQuantityIsSkippedAndTheOtherRowsStay()
+        Dim top As String = "Q" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim file As String = Dxf(top, {"图号", top, "名称", "支架", "零件类型", "通用零件"},
+                                 {"图号", top & "-1", "名称", "螺钉", "数量", "4个", "零件类型", "通用零件"},
+                                 {"图号", top & "-2", "名称", "垫圈", "数量", "2", "零件类型", "通用零件"})
+        Dim lines() As String = Import(1, "drawing", "图纸", "doc", {file})
+        Dim id As String = IntegrationJobTests.Scalar($"select id from partrevision where EvvovoObjectId='{top}'")
+        Assert.Equal("2", IntegrationJobTests.Scalar($"select number from parttopart where superid='{id}'"))
+        Assert.Equal("垫圈", IntegrationJobTests.Scalar($"select name from partrevision where id=(select subid from parttopart where superid='{id}')"))
+        Assert.Contains(lines, Function(l) l.Contains(top & "-1"))
+    End Sub
 End Class
