@@ -1536,7 +1536,7 @@ NextNode2:
         End If
         Dim intIndex As Integer = InStr(1, Me.Tv1.Nodes(0).Text, "__")
         Dim partId As String = Mid(Me.Tv1.Nodes(0).Text, 1, intIndex - 1)
-        Dim partVer As Integer = CType(PartCommFunc.GetPartEffVer(partId, cfgDay), Integer)
+        Dim partVer As Integer = CType(PartCommFunc.GetPartEffVer(Me.PartId1, cfgDay), Integer)
         ' A result of 0 means no version was effective by that time; the root is left as it was.
         If partVer = 0 Then
             MsgBox(ResourceComm.GetResourceInfo("l") + " [ " + partId + " ] " + ResourceComm.GetResourceInfo("M_BeforeTimeNotFoundPResetTime"), MsgBoxStyle.Exclamation)
@@ -1545,7 +1545,7 @@ NextNode2:
         ' Collapsing makes the next expansion reload the children for the new version.
         Me.Tv1.Nodes(0).Collapse()
         Me.Tv1.Nodes(0).Text = partId + "__" + CType(partVer, String)
-        Me.Tv1.Nodes(0).Tag = "prt__" + partId + "__" + CType(partVer, String) + "@"
+        Me.Tv1.Nodes(0).Tag = "prt__" + Me.PartId1 + "__" + CType(partVer, String) + "@"
         Me.cfgDate1 = cfgDay
     End Sub
 
