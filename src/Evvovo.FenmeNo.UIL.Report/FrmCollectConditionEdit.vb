@@ -205,14 +205,16 @@ Friend Class FrmCollectConditionEdit
                     MsgBox(GetResourceInfo("C_property") & CmbPartName.Text.Trim & GetResourceInfo("M_valueisnumber"), MsgBoxStyle.Information)
                     Exit Sub
                 End If
+                ValueText = CDbl(TxtValue.Text).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
+            Else
+                ValueText = CommFunc.ConversionSQL(TxtValue.Text.Trim)
             End If
-            ValueText = CommFunc.ConversionSQL(TxtValue.Text.Trim)
         ElseIf txtORCmb = "cmb" Then
 
             ValueText = CommFunc.ConversionSQL(CmbValue.Text.Trim)
         ElseIf txtORCmb = "dtp" Then
 
-            ValueText = Format(DtpValue.Value, "yyyy/MM/dd HH:mm:ss")
+            ValueText = DtpValue.Value.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
         Else
             ' No field has been picked yet, so txtORCmb is still unset and the value falls back to
             ' "%".
