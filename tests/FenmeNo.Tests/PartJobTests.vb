@@ -451,4 +451,26 @@ Public Class PartJobTests
             Assert.Contains(root & "A", Find(Of ListView)(frm, "lv").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ThePickedDateOfTheSecondSideFindsTheVersionOfAPartWhoseCodeIsNotItsId()
+        Dim a As String = NewStructure(), b As String = NewStructure()
+        AccessDatabase.ExecuteNonQuery($"update pmaster set EvvovoObjectId='C'||id where id in ('{a}','{b}')")
+        AccessDatabase.ExecuteNonQuery($"update partrevision set EvvovoObjectId='C'||id where id in ('{a}','{b}')")
+        AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('{b}',2,'C{b}','n',2,'通用零件','sa','2026-03-01 08:00:00')")
+        Dim list As New FrmPartList With {.strSqlSource = $"select * from partrevision join pmaster on (partrevision.id=pmaster.id) where partrevision.id='{a}' or (partrevision.id='{b}' and partrevision.version=2)"}
+        list.Show()
+        Dim lv As ListView = Find(Of ListView)(list, "lvPart")
+        For Each code As String In {"C" & a, "C" & b}
+            lv.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(lv.Columns("EvvovoObjectId").Index).Text = code).Focused = True
+            Find(Of ToolStrip)(list, "Toolbar1").Items("compare").PerformClick()
+        Next
+        Dim frm As FrmProductStructureCompare = Application.OpenForms.OfType(Of FrmProductStructureCompare)().Last()
+        ' 第二侧选在版本 2 生效之前：根节点回到版本 1，标签仍用零件的 id
+        WithDialogs(Sub() Find(Of Control)(frm, "DTPicker2").Text = "2026-02-01 10:00:00", Sub(d) Return)
+        Assert.Equal($"C{b}__1", frm.Tv2.Nodes(0).Text)
+        Assert.Equal($"prt__{b}__1@", frm.Tv2.Nodes(0).Tag)
+        frm.Dispose()
+        list.Dispose()
+    End Sub
 End Class
