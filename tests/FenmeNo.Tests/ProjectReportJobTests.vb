@@ -308,4 +308,21 @@ Public Class ProjectReportJobTests
         Assert.NotEqual("", AccessDatabase.ExecuteScalar("select description from assemblytype where classname='SC1'").ToString)
     End Sub
 
+    <Fact>
+    Public Sub ANumberWithAThousandsSeparatorEntersTheSummaryConditionAsANumber()
+        Using frm As New Evvovo.FenmeNo.UIL.Report.FrmCollectCondition
+            frm.Show()
+            Answering("FrmCollectConditionEdit", Sub(d)
+                                                     CType(Member(d, "TextBoxConditionName"), TextBox).Text = "SC2"
+                                                     CType(Member(d, "CmbClsID"), ComboBox).SelectedItem = "零件"
+                                                     CType(Member(d, "CmbPartName"), ComboBox).SelectedItem = "重量"
+                                                     CType(Member(d, "CmbOperator"), ComboBox).SelectedItem = ">"
+                                                     CType(Member(d, "TxtValue"), TextBox).Text = "1,000"
+                                                     Click(Member(d, "ButtonAdd"))
+                                                     Click(Member(d, "CmdOk"))
+                                                 End Sub, Sub() Click(Member(frm, "ToolStripMenuItemAdd")))
+        End Using
+        Assert.EndsWith(" > 1000", AccessDatabase.ExecuteScalar("select description from assemblytype where classname='SC2'").ToString.Trim)
+    End Sub
+
 End Class
