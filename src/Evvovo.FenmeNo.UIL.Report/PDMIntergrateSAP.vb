@@ -319,6 +319,7 @@ NextLine:
             FileClose(filenum)
             InitErpCol = ""
         Catch exp As Exception
+            FileClose(filenum)
             ColERP = Nothing
             ColItemERP = Nothing
             InitErpCol = ResourceComm.GetResourceInfo("M_readintconfailcheck")
