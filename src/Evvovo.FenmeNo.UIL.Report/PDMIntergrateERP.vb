@@ -355,8 +355,8 @@ errline:
             ' different quantity.
             mysqlstring = "update zbomtmp1 set status='bommod'  WHERE " _
            & "( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid)) IN (SELECT ltrim(rtrim(superno)) +'_'+ltrim(rtrim(subno)) FROM zbomtmp)) and " _
-           & " ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid))+'_'+ltrim(rtrim(str(qty))) " _
-           & "not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+ltrim(rtrim(str(qty))) from zbomtmp)) "
+           & " ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid))+'_'+convert(varchar, cast(qty as float), 2) " _
+           & "not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+convert(varchar, cast(qty as float), 2) from zbomtmp)) "
         Else
             mysqlstring = "update  " & ColERP.Item(ResourceComm.GetResourceInfo("C_instancename")).ToString.Trim & ".zbomtmp1 a " _
             & " set a.status = 'bommod' " _
