@@ -708,9 +708,8 @@ NextLine:
             If DBType = "sql" Then
                 ' Disjoint from bomadd/bomnew, which need the link absent from bomtmp. The
                 ' bomdel rows come from bomtmp with its own quantity, so they never match
-                ' here. STR rounding applies: a change from 1.2 to 1.4 is not flagged on SQL
-                ' Server.
-                StrSQL = "update bomtmp1 set status='bommod'  WHERE ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid)) IN (SELECT ltrim(rtrim(superno)) +'_'+ltrim(rtrim(subno)) FROM bomtmp)) and  ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid))+'_'+ltrim(rtrim(str(number))) not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+ltrim(rtrim(str(number))) from bomtmp)) "
+                ' here. Quantities are compared through float, so their decimals count.
+                StrSQL = "update bomtmp1 set status='bommod'  WHERE ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid)) IN (SELECT ltrim(rtrim(superno)) +'_'+ltrim(rtrim(subno)) FROM bomtmp)) and  ( ltrim(rtrim(superid))+'_'+ltrim(rtrim(subid))+'_'+convert(varchar, cast(number as float), 2) not in (select ltrim(rtrim(superno))+'_'+ltrim(rtrim(subno))+'_'+convert(varchar, cast(number as float), 2) from bomtmp)) "
             Else
                 StrSQL = "update bomtmp1 set status='bommod'  WHERE (superid||'_'||subid IN (SELECT superno||'_'|| subno FROM bomtmp)) and  (superid||'_'||subid||'_'||to_char(number) not in (select superno||'_'||subno||'_'||to_char(number) from bomtmp))"
             End If
