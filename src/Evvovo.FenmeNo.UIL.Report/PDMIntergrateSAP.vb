@@ -618,9 +618,8 @@ NextLine:
                     AccessDatabase.ExecuteNonQuery(StrSQL)
                 Loop While DReader.Read()
             Else
-                ' No new parts returns here, so item deletions are skipped on that run.
+                ' No new parts does not return here; the item deletions still run.
                 DReader.Close()
-                Exit Function
             End If
             DReader.Close()
             'ERP：插入增加的物料代码
