@@ -169,4 +169,28 @@ Public Class QuickReportOrgTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DrawingCatalogueReduceModeUnticksOnlyTheChosenType()
+        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('CR','NCR',0,0,4,'','CR')")
+        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('CR',1,'CR','NCR',1,'通用零件','sa','2026-01-01 08:00:00')")
+        ' 零件 CR 挂一张图纸、一份文档
+        For Each d As String() In {New String() {"CR1", "图纸", "drawing", "DWG-CR"}, New String() {"CR2", "文档", "document", "DOC-CR"}}
+            AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater,EvvovoObjectId) values ('{d(0)}','{d(0)}','{d(1)}',1,8,'',0,'{d(0)}.dwg','sa','{d(3)}')")
+            AccessDatabase.ExecuteNonQuery($"insert into {d(2)} (oid,version,name,createtime,creater,filename,securitylevel,status,EvvovoObjectId) values ('{d(0)}',1,'{d(0)}','2024-01-01','sa','{d(0)}.dwg',0,'8','{d(3)}')")
+            AccessDatabase.ExecuteNonQuery($"insert into parttodoc (PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) values ('CR',1,'{d(0)}',1,'{d(1)}','sa','{d(0)}',1)")
+        Next
+        Call New Evvovo.FenmeNo.UIL.Report.PDMStdReport With {.StrId = "CR", .PrdOrPart = "prt", .StatusId = "", .Viewtype = 1, .IsDate = False}.OutputReportDoc()
+        Using wizard As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "FrmReportOutPutDoc")
+            CType(ProjectReportJobTests.Member(wizard, "CmbReportID"), ComboBox).SelectedItem = "DWGCAT"
+            AnsweringNo(Sub() ProjectReportJobTests.Click(ProjectReportJobTests.Member(wizard, "CmdNext")))
+            Dim lv As ListView = CType(ProjectReportJobTests.Member(wizard, "LvData"), ListView)
+            Dim types As ComboBox = CType(ProjectReportJobTests.Member(wizard, "CmbDocType"), ComboBox)
+            ' 全选，再在“叠减”下选图纸：只去掉图纸的勾
+            types.SelectedItem = Common.Resource.ResourceComm.GetResourceInfo("M_selectall")
+            CType(ProjectReportJobTests.Member(wizard, "CheckBoxReduceSelect"), CheckBox).Checked = True
+            types.SelectedItem = "图纸"
+            Assert.Equal({"DOC-CR"}, lv.Items.Cast(Of ListViewItem).Where(Function(i) i.Checked).Select(Function(i) i.Text).ToArray())
+        End Using
+    End Sub
+
 End Class
