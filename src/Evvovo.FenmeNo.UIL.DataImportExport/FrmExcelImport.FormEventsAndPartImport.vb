@@ -270,6 +270,9 @@ Partial Public Class FrmExcelImport
                 '零件操作——检入更名
 
                 For j = 1 To UBound(propRel, 1)
+                    If propRel(j, 2) = "EvvovoObjectId" Then partId = LvData.Items(i).SubItems(CInt(propRel(j, 5))).Text
+                Next
+                For j = 1 To UBound(propRel, 1)
                     If propRel(j, 2) <> "" Then
                         If propRel(j, 2) = "EvvovoObjectId" Then
                             partId = LvData.Items(i).SubItems(CInt(propRel(j, 5))).Text
@@ -282,9 +285,9 @@ Partial Public Class FrmExcelImport
                                 If g_PartTypeProcess Is Nothing Then
                                     InitPartType()
                                 End If
-                                ' This fallback derives the type from partId, so it relies on the
-                                ' code mapping coming before the type mapping in propRel. The type
-                                ' processor is created on first use only.
+                                ' This fallback derives the type from partId, which is read before
+                                ' the other columns of the row. The type processor is created on
+                                ' first use only.
                                 partTypeName = g_PartTypeProcess.GetPartType(partId, "", False)
                             End If
                             partType = partTypeName
