@@ -486,6 +486,7 @@ Err:
            ' Rows already executed stay saved; only the pending batch is cancelled. ImportLog is
            ' skipped, so none of the collected messages are logged.
            AccessDatabase.CancelTransTasks()
+           MsgBox(ResourceComm.GetResourceInfo("M_ImpFltOR") & vbLf & ResourceComm.GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
            Return False
        End Try
    End Function

@@ -130,6 +130,7 @@ Partial Public Class FrmExcelImport
             Return True
 
         Catch ex As Exception
+            MsgBox(ResourceComm.GetResourceInfo("M_ImpFltOR") & vbLf & ResourceComm.GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
             Return False
         End Try
     End Function
@@ -400,6 +401,7 @@ Partial Public Class FrmExcelImport
             ImportLog(log, "doc")
             DocToDb = True
         Catch ex As Exception
+            MsgBox(ResourceComm.GetResourceInfo("M_ImpFltOR") & vbLf & ResourceComm.GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
             DocToDb = False
         End Try
     End Function

@@ -403,6 +403,7 @@ GotoNextRow:
             CanImport = True
         Catch ex As Exception
             ' As in OrgToDb, a failure returns False.
+            MsgBox(ResourceComm.GetResourceInfo("M_ImpFltOR") & vbLf & ResourceComm.GetResourceInfo("M_ErrorReason") & ex.Message, MsgBoxStyle.Information)
             CanImport = False
 
         End Try
