@@ -325,4 +325,32 @@ Public Class ProjectReportJobTests
         Assert.EndsWith(" > 1000", AccessDatabase.ExecuteScalar("select description from assemblytype where classname='SC2'").ToString.Trim)
     End Sub
 
+    <Fact>
+    Public Sub AnExistingOrganisationIsReimportedOnlyUnderAnExistingParent()
+        Dim org As String = "XO" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"insert into orgs (id,name,manager,vicemanager,TemplateName) values ('{org}','旧名','','','')")
+        AccessDatabase.ExecuteNonQuery($"insert into orghierarchy (org,orgchild) values ('admin','{org}')")
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
+            frm.Show()
+            ' 组织结构的默认结构，同一组织两行：第一行的上级机构不存在(不导入)，第二行的上级是 admin(更新名称)
+            Dim tree As TreeView = CType(Member(frm, "TvObj"), TreeView)
+            tree.SelectedNode = tree.Nodes.Find("org", True).Single()
+            QuickReportOrgTests.AnsweringNo(Sub() CType(Member(frm, "CmbModel"), ComboBox).SelectedIndex = 1, folder)
+            Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Directory.GetFiles(folder).Single())
+            Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+            Dim values As New Dictionary(Of String, String()) From {{"组织编号", {org, org}}, {"组织名称", {"错名", "新名"}}, {"上级机构", {"NO" & org, "admin"}}}
+            For c As Integer = 1 To 7
+                Dim head As String = CType(sheet.Cells(1, c), Microsoft.Office.Interop.Excel.Range).Text.ToString.TrimEnd("*"c)
+                If values.ContainsKey(head) Then sheet.Cells(2, c) = values(head)(0) : sheet.Cells(3, c) = values(head)(1)
+            Next
+            Dim file As String = IO.Path.Combine(folder, "orgs.xls")
+            book.SaveAs(file) : book.Close()
+            frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
+            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
+        End Using
+        Assert.Equal(0L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from orghierarchy where orgchild='{org}' and org<>'admin'")))
+        Assert.Equal("新名", AccessDatabase.ExecuteScalar($"select name from orgs where id='{org}'").ToString)
+    End Sub
 End Class
