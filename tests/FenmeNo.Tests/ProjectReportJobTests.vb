@@ -353,4 +353,35 @@ Public Class ProjectReportJobTests
         Assert.Equal(0L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from orghierarchy where orgchild='{org}' and org<>'admin'")))
         Assert.Equal("新名", AccessDatabase.ExecuteScalar($"select name from orgs where id='{org}'").ToString)
     End Sub
+
+    <Fact>
+    Public Sub APartOfASavedTemplateIsReadFromTheFirstSheetAndClassifiedByItsNumber()
+        Define.InitPartProp()
+        Dim tpl As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim code As String = "YP" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ' 零件的 Excel 模板 tpl：分类列在编号列之左
+        AccessDatabase.ExecuteNonQuery($"insert into newdictionary (username,sysname,doctype,type) values ('','','@{tpl}<Excelpartrevision>@','partrevision'),('零件分类','type','@{tpl}<Excelpartrevision>@','11'),('零件编号','id','@{tpl}<Excelpartrevision>@','11'),('零件代号','EvvovoObjectId','@{tpl}<Excelpartrevision>@','11'),('零件名称','name','@{tpl}<Excelpartrevision>@','11')")
+        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        sheet.Name = "零件"
+        Dim cells As String()() = {New String() {"零件分类", "零件编号", "零件代号", "零件名称", "pdmcolend"}, New String() {"", "EX-1", code, "轴"}, New String() {"pdmend"}}
+        For r As Integer = 0 To cells.Length - 1
+            For c As Integer = 0 To cells(r).Length - 1
+                sheet.Cells(r + 1, c + 1) = cells(r)(c)
+            Next
+        Next
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), tpl & ".xls")
+        book.SaveAs(file) : book.Close()
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
+            frm.Show()
+            ' 选模板 tpl，打开文件，再点“数据导入”；空的分类按编号 EX-1 归入“通用零件”(EX*)
+            Dim model As ComboBox = CType(Member(frm, "CmbModel"), ComboBox)
+            model.SelectedIndex = model.Items.IndexOf(tpl)
+            frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
+            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
+        End Using
+        Assert.Equal("轴", AccessDatabase.ExecuteScalar($"select name from partrevision where EvvovoObjectId='{code}'").ToString)
+        Assert.Equal("通用零件", AccessDatabase.ExecuteScalar($"select type from partrevision where EvvovoObjectId='{code}'").ToString)
+    End Sub
 End Class
