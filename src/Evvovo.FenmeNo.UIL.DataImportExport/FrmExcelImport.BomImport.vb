@@ -296,10 +296,16 @@ Err:
                                ' whole import aborts in the Catch.
                                SerialNumber = LvData.Items(i).Text
                            Else
-                               ' IIf evaluates both branches, and the result is converted to
-                               ' Integer on assignment. A non-numeric serial throws, so the Catch
-                               ' below ends the whole import with False and writes no log for any
-                               ' row.
+                               ' A blank serial gives 0. A non-numeric serial rejects the row,
+                               ' like a non-numeric quantity above.
+                               If LvData.Items(i).SubItems(SerialCol).Text.Trim <> stNone AndAlso Not IsNumeric(LvData.Items(i).SubItems(SerialCol).Text) Then
+                                   ReDim Preserve tmpArray(3, dimension)
+                                   tmpArray(1, dimension) = ResourceComm.GetResourceInfo("TM_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("MC_Line") & LvData.Columns(SerialCol).Text.ToString() & "  " & ResourceComm.GetResourceInfo("C_NNumNOp")
+                                   tmpArray(2, dimension) = ""
+                                   tmpArray(3, dimension) = ""
+                                   dimension = dimension + 1
+                                   Continue For
+                               End If
                                SerialNumber = IIf(LvData.Items(i).SubItems(SerialCol).Text.ToString.Trim() = stNone, 0, LvData.Items(i).SubItems(SerialCol).Text.Trim.ToString())
                            End If
 
