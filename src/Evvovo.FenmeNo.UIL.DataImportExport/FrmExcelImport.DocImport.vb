@@ -143,15 +143,6 @@ Partial Public Class FrmExcelImport
             Dim iDoc As Integer
             iDoc = 1
             Dim log(,) As String
-            ' One document object is created, and NewObj is called once for the whole run. Each
-            ' row overwrites its properties, so a value set for one row stays for the next unless
-            ' that row sets it again.
-            curOBJ = New PdmDocFactories
-            curOBJ.ClsId = TvObj.SelectedNode.Name
-            curOBJ.ClassName = TvObj.SelectedNode.Name
-            curOBJ.ClassprosInitialize("")
-            curOBJ.NewObj()
-            curOBJ.Item("creater").Value = Define.g_PdmSystem.CurUser
             Dim m As Integer
             For m = 1 To UBound(propRel, 1)
                 If propRel(m, 2) = "oid" Then
@@ -180,6 +171,14 @@ Partial Public Class FrmExcelImport
             Dim V_version As String = String.Empty
             For j = 0 To LvData.Items.Count - 1
                 Progress.Increment(1)
+                ' Each row gets a new document object, so values loaded or set for an earlier
+                ' row do not carry over into this one.
+                curOBJ = New PdmDocFactories
+                curOBJ.ClsId = TvObj.SelectedNode.Name
+                curOBJ.ClassName = TvObj.SelectedNode.Name
+                curOBJ.ClassprosInitialize("")
+                curOBJ.NewObj()
+                curOBJ.Item("creater").Value = Define.g_PdmSystem.CurUser
                 curOBJ.Item("CreateTime").Value = DelCommFunc.DatNow
                 curOBJ.Item("oid").Value = LvData.Items(j).SubItems(iOid).Text
                 filename = LvData.Items(j).SubItems(iFilename).Text
@@ -242,11 +241,10 @@ Partial Public Class FrmExcelImport
                             ' whole text is the file name. Hig = 0 only for a path starting with
                             ' "\".
                             Hig = filename.LastIndexOf("\")
-                            If Hig <> Len(filename) And Trim(filename) <> "" Then
+                            If Hig <> Len(filename) - 1 And Trim(filename) <> "" Then
                                 curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
-                                ' With no dot, LastIndexOf returns -1, so the whole file name is
-                                ' taken as the extension.
-                                If filename.LastIndexOf(".") <> 0 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1)
+                                ' With no dot the extension is empty.
+                                If filename.LastIndexOf(".") <> -1 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1) Else FileExt = ""
                                 ' Here a path starting with "\" keeps the new file name but leaves
                                 ' the file type unchanged. The extension is not checked against
                                 ' known types.
@@ -311,7 +309,7 @@ Partial Public Class FrmExcelImport
 
 
                         Hig = filename.LastIndexOf("\")
-                        If Hig = Len(filename) Or Trim(filename) = "" Then
+                        If Hig = Len(filename) - 1 Or Trim(filename) = "" Then
                             ReDim Preserve log(3, iDoc)
                             log(1, iDoc) = ResourceComm.GetResourceInfo("C_NMeetingNOp")
                             log(2, iDoc) = ""
@@ -319,7 +317,7 @@ Partial Public Class FrmExcelImport
                             iDoc += 1
                         Else
                             curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
-                            If filename.LastIndexOf(".") <> 0 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1)
+                            If filename.LastIndexOf(".") <> -1 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1) Else FileExt = ""
                             ' For a new document, a path starting with "\" rejects the row
                             ' instead.
                             If Hig = 0 Then
