@@ -271,6 +271,7 @@ INSERT INTO classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark
 ('SpecificationCode','code','代码','varchar',64,' ',5,' ',2,' ',0,100,100,'','1000000001',0),
 ('SpecificationCode','value','取值','varchar',255,' ',1,' ',3,' ',1,100,100,'','1000000001',0),
 ('SpecificationCode','note','备注','varchar',255,' ',1,' ',4,' ',1,100,100,'','1000000001',0),
+('SpecificationCode','DefaultValue','默认值','varchar',255,' ',1,' ',5,' ',1,100,100,'','1000000001',0),
 ('reportdotinfo','oid','模板编号','varchar',64,' ',5,' ',1,' ',0,100,100,'','1000000001',0),
 ('reportdotinfo','dotname','模板名称','varchar',255,' ',1,' ',2,' ',1,100,100,'','1000000001',0),
 ('reportdotinfo','dotfilename','文件名','varchar',255,' ',17,' ',3,' ',1,100,100,'','1000000001',0),
