@@ -285,4 +285,31 @@ Public Class ViewConfigReportTests
             AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname in ('GRPA','GRPB')")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ASubConditionsChangedLogicIsSavedWithTheCondition()
+        AccessDatabase.ExecuteNonQuery("insert into cfgspecgroup (groupname) values ('GRPK')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecification (groupname,cfgspecificationsid,cfgspecificationname,cfgtype,cfgnote) values ('GRPK','K1','Colour','字符',''),('GRPK','K2','Size','字符','')")
+        AccessDatabase.ExecuteNonQuery("insert into CfgSpecificationCode (cfgspecificationid,value,code,note) values ('K1','Red','R',''),('K2','Large','L','')")
+        Try
+            ' as FrmCfgCondition's Modify opens the editor on a stored condition
+            Dim frm As Form = CType(Activator.CreateInstance(GetType(Evvovo.FenmeNo.UIL.Configuration.FrmDefineConfig).Assembly.GetType("Evvovo.FenmeNo.UIL.Configuration.FrmEditCFGCondition"), True), Form)
+            Dim cond As PropertyInfo = frm.GetType.GetProperty("Condition")
+            cond.SetValue(frm, "K1 = R " & Common.Resource.ResourceComm.GetResourceInfo("C_and") & " K2 = L", Nothing)
+            frm.GetType.GetProperty("IsGetValue").SetValue(frm, True, Nothing)
+            Dim seen = Answering(New Dictionary(Of String, Action(Of Form)), Sub() frm.Show())
+            ' the user clicks the second row and picks "or" for it
+            Dim rows As ListBox = CType(Member(frm, "LboxSubCondition"), ListBox)
+            rows.ClearSelected()
+            rows.SelectedIndex = 1
+            frm.GetType.GetMethod("LboxSubCondition_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {rows, EventArgs.Empty})
+            CType(Member(frm, "CmbLogic"), ComboBox).SelectedIndex = 1
+            Click(frm, "CmdOk")
+            Assert.Equal("K1 = R " & Common.Resource.ResourceComm.GetResourceInfo("C_or") & " K2 = L", CStr(cond.GetValue(frm, Nothing)).Trim)
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecificationCode where cfgspecificationid in ('K1','K2')")
+            AccessDatabase.ExecuteNonQuery("delete from CfgSpecification where groupname='GRPK'")
+            AccessDatabase.ExecuteNonQuery("delete from cfgspecgroup where groupname='GRPK'")
+        End Try
+    End Sub
 End Class
