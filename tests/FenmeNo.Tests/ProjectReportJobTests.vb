@@ -333,16 +333,16 @@ Public Class ProjectReportJobTests
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
         Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
             frm.Show()
-            ' 组织结构的默认结构，同一组织两行：第一行的上级机构不存在(不导入)，第二行的上级是 admin(更新名称)
+            ' 组织结构的默认结构，同一组织两行：第一行的上级机构不存在(不导入)，第二行的上级是 admin(更新名称)；第三行是 admin 下的新组织
             Dim tree As TreeView = CType(Member(frm, "TvObj"), TreeView)
             tree.SelectedNode = tree.Nodes.Find("org", True).Single()
             QuickReportOrgTests.AnsweringNo(Sub() CType(Member(frm, "CmbModel"), ComboBox).SelectedIndex = 1, folder)
             Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(IO.Directory.GetFiles(folder).Single())
             Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
-            Dim values As New Dictionary(Of String, String()) From {{"组织编号", {org, org}}, {"组织名称", {"错名", "新名"}}, {"上级机构", {"NO" & org, "admin"}}}
+            Dim values As New Dictionary(Of String, String()) From {{"组织编号", {org, org, org & "N"}}, {"组织名称", {"错名", "新名", "新组织"}}, {"上级机构", {"NO" & org, "admin", "admin"}}}
             For c As Integer = 1 To 7
                 Dim head As String = CType(sheet.Cells(1, c), Microsoft.Office.Interop.Excel.Range).Text.ToString.TrimEnd("*"c)
-                If values.ContainsKey(head) Then sheet.Cells(2, c) = values(head)(0) : sheet.Cells(3, c) = values(head)(1)
+                If values.ContainsKey(head) Then sheet.Cells(2, c) = values(head)(0) : sheet.Cells(3, c) = values(head)(1) : sheet.Cells(4, c) = values(head)(2)
             Next
             Dim file As String = IO.Path.Combine(folder, "orgs.xls")
             book.SaveAs(file) : book.Close()
@@ -352,6 +352,8 @@ Public Class ProjectReportJobTests
         End Using
         Assert.Equal(0L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from orghierarchy where orgchild='{org}' and org<>'admin'")))
         Assert.Equal("新名", AccessDatabase.ExecuteScalar($"select name from orgs where id='{org}'").ToString)
+        Assert.Equal("新组织", AccessDatabase.ExecuteScalar($"select name from orgs where id='{org}N'")?.ToString)
+        Assert.Equal(1L, CLng(AccessDatabase.ExecuteScalar($"select count(*) from orghierarchy where org='admin' and orgchild='{org}N'")))
     End Sub
 
     <Fact>
