@@ -109,10 +109,10 @@ Partial Public Class FrmExcelImport
                         If propRel(k, 2) <> "" Then
                             ' An empty cell for a datetime property is stored as 1900-01-01
                             ' instead of an empty string.
-                            If obj.Item(propRel(k, 2)).DataType.ToLower = "datetime" And LvData.Items(I).SubItems(propRel(k, 5)).Text.Trim = "" Then
+                            If obj.Item(propRel(k, 2)).DataType.ToLower = "datetime" And LvData.Items(I).SubItems(CInt(propRel(k, 5))).Text.Trim = "" Then
                                 obj.Item(propRel(k, 2)).Value = "1900-01-01"
                             Else
-                                obj.Item(propRel(k, 2)).Value = LvData.Items(I).SubItems(propRel(k, 5)).Text
+                                obj.Item(propRel(k, 2)).Value = LvData.Items(I).SubItems(CInt(propRel(k, 5))).Text
                             End If
                         End If
                     Next
@@ -223,7 +223,7 @@ Partial Public Class FrmExcelImport
                             For g = 0 To UBound(propRel, 1)
                                 If propRel(g, 2) <> "" And propRel(g, 2) <> "id" And propRel(g, 2) <> ResourceComm.GetResourceInfo("C_corrimgdoc") Then
                                     If curOBJ.Item(propRel(g, 2)).IsUserDefine Then
-                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
+                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(CInt(propRel(g, 5))).Text
                                     End If
                                 End If
                                 ' Besides user-defined properties, any property from position 10
@@ -232,7 +232,7 @@ Partial Public Class FrmExcelImport
                                 ' applies only to the user-defined check.
                                 For l = 1 To curOBJ.Count - 9
                                     If curOBJ.Item(9 + l).Name = propRel(g, 2) Then
-                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(propRel(g, 5)).Text
+                                        curOBJ.Item(propRel(g, 2)).Value = LvData.Items(j).SubItems(CInt(propRel(g, 5))).Text
                                     End If
                                 Next
                             Next
@@ -345,12 +345,12 @@ Partial Public Class FrmExcelImport
                                     For i = 1 To UBound(propRel, 1)
                                         If propRel(i, 2) <> "" And propRel(i, 2) <> "id" And propRel(i, 2) <> ResourceComm.GetResourceInfo("C_corrimgdoc") Then
                                             If curOBJ.Item(propRel(i, 2)).IsUserDefine Then
-                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
+                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(CInt(propRel(i, 5))).Text
                                             End If
                                         End If
                                         For l = 1 To curOBJ.Count - 9
                                             If curOBJ.Item(9 + l).Name = propRel(i, 2) Then
-                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(propRel(i, 5)).Text
+                                                curOBJ.Item(propRel(i, 2)).Value = LvData.Items(j).SubItems(CInt(propRel(i, 5))).Text
                                             End If
                                         Next
                                     Next
