@@ -420,4 +420,35 @@ Public Class ProjectReportJobTests
         ' 文件名与文件类型不变
         Assert.Equal({"a.dwg", "dwg"}, {AccessDatabase.ExecuteScalar($"select filename from drawing where oid='{oid}'").ToString, AccessDatabase.ExecuteScalar($"select filetype from drawing where oid='{oid}'").ToString})
     End Sub
+    <Fact>
+    Public Sub ADrawingReimportedWithANameColumnTakesTheNewName()
+        Dim tpl As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim oid As String = "XN" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ' 图纸 oid 已由 sa 检出；文档的 Excel 模板 tpl 有流水号与名称两列
+        AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('{oid}','支架图','图纸',1,2,'sa',0,'a.dwg','sa')")
+        AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,filetype,EvvovoObjectId) values ('{oid}',1,'支架图','2024-01-01','sa','a.dwg',0,'2','dwg','{oid}')")
+        Call New Evvovo.FenmeNo.DEL.Rule.PdmWorkSpace().AddNew(oid, "1", "图纸", "支架图", "sa", "", False, "2026-01-01 00:00:00")
+        AccessDatabase.ExecuteNonQuery($"insert into newdictionary (username,sysname,doctype,type) values ('','','@{tpl}<Exceldoc>@','doc'),('图档内部流水号','oid','@{tpl}<Exceldoc>@','11'),('名称','name','@{tpl}<Exceldoc>@','11')")
+        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
+        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
+        Dim cells As String()() = {New String() {"图档内部流水号", "名称", "pdmcolend"}, New String() {oid, "底座图"}, New String() {"pdmend"}}
+        For r As Integer = 0 To cells.Length - 1
+            For c As Integer = 0 To cells(r).Length - 1
+                sheet.Cells(r + 1, c + 1) = cells(r)(c)
+            Next
+        Next
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), tpl & ".xls")
+        book.SaveAs(file) : book.Close()
+        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
+            frm.Show()
+            Dim tree As TreeView = CType(Member(frm, "TvObj"), TreeView)
+            tree.SelectedNode = tree.Nodes.Find("drawing", True).Single()
+            Dim model As ComboBox = CType(Member(frm, "CmbModel"), ComboBox)
+            model.SelectedIndex = model.Items.IndexOf(tpl)
+            frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
+            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
+        End Using
+        Assert.Equal("底座图", AccessDatabase.ExecuteScalar($"select name from drawing where oid='{oid}'").ToString)
+    End Sub
 End Class
