@@ -158,48 +158,38 @@ Partial Public Class FrmImport
 
         For i = 0 To ImportFile.Length - 1
             sFile = ImportFile(i)
-            If (FileSystem.GetAttr(sFile) And FileAttribute.Directory) = FileAttribute.Directory Then
-                Dim fileItem As String
+            Dim isFolder As Boolean = (FileSystem.GetAttr(sFile) And FileAttribute.Directory) = FileAttribute.Directory
+            ' A chosen folder brings every file below it, a chosen file brings itself.
+            Dim files As IEnumerable(Of String) = {sFile}
+            If isFolder Then files = My.Computer.FileSystem.GetFiles(sFile, FileIO.SearchOption.SearchAllSubDirectories)
+            Dim fileItem As String
 
-                For Each fileItem In My.Computer.FileSystem.GetFiles(sFile, FileIO.SearchOption.SearchAllSubDirectories)
-                    If Define.g_FunctionConfig.HasSecurity Then
-                        Dim objFolderPolicyServer As New PolicyServer
-                        If objFolderPolicyServer.FileIsEncrypt(fileItem) = 1 Then
-                            MsgBox(ResourceComm.GetResourceInfo("M_file") & "：" & fileItem & ResourceComm.GetResourceInfo("C_SafeNImp"), MsgBoxStyle.Information)
-                            Continue For
-                        End If
-                    End If
-                    ' The array grows by one per accepted file. It stays Nothing when no file is
-                    ' accepted, which the check below relies on.
-                    ReDim Preserve rows(Count)
-                    ' The header number is 1-based, and the counter counts files already accepted.
-                    rows(Count) = GetDataGridViewRow(fileItem, Count + 1)
-                    Count = Count + 1
-                Next
-
-                If IsCreateFolder Then
-                    ' Collection.Add raises an error when the key already exists. The same folder
-                    ' path must not be added twice.
-                    colFolder.Add(sFile, sFile)
-
-                    '子文件夹
-                    Dim folderItem As String
-                    For Each folderItem In My.Computer.FileSystem.GetDirectories(sFile, FileIO.SearchOption.SearchAllSubDirectories)
-                        colFolder.Add(folderItem, folderItem)
-                    Next
-                End If
-            Else
+            For Each fileItem In files
                 If Define.g_FunctionConfig.HasSecurity Then
                     Dim objPolicyServer As New PolicyServer
-                    If objPolicyServer.FileIsEncrypt(sFile) = 1 Then
-                        MsgBox(ResourceComm.GetResourceInfo("M_file") & "：" & sFile & ResourceComm.GetResourceInfo("C_SafeNImp"), MsgBoxStyle.Information)
+                    If objPolicyServer.FileIsEncrypt(fileItem) = 1 Then
+                        MsgBox(ResourceComm.GetResourceInfo("M_file") & "：" & fileItem & ResourceComm.GetResourceInfo("C_SafeNImp"), MsgBoxStyle.Information)
                         Continue For
                     End If
                 End If
-
+                ' The array grows by one per accepted file. It stays Nothing when no file is
+                ' accepted, which the check below relies on.
                 ReDim Preserve rows(Count)
-                rows(Count) = GetDataGridViewRow(sFile, Count + 1)
+                ' The header number is 1-based, and the counter counts files already accepted.
+                rows(Count) = GetDataGridViewRow(fileItem, Count + 1)
                 Count = Count + 1
+            Next
+
+            If isFolder AndAlso IsCreateFolder Then
+                ' Collection.Add raises an error when the key already exists. The same folder
+                ' path must not be added twice.
+                colFolder.Add(sFile, sFile)
+
+                '子文件夹
+                Dim folderItem As String
+                For Each folderItem In My.Computer.FileSystem.GetDirectories(sFile, FileIO.SearchOption.SearchAllSubDirectories)
+                    colFolder.Add(folderItem, folderItem)
+                Next
             End If
         Next
 
