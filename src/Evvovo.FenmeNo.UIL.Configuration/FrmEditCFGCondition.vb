@@ -679,7 +679,6 @@ Friend Class FrmEditCFGCondition
     '添加并返回
     Private Sub CmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
         Dim iii As Integer
-        Dim objCCC As New ConfigurationChildCondition
         Try
             ' The first click only enables the editors so values can be chosen. The next click
             ' appends them.
