@@ -216,7 +216,9 @@ Public Class ProjectReportJobTests
         ' 如目录里新建的零件：编号是计数器的号，代号是填的
         Dim id As String = "9" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Assert.Equal(0, Evvovo.FenmeNo.BRL.Part.PartCommFunc.CreateSinglePart(id, "R3-" & id, "支架", "通用零件", New Collection, New Collection))
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), id & ".xls")
+        ' 保存框打开在自己的工作目录里，不去列别的进程随时增删文件的 /tmp
+        Define.g_PdmSystem.WorkFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "pdmwork" & id)).FullName
+        Dim file As String = IO.Path.Combine(Define.g_PdmSystem.WorkFolder, id & ".xls")
         Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelExport
             frm.Show()
             ' 零件：查询（不加条件），再“导出数据”：属性全选按确定，存到 file
