@@ -216,8 +216,18 @@ Public Class ImportJobTests
         Using frm As New FrmImport With {.ImportFile = {file}, .ImportType = 1, .ClsId = "drawing", .ClsName = "图纸", .ClsType = "doc", .FolderId = 1}
             frm.Show()
             Dim parts As DataGridView = PartJobTests.Find(Of DataGridView)(frm, "DataGridViewPart")
-            Dim seen As List(Of String) = ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)) From {{"FrmFolderManage", Sub(d) d.Close()}},
-                                                                          Sub() ViewConfigReportTests.Click(frm, "ToolStripMenuItemCode"))
+            ' 选择框的 Load 先 DoEvents 再填目录树，树填好之前它的 FormClosing 会出错而关不掉：等填好再关
+            Dim picker As Form = Nothing
+            Dim closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub() If picker IsNot Nothing AndAlso picker.Visible AndAlso ProjectReportJobTests.Member(picker, "needDealListView") IsNot Nothing Then picker.Close()
+            closer.Start()
+            Dim seen As List(Of String)
+            Try
+                seen = ViewConfigReportTests.Answering(New Dictionary(Of String, Action(Of Form)) From {{"FrmFolderManage", Sub(d) picker = d}},
+                                                       Sub() ViewConfigReportTests.Click(frm, "ToolStripMenuItemCode"))
+            Finally
+                closer.Dispose()
+            End Try
             Assert.Contains("FrmFolderManage", seen)
             Assert.Equal({top, top & "-1"}, parts.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
         End Using
