@@ -389,19 +389,17 @@ Public Class ProjectReportJobTests
         Assert.Equal("通用零件", AccessDatabase.ExecuteScalar($"select type from partrevision where EvvovoObjectId='{code}'").ToString)
     End Sub
 
-    <Fact>
-    Public Sub ADrawingReimportedWithAFolderAsItsFileKeepsItsFileName()
+    ''' <summary>图纸 oid 由 sa 检出(文件 a.dwg)，再用文档的 Excel 模板从一表导入：表里一行给出 oid 与 header 列的 value；field 不为 Nothing 时模板把 header 对到它。</summary>
+    Private Shared Sub ReimportDrawing(ByVal oid As String, ByVal header As String, ByVal value As String, ByVal field As String)
         Dim tpl As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim oid As String = "XD" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        ' 图纸 oid 已由 sa 检出，文件 a.dwg；文档的 Excel 模板 tpl 只有流水号与关联图档两列
         AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('{oid}','支架图','图纸',1,2,'sa',0,'a.dwg','sa')")
         AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,filetype,EvvovoObjectId) values ('{oid}',1,'支架图','2024-01-01','sa','a.dwg',0,'2','dwg','{oid}')")
         Call New Evvovo.FenmeNo.DEL.Rule.PdmWorkSpace().AddNew(oid, "1", "图纸", "支架图", "sa", "", False, "2026-01-01 00:00:00")
-        AccessDatabase.ExecuteNonQuery($"insert into newdictionary (username,sysname,doctype,type) values ('','','@{tpl}<Exceldoc>@','doc'),('图档内部流水号','oid','@{tpl}<Exceldoc>@','11')")
+        AccessDatabase.ExecuteNonQuery($"insert into newdictionary (username,sysname,doctype,type) values ('','','@{tpl}<Exceldoc>@','doc'),('图档内部流水号','oid','@{tpl}<Exceldoc>@','11')" &
+                                       If(field Is Nothing, "", $",('{header}','{field}','@{tpl}<Exceldoc>@','11')"))
         Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
         Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
-        ' 关联图档只填了文件夹(以反斜杠结尾)
-        Dim cells As String()() = {New String() {"图档内部流水号", "关联图档", "pdmcolend"}, New String() {oid, "C:\docs\"}, New String() {"pdmend"}}
+        Dim cells As String()() = {New String() {"图档内部流水号", header, "pdmcolend"}, New String() {oid, value}, New String() {"pdmend"}}
         For r As Integer = 0 To cells.Length - 1
             For c As Integer = 0 To cells(r).Length - 1
                 sheet.Cells(r + 1, c + 1) = cells(r)(c)
@@ -419,38 +417,21 @@ Public Class ProjectReportJobTests
             frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
             QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADrawingReimportedWithAFolderAsItsFileKeepsItsFileName()
+        Dim oid As String = "XD" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ' 关联图档只填了文件夹(以反斜杠结尾)
+        ReimportDrawing(oid, "关联图档", "C:\docs\", Nothing)
         ' 文件名与文件类型不变
         Assert.Equal({"a.dwg", "dwg"}, {AccessDatabase.ExecuteScalar($"select filename from drawing where oid='{oid}'").ToString, AccessDatabase.ExecuteScalar($"select filetype from drawing where oid='{oid}'").ToString})
     End Sub
+
     <Fact>
     Public Sub ADrawingReimportedWithANameColumnTakesTheNewName()
-        Dim tpl As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim oid As String = "XN" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        ' 图纸 oid 已由 sa 检出；文档的 Excel 模板 tpl 有流水号与名称两列
-        AccessDatabase.ExecuteNonQuery($"insert into pdmdocmaster (oid,name,doctype,currevision,status,holder,securitylevel,filename,creater) values ('{oid}','支架图','图纸',1,2,'sa',0,'a.dwg','sa')")
-        AccessDatabase.ExecuteNonQuery($"insert into drawing (oid,version,name,createtime,creater,filename,securitylevel,status,filetype,EvvovoObjectId) values ('{oid}',1,'支架图','2024-01-01','sa','a.dwg',0,'2','dwg','{oid}')")
-        Call New Evvovo.FenmeNo.DEL.Rule.PdmWorkSpace().AddNew(oid, "1", "图纸", "支架图", "sa", "", False, "2026-01-01 00:00:00")
-        AccessDatabase.ExecuteNonQuery($"insert into newdictionary (username,sysname,doctype,type) values ('','','@{tpl}<Exceldoc>@','doc'),('图档内部流水号','oid','@{tpl}<Exceldoc>@','11'),('名称','name','@{tpl}<Exceldoc>@','11')")
-        Dim book = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add()
-        Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = book.Worksheets(1)
-        Dim cells As String()() = {New String() {"图档内部流水号", "名称", "pdmcolend"}, New String() {oid, "底座图"}, New String() {"pdmend"}}
-        For r As Integer = 0 To cells.Length - 1
-            For c As Integer = 0 To cells(r).Length - 1
-                sheet.Cells(r + 1, c + 1) = cells(r)(c)
-            Next
-        Next
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), tpl & ".xls")
-        book.SaveAs(file) : book.Close()
-        Using frm As New Evvovo.FenmeNo.UIL.DataImportExport.FrmExcelImport
-            frm.Show()
-            Dim tree As TreeView = CType(Member(frm, "TvObj"), TreeView)
-            tree.SelectedNode = tree.Nodes.Find("drawing", True).Single()
-            Dim model As ComboBox = CType(Member(frm, "CmbModel"), ComboBox)
-            model.SelectedIndex = model.Items.IndexOf(tpl)
-            frm.GetType.GetField("filename", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, file)
-            frm.GetType.GetMethod("DataInput", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
-            QuickReportOrgTests.AnsweringNo(Sub() Click(Member(frm, "TsbInput")))
-        End Using
+        ReimportDrawing(oid, "名称", "底座图", "name")
         Assert.Equal("底座图", AccessDatabase.ExecuteScalar($"select name from drawing where oid='{oid}'").ToString)
     End Sub
 End Class
