@@ -14,8 +14,7 @@ Public Class MessageCustom
     Public Property MsgSource() As String
         Get
             ' ToString turns a DBNull column into an empty string instead of raising an error.
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSource").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSource").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSource") = Value
@@ -23,8 +22,7 @@ Public Class MessageCustom
     End Property
     Public Property MsgId() As String
         Get
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgId").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgId").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgId") = Value
@@ -32,8 +30,7 @@ Public Class MessageCustom
     End Property
     Public Property MsgType() As String
         Get
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType") = Value
@@ -41,8 +38,7 @@ Public Class MessageCustom
     End Property
     Public Property MsgProcess() As String
         Get
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgProcess").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgProcess").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgProcess") = Value
@@ -50,8 +46,7 @@ Public Class MessageCustom
     End Property
     Public Property MsgInceptor() As String
         Get
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgInceptor").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgInceptor").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgInceptor") = Value
@@ -59,8 +54,7 @@ Public Class MessageCustom
     End Property
     Public Property MsgContent() As String
         Get
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgContent").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgContent").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgContent") = Value

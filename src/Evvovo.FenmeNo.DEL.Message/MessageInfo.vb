@@ -17,8 +17,7 @@ Public Class MessageInfo
         Get
             ' Unlike ToString, Trim needs a non-null value here, so a DBNull column raises a cast
             ' error.
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic") = Value
@@ -26,8 +25,7 @@ Public Class MessageInfo
     End Property
     Public Property MsgType() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType") = Value
@@ -37,8 +35,7 @@ Public Class MessageInfo
         Get
             ' The column has the same name as the table, so DefDB is also the column key, and
             ' renaming the constant changes both.
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item(DefDB))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item(DefDB))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item(DefDB) = Value
@@ -46,8 +43,7 @@ Public Class MessageInfo
     End Property
     Public Property MsgAttch() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgAttch"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgAttch"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgAttch") = Value
@@ -55,8 +51,7 @@ Public Class MessageInfo
     End Property
     Public Property MsgSendor() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSendor"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSendor"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgSendor") = Value
@@ -65,8 +60,7 @@ Public Class MessageInfo
     Public Property MsgTime() As DateTime
         Get
             ' There is no null handling here, so the column must hold a date.
-            Dim dtTmp As DateTime = Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTime")
-            Return dtTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTime")
         End Get
         Set(ByVal Value As DateTime)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTime") = Value

@@ -15,8 +15,7 @@ Public Class MessageServer
     End Sub
     Public Property MsgTopic() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgTopic") = Value
@@ -24,8 +23,7 @@ Public Class MessageServer
     End Property
     Public Property MsgType() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("MsgType") = Value
@@ -33,8 +31,7 @@ Public Class MessageServer
     End Property
     Public Property Inceptor() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("Inceptor"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("Inceptor"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("Inceptor") = Value
@@ -59,8 +56,7 @@ Public Class MessageServer
     Public Property MsgStatus() As String
         Get
             ' ToString gives an empty string for a null status instead of failing.
-            Dim sTmp As String = Tables(DefDB).Rows(Me.CurrentRow).Item("Status").ToString
-            Return sTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("Status").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("Status") = Value
@@ -68,8 +64,7 @@ Public Class MessageServer
     End Property
     Public Property Sendor() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("Sendor"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("Sendor"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("Sendor") = Value
@@ -77,8 +72,7 @@ Public Class MessageServer
     End Property
     Public Property SendHost() As String
         Get
-            Dim sTmp As String = Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("SendHost"))
-            Return sTmp
+            Return Trim(Tables(DefDB).Rows(Me.CurrentRow).Item("SendHost"))
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("SendHost") = Value
@@ -106,8 +100,7 @@ Public Class MessageServer
         Get
             ' DelSend and DelInceptor must be non-null, because the conversion to Integer fails on
             ' DBNull.
-            Dim iTmp As Integer = Tables(DefDB).Rows(Me.CurrentRow).Item("DelSend")
-            Return iTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("DelSend")
         End Get
         Set(ByVal Value As Integer)
             Tables(DefDB).Rows(Me.CurrentRow).Item("DelSend") = Value
@@ -115,8 +108,7 @@ Public Class MessageServer
     End Property
     Public Property DelInceptor() As Integer
         Get
-            Dim iTmp As Integer = Tables(DefDB).Rows(Me.CurrentRow).Item("DelInceptor")
-            Return iTmp
+            Return Tables(DefDB).Rows(Me.CurrentRow).Item("DelInceptor")
         End Get
         Set(ByVal Value As Integer)
             Tables(DefDB).Rows(Me.CurrentRow).Item("DelInceptor") = Value
