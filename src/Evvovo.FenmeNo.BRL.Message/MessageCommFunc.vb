@@ -22,8 +22,7 @@ Public Class MessageCommFunc
         Get
             Try
                 ''设置msgdays值在注册表里 HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM\ msgDays
-                Dim _msgDays As Integer = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgDays", 3), 3)
-                Return _msgDays
+                Return If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgDays", 3), 3)
             Catch ex As Exception
                 Return 3
             End Try
@@ -45,8 +44,7 @@ Public Class MessageCommFunc
             '设置msgBox值在注册表里 HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM\ msgBox   1表示显示,2表示不显示
             Try
                 ' Returns 1, show, when the value is absent or not numeric. 2 means do not show.
-                Dim _msgBox As Integer = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgBox", 1), 1)
-                Return _msgBox
+                Return If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgBox", 1), 1)
             Catch ex As Exception
                 Return 1
             End Try
@@ -64,8 +62,7 @@ Public Class MessageCommFunc
             Try
                 ''通过注册表获取设置msgVoice值
                 ''save in register \HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM\msgVoice 1表示有声音,2表示没有声音
-                Dim _msgVoice As Integer = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgVoice", 1), 1)
-                Return _msgVoice
+                Return If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDMS\PDM", "msgVoice", 1), 1)
             Catch ex As Exception
                 Return 1
             End Try
