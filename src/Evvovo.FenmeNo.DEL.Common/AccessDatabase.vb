@@ -30,8 +30,7 @@ Public Class AccessDatabase
     ''' </summary>
     Public Shared ReadOnly Property DatabaseType() As String
         Get
-            Dim rtnValue As String = "sql"
-            Return rtnValue
+            Return "sql"
         End Get
     End Property
     Public Shared Sub ExcuteReduceTransIsolation()
@@ -289,8 +288,7 @@ Public Class AccessDatabase
     ''' <returns> DbConnection对象 </returns>
     ''' <remarks></remarks>
     Public Shared Function CreateConnection(ByVal db As Database) As System.Data.Common.DbConnection
-        Dim connection As System.Data.Common.DbConnection = db.CreateConnection()
-        Return connection
+        Return db.CreateConnection()
     End Function
     ''' <summary>
     ''' 执行从数据库中得到结果集的第一行的第一列
