@@ -16,9 +16,7 @@ Public Class BrlCommFunc
         Dim opt As New DEL.Rule.UserOption
         opt.UserId = sUserId
         opt.OptType = sOptType
-        Dim value As String
-        value = opt.GetSingleValue(sValueName)
-        Return value
+        Return opt.GetSingleValue(sValueName)
     End Function
 
     '将客户端发生的事件保存到服务器数据库上

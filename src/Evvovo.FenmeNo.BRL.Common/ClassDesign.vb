@@ -13,9 +13,7 @@ Imports Evvovo.FenmeNo.DEL.Common.Data
 Public Class ClassDesign
 
     Public Shared Function MakeOid(ByVal clsId As String, ByVal id As String) As String
-        Dim oid As String
-        oid = "@" & clsId & "@" & id
-        Return oid
+        Return "@" & clsId & "@" & id
     End Function
 
     Public Shared Sub SplitOid(ByVal oid As String, Optional ByRef clsId As String = "", Optional ByRef id As String = "")

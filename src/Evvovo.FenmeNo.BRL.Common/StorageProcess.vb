@@ -304,8 +304,7 @@ SetNames:
     ''' 取指定件的件数
     ''' </summary>
     Public Function Sp_Bom_GetPartNumber(ByVal iType As Integer, ByVal superId As String, ByVal superVer As Integer, ByVal subId As String, ByVal cfgId As Integer, ByVal innerCode As String, ByVal groupName As String, ByVal viewtype As Integer) As Double
-        Dim dpnum As Double = -2
-        Return dpnum
+        Return -2
     End Function
 
     ''' <summary>
