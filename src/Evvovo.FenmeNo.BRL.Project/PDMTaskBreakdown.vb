@@ -35,8 +35,7 @@ Public Class PDMTaskBreakdown
 		Get
 			' Accessors act on Tables(defDB).Rows(CurrentRow), so a row must be current.
 			' Getters trim; setters store the value as given.
-			Dim value As String = Tables(defDB).Rows(CurrentRow)("task").ToString.Trim()
-			Return value
+			Return Tables(defDB).Rows(CurrentRow)("task").ToString.Trim()
 		End Get
 		Set(ByVal Value As String)
 			Tables(defDB).Rows(CurrentRow)("task") = Value
@@ -53,8 +52,7 @@ Public Class PDMTaskBreakdown
 	''' -----------------------------------------------------------------------------
 	Public Property TaskChild() As String
 		Get
-			Dim value As String = Tables(defDB).Rows(CurrentRow)("taskChild").ToString.Trim()
-			Return value
+			Return Tables(defDB).Rows(CurrentRow)("taskChild").ToString.Trim()
 		End Get
 		Set(ByVal Value As String)
 			Tables(defDB).Rows(CurrentRow)("taskChild") = Value
