@@ -15,8 +15,7 @@ Public Class CommFunc
             MsgBox("非法调用格式!", vbInformation)
             Return ""
         End If
-        Dim OleImgStr As String = "p^d^m^^^" & User
-        Return OleImgStr
+        Return "p^d^m^^^" & User
     End Function
 
     ''' <summary>
@@ -35,9 +34,7 @@ Public Class CommFunc
     ''' 格式化时间
     ''' </summary>
     Public Shared Function FormatTime(ByVal dTime As Object) As Date
-        Dim tDate As Date
-        tDate = CDate(Format(dTime, "yyyy-MM-dd HH:mm:ss"))
-        Return tDate
+        Return CDate(Format(dTime, "yyyy-MM-dd HH:mm:ss"))
     End Function
     ''' <summary>
     ''' 检擦字串中是否包含以下特殊字符：~ ! 　@　 $　 % 　 ^ 　&　 * 　\　　/　
@@ -124,9 +121,7 @@ Public Class CommFunc
         outString = Replace(outString, Chr(13), "")
         outString = Replace(outString, Chr(9), "")
 
-        Dim strTemp As String
-        strTemp = Trim(outString)
-        Return strTemp
+        Return Trim(outString)
     End Function
 
     Public Shared Function ConversionSQL(ByVal sqlCommand As String) As String
