@@ -6,9 +6,7 @@ Public Module ResourceComm
     ''' </summary>
     Public Function GetResourceInfo(ByVal id As String) As String
         Try
-            Dim rm_value As String
-            rm_value = My.Resources.Resources.ResourceManager.GetString(id)
-            Return CStr(rm_value)
+            Return My.Resources.Resources.ResourceManager.GetString(id)
         Catch ex As Exception
             MsgBox(ex.Message)
             Return ""
@@ -39,10 +37,8 @@ Public Module ResourceComm
 
     Public Function GetResourceICO(ByVal id As String) As Icon
         Try
-            Dim rm_gif As Icon
             ' A non-Icon resource makes CType throw, so this returns Nothing after a message.
-            rm_gif = CType(My.Resources.Resources.ResourceManager.GetObject(id), Icon)
-            Return rm_gif
+            Return CType(My.Resources.Resources.ResourceManager.GetObject(id), Icon)
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
@@ -50,9 +46,7 @@ Public Module ResourceComm
     End Function
     Public Function GetResourceImage(ByVal id As String) As Bitmap
         Try
-            Dim rm_gif As Bitmap
-            rm_gif = CType(My.Resources.Resources.ResourceManager.GetObject(id), Bitmap)
-            Return rm_gif
+            Return CType(My.Resources.Resources.ResourceManager.GetObject(id), Bitmap)
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
