@@ -40,18 +40,12 @@ Public Class Menu
 	''' </summary>
 	Default Public ReadOnly Property Item(ByVal indexKey As Integer) As MenuItem
 		Get
-			Dim v As MenuItem
-
-			v = CType(m_col(indexKey), MenuItem)
-			Return v
+			Return CType(m_col(indexKey), MenuItem)
 		End Get
 	End Property
 
 	Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-		Dim iter As System.Collections.IEnumerator
-
-		iter = m_col.GetEnumerator
-		Return iter
+		Return m_col.GetEnumerator
 	End Function
 
 	Public Sub Clear()
