@@ -61,21 +61,21 @@ Public Class Define
         If g_FunctionConfig.HasView Then
             ' GetValue returns Nothing when the key is absent and "" only when the value name
             ' is missing, so both cases are handled below.
-            Dim test As String = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\pdmsviewtype", "viewtype", ""))
-            If test Is Nothing Then test = ""
-            If test = "" Then
+            Dim viewName As String = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\pdmsviewtype", "viewtype", ""))
+            If viewName Is Nothing Then viewName = ""
+            If viewName = "" Then
                 ' Name and value are always set together, and every fallback path uses the
                 ' designer view with value 1.
                 g_View.CurViewName = Common.Resource.ResourceComm.GetResourceInfo("M_Disigner")
                 g_View.CurViewValue = 1
             Else
-                If g_View.IsExistViewtype(test) Then
-                    g_View.CurViewName = Trim(test)
-                    g_View.CurViewValue = g_View.GetValueFromName(test)
+                If g_View.IsExistViewtype(viewName) Then
+                    g_View.CurViewName = Trim(viewName)
+                    g_View.CurViewValue = g_View.GetValueFromName(viewName)
                 Else
                     ' A stored view that no longer exists is reported to the user and replaced
                     ' by the designer view. The registry entry is left as it is.
-                    MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_NoticeCurrentDefaultView") & test & Common.Resource.ResourceComm.GetResourceInfo("M_NotInSystemHadDesignViewSetToDefaultView"), MsgBoxStyle.Information)
+                    MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_NoticeCurrentDefaultView") & viewName & Common.Resource.ResourceComm.GetResourceInfo("M_NotInSystemHadDesignViewSetToDefaultView"), MsgBoxStyle.Information)
                     g_View.CurViewName = Common.Resource.ResourceComm.GetResourceInfo("M_Disigner")
                     g_View.CurViewValue = 1
                 End If
