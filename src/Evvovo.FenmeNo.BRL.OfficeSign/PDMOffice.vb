@@ -22,7 +22,7 @@ Public Class PDMOffice
         ' picks its entries by Objclassid. Members of Item(i) are resolved late-bound, so an
         ' entry without Objclassid, Objclassname or objright fails only at run time, partway
         ' through the sheet.
-        Dim xlwb2 As Excel.Application
+        Dim xlApp As Excel.Application
         Dim wksheets As Excel.Sheets
         Dim wkbook As Excel._Workbook
         Dim wksheet As Excel._Worksheet
@@ -37,9 +37,9 @@ Public Class PDMOffice
         ' Each call starts its own Excel instance and shows it before filling, so rows appear
         ' as they are written. xlWBATWorksheet gives a workbook with a single worksheet, which
         ' Item(1) picks. The instance is never quit here; it stays open for the user.
-        xlwb2 = New Excel.Application
-        xlwb2.Visible = True
-        wkbooks = xlwb2.Workbooks
+        xlApp = New Excel.Application
+        xlApp.Visible = True
+        wkbooks = xlApp.Workbooks
         wkbook = wkbooks.Add(Excel.XlWBATemplate.xlWBATWorksheet)
         wksheets = wkbook.Worksheets
         wksheet = wksheets.Item(1)
@@ -1041,7 +1041,7 @@ Public Class PDMOffice
             ' The file is saved only after the last row is written, so an exception anywhere
             ' above leaves no file at fileName from this call.
             wksheet.SaveAs(fileName) '另存到文件地址
-            xlwb2.Workbooks.Open(fileName) '打开文件
+            xlApp.Workbooks.Open(fileName) '打开文件
 
         Catch ex As Exception
             Throw ex
