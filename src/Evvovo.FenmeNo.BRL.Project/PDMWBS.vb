@@ -132,7 +132,7 @@ Public Class PDMWBS
 		dr.Close()
 	End Sub
 
-	Public Function GetWBSId(ByRef arr3x() As String) As Boolean
+	Public Function GetWBSId(ByRef wbsIds() As String) As Boolean
 		Dim i As Integer
 		Dim flag As Boolean = False
 		' Lists only dictionaries that have hierarchy rows.
@@ -143,11 +143,11 @@ Public Class PDMWBS
 				' Entries start at index 1, so index 0 is not filled by this loop. Always
 				' returns True.
 				i += 1
-				ReDim Preserve arr3x(i)
-				arr3x(i) = Trim(dr("wbsid").ToString)
+				ReDim Preserve wbsIds(i)
+				wbsIds(i) = Trim(dr("wbsid").ToString)
 			End While
 		Else
-			ReDim arr3x(0)
+			ReDim wbsIds(0)
 		End If
 		dr.Close()
 		flag = True
@@ -156,7 +156,7 @@ Public Class PDMWBS
 
 	Public Function GetWBSPrj(ByVal wbsID As String) As String()
 
-		Dim arr3x() As String, i As Integer, sql As String
+		Dim projectIds() As String, i As Integer, sql As String
 		Dim dr As BaseDataReader
 
 		Try
@@ -173,13 +173,13 @@ Public Class PDMWBS
 			End If
 
 			While dr.Read
-				ReDim Preserve arr3x(i)
-				arr3x(i) = dr("id").ToString
+				ReDim Preserve projectIds(i)
+				projectIds(i) = dr("id").ToString
 				i = i + 1
 			End While
 			dr.Close()
 
-			GetWBSPrj = arr3x
+			GetWBSPrj = projectIds
 
 		Catch ex As Exception
 			If dr IsNot Nothing AndAlso Not dr.IsClosed Then
