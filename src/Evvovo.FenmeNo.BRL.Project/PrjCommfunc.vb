@@ -674,7 +674,7 @@ Public Class PrjCommfunc
     ''' </summary>
     Private Shared Function GetOneBranchColl(ByVal branchId As String, ByVal startTime As Date, ByVal endTime As Date, ByVal prop As ClassProp.ClassProperty) As Collection
         Dim oneBrancheColl As New Collection '存放单个公司的总数
-        Dim tB As Collection
+        Dim typeTotals As Collection
         Try
             Dim values() As String
             Dim temValue As String
@@ -695,9 +695,9 @@ Public Class PrjCommfunc
             values = Split(temValue, ",")
             Dim value As String
             For Each value In values
-                tB = New Collection
-                tB = GetBranchTypeTotol(branchId, startTime, endTime, prop.Name, value)
-                oneBrancheColl.Add(tB)
+                typeTotals = New Collection
+                typeTotals = GetBranchTypeTotol(branchId, startTime, endTime, prop.Name, value)
+                oneBrancheColl.Add(typeTotals)
             Next
         Catch ex As Exception
             Throw
