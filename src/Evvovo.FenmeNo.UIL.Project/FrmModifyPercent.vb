@@ -10,17 +10,17 @@ Public Class FrmModifyPercent
     Public TaskId As String
     Public TaskCompletePercent As Integer
     Private Sub ButtonOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOk.Click
-        Dim decCopmlet As Integer = NumericUpDownPercent.Value
+        Dim completePercent As Integer = NumericUpDownPercent.Value
 
         ' Choosing Cancel in the message box saves nothing and leaves the dialog open.
-        If MsgBox(ResourceComm.GetResourceInfo("M_confupdtaskcom") & "【" & decCopmlet & "%】" & ResourceComm.GetResourceInfo("M_ma") & "?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Ok Then
+        If MsgBox(ResourceComm.GetResourceInfo("M_confupdtaskcom") & "【" & completePercent & "%】" & ResourceComm.GetResourceInfo("M_ma") & "?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Ok Then
             Dim objTask As New PDMTask
             ' Quotes are doubled so the id stays one SQL literal, e.g. a'b becomes 'a''b'.
             objTask.DbSelect("where id ='" & Replace(TaskId, "'", "''") & "'", BaseDataSet.SelectType.Normal)
-            objTask.Progress = decCopmlet
+            objTask.Progress = completePercent
             objTask.Update()
 
-            TaskCompletePercent = decCopmlet
+            TaskCompletePercent = completePercent
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()

@@ -337,9 +337,9 @@ Public Class FrmProjectEdit
                 End If
                 ' The first five characters of SelSend are dropped, and the remainder is used as
                 ' the person id.
-                Dim testUser As String = Mid(objSelUser.SelSend, 6)
+                Dim personId As String = Mid(objSelUser.SelSend, 6)
 
-                DataGridViewAttr.CurrentCell.Value = testUser & "(" & Define.g_Person.GetPsnName(testUser) & ")"
+                DataGridViewAttr.CurrentCell.Value = personId & "(" & Define.g_Person.GetPsnName(personId) & ")"
 
             Case "org"     '选择组织
                 objSelUser.IsMessage = False
@@ -351,13 +351,13 @@ Public Class FrmProjectEdit
                     objSelUser.Dispose()
                     Return '取消则退出
                 End If
-                Dim testUsr1 As String = objSelUser.SelSend
-                If testUsr1 = "" Then
+                Dim selectedOrgs As String = objSelUser.SelSend
+                If selectedOrgs = "" Then
                     DataGridViewAttr.CurrentCell.Value = ""
                 Else
                     ' The last character of SelSend is dropped, and the remainder is used as the
                     ' organisation id. An empty selection clears the cell.
-                    DataGridViewAttr.CurrentCell.Value = testUsr1.Substring(0, testUsr1.Length - 1) & "(" & PrjCommfunc.GetOrgNameById(testUsr1.Substring(0, testUsr1.Length - 1)) & ")"
+                    DataGridViewAttr.CurrentCell.Value = selectedOrgs.Substring(0, selectedOrgs.Length - 1) & "(" & PrjCommfunc.GetOrgNameById(selectedOrgs.Substring(0, selectedOrgs.Length - 1)) & ")"
 
                 End If
         End Select
