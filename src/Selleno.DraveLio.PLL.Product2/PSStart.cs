@@ -923,11 +923,11 @@ namespace Selleno.DraveLio.PLL.Product2
             if (expression == null || master == null || revision == null || iter == null)
                 return "";
 
-            // ll starts as a copy of the template, and each substituted token is removed from it.
-            // If nothing was substituted, label still equals ll at the end. The node text is then
+            // strippedTemplate starts as a copy of the template, and each substituted token is removed from it.
+            // If nothing was substituted, label still equals strippedTemplate at the end. The node text is then
             // cleared, so a template without recognised tokens gives "".
             string label = expression;
-            string ll = label;
+            string strippedTemplate = label;
 
             //自定义属性
             int canDo;
@@ -952,7 +952,7 @@ namespace Selleno.DraveLio.PLL.Product2
                             attrValueString = ModelContext.GetSpecTypeNameByOid(new Guid(attrValueString), attr.SpecialType);
                         label = label.Replace("[" + attr.Name + "]", attrValueString);
                     }
-                    ll = ll.Replace("[" + attr.Name + "]", "");
+                    strippedTemplate = strippedTemplate.Replace("[" + attr.Name + "]", "");
                 }
             }
 
@@ -992,7 +992,7 @@ namespace Selleno.DraveLio.PLL.Product2
                             else
                                 label = label.Replace("{" + attr.AttrName + "}", master.GetAttrValue(attr.AttrName) == null ? "" : master.GetAttrValue(attr.AttrName).ToString());
                         }
-                        ll = ll.Replace("{" + attr.AttrName + "}", "");
+                        strippedTemplate = strippedTemplate.Replace("{" + attr.AttrName + "}", "");
                     }
                 }
 
@@ -1009,14 +1009,14 @@ namespace Selleno.DraveLio.PLL.Product2
                         else
                             value = value.ToString();
                         label = label.Replace("{" + attr.AttrName + "}", (string)value);
-                        ll = ll.Replace("{" + attr.AttrName + "}", "");
+                        strippedTemplate = strippedTemplate.Replace("{" + attr.AttrName + "}", "");
                     }
                 }
             }
            
             // This clears the text when no token was replaced. See the note at the start of the
             // method.
-            if (label == ll)
+            if (label == strippedTemplate)
                 label = "";
 
             return label;
@@ -1091,7 +1091,7 @@ namespace Selleno.DraveLio.PLL.Product2
                 return "";
             string label = expression;
 
-            string ll = label;
+            string strippedTemplate = label;
 
             //首先转换自定义属性
             foreach (DEMetaAttribute attr in attributes)
@@ -1119,7 +1119,7 @@ namespace Selleno.DraveLio.PLL.Product2
                         label = label.Replace("[" + attr.Name + "]", PrincipalRepository.GetPrincipalName((Guid)obj));
                     else
                         label = label.Replace("[" + attr.Name + "]", Convert.ToString(obj));
-                    ll = ll.Replace("[" + attr.Name + "]", "");
+                    strippedTemplate = strippedTemplate.Replace("[" + attr.Name + "]", "");
                 }
             }
 
@@ -1157,7 +1157,7 @@ namespace Selleno.DraveLio.PLL.Product2
                             else
                                 label = label.Replace("{" + attr.AttrName + "}", sbzItem.GetAttrValue(attr.AttrClass, attr.AttrName) == null ? "" : sbzItem.GetAttrValue(attr.AttrClass, attr.AttrName).ToString());
                         }
-                        ll = ll.Replace("{" + attr.AttrName + "}", "");
+                        strippedTemplate = strippedTemplate.Replace("{" + attr.AttrName + "}", "");
                     }
                 }
 
@@ -1172,13 +1172,13 @@ namespace Selleno.DraveLio.PLL.Product2
                         else
                             value = value.ToString();
                         label = label.Replace("{" + attr.AttrName + "}", (string)value);
-                        ll = ll.Replace("{" + attr.AttrName + "}", "");
+                        strippedTemplate = strippedTemplate.Replace("{" + attr.AttrName + "}", "");
                     }
                 }
             }
 
             // As in the other overload, a template with nothing substituted gives "".
-            if (label == ll)
+            if (label == strippedTemplate)
                 label = "";
 
             return label;
