@@ -1225,20 +1225,20 @@ namespace Selleno.DraveLio.PLL.Product2
             int _CompareLength = 0;//比较匹配次数为短的字符长度,与length的结果&
             string _ContainString = "";//a和b一共包含的字符
             int j = a.Length - b.Length;
-            // Despite its name, this ends up holding the shorter length, and j holds the length
+            // This ends up holding the shorter length, and j holds the length
             // difference. The loop indexes both strings only up to this length.
-            int _str_long_length = b.Length;
+            int _str_short_length = b.Length;
 
             if (j <= 0)
             {
                 j = -j;
-                _str_long_length = a.Length;
+                _str_short_length = a.Length;
             }
             int i;
             // Each position compares a[i] with b[i] directly, so the result depends on alignment
             // from the start. Shifting one string by one character can drop the positional matches
             // to zero.
-            for (i = 0; i < _str_long_length; i++)
+            for (i = 0; i < _str_short_length; i++)
             {
                 if (a[i] == b[i])
                 {
@@ -1271,14 +1271,14 @@ namespace Selleno.DraveLio.PLL.Product2
             if (_GoWith_continue_linshi != 0)
                 _GoWith_continue = _GoWith_continue + _GoWith_continue_linshi / 2;
             //a.扩大两个相同字符串的相似度计算精度
-            double _aa = _CompareLength * 0.5 / (_str_long_length + j) + _GoWith_continue * 0.2 / (_str_long_length / 2);
+            double _similarity = _CompareLength * 0.5 / (_str_short_length + j) + _GoWith_continue * 0.2 / (_str_short_length / 2);
             //b.当两个字符串完全相等相似度则小于1
-            if (_aa == 0.7) _aa = 1;
+            if (_similarity == 0.7) _similarity = 1;
             // c.修正值：
             //当前比较匹配字符的相似度准确度的一个修正值(在比较的字符长度+本身一样的长度)
-            else _aa += (_ContainString.Length - _CompareLength) * 0.3 / _str_long_length;
+            else _similarity += (_ContainString.Length - _CompareLength) * 0.3 / _str_short_length;
             //NaN表示不存在数字：
-            if (_aa.Equals(Double.NaN))
+            if (_similarity.Equals(Double.NaN))
             {
                 // When the score is NaN and b occurs inside a, the length ratio is returned
                 // instead. For example, "abcdefghij" containing "a" gives 1 / (10 * 10.0) = 0.01.
@@ -1289,10 +1289,10 @@ namespace Selleno.DraveLio.PLL.Product2
                 }
                 else
                 {
-                    return _aa;
+                    return _similarity;
                 }
             }
-            return _aa;
+            return _similarity;
         }
 
         #endregion
