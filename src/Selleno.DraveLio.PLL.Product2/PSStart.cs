@@ -278,18 +278,18 @@ namespace Selleno.DraveLio.PLL.Product2
         public static void CopyTmpBlobAttrsInPPCard(DEItemIteration2 tagIter, DEItemIteration2 srcIter)
         {
             //封面信息
-            object sizeObj = srcIter.GetAttrValue("COVERFILE");
+            object fileObj = srcIter.GetAttrValue("COVERFILE");
             // The three template attributes are copied as raw values with no type check. The same
             // object reference ends up on both iterations.
-            tagIter.SetAttrValue("COVERFILE", sizeObj);
+            tagIter.SetAttrValue("COVERFILE", fileObj);
 
             //首页信息
-            sizeObj = srcIter.GetAttrValue("MAINPAGEFILE");
-            tagIter.SetAttrValue("MAINPAGEFILE", sizeObj);
+            fileObj = srcIter.GetAttrValue("MAINPAGEFILE");
+            tagIter.SetAttrValue("MAINPAGEFILE", fileObj);
 
             //后续页信息
-            sizeObj = srcIter.GetAttrValue("NEXTPAGEFILE");
-            tagIter.SetAttrValue("NEXTPAGEFILE", sizeObj);
+            fileObj = srcIter.GetAttrValue("NEXTPAGEFILE");
+            tagIter.SetAttrValue("NEXTPAGEFILE", fileObj);
         }
 
         public static void UpdateTmpClobInPPCard(DEItemIteration2 iter)
