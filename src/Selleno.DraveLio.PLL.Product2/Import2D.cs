@@ -1395,20 +1395,20 @@ namespace Selleno.DraveLio.PLL.Product2
       }
 
       //取得当前的明细表，若标题中无法找到定位标记，将所有数据判定为第一个标题栏
-      private Selleno.DraveLio.PLL.Product2.CatchItem GetCurCathItem(ArrayList catchItems,string flag)
+      private Selleno.DraveLio.PLL.Product2.CatchItem GetCurCathItem(ArrayList catchItems,string locator)
       {
          if( catchItems.Count == 0 ) return null;
          // A locator without "<" attaches the block to the first title block. The expected format
          // is "…>…<attr>value", split on '>'. The attribute name is the second part without its
          // first character.
-         if( flag.IndexOf("<") == -1 ) return catchItems[0] as CatchItem;
-         string[] arrs = flag.Split(new char[]{'>'});
-         string sttr = arrs[1].Substring(1,arrs[1].Length-1);
+         if( locator.IndexOf("<") == -1 ) return catchItems[0] as CatchItem;
+         string[] arrs = locator.Split(new char[]{'>'});
+         string attrName = arrs[1].Substring(1,arrs[1].Length-1);
          string svalue = arrs[2].Trim();
          foreach( CatchItem item in catchItems)
          {
-            string ret = item.AttrValues[sttr] as string;
-            if(ret!=null && ret.Equals(svalue))
+            string itemValue = item.AttrValues[attrName] as string;
+            if(itemValue!=null && itemValue.Equals(svalue))
                return item;                        
          }
          return null;
