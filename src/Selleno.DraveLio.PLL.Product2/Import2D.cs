@@ -1168,7 +1168,7 @@ namespace Selleno.DraveLio.PLL.Product2
 
 				//Bom明细数据
 				StreamReader SrBom=null;
-				string pre_fuhao = GetNumberName();
+				string numberName = GetNumberName();
 				try
 				{
 					if(catchFileName.ToUpper().EndsWith(".GWD"))
@@ -1280,7 +1280,7 @@ namespace Selleno.DraveLio.PLL.Product2
 						// count ends reading.
 						if(numline==detailRowCount && lineNo-1 == altAttrCount)
 						{
-							if( itemBom != null )   AddBomItem(ref item,itemBom,pre_fuhao);					
+							if( itemBom != null )   AddBomItem(ref item,itemBom,numberName);					
 							itemBom = null;
 							try
 							{
@@ -1323,16 +1323,16 @@ namespace Selleno.DraveLio.PLL.Product2
 						{
 							lineNo=0;
 							if( itemBom != null )
-							{ AddBomItem(ref item,itemBom,pre_fuhao);}					
+							{ AddBomItem(ref item,itemBom,numberName);}					
 
 							itemBom = new CatchBomItem();
 							numline++;
 						}
 						// lineNo counts lines since the "---->" marker, so attribute number n is
 						// the n-th line after the marker.
-						foreach(int s_int in lst_extAttr)
+						foreach(int attrLineNo in lst_extAttr)
 						{
-							if(lineNo == s_int)
+							if(lineNo == attrLineNo)
 							{
 								try
 								{
@@ -1347,7 +1347,7 @@ namespace Selleno.DraveLio.PLL.Product2
 					}	
 					if( itemBom != null ) 
 					{            
-						AddBomItem(ref item,itemBom,pre_fuhao);					
+						AddBomItem(ref item,itemBom,numberName);					
 					}
 				}
 				finally
