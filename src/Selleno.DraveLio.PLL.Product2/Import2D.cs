@@ -2184,8 +2184,8 @@ namespace Selleno.DraveLio.PLL.Product2
 					// Every column other than the ID and the source file takes the file name
 					// without its extension.
 					string strTemp = System.IO.Path.GetFileName(fileName);
-					string strNull = System.IO.Path.GetExtension(fileName);
-					string strName = strTemp.Substring(0,strTemp.Length - strNull.Length);
+					string strExt = System.IO.Path.GetExtension(fileName);
+					string strName = strTemp.Substring(0,strTemp.Length - strExt.Length);
 					rowItemFile[name] = strName;
 				}
 			}
