@@ -49,7 +49,7 @@ namespace Selleno.DraveLio.PLL.Product2
             // left unchanged.
             if (ext != ".DWG") return true;
             int retValue = 1;
-            int hiRevOid, hiMasterOid;
+            int newRevNum, newIterNum;
             System.Collections.Hashtable hsSignPic = new System.Collections.Hashtable();
             // The path is upper-cased before it is handed to the extraction and signing calls.
             inputFile = inputFile.ToUpper();
@@ -72,9 +72,9 @@ namespace Selleno.DraveLio.PLL.Product2
                 int mask = 1;
                 mask += 2;
                 mask += 4;
-                ArrayList aid = SignatureUtil.GetProcessSignsOfReCord(item.MasterOid, item.RevNum, item.IterNum, user.Oid, mask,  out hiRevOid, out hiMasterOid);
+                ArrayList signInfos = SignatureUtil.GetProcessSignsOfReCord(item.MasterOid, item.RevNum, item.IterNum, user.Oid, mask,  out newRevNum, out newIterNum);
 
-                if (aid.Count == 0) 
+                if (signInfos.Count == 0) 
                 {
                     err = "没有需要输出的签字信息。";
                     return false;
@@ -82,17 +82,17 @@ namespace Selleno.DraveLio.PLL.Product2
 
                 DEDownloadSignaturFile file = new DEDownloadSignaturFile();
                 file.Item = item;
-                file.SignatureInfos = aid; 
+                file.SignatureInfos = signInfos; 
 
-                string util = null ;
+                string modFile = null ;
                 //找出可以提取wfk信息的mod文件
-                System.Collections.Hashtable hsTitle = GetPicContext(inputFile, mods,out util, out err);
+                System.Collections.Hashtable hsTitle = GetPicContext(inputFile, mods,out modFile, out err);
                 if (hsTitle == null || hsTitle.Count == 0)
                 {
                     // A matched mod with no title fields gets a message naming that mod. Otherwise
                     // the error from the last mod tried is kept, with a generic message only when
                     // that error is empty.
-                    if (util != null && util != "") err = "使用" + util + ",进行签字图纸提取，没有发现签字位置，可能是mod不匹配或mod的定位信息定制有问题" ;
+                    if (modFile != null && modFile != "") err = "使用" + modFile + ",进行签字图纸提取，没有发现签字位置，可能是mod不匹配或mod的定位信息定制有问题" ;
                     else if (err == null || err == "") err = "没有发现匹配的mod文件";
                     return false;
                 }
@@ -100,9 +100,9 @@ namespace Selleno.DraveLio.PLL.Product2
                 {
                     return false;
                 }
-                // util is the mod that extracted the title block. Signing uses the same mod so
+                // modFile is the mod that extracted the title block. Signing uses the same mod so
                 // that field positions match.
-                return SignPic(hsSignPic, util, inputFile, out err);
+                return SignPic(hsSignPic, modFile, inputFile, out err);
               
             }
             catch (Exception exp)
