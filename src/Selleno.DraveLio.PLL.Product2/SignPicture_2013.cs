@@ -454,7 +454,7 @@ namespace Selleno.DraveLio.PLL.Product2
         public static bool CheckAndSetInfo(DEDownloadSignaturFile signItem, Hashtable hsSign, Guid userOid,
             Hashtable hsTitle, out string err, string filedex)
         {
-            string signFile, picFile, format;
+            string signFile, fieldValue, format;
             DateTime orgtime;
             Hashtable hsDateTime = new Hashtable();
             err = null;
@@ -488,10 +488,10 @@ namespace Selleno.DraveLio.PLL.Product2
  
             // Signature images are copied into this fixed local folder before signing, which is
             // created if it does not exist.
-            string destTempFile = @"C:\dravelio\UserSign\";
-            if (!Directory.Exists(destTempFile))
+            string destTempDir = @"C:\dravelio\UserSign\";
+            if (!Directory.Exists(destTempDir))
             {
-                Directory.CreateDirectory(destTempFile);
+                Directory.CreateDirectory(destTempDir);
             }
 
             ArrayList key = new ArrayList(hsTitle.Keys);
@@ -501,21 +501,21 @@ namespace Selleno.DraveLio.PLL.Product2
 
                 // GetOutputValue is called once for every title field on the drawing. An empty
                 // result means the field is not a signing field and is skipped.
-                picFile = PrintUtil.GetOutputValue(signItem, sTitle, userOid, timeFormat,
+                fieldValue = PrintUtil.GetOutputValue(signItem, sTitle, userOid, timeFormat,
                    out signFile, out orgtime, picType);
-                if (string.IsNullOrEmpty(picFile)) continue;
+                if (string.IsNullOrEmpty(fieldValue)) continue;
                 else if (IsLateSign(hsDateTime, sTitle, orgtime))
                 {
                     // Titles ending in 日期 or 时间 are always written as text, even if a signature
                     // image exists.
                     if (sTitle.EndsWith("日期") || sTitle.EndsWith("时间"))
                     {
-                        hsSign[sTitle] = picFile; //日期型，使用字符串打印
+                        hsSign[sTitle] = fieldValue; //日期型，使用字符串打印
                     }
                     else if ((!string.IsNullOrEmpty(signFile)) && File.Exists(signFile))
                     {
                         //签字已生成，使用图片打印
-                        string tempFile = destTempFile + Path.GetFileNameWithoutExtension(signFile)
+                        string tempFile = destTempDir + Path.GetFileNameWithoutExtension(signFile)
                             + "." + picType;
 
                         try
@@ -525,12 +525,12 @@ namespace Selleno.DraveLio.PLL.Product2
                         }
                         catch
                         {
-                            hsSign[sTitle] = picFile;
+                            hsSign[sTitle] = fieldValue;
                         }
                     }
 
  
-                    else hsSign[sTitle] = picFile;  //签字文件不存在，使用字符串打印字符
+                    else hsSign[sTitle] = fieldValue;  //签字文件不存在，使用字符串打印字符
 
 
                     // A field that already holds text on the drawing is still signed; only a note
