@@ -680,14 +680,14 @@ namespace ProtelCommon
 				DataTable tab = null;
 				// Only the first worksheet (index 0) is read.
 				ExcelProvider.GetExcelData(supporingFile, 0, out tab);
-                CatchItem[] pcbinfos = instance.Analyze(tab, schInfo);
+                CatchItem[] catchItems = instance.Analyze(tab, schInfo);
 				// If the sheet produced no records, e.g. no root rows, processing falls back to
 				// the incoming record alone.
-				if (pcbinfos == null || pcbinfos.Length == 0)
+				if (catchItems == null || catchItems.Length == 0)
 				{
 					return instance.AnalyzeNoTableInfo(schInfo);
                 }
-				return pcbinfos;
+				return catchItems;
 			}
 			catch (Exception e)
 			{
