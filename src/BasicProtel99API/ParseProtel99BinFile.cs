@@ -534,17 +534,17 @@ namespace BasicProtel99API
         private int verifyBezier()
         {
             binReader.ReadBytes(6);
-            int iX = binReader.ReadInt16();
+            int iPointCount = binReader.ReadInt16();
             int iLen=4;
             // Each point takes 4 bytes. A zero or negative count reads no points.
-            while (iX > 0)
+            while (iPointCount > 0)
             {
                 byte[] byTemp = binReader.ReadBytes(iLen);
                 if (byTemp.Length != iLen)
                 {
                     return 0;
                 }
-                iX--;
+                iPointCount--;
             }
             return binReader.ReadByte();
         }
@@ -582,10 +582,10 @@ namespace BasicProtel99API
             binReader.ReadBytes(7);
             // The point count is signed 16-bit and the 7 bytes before it are skipped without
             // checking. Each point is then two unsigned 16-bit coordinates.
-            int iX = binReader.ReadInt16();
+            int iPointCount = binReader.ReadInt16();
 
             int iLen = 4;
-            while (iX > 0)
+            while (iPointCount > 0)
             {
                 byte[] byTemp = binReader.ReadBytes(iLen);
                 if (byTemp.Length != iLen)
@@ -601,7 +601,7 @@ namespace BasicProtel99API
                 int x = BitConverter.ToUInt16(byX,0);
                 int y = BitConverter.ToUInt16(byY,0);
                 ploy.addPoint(x,y);
-                iX--;
+                iPointCount--;
             }
 
             // Only the horizontal and vertical segments reported by the polyline are added to the
@@ -622,9 +622,9 @@ namespace BasicProtel99API
         private int verifyPolyline()
         {
             binReader.ReadBytes(7);
-            int iX = binReader.ReadInt16();
+            int iPointCount = binReader.ReadInt16();
             // A negative count gives a negative length here and ReadBytes throws.
-            int iLen = 4*iX;
+            int iLen = 4*iPointCount;
             byte[] byTemp = binReader.ReadBytes(iLen);
             if (byTemp.Length != iLen)
             {
@@ -647,16 +647,16 @@ namespace BasicProtel99API
         private int verifyPolygon()
         {
             binReader.ReadBytes(11);
-            int iX = binReader.ReadInt16();
+            int iPointCount = binReader.ReadInt16();
             int iLen = 4;
-            while (iX > 0)
+            while (iPointCount > 0)
             {
                 byte[] byTemp = binReader.ReadBytes(iLen);
                 if (byTemp.Length != iLen)
                 {
                     return 0;
                 }
-                iX--;
+                iPointCount--;
             }
             return binReader.ReadByte();
         }
@@ -763,8 +763,8 @@ namespace BasicProtel99API
         private int verifyWire()
         {
             binReader.ReadBytes(6);
-            int iX = binReader.ReadInt16();
-            int iLen = 4*iX;
+            int iPointCount = binReader.ReadInt16();
+            int iLen = 4*iPointCount;
             byte[] byTemp = binReader.ReadBytes(iLen);
             if (byTemp.Length != iLen)
             {
@@ -883,10 +883,10 @@ namespace BasicProtel99API
         {
             PloyLine ploy = new PloyLine();
             binReader.ReadBytes(6);
-            int iX = binReader.ReadInt16();
+            int iPointCount = binReader.ReadInt16();
 
             int iLen = 4;
-            while (iX > 0)
+            while (iPointCount > 0)
             {
                 byte[] byTemp = binReader.ReadBytes(iLen);
                 if (byTemp.Length != iLen)
@@ -902,7 +902,7 @@ namespace BasicProtel99API
                 int x = BitConverter.ToUInt16(byX, 0);
                 int y = BitConverter.ToUInt16(byY, 0);
                 ploy.addPoint(x, y);
-                iX--;
+                iPointCount--;
             }
 
             if (ploy.getHVLines() > 0)
