@@ -255,16 +255,16 @@ namespace BasicProtel99API
                 return false;
             }
             //跳过元件信息段，其基本定义参看SchOptionRec结构
-            int iPartCount = 15;
-            while (iPartCount > 0)
+            int iOptionStrCount = 15;
+            while (iOptionStrCount > 0)
             {
                 if (!verifyString())
                 {
                     break;
                 }
-                iPartCount--;
+                iOptionStrCount--;
             }
-            if (iPartCount > 0)
+            if (iOptionStrCount > 0)
             {
                 return false;
             }
@@ -1213,12 +1213,12 @@ namespace BasicProtel99API
             //3.PORT
             //4.SHEETSYMBOL
 
-            int iPartCount = 15;
+            int iOptionStrCount = 15;
             ArrayList lstDesFooter = new ArrayList();
             string strComment = "";
             string strText = "";
             string strKey = "";
-            while (iPartCount > 0)
+            while (iOptionStrCount > 0)
             {
                 if (!verifyString(out strText))
                 {
@@ -1226,11 +1226,11 @@ namespace BasicProtel99API
                 }
                 // The counter runs down from 15, so 15 is the first of the fifteen strings, 14 to
                 // 12 the next three, and 2 the fourteenth.
-                if (iPartCount == 15)
+                if (iOptionStrCount == 15)
                 {
                     strComment = strText;
                 }
-                else if (iPartCount < 15 && iPartCount > 11)
+                else if (iOptionStrCount < 15 && iOptionStrCount > 11)
                 {
                     // Empty strings are left out, so a part with all three of these entries empty
                     // adds no keys at all.
@@ -1239,7 +1239,7 @@ namespace BasicProtel99API
                         lstDesFooter.Add(strText);
                     }
                 }
-                else if (iPartCount == 2)
+                else if (iOptionStrCount == 2)
                 {
                     foreach (string head in lst)
                     {
@@ -1259,11 +1259,11 @@ namespace BasicProtel99API
                         }
                     }
                 }
-                iPartCount--;
+                iOptionStrCount--;
             }
             // A leftover count means a string was cut short and the loop stopped early, so the
             // section is rejected.
-            if (iPartCount > 0)
+            if (iOptionStrCount > 0)
             {
                 return false;
             }
