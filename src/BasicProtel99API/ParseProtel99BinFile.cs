@@ -1187,7 +1187,7 @@ namespace BasicProtel99API
             }
             // Holds every library reference of this part. Each one becomes the first field of a
             // key.
-            ArrayList lst = new ArrayList();
+            ArrayList lstLibRefs = new ArrayList();
             int iLibRefCount = binReader.ReadInt16();
             bool flagRet = true;
             string strTxt = "";
@@ -1198,7 +1198,7 @@ namespace BasicProtel99API
                 {
                     break;
                 }
-                lst.Add(strTxt);
+                lstLibRefs.Add(strTxt);
                 iLibRefCount--;
             }
             //跳过元件的Designator
@@ -1241,7 +1241,7 @@ namespace BasicProtel99API
                 }
                 else if (iOptionStrCount == 2)
                 {
-                    foreach (string head in lst)
+                    foreach (string libRef in lstLibRefs)
                     {
                         foreach (string strD2F in lstDesFooter)
                         {
@@ -1249,7 +1249,7 @@ namespace BasicProtel99API
                             // taken while the counter is 14 to 12, and the entry read at counter
                             // 2, joined by "|". The value is the entry read first, at counter 15.
                             // Example: references "R1","R2" and two such entries give four keys.
-                            strKey=head+Delimiter+strD2F+Delimiter+strText;
+                            strKey=libRef+Delimiter+strD2F+Delimiter+strText;
                             // Only the first comment seen for a key is kept; a later part that
                             // builds the same key never overwrites it.
                             if (!(c2d.ContainsKey(strKey)))
