@@ -212,9 +212,9 @@ namespace BasicProtel09API
         }
         private string removeSpace(string str)
         {
-            string strSpace = new string('\u3000', 1);
-            string strEmpty = new string(' ', 1);
-            return str.Replace(strEmpty, "").Replace(strSpace, "");
+            string strFullWidthSpace = new string('\u3000', 1);
+            string strAsciiSpace = new string(' ', 1);
+            return str.Replace(strAsciiSpace, "").Replace(strFullWidthSpace, "");
         }
     }
 
