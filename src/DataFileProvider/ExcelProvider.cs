@@ -161,14 +161,14 @@ namespace DataFileProvider
 				myCommand.Fill(tab2);
 				// Tables with no columns are left out of the schema list.
 				if (tab2.Columns.Count == 0) continue;
-				ArrayList l = new ArrayList(tab2.Columns.Count);
-				foreach (System.Data.DataColumn dt in tab2.Columns)
+				ArrayList columnNames = new ArrayList(tab2.Columns.Count);
+				foreach (System.Data.DataColumn col in tab2.Columns)
 				{
-					l.Add(dt.ColumnName.Trim());
+					columnNames.Add(col.ColumnName.Trim());
 				}
 				// Each entry is object[] { name, string[] columns }; the reader methods index
 				// entry[0] for the sheet name.
-				list.Add(new object[] { tableName, l.ToArray(typeof(string)) });
+				list.Add(new object[] { tableName, columnNames.ToArray(typeof(string)) });
 			}
 			return list;
 		}
