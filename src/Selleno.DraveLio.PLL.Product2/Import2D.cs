@@ -1007,10 +1007,10 @@ namespace Selleno.DraveLio.PLL.Product2
 								tempFileName = temp_dir + "\\" + System.IO.Path.GetFileNameWithoutExtension( fileName ) + "_" + Guid.NewGuid().ToString("N") + ".DWG";
         
 							//调用转换器GWD转档
-							int i=0;
-							i = CatchFile.GWD2DWG(fileName,tempFileName);
+							int convertRet=0;
+							convertRet = CatchFile.GWD2DWG(fileName,tempFileName);
         
-							if (i != 0)
+							if (convertRet != 0)
 							{
 								return null;
 							}
