@@ -31,8 +31,7 @@ Public Class StepConnection
 #Region "  属性  "
     Public Property WorkFlowStep() As String
         Get
-            Dim localValue As String = Tables(DefDB).Rows(CurrentRow)("step").ToString
-            Return localValue
+            Return Tables(DefDB).Rows(CurrentRow)("step").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(CurrentRow)("step") = Value
@@ -40,8 +39,7 @@ Public Class StepConnection
     End Property
     Public Property Result() As WfMgr.RouterLocationEnum
         Get
-            Dim localValue As WfMgr.RouterLocationEnum = CType(Tables(DefDB).Rows(CurrentRow)("result").ToString, WfMgr.RouterLocationEnum)
-            Return localValue
+            Return CType(Tables(DefDB).Rows(CurrentRow)("result").ToString, WfMgr.RouterLocationEnum)
         End Get
         Set(ByVal Value As WfMgr.RouterLocationEnum)
             Tables(DefDB).Rows(CurrentRow)("result") = Value
@@ -49,8 +47,7 @@ Public Class StepConnection
     End Property
     Public Property StepFollowing() As String
         Get
-            Dim localValue As String = Tables(DefDB).Rows(CurrentRow)("StepFollowing").ToString
-            Return localValue
+            Return Tables(DefDB).Rows(CurrentRow)("StepFollowing").ToString
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(CurrentRow)("StepFollowing") = Value
@@ -58,8 +55,7 @@ Public Class StepConnection
     End Property
     Public Property LoopFlag() As Integer
         Get
-            Dim localValue As Integer = CType(Tables(DefDB).Rows(CurrentRow)("LoopFlag"), Integer)
-            Return localValue
+            Return CType(Tables(DefDB).Rows(CurrentRow)("LoopFlag"), Integer)
         End Get
         Set(ByVal Value As Integer)
             Tables(DefDB).Rows(CurrentRow)("LoopFlag") = Value
@@ -67,8 +63,7 @@ Public Class StepConnection
     End Property
     Public Property InWhichOrBranch() As Integer
         Get
-            Dim localValue As Integer = CType(Tables(DefDB).Rows(CurrentRow)("InWhichOrBranch"), Integer)
-            Return localValue
+            Return CType(Tables(DefDB).Rows(CurrentRow)("InWhichOrBranch"), Integer)
         End Get
         Set(ByVal Value As Integer)
             Tables(DefDB).Rows(CurrentRow)("InWhichOrBranch") = Value
