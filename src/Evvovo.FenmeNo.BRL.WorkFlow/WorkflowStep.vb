@@ -507,12 +507,10 @@ Public Class TStepConnection
     '得到索引
     Public ReadOnly Property key() As String
         Get
-            Dim keyText As String
             ' Joins step, result and following step with "@", with the result as its numeric
             ' value. It identifies a link by the same three values that IndexString filters
             ' on.
-            keyText = Me.WorkFlowStep & "@" & Me.Result & "@" & Me.StepFollowing
-            Return keyText
+            Return Me.WorkFlowStep & "@" & Me.Result & "@" & Me.StepFollowing
         End Get
     End Property
 
