@@ -364,7 +364,7 @@ Public Class Steps
             Return CType(Me.Tables(defDB).Rows(Me.CurrentRow).Item("EndTime"), String)
         End Get
         Set(ByVal Value As String)
-            Me.Tables(defDB).Rows(Me.CurrentRow).Item("EndTime") = CType(Value, String)
+            Me.Tables(defDB).Rows(Me.CurrentRow).Item("EndTime") = Value
         End Set
     End Property
 
@@ -373,7 +373,7 @@ Public Class Steps
             Return CType(Me.Tables(defDB).Rows(Me.CurrentRow).Item("EstEndTime"), String)
         End Get
         Set(ByVal Value As String)
-            Me.Tables(defDB).Rows(Me.CurrentRow).Item("EstEndTime") = CType(Value, String)
+            Me.Tables(defDB).Rows(Me.CurrentRow).Item("EstEndTime") = Value
         End Set
     End Property
 
@@ -659,7 +659,7 @@ Public Class TStepConnection
     ''' outright; the rest are flagged Deleted and kept in the set.
     ''' </summary>
     Public Sub OnRemoveStep(ByVal stepId As String)
-        Dim view As New DataView(CType(Me.Tables(0), DataTable))
+        Dim view As New DataView(Me.Tables(0))
         view.RowFilter = "step='" & stepId & "' OR stepFollowing='" & stepId & "'"
         Dim iRow As Integer
         If view.Count > 0 Then
