@@ -540,15 +540,15 @@ Public Class TStepConnection
     Public Property IsDirty() As Boolean
         Get
             ' Any non-zero EditMode (Insert, Modified or Deleted) counts as dirty.
-            Return Me.EditMode <> 0
+            Return Me.EditMode <> PDMGlobal.EditModeEnum.None
         End Get
         Set(ByVal Value As Boolean)
             If Value Then
                 ' Only a clean row becomes Modified; an existing Insert or Deleted mark is
                 ' kept. Setting False clears any mark.
-                If Me.EditMode = 0 Then Me.EditMode = PDMGlobal.EditModeEnum.EditModeModified
+                If Me.EditMode = PDMGlobal.EditModeEnum.None Then Me.EditMode = PDMGlobal.EditModeEnum.EditModeModified
             Else
-                Me.EditMode = 0
+                Me.EditMode = PDMGlobal.EditModeEnum.None
             End If
         End Set
     End Property
