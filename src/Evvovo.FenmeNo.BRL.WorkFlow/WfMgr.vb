@@ -141,11 +141,11 @@ Public Class WfMgr
 
 
     Public Shared Function SendObjectMessage(ByVal obj As String, ByVal msg As String) As Boolean
-        Dim i As MsgBoxResult
-        i = MsgBox("Object: " & obj & Chr(13) & _
+        Dim answer As MsgBoxResult
+        answer = MsgBox("Object: " & obj & Chr(13) & _
             "Message:" & msg, vbOKCancel)
         ' True only when the user presses OK; Cancel or closing the box gives False.
-        SendObjectMessage = (i = MsgBoxResult.Ok)
+        SendObjectMessage = (answer = MsgBoxResult.Ok)
     End Function
 
     Public Shared Function ObjectCondition(ByVal oid As String, ByVal Condition As String) As Boolean
@@ -286,8 +286,8 @@ Public Class WfMgr
         Do While Not data.EOF
             If Trim(LCase(CStr(data.CurrentDataRow().Item("stepfollowing").ToString))) = Trim(LCase(wkfId & "." & "success")) Then Return True
 
-            Dim b1 As String = data.CurrentDataRow()("stepfollowing").ToString()
-            If (IsAvailableWkf(wkfId, b1) = True) Then Return True ' 如果参照的生命周期的成功分支可用，则认为参照生命周期的分支可用
+            Dim followingStepId As String = data.CurrentDataRow()("stepfollowing").ToString()
+            If (IsAvailableWkf(wkfId, followingStepId) = True) Then Return True ' 如果参照的生命周期的成功分支可用，则认为参照生命周期的分支可用
             data.MoveNext()
         Loop
 
@@ -341,10 +341,10 @@ Public Class WfMgr
         Do While Not wkf.EOF
             cls = wkf.ClassApplicable
             find = True
-            For Each i As String In objTypeCol
+            For Each objTypeId As String In objTypeCol
                 ' A workflow must apply to every listed type; an empty collection accepts every
                 ' workflow that has a success path.
-                If InStr(cls, i & "@") = 0 Then
+                If InStr(cls, objTypeId & "@") = 0 Then
                     find = False
                     Exit For
                 End If
@@ -400,7 +400,7 @@ Public Class WfMgr
                 rsTmp.Close()
                 Return ""
             End If
-            Dim sn As String = ""
+            Dim instanceIds As String = ""
             While rsTmp.Read()
 
 
@@ -414,15 +414,15 @@ Public Class WfMgr
                 Dim scalar As Object = AccessDatabase.ExecuteScalar(CommandType.Text, sql)
                 If scalar IsNot Nothing Then wkfins = scalar.ToString() Else wkfins = Nothing
                 If wkfins IsNot Nothing Then
-                    sn += Trim(wkfins) & "~~"
+                    instanceIds += Trim(wkfins) & "~~"
                 End If
             End While
 
             ' Drops the trailing "~~": "A~~B~~" becomes "A~~B"; with no match the result stays
             ' empty.
-            If sn <> "" Then sn = Mid(sn, 1, Len(sn) - 2)
+            If instanceIds <> "" Then instanceIds = Mid(instanceIds, 1, Len(instanceIds) - 2)
 
-            s = sn
+            s = instanceIds
             rsTmp.Close()
 
         End If
