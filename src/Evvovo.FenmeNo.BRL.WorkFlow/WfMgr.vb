@@ -284,7 +284,7 @@ Public Class WfMgr
         ' Depth-first: true once any success path reaches "<wkfId>.success", compared
         ' case-insensitively.
         Do While Not data.EOF
-            If Trim(LCase(CStr(data.CurrentDataRow().Item("stepfollowing").ToString))) = Trim(LCase(wkfId & "." & "success")) Then Return True
+            If Trim(LCase(data.CurrentDataRow().Item("stepfollowing").ToString)) = Trim(LCase(wkfId & "." & "success")) Then Return True
 
             Dim followingStepId As String = data.CurrentDataRow()("stepfollowing").ToString()
             If (IsAvailableWkf(wkfId, followingStepId) = True) Then Return True ' 如果参照的生命周期的成功分支可用，则认为参照生命周期的分支可用
