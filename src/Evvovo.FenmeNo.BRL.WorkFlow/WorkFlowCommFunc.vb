@@ -244,17 +244,17 @@ Public Class WorkFlowCommFunc
     End Function
 
     Public Shared Function GetAllFollowStep(ByVal Step1 As String, ByVal Step2 As String) As Collection
-        Dim c1 As New List(Of String)
-        Dim c2 As New Collection
-        GetWorkFlowFollowStep(Step1, c1)
-        For i As Integer = 0 To c1.Count - 1
-            If c1(i) = Step2 Then
+        Dim allFollowSteps As New List(Of String)
+        Dim stepsBefore As New Collection
+        GetWorkFlowFollowStep(Step1, allFollowSteps)
+        For i As Integer = 0 To allFollowSteps.Count - 1
+            If allFollowSteps(i) = Step2 Then
                 Exit For
             Else
-                c2.Add(c1(i))
+                stepsBefore.Add(allFollowSteps(i))
             End If
         Next
-        Return c2
+        Return stepsBefore
     End Function
 
     Public Shared Function GetFollowStep(ByVal currentStep As String, ByVal result As String, ByVal inwhichorbranch As String) As Collection
