@@ -76,7 +76,7 @@ Public Class BrlOrderPSM
                  "FROM prdphotoPSM ,partrevision WHERE prdphotoPSM.photoid = '" & QuoteSql(orderId) & "'" & _
                  " and prdphotopsm.subid=partrevision.id and prdphotopsm.subver=partrevision.version and viewtype=" & viewtype
         dataSet = New BaseDataSet("prdphotopsm")
-        dataSet.DbSelectFullSql(strSql, CType(BaseDataSet.SelectType.SortNull, BaseDataSet.SelectType))
+        dataSet.DbSelectFullSql(strSql, BaseDataSet.SelectType.SortNull)
         'sort null
         Return dataSet
     End Function
@@ -102,7 +102,7 @@ Public Class BrlOrderPSM
         Dim serial As Integer
 
         '获取视图类型组
-        Dim viewtypeCol As Collection = Define.g_View.GetAutoViewtypeCol1(CType(viewtype, Integer))
+        Dim viewtypeCol As Collection = Define.g_View.GetAutoViewtypeCol1(viewtype)
 
         ' All three loops share one transaction. Any failure, including a non-numeric quantity
         ' or version in the arrays, rolls everything back and returns the message instead of
@@ -125,7 +125,7 @@ Public Class BrlOrderPSM
                             If Not tmp.EOF Then
                                 ' The query sorts by serial descending, so the first row holds
                                 ' the current maximum.
-                                serial = CType(tmp.Serial, Integer) + 1
+                                serial = tmp.Serial + 1
                             Else
                                 serial = 1
                             End If
