@@ -98,7 +98,6 @@ Public Class BrlOrderPSM
                         ByVal numSubParts(,) As String) As String
         Dim data As New OrderPSM
         Dim i As Integer
-        Dim errInfo As String
         Dim serial As Integer
 
         '获取视图类型组
@@ -212,12 +211,10 @@ Public Class BrlOrderPSM
             Next
             AccessDatabase.CommitGlobalTransaction()
 
-            errInfo = ""
-            Return errInfo
+            Return ""
         Catch ex As Exception
             AccessDatabase.RollbackGlobalTransaction()
-            errInfo = ResourceComm.GetResourceInfo("M_SaveOrderDifferenceErrorReason") & ex.Message
-            Return errInfo
+            Return ResourceComm.GetResourceInfo("M_SaveOrderDifferenceErrorReason") & ex.Message
         End Try
     End Function
 
