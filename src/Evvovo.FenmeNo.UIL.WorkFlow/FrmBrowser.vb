@@ -167,10 +167,10 @@ Public Class FrmBrowser
     ''' Fills the list with the current page, or with every row when paging is off.
     ''' </summary>
     Private Sub ShowData()
-        Dim i As Boolean
+        Dim isOverdue As Boolean
         Dim classapplicable As String, classapplicablename As String
         Dim docTypeName As String
-        Dim ppp As Integer
+        Dim columnIndex As Integer
         Dim lvItem As ListViewItem
         Dim k As Integer
         Dim cellValue As Object
@@ -196,30 +196,30 @@ Public Class FrmBrowser
                 ' The first column's value becomes the item text. OkEvent and every menu handler
                 ' use that text as the object id.
                 lvItem = lvBrowser.Items.Add(.CurrentDataRow().Item(lvBrowser.Columns(0).Name).ToString, keyObject)
-                i = False
+                isOverdue = False
                 '计算是否超时
                 If (LCase(Trim(m_ClsID)) = "wkfins") Then
                     If (.CurrentDataRow("state").ToString = "运行") Then
                         If (DateDiff(DateInterval.Minute, CDate(.CurrentDataRow("EstEndTime")), CDate(DelCommFunc.DatNow())) > 0) Then
-                            i = True
+                            isOverdue = True
                         End If
                     End If
                 End If
                 If (LCase(Trim(m_ClsID)) = "stpins") Then
                     If (.CurrentDataRow("state").ToString = "就绪") Then
                         If (DateDiff(DateInterval.Minute, CDate(.CurrentDataRow("EstEndTime")), CDate(DelCommFunc.DatNow())) > 0) Then
-                            i = True
+                            isOverdue = True
                         End If
                     End If
                 End If
 
-                For ppp = 1 To lvBrowser.Columns.Count - 1
-                    cellValue = .CurrentDataRow().Item(lvBrowser.Columns(ppp).Name)
+                For columnIndex = 1 To lvBrowser.Columns.Count - 1
+                    cellValue = .CurrentDataRow().Item(lvBrowser.Columns(columnIndex).Name)
                     columnValue = IIf(IsDBNull(cellValue), "", cellValue)
                     ' Any cell whose text contains "2000-" is shown empty, whatever the column.
                     columnValue = IIf(InStr(columnValue, "2000-") > 0, "", columnValue)
-                    columnParam = LCase(lvBrowser.Columns(ppp).Name)
-                    If LCase(lvBrowser.Columns(ppp).Name) = "classapplicable" Then
+                    columnParam = LCase(lvBrowser.Columns(columnIndex).Name)
+                    If LCase(lvBrowser.Columns(columnIndex).Name) = "classapplicable" Then
                         classapplicablename = ""
                         ' Every piece must end with "@", e.g. "t1@t2@" becomes "name1,name2". The
                         ' type id itself stands in where no name is found.
@@ -268,7 +268,7 @@ Public Class FrmBrowser
                         lvItem.SubItems.Add(columnValue)
                     End If
                 Next
-                If i Then
+                If isOverdue Then
                     lvItem.ForeColor = Color.Red
                 End If
 
