@@ -224,7 +224,7 @@ Public Class FrmBrowser
                         ' Every piece must end with "@", e.g. "t1@t2@" becomes "name1,name2". The
                         ' type id itself stands in where no name is found.
                         Do While columnValue <> ""
-                            k = InStr(1, CType(columnValue, String), "@")
+                            k = InStr(1, columnValue, "@")
                             If k Then
                                 classapplicable = Strings.Left(columnValue, k - 1)
                                 docTypeName = GlobalDefine.Define.g_DocType.GetTypeName(classapplicable)
@@ -233,7 +233,7 @@ Public Class FrmBrowser
                                 Else
                                     classapplicablename = classapplicablename + docTypeName + ","
                                 End If
-                                columnValue = Mid(CType(columnValue, String), k + 1)
+                                columnValue = Mid(columnValue, k + 1)
                             End If
                         Loop
                         If classapplicablename.Length > 0 Then classapplicablename = Mid(classapplicablename, 1, classapplicablename.Length - 1)
@@ -411,9 +411,9 @@ ErrHandle:
                 ' Person, group and organisation ids are wrapped by MakeOid, while other classes
                 ' add the plain id. Every selected item is added.
                 If m_ClsID = "psn" Or m_ClsID = "wkg" Or m_ClsID = "org" Then
-                    m_SelectedObjects.Add(ClassDesign.MakeOid(m_ClsID, Trim(CType(objctitem.Text, String))))
+                    m_SelectedObjects.Add(ClassDesign.MakeOid(m_ClsID, Trim(objctitem.Text)))
                 Else
-                    m_SelectedObjects.Add(Trim(CStr(objctitem.Text)))
+                    m_SelectedObjects.Add(Trim(objctitem.Text))
                 End If
             Next
         End If
