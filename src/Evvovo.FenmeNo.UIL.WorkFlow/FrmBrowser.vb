@@ -74,9 +74,7 @@ Public Class FrmBrowser
     ''' </summary>
     Property ClassId() As String
         Get
-            Dim ClassId1 As String
-            ClassId1 = m_ClsID
-            Return ClassId1
+            Return m_ClsID
         End Get
         Set(ByVal ClassId1 As String)
             Me.m_ClsID = ClassId1
