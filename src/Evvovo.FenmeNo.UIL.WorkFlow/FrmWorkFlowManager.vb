@@ -668,7 +668,7 @@ Public Class FrmWorkFlowManager
 
         'step;进入步骤
         takebackId = TreeListWkf.FocusedNode.Item(3).ToString
-        Dim nostackFlag As Integer
+        Dim untreadMode As Integer
         Dim objwkfStep As String
         Try
             objwkfStep = wkfIns + "/Entry"
@@ -684,10 +684,10 @@ Public Class FrmWorkFlowManager
             End If
 
             '若是接收后全退:必须有设置退回步骤
-            nostackFlag = WorkFlowCommFunc.GetWorkFlowUntreadMode(wkfIns)
+            untreadMode = WorkFlowCommFunc.GetWorkFlowUntreadMode(wkfIns)
             Dim collStep As Collection = WorkFlowCommFunc.GetFollowStep(stepIns, "2", "4")
             ' Bit 1 of the untread mode requires at least one configured return step.
-            If collStep.Count = 0 And (nostackFlag And 1) <> 0 Then
+            If collStep.Count = 0 And (untreadMode And 1) <> 0 Then
                 MsgBox(ResourceComm.GetResourceInfo("M_wapnosetsresnore"), MsgBoxStyle.Information)
                 Exit Sub
             End If
@@ -698,7 +698,7 @@ Public Class FrmWorkFlowManager
             Dim frmChooseDestStep As New FrmWorkFlowChooseDest
             frmChooseDestStep.Tstepins = stepInstance
             frmChooseDestStep.ConnectionResult = 2
-            frmChooseDestStep.UntreadSelect = nostackFlag
+            frmChooseDestStep.UntreadSelect = untreadMode
             frmChooseDestStep.ShowDialog()
             If CStr(frmChooseDestStep.Tag) = "cancel" Then
                 frmChooseDestStep.Dispose()
@@ -710,7 +710,7 @@ Public Class FrmWorkFlowManager
             '删除相关的签字数据
             WorkFlowCommFunc.DeleteSignature(physicalFile, wkfIns, stepIns, clsId, fileName)
             '退回到这个任务之前的任务 所有还没有完成的任务的对象 相当于删除
-            Dim uds As New PdmWorkSpace
+            Dim workSpace As New PdmWorkSpace
             Dim colObj As Collection
             colObj = WorkFlowCommFunc.GetWorkFlowInstanceCorrelativeObject(wkfIns, 1, 0)
             If colObj.Count > 0 Then
@@ -719,14 +719,14 @@ Public Class FrmWorkFlowManager
                 For Each row As String() In colObj
                     '当前任务
                     If row(4) = takebackId Then
-                        uds.UpdateStatus( _
+                        workSpace.UpdateStatus( _
                                         row(0), _
                                         IIf(row(3) = "1", ResourceComm.GetResourceInfo("l"), row(2)), _
                                         PDMGlobal.CheckStates.Unlocked, _
                                         False, _
                                         PDMGlobal.CheckStates.Unlocked Or PDMGlobal.CheckStates.Committed)
                     ElseIf row(4).LastIndexOf("." + wkfStep) > 0 AndAlso row(4).EndsWith("." + wkfStep) Then
-                        uds.UpdateStatus( _
+                        workSpace.UpdateStatus( _
                                         row(0), _
                                         IIf(row(3) = "1", ResourceComm.GetResourceInfo("l"), row(2)), _
                                         PDMGlobal.CheckStates.ToBeCheckIn, _
