@@ -931,12 +931,12 @@ Public Class FrmWorkFlowManager
         End If
 
         If ManagerType = "ExamineWkf" Then
-            Dim docId As String = ""
+            Dim clsId As String = ""
             Dim name As String = ""
 
             If CType(tln.Tag, String).Contains("leaf") Then
                 name = tln.Item(3)
-                docId = BrlCommFunc.GetObjIdFromName(name)
+                clsId = BrlCommFunc.GetObjIdFromName(name)
                 If tln.ImageIndex = PartImageIndex Then
                     Me.ToolStripMenuItemLeafStructure.Visible = True
                     Me.ToolStripMenuItemLeafPlugView.Visible = False
@@ -947,7 +947,7 @@ Public Class FrmWorkFlowManager
                     Me.ToolStripMenuItemLeafStructure.Visible = False
                     ' A document type with any of the bits 64, 4 or 32 set gets neither of the
                     ' view items.
-                    If (g_DocType.GetTypeAttr(docId) And 64) = 64 Or (g_DocType.GetTypeAttr(docId) And 4) = 4 Or (g_DocType.GetTypeAttr(docId) And 32) = 32 Then    '图纸类型
+                    If (g_DocType.GetTypeAttr(clsId) And 64) = 64 Or (g_DocType.GetTypeAttr(clsId) And 4) = 4 Or (g_DocType.GetTypeAttr(clsId) And 32) = 32 Then    '图纸类型
                         Me.ToolStripMenuItemLeafView.Visible = False
                         Me.ToolStripMenuItemLeafPlugView.Visible = False
                     Else
@@ -1084,12 +1084,12 @@ Public Class FrmWorkFlowManager
     Private Sub ToolStripMenuItemLeafView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                                 Handles ToolStripMenuItemLeafView.Click
         Try
-            Dim name As String = ""
             Dim docId As String = ""
-            docId = BrlCommFunc.GetObjIdFromName(CType(Me.TreeListWkf.FocusedNode.Item(3), String))
-            name = CType(Me.TreeListWkf.FocusedNode.Tag, String).Substring(4)
+            Dim clsId As String = ""
+            clsId = BrlCommFunc.GetObjIdFromName(CType(Me.TreeListWkf.FocusedNode.Item(3), String))
+            docId = CType(Me.TreeListWkf.FocusedNode.Tag, String).Substring(4)
             Dim docVer As Integer = CType(Me.TreeListWkf.FocusedNode.Item(2), Integer)
-            PDMView.PartViewWithPDMBrowser(docId, name, CStr(docVer))
+            PDMView.PartViewWithPDMBrowser(clsId, docId, CStr(docVer))
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -1135,9 +1135,9 @@ Public Class FrmWorkFlowManager
         id = CType(Me.TreeListWkf.FocusedNode.Tag, String).Substring(4)
 
         Dim clsId As String
-        Dim wkfIns, wkfStep, docVer, docId As String
+        Dim wkfIns, wkfStep, docVer, clsName As String
         docVer = Me.TreeListWkf.FocusedNode.Item(2)
-        docId = Me.TreeListWkf.FocusedNode.Item(3)
+        clsName = Me.TreeListWkf.FocusedNode.Item(3)
         wkfStep = Me.TreeListWkf.FocusedNode.Item(1)
         Dim frmDoc As Form
 
@@ -1151,10 +1151,10 @@ Public Class FrmWorkFlowManager
 
         Dim isPart As Boolean
         If Me.TreeListWkf.FocusedNode.ImageIndex = PartImageIndex Then
-            clsId = BrlCommFunc.GetClassID(docId)
+            clsId = BrlCommFunc.GetClassID(clsName)
             isPart = True
         Else
-            clsId = BrlCommFunc.GetObjIdFromName(docId)
+            clsId = BrlCommFunc.GetObjIdFromName(clsName)
             isPart = False
         End If
 
