@@ -1548,11 +1548,11 @@ Public Class TWorkFlow
         drawingSurface.DrawLine(drawPen, beginPoint.X, beginPoint.Y, sideP2.X, sideP2.Y)
     End Sub
     Private Sub DrawArrowNew(ByVal drawingSurface As System.Drawing.Graphics, ByVal drawPen As System.Drawing.Pen, ByVal BeginPoint As TPoint, ByVal EndPoint As TPoint)
-        Dim tt As Double '用来计算箭头的倾斜角
+        Dim angle As Double '用来计算箭头的倾斜角
         Dim arrowSideLength As Integer = 2 '用于确定箭头的角度
         Dim arrowHeight As Integer = 4 '用于确定箭头的高度
         Dim arrowPoint As TPoint '箭头预定交点
-        Dim singleArrowLength As Double
+        Dim slope As Double
         Dim centerPoint, lefttPoint, rightPoint As TPoint
         Dim TrainglerBreadth As Double '箭头底边的宽度
         Dim tempBreadth As Double
@@ -1574,8 +1574,8 @@ Public Class TWorkFlow
             lefttPoint.Y = centerPoint.Y + Math.Sign(BeginPoint.Y - EndPoint.Y) * tempBreadth
             rightPoint.Y = lefttPoint.Y
         Else
-            singleArrowLength = (BeginPoint.Y - EndPoint.Y) / (BeginPoint.X - EndPoint.X) '计算出箭头的斜率
-            tt = Math.Atan(singleArrowLength) '由斜率获得箭头与X轴之间的倾斜角，注意：斜率与倾斜角不等价
+            slope = (BeginPoint.Y - EndPoint.Y) / (BeginPoint.X - EndPoint.X) '计算出箭头的斜率
+            angle = Math.Atan(slope) '由斜率获得箭头与X轴之间的倾斜角，注意：斜率与倾斜角不等价
             Dim tempPoint As TPoint
             Dim topTowardSide As Integer = 100
             Dim Height As Integer
@@ -1584,13 +1584,13 @@ Public Class TWorkFlow
             TrainBreadth = Math.Sqrt(Math.Pow(Height, 2) / 2)
             tempPoint.X = (centerPoint.X - TrainBreadth)
             tempPoint.Y = (centerPoint.Y - TrainBreadth)
-            lefttPoint.X = tempPoint.X + Height * Math.Sin(tt)
-            lefttPoint.Y = tempPoint.Y - Height * Math.Cos(tt)
+            lefttPoint.X = tempPoint.X + Height * Math.Sin(angle)
+            lefttPoint.Y = tempPoint.Y - Height * Math.Cos(angle)
 
-            arrowPoint.X = centerPoint.X + Math.Abs(Math.Cos(tt)) * arrowHeight * Math.Sign(BeginPoint.X - EndPoint.X)
-            arrowPoint.Y = centerPoint.Y + Math.Abs(Math.Sin(tt)) * arrowHeight * Math.Sign(BeginPoint.Y - EndPoint.Y)
-            rightPoint.X = arrowPoint.X - Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * (Math.Abs(Math.Sin(tt)))
-            rightPoint.Y = arrowPoint.Y - Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * (Math.Abs(Math.Cos(tt)))
+            arrowPoint.X = centerPoint.X + Math.Abs(Math.Cos(angle)) * arrowHeight * Math.Sign(BeginPoint.X - EndPoint.X)
+            arrowPoint.Y = centerPoint.Y + Math.Abs(Math.Sin(angle)) * arrowHeight * Math.Sign(BeginPoint.Y - EndPoint.Y)
+            rightPoint.X = arrowPoint.X - Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * (Math.Abs(Math.Sin(angle)))
+            rightPoint.Y = arrowPoint.Y - Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * (Math.Abs(Math.Cos(angle)))
         End If
         drawingSurface.DrawLine(drawPen, centerPoint.X, centerPoint.Y, lefttPoint.X, lefttPoint.Y)
         drawingSurface.DrawLine(drawPen, centerPoint.X, centerPoint.Y, rightPoint.X, rightPoint.Y)
@@ -1602,11 +1602,11 @@ Public Class TWorkFlow
     ''' gives tip (50,0) and wings at (42,-3) and (42,3).
     ''' </summary>
     Private Sub DrawArrow(ByVal drawingSurface As System.Drawing.Graphics, ByVal drawPen As System.Drawing.Pen, ByVal beginPoint As TPoint, ByVal endPoint As TPoint)
-        Dim tt As Double '用来计算箭头的倾斜角
+        Dim angle As Double '用来计算箭头的倾斜角
         Dim arrowSideLength As Integer = 2 '用于确定箭头的角度
         Dim arrowHeight As Integer = 4 '用于确定箭头的高度
         Dim arrowPoint As TPoint '箭头预定交点
-        Dim singleArrowLength As Double
+        Dim slope As Double
         Dim centerPoint, lefttPoint, rightPoint As TPoint
         Dim TrainglerBreadth As Double '箭头底边的宽度
         Dim tempBreadth As Double
@@ -1628,15 +1628,15 @@ Public Class TWorkFlow
             lefttPoint.Y = centerPoint.Y + Math.Sign(beginPoint.Y - endPoint.Y) * tempBreadth
             rightPoint.Y = lefttPoint.Y
         Else
-            singleArrowLength = (beginPoint.Y - endPoint.Y) / (beginPoint.X - endPoint.X) '计算出箭头的斜率
-            tt = Math.Atan(singleArrowLength) '由斜率获得箭头与X轴之间的倾斜角，注意：斜率与倾斜角不等价
+            slope = (beginPoint.Y - endPoint.Y) / (beginPoint.X - endPoint.X) '计算出箭头的斜率
+            angle = Math.Atan(slope) '由斜率获得箭头与X轴之间的倾斜角，注意：斜率与倾斜角不等价
 
-            arrowPoint.X = (centerPoint.X + Math.Abs(Math.Cos(tt)) * arrowHeight * Math.Sign(beginPoint.X - endPoint.X))
-            arrowPoint.Y = (centerPoint.Y + Math.Abs(Math.Sin(tt)) * arrowHeight * Math.Sign(beginPoint.Y - endPoint.Y))
-            lefttPoint.X = (arrowPoint.X + Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Sin(tt)))
-            rightPoint.X = (arrowPoint.X - Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Sin(tt)))
-            lefttPoint.Y = (arrowPoint.Y + Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Cos(tt)))
-            rightPoint.Y = (arrowPoint.Y - Math.Sign(singleArrowLength) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Cos(tt)))
+            arrowPoint.X = (centerPoint.X + Math.Abs(Math.Cos(angle)) * arrowHeight * Math.Sign(beginPoint.X - endPoint.X))
+            arrowPoint.Y = (centerPoint.Y + Math.Abs(Math.Sin(angle)) * arrowHeight * Math.Sign(beginPoint.Y - endPoint.Y))
+            lefttPoint.X = (arrowPoint.X + Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Sin(angle)))
+            rightPoint.X = (arrowPoint.X - Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Sin(angle)))
+            lefttPoint.Y = (arrowPoint.Y + Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Cos(angle)))
+            rightPoint.Y = (arrowPoint.Y - Math.Sign(slope) * arrowHeight * Math.Tan(arrowSideLength) * Math.Abs(Math.Cos(angle)))
         End If
         drawingSurface.DrawLine(drawPen, centerPoint.X, centerPoint.Y, lefttPoint.X, lefttPoint.Y)
         drawingSurface.DrawLine(drawPen, centerPoint.X, centerPoint.Y, rightPoint.X, rightPoint.Y)
