@@ -506,13 +506,13 @@ Public Class FrmViewCompare
                     curTVIndex = cmpTREEVIEW
                 Case Else
                     '根据ClassID与Ver找到fileTypeId
-                    fileTypeId = Define.g_FileType.GetFileTypeId(cmpType, CStr(m_cmpid), CStr(m_cmpVer))
+                    fileTypeId = Define.g_FileType.GetFileTypeId(cmpType, m_cmpid, CStr(m_cmpVer))
                     ' Without a registered file type, the extension after the last dot of the id
                     ' picks the type. An id with no dot leaves fType as the previous call set it.
                     If fileTypeId = "" Then
-                        fPos = InStrRev(CStr(m_cmpid), ".")
+                        fPos = InStrRev(m_cmpid, ".")
                         If fPos <> 0 Then
-                            extName = Mid(CStr(m_cmpid), fPos + 1)
+                            extName = Mid(m_cmpid, fPos + 1)
                             fType = Define.g_FileType.GetFileType(extName, "ext")
                         End If
                     Else
@@ -539,11 +539,11 @@ Public Class FrmViewCompare
                         DocCommFunc.GetFileToLocal(m_cmpid, tmpFile, CStr(m_cmpVer), False, fType.attachView, tempDir(UBound(tempDir)), cmpType)
                     End If
                     '选择显示部件
-                    curTVIndex = AdjustShwCtl(cmpType, CStr(m_cmpid), CStr(m_cmpVer), tmpFile)
+                    curTVIndex = AdjustShwCtl(cmpType, m_cmpid, CStr(m_cmpVer), tmpFile)
                     '如果是附属文件
                     If fType.isAttach Then
                         Dim tmpDrwFile As String = ""
-                        tmpDrwFile = DocCommFunc.GetDrwFile(CStr(m_cmpid) + "_drw", CStr(m_cmpVer), cmpType)
+                        tmpDrwFile = DocCommFunc.GetDrwFile(m_cmpid + "_drw", CStr(m_cmpVer), cmpType)
                         ' The drawing is expected beside the main file: a tmpFile of
                         ' "C:\T\tempfile1\a.prt" with drawing "a.drw" gives
                         ' "C:\T\tempfile1\a.drw". IIf evaluates both branches, so the Substring
@@ -678,7 +678,7 @@ Public Class FrmViewCompare
                 ' cmpTotalCNT - 1 without gaps, or a pane is left unplaced.
                 For ctrCnt = 0 To cmpTotalCNT - 1
                     For groupBoxPos = 0 To cmpTotalCNT - 1
-                        If CStr(GbMain.Controls(groupBoxPos).Tag.ToString) = CStr(ctrCnt) Then
+                        If GbMain.Controls(groupBoxPos).Tag.ToString = CStr(ctrCnt) Then
 
                             GbMain.Controls(groupBoxPos).Width = cmpW
                             GbMain.Controls(groupBoxPos).Height = cmpH
@@ -1165,7 +1165,7 @@ Public Class FrmViewCompare
                 Else
                     ' Viewer panes keep "type,id,ver" in the label Tag, and type, id and version
                     ' must all match.
-                    tempArray = Split(CStr(GbMain.Controls(i).Controls(1).Tag.ToString), ",")
+                    tempArray = Split(GbMain.Controls(i).Controls(1).Tag.ToString, ",")
                     '剔除type Ver相同的文档
                     If tempArray(0).Trim = tmpType And tempArray(1).Trim = tmpid And CInt(tempArray(2).Trim) = tmpver Then
                         IsObjectExist = True
