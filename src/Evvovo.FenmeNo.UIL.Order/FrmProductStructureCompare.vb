@@ -459,11 +459,11 @@ Partial Public Class FrmProductStructureCompare
         Dim objGrp As PDMPartGroup
         Dim objSub As PDMPart
 
-        Dim sdm As String
+        Dim tagText As String
         ' Tags are "prt__id__ver@number" for parts and "grp__superId__superVer__name@n" or
         ' "fun__…" for groups. The first three letters choose the branch below.
-        sdm = superNode.Tag.ToString
-        Dim dm As String = Strings.Left(sdm, 3)
+        tagText = superNode.Tag.ToString
+        Dim tagKind As String = Strings.Left(tagText, 3)
 
         ' ''获得配置条件
         If Not IsOrder Then
@@ -479,16 +479,16 @@ Partial Public Class FrmProductStructureCompare
             End If
         End If
 
-        Select Case dm
+        Select Case tagKind
             Case "prt"
                 objPrt = New PDMPart
                 ' "prt__P7__3@2" becomes "P7__3@2", which gives PartID "P7" and Ver "3".
-                sdm = Strings.Mid(sdm, InStr(sdm, "__") + 2)
+                tagText = Strings.Mid(tagText, InStr(tagText, "__") + 2)
 
-                intA = InStr(sdm, "__")
-                objPrt.PartID = Strings.Left(sdm, intA - 1)
-                intB = InStr(sdm, "@")
-                objPrt.Ver = Mid(Strings.Left(sdm, intB - 1), intA + 2)
+                intA = InStr(tagText, "__")
+                objPrt.PartID = Strings.Left(tagText, intA - 1)
+                intB = InStr(tagText, "@")
+                objPrt.Ver = Mid(Strings.Left(tagText, intB - 1), intA + 2)
 
                 objPrt.PartProperty = g_GetPartProp
                 objPrt.Cfg = objCfg
@@ -610,17 +610,17 @@ Partial Public Class FrmProductStructureCompare
 
             Case "grp"
                 objGrp = New PDMPartGroup
-                sdm = Strings.Mid(sdm, InStr(sdm, "__") + 2)
+                tagText = Strings.Mid(tagText, InStr(tagText, "__") + 2)
 
                 ' "grp__P7__3__G1@2" gives SuperId "P7", SuperVer 3 and Name "G1".
-                intA = InStr(sdm, "__")
-                objGrp.SuperId = Strings.Left(sdm, intA - 1)
-                sdm = Strings.Mid(sdm, InStr(sdm, "__") + 2)
-                intA = InStr(sdm, "__")
-                objGrp.SuperVer = CType(Strings.Left(sdm, intA - 1), Short)
+                intA = InStr(tagText, "__")
+                objGrp.SuperId = Strings.Left(tagText, intA - 1)
+                tagText = Strings.Mid(tagText, InStr(tagText, "__") + 2)
+                intA = InStr(tagText, "__")
+                objGrp.SuperVer = CType(Strings.Left(tagText, intA - 1), Short)
 
-                intB = InStr(Strings.Mid(sdm, intA + 2), "@")
-                objGrp.Name = Strings.Left(Strings.Mid(sdm, intA + 2), intB - 1)
+                intB = InStr(Strings.Mid(tagText, intA + 2), "@")
+                objGrp.Name = Strings.Left(Strings.Mid(tagText, intA + 2), intB - 1)
                 objGrp.PartProperty = g_GetPartProp
                 objGrp.Cfg = objCfg
                 objGrp.IsCfg = bCfg
@@ -658,16 +658,16 @@ Partial Public Class FrmProductStructureCompare
 
             Case "fun"
                 objGrp = New PDMPartGroup
-                sdm = Strings.Mid(sdm, InStr(sdm, "__") + 2)
+                tagText = Strings.Mid(tagText, InStr(tagText, "__") + 2)
 
-                intA = InStr(sdm, "__")
-                objGrp.SuperId = Strings.Left(sdm, intA - 1)
-                sdm = Strings.Mid(sdm, InStr(sdm, "__") + 2)
-                intA = InStr(sdm, "__")
-                objGrp.SuperVer = CType(Strings.Left(sdm, intA - 1), Integer)
+                intA = InStr(tagText, "__")
+                objGrp.SuperId = Strings.Left(tagText, intA - 1)
+                tagText = Strings.Mid(tagText, InStr(tagText, "__") + 2)
+                intA = InStr(tagText, "__")
+                objGrp.SuperVer = CType(Strings.Left(tagText, intA - 1), Integer)
 
-                intB = InStr(Strings.Mid(sdm, intA + 2), "@")
-                objGrp.Name = Strings.Left(Strings.Mid(sdm, intA + 2), intB - 1)
+                intB = InStr(Strings.Mid(tagText, intA + 2), "@")
+                objGrp.Name = Strings.Left(Strings.Mid(tagText, intA + 2), intB - 1)
                 objGrp.PartProperty = g_GetPartProp
                 objGrp.Cfg = objCfg
                 objGrp.IsCfg = bCfg
