@@ -189,8 +189,8 @@ Partial Public Class FrmProductStructureCompare
         If dat.Minute < 59 Then
             cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour) & ":" & CStr(dat.Minute + 1) & ":00"
         Else
-            Dim nh As Date = dat.AddHours(1)
-            cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
+            Dim nextHour As Date = dat.AddHours(1)
+            cfgDay = CStr(nextHour.Year) & "-" & CStr(nextHour.Month) & "-" & CStr(nextHour.Day) & " " & CStr(nextHour.Hour) & ":00:00"
         End If
         ' The root text's first segment is the object id; the effective version is looked up by
         ' the part id.
@@ -1531,8 +1531,8 @@ NextNode2:
         If dat.Minute < 59 Then
             cfgDay = CStr(dat.Year) & "-" & CStr(dat.Month) & "-" & CStr(dat.Day) & " " & CStr(dat.Hour) & ":" & CStr(dat.Minute + 1) & ":00"
         Else
-            Dim nh As Date = dat.AddHours(1)
-            cfgDay = CStr(nh.Year) & "-" & CStr(nh.Month) & "-" & CStr(nh.Day) & " " & CStr(nh.Hour) & ":00:00"
+            Dim nextHour As Date = dat.AddHours(1)
+            cfgDay = CStr(nextHour.Year) & "-" & CStr(nextHour.Month) & "-" & CStr(nextHour.Day) & " " & CStr(nextHour.Hour) & ":00:00"
         End If
         Dim intIndex As Integer = InStr(1, Me.Tv1.Nodes(0).Text, "__")
         Dim partId As String = Mid(Me.Tv1.Nodes(0).Text, 1, intIndex - 1)
