@@ -55,13 +55,13 @@ Public Class FrmWorkFlowWkfProp
             ' selection is allowed. For example, optStepAll with chkStepSel ticked gives 2 + 1 =
             ' 3. GetData and DataChanged decode the same bits, so all three must stay in step.
             If optStepSingle.Checked = True Then
-                If chkStepSel.CheckState = 0 Then
+                If chkStepSel.CheckState = CheckState.Unchecked Then
                     .Status = 0
                 Else
                     .Status = 1
                 End If
             Else
-                If chkStepSel.CheckState = 0 Then
+                If chkStepSel.CheckState = CheckState.Unchecked Then
                     .Status = 2
                 Else
                     .Status = 3
@@ -70,13 +70,13 @@ Public Class FrmWorkFlowWkfProp
             ' State uses the same two-bit layout for rollback: bit 2 is optBackAll and bit 1 is
             ' chkBackSel.
             If optBackSingle.Checked = True Then
-                If chkBackSel.CheckState = 0 Then
+                If chkBackSel.CheckState = CheckState.Unchecked Then
                     .State = 0
                 Else
                     .State = 1
                 End If
             Else
-                If chkBackSel.CheckState = 0 Then
+                If chkBackSel.CheckState = CheckState.Unchecked Then
                     .State = 2
                 Else
                     .State = 3
@@ -92,8 +92,8 @@ Public Class FrmWorkFlowWkfProp
 
             ' The overdue message is kept only when the box is ticked. Otherwise EditMode 0 marks
             ' it as off, which GetData reads back as an unticked box.
-            If chkMsgType.CheckState = 1 Then
-                objMsg.EditMode = 1
+            If chkMsgType.CheckState = CheckState.Checked Then
+                objMsg.EditMode = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.Update
                 objMsg.MsgId = wkf.ID
                 objMsg.MsgType = AlertTime
                 objMsg.MsgContent = ""
@@ -101,7 +101,7 @@ Public Class FrmWorkFlowWkfProp
                 objMsg.MsgInceptor = Trim(txtMsgRec.Text)
                 objMsg.MsgSource = "0"
             Else
-                objMsg.EditMode = 0
+                objMsg.EditMode = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.None
             End If
             .IsDirty = True
 
@@ -134,16 +134,16 @@ Public Class FrmWorkFlowWkfProp
             ' check box that control it. Any mismatch counts as a change.
             If (((.Status And 2) <> 0) And (optStepSingle.Checked = True)) _
                 Or (((.Status And 2) = 0) And (optStepSingle.Checked <> True)) _
-                Or (((.Status And 1) <> 0) And (chkStepSel.CheckState = 0)) _
-                Or (((.Status And 1) = 0) And (chkStepSel.CheckState = 1)) Then
+                Or (((.Status And 1) <> 0) And (chkStepSel.CheckState = CheckState.Unchecked)) _
+                Or (((.Status And 1) = 0) And (chkStepSel.CheckState = CheckState.Checked)) Then
 
                 DataChanged = True
                 Exit Function
             End If
             If (((.State And 2) <> 0) And (optBackSingle.Checked = True)) _
                 Or (((.State And 2) = 0) And (optBackSingle.Checked <> True)) _
-                Or (((.State And 1) <> 0) And (chkBackSel.CheckState = 0)) _
-                Or (((.State And 1) = 0) And (chkBackSel.CheckState = 1)) Then
+                Or (((.State And 1) <> 0) And (chkBackSel.CheckState = CheckState.Unchecked)) _
+                Or (((.State And 1) = 0) And (chkBackSel.CheckState = CheckState.Checked)) Then
                 DataChanged = True
                 Exit Function
             End If
@@ -158,11 +158,11 @@ Public Class FrmWorkFlowWkfProp
             End If
             Dim objMsg As TMsgCustom
             objMsg = .WorkFlowMsg(1)
-            If (objMsg.EditMode <> 0) <> (chkMsgType.CheckState = 1) Then
+            If (objMsg.EditMode <> Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.None) <> (chkMsgType.CheckState = CheckState.Checked) Then
                 DataChanged = True
                 Exit Function
             End If
-            If chkMsgType.CheckState = 1 Then
+            If chkMsgType.CheckState = CheckState.Checked Then
                 If objMsg.MsgProcess <> CStr(ComBoxMsgProcess.Tag) Or objMsg.MsgInceptor <> Trim(txtMsgRec.Text) Then
                     DataChanged = True
                     Exit Function
@@ -210,9 +210,9 @@ Public Class FrmWorkFlowWkfProp
                 optStepAll.Checked = True
             End If
             If (.Status And 1) = 0 Then
-                chkStepSel.CheckState = 0
+                chkStepSel.CheckState = CheckState.Unchecked
             Else
-                chkStepSel.CheckState = 1
+                chkStepSel.CheckState = CheckState.Checked
             End If
             If (.State And 2) = 0 Then
                 optBackSingle.Checked = True
@@ -220,9 +220,9 @@ Public Class FrmWorkFlowWkfProp
                 optBackAll.Checked = True
             End If
             If (.State And 1) = 0 Then
-                chkBackSel.CheckState = 0
+                chkBackSel.CheckState = CheckState.Unchecked
             Else
-                chkBackSel.CheckState = 1
+                chkBackSel.CheckState = CheckState.Checked
             End If
             ' An empty stored value is treated as "2", the same value given to any list index
             ' other than 0.
@@ -248,8 +248,8 @@ Public Class FrmWorkFlowWkfProp
             Dim objMsg As TMsgCustom
 
             objMsg = .WorkFlowMsg(1)
-            If objMsg.EditMode <> 0 Then
-                chkMsgType.CheckState = 1
+            If objMsg.EditMode <> Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.None Then
+                chkMsgType.CheckState = CheckState.Checked
                 If objMsg.MsgProcess = "" Then
                     ComBoxMsgProcess.Tag = "2"
                 Else
@@ -263,7 +263,7 @@ Public Class FrmWorkFlowWkfProp
                 End If
                 txtMsgRec.Text = objMsg.MsgInceptor
             Else
-                chkMsgType.CheckState = 0
+                chkMsgType.CheckState = CheckState.Unchecked
             End If
             ' Taken after the ID is shown, so the save-as check in cmdOK_Click compares against
             ' the loaded ID.
