@@ -269,7 +269,7 @@ Partial Public Class FrmWorkFlowInstance
         m_steps.DbSelect("WHERE workflow='" & Replace(strWkfId, "'", "''") & "' ORDER BY xloc")  '按xloc排序 用来画界面
         ' A template with no steps cannot create an instance.
         If m_steps.RecordCount <= 0 Then
-            MsgBox(ResourceComm.GetResourceInfo("M_SeleWFStepIsnullNoCreateIns"), 0, Nothing) '"所选的工作流没有工作步，不能创建实例!"
+            MsgBox(ResourceComm.GetResourceInfo("M_SeleWFStepIsnullNoCreateIns"), MsgBoxStyle.OkOnly, Nothing) '"所选的工作流没有工作步，不能创建实例!"
             Return False
         End If
 
