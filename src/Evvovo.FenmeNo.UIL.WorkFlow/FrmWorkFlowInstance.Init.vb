@@ -108,22 +108,22 @@ Partial Public Class FrmWorkFlowInstance
             Dim c As Collection = BRL.WorkFlow.WorkFlowCommFunc.GetWorkFlowInstanceCorrelativeObject(wkf.Id, 1, 0)
             For Each objEntry As String() In c
                 item = Me.CustomListViewObject.Items.Add(objEntry(7))
-                Dim classID As String = objEntry(3)
-                Dim objID As String = objEntry(2)
-                Dim className As String
-                ' Class "1" maps to PartMaster without a lookup. Other classes are resolved from
-                ' the object id, and the class name is kept in Tag.
-                If classID = "1" Then
-                    className = "PartMaster"
+                Dim relType As String = objEntry(3)
+                Dim typeName As String = objEntry(2)
+                Dim clsId As String
+                ' Relationship type "1" marks a part, which maps to PartMaster without a lookup.
+                ' Other objects get the class id of their type name, and it is kept in Tag.
+                If relType = "1" Then
+                    clsId = "PartMaster"
                 Else
-                    className = BRL.Common.BrlCommFunc.GetClassID(objID)
+                    clsId = BRL.Common.BrlCommFunc.GetClassID(typeName)
                 End If
-                item.Tag = className
+                item.Tag = clsId
                 ' The entry's first field is kept as the item key.
                 item.Name = objEntry(0)
                 item.SubItems.Add(objEntry(6))
                 item.SubItems.Add(objEntry(1))   'ver
-                item.SubItems.Add(objID)
+                item.SubItems.Add(typeName)
                 item.SubItems.Add(objEntry(4))
                 item.SubItems.Add(objEntry(5))
 
@@ -132,19 +132,19 @@ Partial Public Class FrmWorkFlowInstance
             c = BRL.WorkFlow.WorkFlowCommFunc.GetWorkFlowInstanceCorrelativeObject(wkf.Id, 1, 1)
             For Each objEntry As String() In c
                 item = Me.CustomListViewReferenceDoc.Items.Add(objEntry(7))
-                Dim classID As String = objEntry(3)
-                Dim objID As String = objEntry(2)
-                Dim className As String
-                If classID = "1" Then
-                    className = "PartMaster"
+                Dim relType As String = objEntry(3)
+                Dim typeName As String = objEntry(2)
+                Dim clsId As String
+                If relType = "1" Then
+                    clsId = "PartMaster"
                 Else
-                    className = BRL.Common.BrlCommFunc.GetClassID(objID)
+                    clsId = BRL.Common.BrlCommFunc.GetClassID(typeName)
                 End If
-                item.Tag = className
+                item.Tag = clsId
                 item.Name = objEntry(0)
                 item.SubItems.Add(objEntry(6))
                 item.SubItems.Add(objEntry(1))   'ver
-                item.SubItems.Add(objID)
+                item.SubItems.Add(typeName)
                 item.SubItems.Add(objEntry(4))
                 item.SubItems.Add(objEntry(5))
 
