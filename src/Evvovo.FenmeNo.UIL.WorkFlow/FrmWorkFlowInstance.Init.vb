@@ -208,8 +208,8 @@ Partial Public Class FrmWorkFlowInstance
         ' With no template id, Init succeeds without loading steps. A failed template load makes
         ' Init return False.
         If wkfId <> "" Then
-            Dim re As Boolean = OnSelectWorkflow()
-            If re = False Then Return False
+            Dim workflowLoaded As Boolean = OnSelectWorkflow()
+            If workflowLoaded = False Then Return False
         End If
         Return True
     End Function
@@ -250,8 +250,8 @@ Partial Public Class FrmWorkFlowInstance
             Exit Function
         End If
 
-        Dim re As Boolean = Evvovo.FenmeNo.BRL.WorkFlow.WfMgr.IsAvailableWkf(strWkfId, strWkfId & ".Entry")
-        If re = False Then
+        Dim isAvailable As Boolean = Evvovo.FenmeNo.BRL.WorkFlow.WfMgr.IsAvailableWkf(strWkfId, strWkfId & ".Entry")
+        If isAvailable = False Then
             MsgBox(strWkfId & ResourceComm.GetResourceInfo("M_WFTemplateIsNotAvailable"), MsgBoxStyle.Information)
             Return False
         End If
