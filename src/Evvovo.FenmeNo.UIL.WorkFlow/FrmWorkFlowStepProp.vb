@@ -480,8 +480,8 @@ Friend Class FrmWorkFlowStepProp
         selRoleForm.ShowDialog(Me)
 
         '取出选择结果
-        If CStr(selRoleForm.SelSend) <> "" Then
-            TxtOverTimeMsgRec.Text = CStr(selRoleForm.SelSend)
+        If selRoleForm.SelSend <> "" Then
+            TxtOverTimeMsgRec.Text = selRoleForm.SelSend
         End If
         selRoleForm.Close()
 
@@ -497,8 +497,8 @@ Friend Class FrmWorkFlowStepProp
         selRoleForm.ShowDialog(Me)
 
         '取出选择结果
-        If CStr(selRoleForm.SelSend) <> "" Then
-            TxtFinishMsgRec.Text = CStr(selRoleForm.SelSend)
+        If selRoleForm.SelSend <> "" Then
+            TxtFinishMsgRec.Text = selRoleForm.SelSend
         End If
         selRoleForm.Close()
 
