@@ -449,8 +449,7 @@ Public Class PDMView
         ' the program Windows associates with it.
         Dim i32 As Integer
 
-        ' The last argument 1 is SW_SHOWNORMAL.
-        PDMDeclare.ShellExecute(i32, Nothing, fileName, Nothing, Nothing, 1)
+        PDMDeclare.ShellExecute(i32, Nothing, fileName, Nothing, Nothing, PDMDeclare.SW_SHOWNORMAL)
 
     End Sub
 
