@@ -447,9 +447,9 @@ Public Class PDMView
         End If
         ' Reached when no editor path is configured or no file type matches; the file opens with
         ' the program Windows associates with it.
-        Dim i32 As Integer
+        Dim ownerHwnd As Integer
 
-        PDMDeclare.ShellExecute(i32, Nothing, fileName, Nothing, Nothing, PDMDeclare.SW_SHOWNORMAL)
+        PDMDeclare.ShellExecute(ownerHwnd, Nothing, fileName, Nothing, Nothing, PDMDeclare.SW_SHOWNORMAL)
 
     End Sub
 
