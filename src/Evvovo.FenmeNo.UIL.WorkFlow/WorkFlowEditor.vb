@@ -100,9 +100,9 @@ Public Class WorkFlowEditor
         Dim dbSteps As New Evvovo.FenmeNo.BRL.WorkFlow.Steps
         dbSteps.DbSelect("WHERE workflow='" & SqlValue(wkf.Id) & "'")
         Dim workStep As TStep
-        Dim ie2 As System.Collections.IEnumerator = wkf.Steps.GetEnumerator()
-        While (ie2.MoveNext())
-            workStep = ie2.Current
+        Dim stepEnumerator As System.Collections.IEnumerator = wkf.Steps.GetEnumerator()
+        While (stepEnumerator.MoveNext())
+            workStep = stepEnumerator.Current
             Call TStepSaveToDB(workStep, dbSteps)
             ' Deleted steps are dropped from the in-memory template only after their rows and
             ' messages have been removed.
