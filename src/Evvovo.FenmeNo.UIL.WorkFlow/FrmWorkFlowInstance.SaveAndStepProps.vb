@@ -31,7 +31,7 @@ Partial Public Class FrmWorkFlowInstance
         Dim objStep As Steps
         Dim objStepConns As StepConnection
         Dim lvstione As ListViewItem
-        Dim lKey As Integer
+        Dim untreadSelect As Integer
         Dim strWkfInsId As String
 
         SaveData = False
@@ -44,15 +44,15 @@ Partial Public Class FrmWorkFlowInstance
         strWkfInsId = Trim(txtWkfInsId.Text)
 
         ' Radio choice and step checkbox map to 9, 5, 10 or 6; with neither option checked, or an
-        ' indeterminate checkbox, lKey stays 0.
+        ' indeterminate checkbox, untreadSelect stays 0.
         If OptModule.Checked And chkStepSel.CheckState = CheckState.Checked Then
-            lKey = 9
+            untreadSelect = 9
         ElseIf OptModule.Checked And chkStepSel.CheckState = CheckState.Unchecked Then
-            lKey = 5
+            untreadSelect = 5
         ElseIf OptSel.Checked And chkStepSel.CheckState = CheckState.Checked Then
-            lKey = 10
+            untreadSelect = 10
         ElseIf OptSel.Checked And chkStepSel.CheckState = CheckState.Unchecked Then
-            lKey = 6
+            untreadSelect = 6
         End If
 
         ObjWkfIns = New WorkFlowInstance
@@ -76,7 +76,7 @@ Partial Public Class FrmWorkFlowInstance
             .Validate()
         End With
 
-        WorkFlowCommFunc.SaveWorkFlowInstance(ObjWkfIns, lKey)
+        WorkFlowCommFunc.SaveWorkFlowInstance(ObjWkfIns, untreadSelect)
 
         '保存信息
         Dim strMsgModel As String
