@@ -296,10 +296,10 @@ Public Class FrmWorkFlowInstanceView
         If Not treeNode.Parent Is Nothing AndAlso treeNode.Parent.Name = "root" = False AndAlso treeNode.Name <> "object" AndAlso treeNode.Name <> "correlativeDoc" AndAlso treeNode.Parent.Name = "correlativeDoc" = False Then
 
             ' 文件类型
-            Dim ins As Integer
-            ins = InStr(treeNode.Tag, "@")
+            Dim atPos As Integer
+            atPos = InStr(treeNode.Tag, "@")
             Dim stDocType As String
-            stDocType = Mid(treeNode.Tag, 1, ins - 1)
+            stDocType = Mid(treeNode.Tag, 1, atPos - 1)
 
             ' 附加文本批注
             DispalyTextPostil(treeNode.Tag)
@@ -441,25 +441,25 @@ Public Class FrmWorkFlowInstanceView
 
         Dim docType As String
         Dim docID As String
-        Dim tagPostil As String
-        Dim ins As Integer
-        Dim insFlag As Integer
+        Dim docVer As String
+        Dim atPos As Integer
+        Dim hashPos As Integer
 
 
         Dim currentNode As TreeNode = TreeViewObj.SelectedNode
-        ins = InStr(1, currentNode.Tag, "@")
-        insFlag = InStr(1, currentNode.Tag, "#")
-        docType = Mid(currentNode.Tag, 1, ins - 1)
+        atPos = InStr(1, currentNode.Tag, "@")
+        hashPos = InStr(1, currentNode.Tag, "#")
+        docType = Mid(currentNode.Tag, 1, atPos - 1)
         docID = currentNode.Name
-        ' For "PartMaster@P100#B": ins = 11, so the type is "PartMaster". insFlag = 16, so
+        ' For "PartMaster@P100#B": atPos = 11, so the type is "PartMaster". hashPos = 16, so
         ' Mid(tag, 17, 1) gives "B".
-        tagPostil = Mid(currentNode.Tag, insFlag + 1, Len(currentNode.Tag) - insFlag)
+        docVer = Mid(currentNode.Tag, hashPos + 1, Len(currentNode.Tag) - hashPos)
 
         ' 显示批注
         Cursor = Cursors.WaitCursor
         ' Passes the run id and step path so the viewer opens the annotations for this document at
         ' this step.
-        Me.delegateMarkDoc(docType, docID, tagPostil, WkfInsId, item.Tag.ToString, False, False, False)
+        Me.delegateMarkDoc(docType, docID, docVer, WkfInsId, item.Tag.ToString, False, False, False)
         Cursor = Cursors.Default
     End Sub
 
