@@ -989,7 +989,7 @@ Public Class FrmWorkflow
     ''' em_add, the mode of a workflow never saved.
     ''' </summary>
     Private Sub WkfSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WkfSaveAs.Click
-        Dim PI As Integer
+        Dim dotPos As Integer
         Dim oSteps As New TStep
         Dim oConns As TStepConnection
         If m_curWorkflow Is Nothing Then Exit Sub
@@ -1014,18 +1014,18 @@ Public Class FrmWorkflow
                     .MoveFirst()
                     Do Until .EOF
                         With oConns
-                            PI = InStr(1, oConns.WorkFlowStep, ".")
-                            If Not PI = 0 Then
+                            dotPos = InStr(1, oConns.WorkFlowStep, ".")
+                            If Not dotPos = 0 Then
                                 ' Replaces everything up to the first "." with the new workflow
-                                ' id. Example: "wkf1.S2" with new id "wkf7" gives PI = 5,
+                                ' id. Example: "wkf1.S2" with new id "wkf7" gives dotPos = 5,
                                 ' Right(..., 7 - 5) = "S2", result "wkf7.S2". Ids without a "."
                                 ' are left unchanged.
-                                oConns.WorkFlowStep = wkfId1 & "." & Microsoft.VisualBasic.Right(oConns.WorkFlowStep, Len(oConns.WorkFlowStep) - PI)
+                                oConns.WorkFlowStep = wkfId1 & "." & Microsoft.VisualBasic.Right(oConns.WorkFlowStep, Len(oConns.WorkFlowStep) - dotPos)
                             End If
 
-                            PI = InStr(1, oConns.StepFollowing, ".")
-                            If Not PI = 0 Then
-                                oConns.StepFollowing = wkfId1 & "." & Microsoft.VisualBasic.Right(oConns.StepFollowing, Len(oConns.StepFollowing) - PI)
+                            dotPos = InStr(1, oConns.StepFollowing, ".")
+                            If Not dotPos = 0 Then
+                                oConns.StepFollowing = wkfId1 & "." & Microsoft.VisualBasic.Right(oConns.StepFollowing, Len(oConns.StepFollowing) - dotPos)
                             End If
 
                             oConns.EditMode = EditModeEnum.em_add
