@@ -504,9 +504,9 @@ Public Class TStep
     ''' </summary>
     Public Function HitTest(ByVal x As Integer, ByVal y As Integer) As RouterLocationEnum
         If Not Visible Then
-            HitTest = -2
+            HitTest = RouterLocationEnum.onOutside
         ElseIf Not InsideControl(PictureBoxControl, x, y) Then
-            HitTest = -2
+            HitTest = RouterLocationEnum.onOutside
         Else
             Dim I As RouterLocationEnum
             For I = LBound(m_routerCtl) To UBound(m_routerCtl)
@@ -519,7 +519,7 @@ Public Class TStep
                     End If
                 End If
             Next I
-            HitTest = -1
+            HitTest = RouterLocationEnum.onInside
         End If
     End Function
 
