@@ -558,12 +558,12 @@ Public Class TWorkFlow
             ' stepItem.HitTest returns -2 on a miss; any other value is the router hit, and
             ' routerIndex receives it.
             routerIndex = stepItem.HitTest(X, Y)
-            If routerIndex <> -2 Then
+            If routerIndex <> RouterLocationEnum.onOutside Then
                 Exit For
             End If
         Next
         ' Without a hit the loop variable still holds the last step, so it is cleared here.
-        If routerIndex = -2 Then
+        If routerIndex = RouterLocationEnum.onOutside Then
             stepItem = Nothing
         End If
         HitTest = stepItem
