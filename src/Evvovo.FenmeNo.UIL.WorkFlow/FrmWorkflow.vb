@@ -468,7 +468,7 @@ Public Class FrmWorkflow
                 ' A drag from an Entry needs a non-Entry router, and a drag from an exit needs an
                 ' Entry. A step cannot link to itself. A newLoc of -1 is treated as no router
                 ' under the pointer.
-                If curStepId <> "" And newLoc <> -1 Then
+                If curStepId <> "" And newLoc <> RouterLocationEnum.onInside Then
                     If .Tag <> 0 Then
                         If Not newLoc = RouterLocationEnum.Entry Then
                             If Not curStepId = .StepFollowing Then
