@@ -593,7 +593,7 @@ Public Class FrmDocCreateNormal
                 colProperty.Add("oid")
                 colValue.Add(objId)
                 For i = 1 To curOBJ.Count
-                    If CStr(Trim(curOBJ.Item(i).Name)) <> "oid" Then
+                    If Trim(curOBJ.Item(i).Name) <> "oid" Then
                         colProperty.Add(curOBJ.Item(i).Name)
                         colValue.Add(curOBJ.Item(i).Value)
                     End If
@@ -602,7 +602,7 @@ Public Class FrmDocCreateNormal
                 If GetAssociatedObj(colProperty, colValue, CStr(curOBJ.ClsId), arrAssociatedObj) = True Then
                     ' arrAssociatedObj is read from index 1; entries with a blank id are skipped.
                     For i = 1 To UBound(arrAssociatedObj)
-                        If CStr(Trim(arrAssociatedObj(i).objAssociatedId)) <> "" Then
+                        If Trim(arrAssociatedObj(i).objAssociatedId) <> "" Then
                             If PartRelatedDoc(arrAssociatedObj(i).objAssociatedId, arrAssociatedObj(i).objAssociatedVer, objId, ver, curOBJ.ClassName, g_PdmSystem.CurUser, objName, 1) = True Then
                                 SaveToLog(objId, objName, curOBJ.ClassName, g_PdmSystem.CurUser, GetResourceInfoReplace("M_AutoRL") + CStr(arrAssociatedObj(i).objAssociatedId) & GetResourceInfo("M_TRR"), True, "")
                             End If
@@ -615,21 +615,21 @@ Public Class FrmDocCreateNormal
         Dim aPdmws As New PdmWorkSpace
         ' Add and New both create a new workspace entry; every other operation only renames it.
         If operate = OpType.Add Or operate = OpType.New Then
-            aPdmws.AddNew(CStr(objId), CStr(ver), CStr(curOBJ.ClassName), _
-                CStr(objName), CStr(g_PdmSystem.CurUser), "", False, CStr(curOBJ.Item("createtime").Value))
-            SaveToLog(CStr(objId), CStr(objName), CStr(curOBJ.ClassName), g_PdmSystem.CurUser, GetResourceInfo("C_newimgdoc"), True, "")
+            aPdmws.AddNew(objId, ver, curOBJ.ClassName, _
+                objName, g_PdmSystem.CurUser, "", False, CStr(curOBJ.Item("createtime").Value))
+            SaveToLog(objId, objName, curOBJ.ClassName, g_PdmSystem.CurUser, GetResourceInfo("C_newimgdoc"), True, "")
         Else
-            aPdmws.UpdateName(CStr(objId), CStr(ver), CStr(curOBJ.ClassName), _
-                      CStr(objName))
-            SaveToLog(CStr(objId), CStr(objName), CStr(curOBJ.ClassName), g_PdmSystem.CurUser, GetResourceInfo("M_CgT"), True, "")
+            aPdmws.UpdateName(objId, ver, curOBJ.ClassName, _
+                      objName)
+            SaveToLog(objId, objName, curOBJ.ClassName, g_PdmSystem.CurUser, GetResourceInfo("M_CgT"), True, "")
         End If
 
         ' The new document is linked to the part revision at version "1", matching the version
         ' InitCurOBJ fixes.
         If leftClsId = "PartRevision" And operate = OpType.New Then
-            PartRelatedDoc(leftObjId, CStr(leftObjVer), CStr(objId), CStr(1), curOBJ.ClassName, g_PdmSystem.CurUser, objName, g_View.CurViewValue)
+            PartRelatedDoc(leftObjId, CStr(leftObjVer), objId, CStr(1), curOBJ.ClassName, g_PdmSystem.CurUser, objName, g_View.CurViewValue)
         End If
-        SaveDocToDoc(CStr(objId), CInt(ver))
+        SaveDocToDoc(objId, CInt(ver))
 
         If isFileDirty Then
             Dim viewdoc As String
@@ -716,7 +716,7 @@ Public Class FrmDocCreateNormal
                             MsgBox(errMsg, MsgBoxStyle.Information)
                         End If
                     Else
-                        SaveToLog(CStr(objId), CStr(objName), curOBJ.ClassName, _
+                        SaveToLog(objId, objName, curOBJ.ClassName, _
                                   g_PdmSystem.CurUser, GetResourceInfo("M_AddWorkflow"), True, "")  '"add into workflow")
                         AccessDatabase.CommitGlobalTransaction()
                     End If
@@ -804,13 +804,13 @@ ExitFunc:
                 browser.BrowserFileName = strDownFile
                 browser.BrowserTypeSelect = CType(fType.viewOcx, BrowserType)
             ElseIf strFileType = strOid + "_drw" Then
-                browser.BrowserFileName = tempDir & "\" & CStr(LvFile.FocusedItem.Text)
+                browser.BrowserFileName = tempDir & "\" & LvFile.FocusedItem.Text
                 '附件统一用word打开
                 browser.BrowserTypeSelect = CType(0, BrowserType)
             Else
                 Dim fileName As String
                 fileName = LvFile.FocusedItem.Text
-                browser.BrowserFileName = tempDir & "\" & CStr(fileName)
+                browser.BrowserFileName = tempDir & "\" & fileName
                 browser.BrowserTypeSelect = CType(fType.viewOcx, BrowserType)
             End If
 
