@@ -334,10 +334,10 @@ Public Class FrmDocCreateNormal
                         End If
                     Next
                     If haveSign = False Then
-                        ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, 1)
+                        ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
                     End If
                 Else
-                    ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, 1)
+                    ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
                 End If
                 isFileDirty = True
                 ' SaveOBJ derives the view-document name from strFileName, so it must point to the
@@ -352,7 +352,7 @@ Public Class FrmDocCreateNormal
         ElseIf LvFile.Items.Count = 1 Then
             If isFileDirty Then
                 FileNew = strFileName
-                ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, 1)
+                ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
             Else
                 ' Download only when the file is not already dirty. The local path is stored in
                 ' column 2 so SaveOBJ uploads it.
@@ -363,7 +363,7 @@ Public Class FrmDocCreateNormal
                 '编辑文件改变标志置为True,便于"确定"时上传源文件
                 isFileDirty = True
                 FileNew = Folder
-                ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, 1)
+                ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
             End If
         Else
             Dim objLvItem As ListViewItem
@@ -388,7 +388,7 @@ Public Class FrmDocCreateNormal
             '编辑文件改变标志置为True,便于"确定"时上传源文件
             isFileDirty = True
             FileNew = Folder
-            ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, 1)
+            ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
         End If
         ' ToolStripButtonUpload is hidden in the designer; this only enables it.
         ToolStripButtonUpload.Enabled = True
