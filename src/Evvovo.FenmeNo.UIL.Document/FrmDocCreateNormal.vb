@@ -313,11 +313,11 @@ Public Class FrmDocCreateNormal
                     '从服务器下载到客户端的模板，存在文件夹View目录下面,把它拷贝到工作目录,重新给一个名字
                     '先找到'\'所在的位置,然后拼接它后面的名称
                     i = InStrRev(FileOld, "\")
-                    Dim Str1 As String
+                    Dim strFileTitle As String
                     ' Keeps the part after the last "\". "C:\t\View\x.dwg" with ObjId "D1" becomes
                     ' WorkFolder "\D1_x.dwg".
-                    Str1 = Mid(FileOld, i + 1, Len(FileOld))
-                    Folder = g_PdmSystem.WorkFolder + "\" + CStr(curOBJ.ObjId) + "_" + Str1
+                    strFileTitle = Mid(FileOld, i + 1, Len(FileOld))
+                    Folder = g_PdmSystem.WorkFolder + "\" + CStr(curOBJ.ObjId) + "_" + strFileTitle
                     My.Computer.FileSystem.CopyFile(FileOld, Folder, True)
                     My.Computer.FileSystem.DeleteFile(FileOld)
                 End If
@@ -739,7 +739,7 @@ ExitFunc:
 
     Private Sub SaveDocToDoc(ByVal superId As String, ByVal superVer As Integer)
         Dim objId As String
-        Dim objType As Integer
+        Dim subDocVer As Integer
         Dim classId As String
         ' Existing links are cleared first, so LvDoc's current rows become the complete set of
         ' links.
@@ -749,9 +749,9 @@ ExitFunc:
             objId = LvDoc.Items(i).Name
             ' SubItems(1) holds the version column. A non-numeric value makes CInt throw, which
             ' lands in SysErr before the commit.
-            objType = CInt(LvDoc.Items(i).SubItems(1).Text)
+            subDocVer = CInt(LvDoc.Items(i).SubItems(1).Text)
             classId = LvDoc.Items(i).Tag.ToString
-            NewDocToDoc(superId, superVer, docTypeID, objId, objType, classId)
+            NewDocToDoc(superId, superVer, docTypeID, objId, subDocVer, classId)
         Next
 
     End Sub
@@ -761,8 +761,8 @@ ExitFunc:
             Exit Sub
         End If
         '关闭原来的浏览
-        Dim strFroward As String
-        strFroward = LvFile.FocusedItem.SubItems(2).Text
+        Dim strLocalFile As String
+        strLocalFile = LvFile.FocusedItem.SubItems(2).Text
         Dim browser As PDMBrowser
         ' One browser per panel, created on first preview and reused afterwards.
         If SplitContainer2.Panel2.Controls.Count = 0 Then
@@ -776,7 +776,7 @@ ExitFunc:
 
         ' An empty local path means the file is still only in the database and must be downloaded
         ' to a fresh temp folder.
-        If strFroward = "" Then
+        If strLocalFile = "" Then
             '非附件,也就是其余可以查看的文件,从库中下载,顺便设置此文件的类型
             Dim pdmfileTypeId As String = Trim(IIf(IsNothing(curOBJ.Item("filetype").Value), "", curOBJ.Item("filetype").Value).ToString())
             fType = g_FileType.GetFileType(pdmfileTypeId, "fileid")
@@ -817,9 +817,9 @@ ExitFunc:
 
         Else
             '附件,文件已经从数据库下载到本地,通过将文件名截取,获得.ext之后的后缀名,相当于取出扩展名
-            browser.BrowserFileName = strFroward
+            browser.BrowserFileName = strLocalFile
             ' Text after the last dot: "C:\a\b.dwg" gives "dwg".
-            Dim strExt As String = strFroward.Substring(strFroward.LastIndexOf(".") + 1, Len(strFroward) - strFroward.LastIndexOf(".") - 1)
+            Dim strExt As String = strLocalFile.Substring(strLocalFile.LastIndexOf(".") + 1, Len(strLocalFile) - strLocalFile.LastIndexOf(".") - 1)
             fType = g_FileType.GetFileType(strExt, "ext")
             browser.BrowserTypeSelect = CType(fType.viewOcx, BrowserType)
         End If
@@ -849,9 +849,9 @@ ExitFunc:
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If
-        Dim newFoward As String
+        Dim strDownFile As String
         ' The preview is built only when the download succeeds.
-        If DownLoadDoc(tmpId, tmpId, tmpVer, tmpClsId, newFoward, tempDir, fType.attachView) Then
+        If DownLoadDoc(tmpId, tmpId, tmpVer, tmpClsId, strDownFile, tempDir, fType.attachView) Then
             '关闭原来的浏览
             Dim browser As PDMBrowser
             If SplitContainer3.Panel2.Controls.Count = 0 Then
@@ -861,7 +861,7 @@ ExitFunc:
             Else
                 browser = CType(SplitContainer3.Panel2.Controls(0), PDMBrowser)
             End If
-            UilDocCommFunc.ViewDocInFormWithAutoVue(browser, fType, newFoward, "", Color.Black)
+            UilDocCommFunc.ViewDocInFormWithAutoVue(browser, fType, strDownFile, "", Color.Black)
         End If
     End Sub
 
@@ -932,8 +932,8 @@ ExitFunc:
         If Not My.Computer.FileSystem.DirectoryExists(tempDir) Then
             My.Computer.FileSystem.CreateDirectory(tempDir)
         End If
-        Dim newFoward As String
-        If DownLoadDoc(tmpId, tmpId, tmpVer, tmpClsId, newFoward, tempDir, fType.attachView) Then
+        Dim strDownFile As String
+        If DownLoadDoc(tmpId, tmpId, tmpVer, tmpClsId, strDownFile, tempDir, fType.attachView) Then
             '关闭原来的浏览
             Dim browser As PDMBrowser
             If SplitContainer4.Panel2.Controls.Count = 0 Then
@@ -943,7 +943,7 @@ ExitFunc:
             Else
                 browser = CType(SplitContainer4.Panel2.Controls(0), PDMBrowser)
             End If
-            UilDocCommFunc.ViewDocInFormWithAutoVue(browser, fType, newFoward, "", Color.Black)
+            UilDocCommFunc.ViewDocInFormWithAutoVue(browser, fType, strDownFile, "", Color.Black)
         End If
     End Sub
 
