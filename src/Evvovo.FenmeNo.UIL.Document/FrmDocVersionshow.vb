@@ -74,7 +74,7 @@ Public Class FrmDocVersionshow
             For j = 1 To Me.lvDoc.Columns.Count - 1
                 If Me.lvDoc.Columns(j).Name = "status" Then
                     ' Status "1" shows as checked out; any other value shows as in effect.
-                    aItem.SubItems.Add(IIf(oDataSet.CurrentDataRow()(Me.lvDoc.Columns(j).Name).ToString() = CStr("1"), ResourceComm.GetResourceInfo("C_checkout"), ResourceComm.GetResourceInfo("M_effect")).ToString())
+                    aItem.SubItems.Add(IIf(oDataSet.CurrentDataRow()(Me.lvDoc.Columns(j).Name).ToString() = "1", ResourceComm.GetResourceInfo("C_checkout"), ResourceComm.GetResourceInfo("M_effect")).ToString())
                 Else
                     aItem.SubItems.Add(oDataSet.CurrentDataRow()(Me.lvDoc.Columns(j).Name).ToString().Trim())
                 End If
