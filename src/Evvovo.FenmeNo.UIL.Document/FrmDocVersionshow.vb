@@ -195,7 +195,7 @@ MoveNext:
                 Exit Sub
             End If
             '下载
-            Dim bTmp As String
+            Dim strDownFile As String
             ' Bit 64 of the type attributes selects the download from the database.
             If (Define.g_DocType.GetTypeAttr(clsId) And 64) = 64 Then
                 ' Logging and the success message happen only when the download returns True.
@@ -204,7 +204,7 @@ MoveNext:
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & docId & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
             Else
-                If DocCommFunc.DownLoadDoc(Id, docName, CStr(version), clsId, bTmp, FileBath) Then
+                If DocCommFunc.DownLoadDoc(Id, docName, CStr(version), clsId, strDownFile, FileBath) Then
                     BRL.Common.BrlCommFunc.SaveToLog(docId, docName, clsName, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True)
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & docId & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
