@@ -197,7 +197,7 @@ MoveNext:
             '下载
             Dim strDownFile As String
             ' Bit 64 of the type attributes selects the download from the database.
-            If (Define.g_DocType.GetTypeAttr(clsId) And 64) = 64 Then
+            If (Define.g_DocType.GetTypeAttr(clsId) And DocTypeAttr.DataInDb) = DocTypeAttr.DataInDb Then
                 ' Logging and the success message happen only when the download returns True.
                 If DocCommFunc.FormFileDownLoadFromDB(Id, CStr(version), clsId, FileBath, "") Then
                     BRL.Common.BrlCommFunc.SaveToLog(docId, docName, clsName, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True)
