@@ -150,7 +150,7 @@ LblMoveToNext:
         Dim version As Integer = lvDoc.FocusedItem.SubItems(lvDoc.Columns("version").Index).Text
         Dim strFileName As String
         Dim bHasSignature As Boolean
-        Dim strCurUser As String
+        Dim strDownFile As String
         ' 判断零件对象权限
         If Not Define.g_RightClass.IfHasObjRight("PartMaster", Me.partId, RightType.DownLoadFiles, Me.partVer) Then
             MsgBox(ResourceComm.GetResourceInfo("M_NLdTQxNOp"), MsgBoxStyle.Information)
@@ -194,7 +194,7 @@ LblMoveToNext:
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strFileName & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
             Else
-                If DocCommFunc.DownLoadDoc(Me.Id, strFileName, version, clsId, strCurUser, strPath, "") Then
+                If DocCommFunc.DownLoadDoc(Me.Id, strFileName, version, clsId, strDownFile, strPath, "") Then
                     BrlCommFunc.SaveToLog(Me.docId, strFileName, clsName, _
                                           Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & strFileName & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
