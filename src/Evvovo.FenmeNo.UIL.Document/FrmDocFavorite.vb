@@ -81,7 +81,7 @@ Public Class FrmDocFavorite
 
     Private Sub ToolStripButtonDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDelete.Click
         If LvFavorite.FocusedItem Is Nothing Then Return
-        If 6 = MsgBox(ResourceComm.GetResourceInfoReplace("M_DelSlctTOr"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) Then
+        If MsgBoxResult.Yes = MsgBox(ResourceComm.GetResourceInfoReplace("M_DelSlctTOr"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) Then
             ToolStripButtonDelete_Click(sender, e)
         End If
     End Sub
