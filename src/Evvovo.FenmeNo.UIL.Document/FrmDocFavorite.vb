@@ -55,26 +55,26 @@ Public Class FrmDocFavorite
 
         Dim dataset As Evvovo.FenmeNo.DEL.Common.Data.BaseDataSet = DocCommFunc.GetMyFolderDoc()
         Dim i As Integer
-        Dim aryNew As ListViewItem
+        Dim lvItem As ListViewItem
         ' An empty dataset leaves the list empty. Rows are shown in the list's sorted order, not
         ' dataset order, because Sorted is True.
         For i = 0 To dataset.RecordCount - 1
             ' The column key doubles as the dataset field name, so this reads field "oid";
             ' renaming a key in InitLv changes which field is read.
-            aryNew = LvFavorite.Items.Add(dataset.CurrentDataRow(LvFavorite.Columns(0).Name).ToString)
-            aryNew.SubItems(0).Tag = ResourceComm.GetResourceInfo("C_objdaihao")
-            aryNew.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(1).Name).ToString)
-            aryNew.SubItems(1).Tag = ResourceComm.GetResourceInfo("M_ObjVersion")
-            aryNew.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(2).Name).ToString)
-            aryNew.SubItems(2).Tag = ResourceComm.GetResourceInfo("C_oidStyle")
+            lvItem = LvFavorite.Items.Add(dataset.CurrentDataRow(LvFavorite.Columns(0).Name).ToString)
+            lvItem.SubItems(0).Tag = ResourceComm.GetResourceInfo("C_objdaihao")
+            lvItem.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(1).Name).ToString)
+            lvItem.SubItems(1).Tag = ResourceComm.GetResourceInfo("M_ObjVersion")
+            lvItem.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(2).Name).ToString)
+            lvItem.SubItems(2).Tag = ResourceComm.GetResourceInfo("C_oidStyle")
             ' The name is not taken from the dataset but looked up from the object code in the
             ' first cell.
-            aryNew.SubItems.Add(DocCommFunc.GetDocName(aryNew.Text))
-            aryNew.SubItems(3).Tag = ResourceComm.GetResourceInfo("C_oidName")
-            aryNew.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(4).Name).ToString)
-            aryNew.SubItems(4).Tag = ResourceComm.GetResourceInfo("M_StgDate")
-            aryNew.SubItems.Add(dataset.CurrentDataRow(Me.LvFavorite.Columns(5).Name).ToString)
-            aryNew.SubItems(5).Tag = ResourceComm.GetResourceInfo("M_StgP")
+            lvItem.SubItems.Add(DocCommFunc.GetDocName(lvItem.Text))
+            lvItem.SubItems(3).Tag = ResourceComm.GetResourceInfo("C_oidName")
+            lvItem.SubItems.Add(dataset.CurrentDataRow(LvFavorite.Columns(4).Name).ToString)
+            lvItem.SubItems(4).Tag = ResourceComm.GetResourceInfo("M_StgDate")
+            lvItem.SubItems.Add(dataset.CurrentDataRow(Me.LvFavorite.Columns(5).Name).ToString)
+            lvItem.SubItems(5).Tag = ResourceComm.GetResourceInfo("M_StgP")
             dataset.MoveNext()
         Next
     End Sub
