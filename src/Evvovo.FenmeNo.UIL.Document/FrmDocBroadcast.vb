@@ -107,7 +107,7 @@ Public Class FrmDocBroadcast
 		GetItemInformation(LvBroadcast.FocusedItem, docId, docVer, docTypeId, docTypeName)
 		
            ' The document is added only when the user holds right 64 on this version.
-           If GlobalDefine.Define.g_RightClass.IfHasObjRight(docTypeName, docId, 64, docVer) = True Then
+           If GlobalDefine.Define.g_RightClass.IfHasObjRight(docTypeName, docId, Evvovo.FenmeNo.DEL.ClassProp.RightAttr.PutIntoMyFolder, docVer) = True Then
                DocCommFunc.AddToMyfolder(docId, docVer, docTypeId)
            Else
                MsgBox(ResourceComm.GetResourceInfo("M_CollectionTCmp"), MsgBoxStyle.Information)
