@@ -20,8 +20,8 @@ Public Class FrmDocManage
     Public bQuery As Boolean
     Public IsSystemDocQuery As Boolean
 
-    Private objId As String
-    Private objName As String
+    Private curDocTypeId As String
+    Private curDocTypeName As String
 
     Private disByPage As Boolean
     Private pageSize As Integer
@@ -168,7 +168,7 @@ Public Class FrmDocManage
                         ' For types other than the master, the holder column goes in just before
                         ' the fourth property. It is added only if that property passes the flag
                         ' filter, because i counts hidden properties too.
-                        If LCase(objId) <> "pdmdocmaster" And i = 4 Then
+                        If LCase(curDocTypeId) <> "pdmdocmaster" And i = 4 Then
                             .Columns.Add("holder", ResourceComm.GetResourceInfo("C_checkoutper"))
                         End If
 
@@ -194,8 +194,8 @@ Public Class FrmDocManage
                 Loop
 
                 ' Widths are stored per form and type key. QueryDoc saves them under the old key
-                ' before objId changes.
-                UilCommFunc.LvGetColumnWidth(lvSmartView, Me.Name & objId)
+                ' before curDocTypeId changes.
+                UilCommFunc.LvGetColumnWidth(lvSmartView, Me.Name & curDocTypeId)
             End With
 
             Exit Function
@@ -240,7 +240,7 @@ Public Class FrmDocManage
 
         ' The master view mixes types, so the type and version come from each row. A type view
         ' takes them from the selected tree node.
-        If LCase(objId) = "pdmdocmaster" Then
+        If LCase(curDocTypeId) = "pdmdocmaster" Then
             strTypeName = itmX.SubItems(lvSmartView.Columns("doctype").Index).Text
             strVer = itmX.SubItems(lvSmartView.Columns("currevision").Index).Text
             strSta = itmX.SubItems(lvSmartView.Columns("status").Index).Text
@@ -259,7 +259,7 @@ Public Class FrmDocManage
             strName = itmX.SubItems(lvSmartView.Columns("name").Index).Text
             strTypeid = Define.g_DocType.GetTypeId(strTypeName)
         Else
-            strTypeName = objName
+            strTypeName = curDocTypeName
             strVer = lvSmartView.FocusedItem.SubItems(lvSmartView.Columns("version").Index).Text
             strSta = itmX.SubItems(lvSmartView.Columns("status").Index).Text
             Select Case strSta
@@ -273,7 +273,7 @@ Public Class FrmDocManage
                     intsta = strSta
             End Select
             strName = itmX.SubItems(lvSmartView.Columns("name").Index).Text
-            strTypeid = objId
+            strTypeid = curDocTypeId
         End If
         ' The oid is always the item text.
         stroid = itmX.Text
@@ -285,13 +285,13 @@ Public Class FrmDocManage
             strSQL = UilCommFunc.QueryString(docType, ResourceComm.GetResourceInfo("t"), "")
             ' An empty query string means there is nothing to run, and the list is left unchanged.
             If strSQL <> "" Then
-                ' The order matters here. Widths are saved under the outgoing type before objId is
+                ' The order matters here. Widths are saved under the outgoing type before curDocTypeId is
                 ' replaced, and the columns are rebuilt only when the type really changes.
-                If objId <> docType Then
-                    UilCommFunc.LvSaveColumnWidth(lvSmartView, Me.Name & objId)
-                    objId = docType
-                    If tvObj.SelectedNode IsNot Nothing Then objName = tvObj.SelectedNode.Text Else objName = ""
-                    InitLv(objId)
+                If curDocTypeId <> docType Then
+                    UilCommFunc.LvSaveColumnWidth(lvSmartView, Me.Name & curDocTypeId)
+                    curDocTypeId = docType
+                    If tvObj.SelectedNode IsNot Nothing Then curDocTypeName = tvObj.SelectedNode.Text Else curDocTypeName = ""
+                    InitLv(curDocTypeId)
                 End If
                 strSqlQuery = strSQL
                 Me.Cursor = Cursors.WaitCursor
@@ -564,13 +564,13 @@ Public Class FrmDocManage
         ' Each selected row is checked in turn. A skipped row goes into one of the lists below and
         ' the loop jumps to isHasOnly, so one summary message covers the whole batch.
         For Each itmX In lvSmartView.SelectedItems
-            If LCase(Trim(objId)) = "pdmdocmaster" Then
+            If LCase(Trim(curDocTypeId)) = "pdmdocmaster" Then
                 typename = itmX.SubItems(lvSmartView.Columns("doctype").Index).Text
                 typeid = Define.g_DocType.GetTypeId(typename)
                 ver = itmX.SubItems(lvSmartView.Columns("currevision").Index).Text
             Else
-                typeid = objId
-                typename = objName
+                typeid = curDocTypeId
+                typename = curDocTypeName
                 ver = itmX.SubItems(lvSmartView.Columns("version").Index).Text
             End If
             'RightAttr.Modify
@@ -631,7 +631,7 @@ Public Class FrmDocManage
                         intEvt = intEvt + 1
                         ' Only the master view updates the holder cell in place. Type views show
                         ' the change after the next query.
-                        If LCase(Trim(objId)) = "pdmdocmaster" Then
+                        If LCase(Trim(curDocTypeId)) = "pdmdocmaster" Then
                             itmX.SubItems(lvSmartView.Columns("holder").Index).Text = Define.g_PdmSystem.CurUser
                         End If
                     Case 2
@@ -666,7 +666,7 @@ isHasOnly:
             Exit Sub
         End If
         GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid)
-        If LCase(Trim(objId)) = "pdmdocmaster" Then
+        If LCase(Trim(curDocTypeId)) = "pdmdocmaster" Then
             strHolder = lvSmartView.FocusedItem.SubItems(lvSmartView.Columns("holder").Index).Text
         Else
             ' Type views read the holder from the server, not from the list.
@@ -682,7 +682,7 @@ isHasOnly:
             Exit Sub
         End If
 
-        If LCase(Trim(objId)) = "pdmdocmaster" Then '主文档
+        If LCase(Trim(curDocTypeId)) = "pdmdocmaster" Then '主文档
             ' The master view deletes the document with all its versions after confirmation.
             If MsgBox(ResourceComm.GetResourceInfo("M_delallvsor"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 pMaster = New PdmDocMaster
@@ -761,7 +761,7 @@ OpFail:
             End If
         Else
             'if is holded
-            If LCase(Trim(objId)) = "pdmdocmaster" Then '主文档'文件夹或资料夹
+            If LCase(Trim(curDocTypeId)) = "pdmdocmaster" Then '主文档'文件夹或资料夹
                 strHolder = lvSmartView.FocusedItem.SubItems(lvSmartView.Columns("holder").Index).Text
             Else
                 strHolder = DocCommFunc.GetDocHolder(oid, typename)
@@ -1079,7 +1079,7 @@ OpFail:
             ReDim vendItem(8)
             ' The master view takes the type from each row. A type view uses the type of the
             ' selected tree node.
-            If LCase(objId) = "pdmdocmaster" Then ' 文件夹或资料夹
+            If LCase(curDocTypeId) = "pdmdocmaster" Then ' 文件夹或资料夹
                 vendItem(0) = itmX.Text
                 vendItem(1) = itmX.SubItems(lvSmartView.Columns("currevision").Index).Text
                 vendItem(2) = itmX.SubItems(lvSmartView.Columns("doctype").Index).Text
@@ -1088,8 +1088,8 @@ OpFail:
             Else
                 vendItem(0) = itmX.Text
                 vendItem(1) = itmX.SubItems(lvSmartView.Columns("version").Index).Text
-                vendItem(2) = objName
-                vendItem(3) = objId
+                vendItem(2) = curDocTypeName
+                vendItem(3) = curDocTypeId
             End If
             vendItem(4) = itmX.SubItems(lvSmartView.Columns("name").Index).Text
             vendItem(5) = itmX.SubItems(lvSmartView.Columns("createtime").Index).Text
