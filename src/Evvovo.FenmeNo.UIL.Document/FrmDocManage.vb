@@ -812,12 +812,12 @@ OpFail:
 
     Private Sub Toolbar1_Compare_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Toolbar1_Compare.Click
         Dim oid As String, strVersion As String, typename As String, typeid As String
-        Dim type As Integer
+        Dim sta As Integer
 
         If lvSmartView.FocusedItem Is Nothing Then
             Exit Sub
         End If
-        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, type)
+        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, sta)
 
         If Not Define.g_RightClass.IfHasObjRight(typeid, oid, ClassProp.RightAttr.View, strVersion) Then
             MsgBox(ResourceComm.GetResourceInfo("M_NViewTqxNOp"), MsgBoxStyle.Information)
@@ -828,7 +828,7 @@ OpFail:
 
     Private Sub Toolbar1_Download_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Toolbar1_Download.Click
         Dim oid As String, strVersion As String, typename As String, typeid As String
-        Dim type As Integer
+        Dim sta As Integer
         Dim ext As String
         Dim filepath As String
         Dim dir As String
@@ -837,7 +837,7 @@ OpFail:
             Exit Sub
         End If
 
-        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, type)
+        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, sta)
 
         If Not Define.g_RightClass.IfHasObjRight(typeid, oid, ClassProp.RightAttr.View, strVersion) Then
             MsgBox(ResourceComm.GetResourceInfo("M_NViewTqxNOp"), MsgBoxStyle.Information)
@@ -910,13 +910,13 @@ OpFail:
     End Sub
 
     Private Sub Toolbar1_Broadcast_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Toolbar1_Broadcast.Click
-        Dim oid As String, strVersion As String, typename As String, typeid As String, type As Integer
+        Dim oid As String, strVersion As String, typename As String, typeid As String, sta As Integer
 
         If lvSmartView.FocusedItem Is Nothing Then
             Exit Sub
         End If
 
-        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, type)
+        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, sta)
 
         If Not Define.g_RightClass.IfHasObjRight(typeid, oid, ClassProp.RightAttr.NewsShow, strVersion) Then
             MsgBox(ResourceComm.GetResourceInfo("M_NBoardQxNOp"), MsgBoxStyle.Information)
@@ -924,7 +924,7 @@ OpFail:
         End If
 
         ' Only effective documents (status 8) can be published to the board.
-        If type <> 8 Then
+        If sta <> 8 Then
             MsgBox(ResourceComm.GetResourceInfo("M_HadNEffectNBoard"), MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -990,14 +990,14 @@ OpFail:
 
     Private Sub ViewDoc(ByVal viewType As String)
         Dim oid As String, strVersion As String, typename As String, typeid As String
-        Dim type As Integer
+        Dim sta As Integer
         Dim typeAttr As Integer
 
         If lvSmartView.FocusedItem Is Nothing Then
             Exit Sub
         End If
 
-        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, type)
+        GetItemReference(lvSmartView.FocusedItem, oid, strVersion, typename, typeid, sta)
 
         If Not Define.g_RightClass.IfHasObjRight(typeid, oid, ClassProp.RightAttr.View, strVersion) Then
             MsgBox(ResourceComm.GetResourceInfo("M_NViewTqxNOp"), MsgBoxStyle.Information)
