@@ -390,7 +390,6 @@ Public Class UilDocCommFunc
     ''' <param name="Ver">文档版本</param>
     Public Shared Function MarkDoc(ByVal clsId As String, ByVal Id As String, ByVal Ver As String, ByVal wkfIns As String, ByVal wkfStepIns As String, Optional ByVal bAllowModal As Boolean = False, Optional ByVal isPostil As Boolean = False, Optional ByVal isPart As Boolean = False) As Form
         Dim cols As New ColProperties
-        Dim retdocForm As Form
         Dim attr As Integer
         cols.ClsId = clsId
         cols.ClassprosInitialize()
@@ -445,8 +444,7 @@ Public Class UilDocCommFunc
                     .Show()
                 End If
             End With
-            retdocForm = docForm
-            Return retdocForm
+            Return docForm
         End If
     End Function
 
