@@ -182,7 +182,7 @@ Public Class UilDocCommFunc
 
         ' Bit 64 of the type attribute selects the form-layout editor. That branch ignores
         ' bCallbyPart and the left object values.
-        If (attr And 64) = 64 Then
+        If (attr And PDMGlobal.DocDataType.isForm) = PDMGlobal.DocDataType.isForm Then
             Dim docForm As New FrmDocCreateForm
             With docForm
                 .curOBJ = obj
@@ -354,7 +354,7 @@ Public Class UilDocCommFunc
         obj("filename").Frozen()
         obj("EvvovoObjectId").Frozen()
         attr = Define.g_DocType.GetTypeAttr(clsId)
-        If (attr And 64) = 64 Then
+        If (attr And PDMGlobal.DocDataType.isForm) = PDMGlobal.DocDataType.isForm Then
             Dim docForm As New FrmDocCreateForm
             With docForm
                 .curOBJ = obj
@@ -426,7 +426,7 @@ Public Class UilDocCommFunc
         attr = Define.g_DocType.GetTypeAttr(clsId)
         ' Only types without bit 64 get a markup form. For bit 64 types the function falls
         ' through and returns Nothing, so callers must handle Nothing.
-        If (attr And 64) <> 64 Then
+        If (attr And PDMGlobal.DocDataType.isForm) <> PDMGlobal.DocDataType.isForm Then
 
             Dim docForm As New FrmDocMarkup
             With docForm
