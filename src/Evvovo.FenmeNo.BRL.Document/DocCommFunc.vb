@@ -950,7 +950,7 @@ Public Class DocCommFunc
     Dim oAttr() As PDMGlobal.pdmDict
     Dim strOld() As String
     Dim objValue As Object
-    Dim strObjRev As String
+    Dim strOutFile As String
     Dim isRepeat, flagSign As Boolean
     Dim strSourceFile As String
     Dim strNewName, strNewFile As String
@@ -959,7 +959,7 @@ Public Class DocCommFunc
     Dim strGridValue As String
     Dim objPdmDocs As PdmDocFactories
     Dim Value As String
-    Dim strPDMObjRev, strSensitive As String
+    Dim strDataType, strOutDir As String
     Dim strSql As String
     Dim dbrConn As BaseDataReader
 
@@ -972,14 +972,14 @@ Public Class DocCommFunc
         MsgBox(ResourceComm.GetResourceInfo("M_PSelectOutputPath"), MsgBoxStyle.Information)
         Return False
       Else
-        strSensitive = Trim(strDir)
+        strOutDir = Trim(strDir)
       End If
 
       strSourceFile = Define.g_DocType.GetTypeTemplate(strTypeid)
       If strSourceFile <> "none" Then
 
         ' 把模板文件下载到本地目录
-        Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(strTypeid & "__template", strNewFile, strSensitive, "1111")
+        Brl.FileService.FileLoadFromDB.File_DownLoadFromDB(strTypeid & "__template", strNewFile, strOutDir, "1111")
         If strNewFile = "" Then
           MsgBox(ResourceComm.GetResourceInfo("M_SLdFailSa"), MsgBoxStyle.Information)
           Return False
@@ -992,14 +992,14 @@ Public Class DocCommFunc
         objPdmDocs.GetObjWhere("oid='" & strOid & "' and version='" & strVer & "'", False)
 
         If strOid <> "" Then
-          strSensitive = strSensitive & IIf(Microsoft.VisualBasic.Right((strSensitive), 1) = "\", "", "\").ToString
-          strObjRev = strSensitive & strOid & Microsoft.VisualBasic.Right((strNewFile), 4)
-          strFile = strObjRev
-          My.Computer.FileSystem.CopyFile(strNewFile, strObjRev, True)
+          strOutDir = strOutDir & IIf(Microsoft.VisualBasic.Right((strOutDir), 1) = "\", "", "\").ToString
+          strOutFile = strOutDir & strOid & Microsoft.VisualBasic.Right((strNewFile), 4)
+          strFile = strOutFile
+          My.Computer.FileSystem.CopyFile(strNewFile, strOutFile, True)
           My.Computer.FileSystem.DeleteFile(strNewFile)
         Else
-          strObjRev = strNewFile
-          strFile = strObjRev
+          strOutFile = strNewFile
+          strFile = strOutFile
 
         End If
 
@@ -1028,16 +1028,16 @@ Public Class DocCommFunc
                     While dbrConn.Read
                       strGridValue = strGridValue & (CStr(dbrConn.Item(oAttr(IloopCol).systemName))) & "<$$>"
                     End While
-                    Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeFormGridSignForNet(strObjRev, isRepeat, strGridValue, oAttr(IloopCol).customerName, strNewName, objValue, False)
+                    Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeFormGridSignForNet(strOutFile, isRepeat, strGridValue, oAttr(IloopCol).customerName, strNewName, objValue, False)
                   Else
                     If Not IsDBNull(objPdmDocs.Item(oAttr(IloopCol).systemName).Value) And objPdmDocs.Item(oAttr(IloopCol).systemName).Value Is Nothing = False Then
                       Value = Trim(CStr(objPdmDocs.Item(oAttr(IloopCol).systemName).Value))
                     Else
                       Value = ""
                     End If
-                    strPDMObjRev = Trim(objPdmDocs.Item(oAttr(IloopCol).systemName).DataType)
-                    If strPDMObjRev = "datetime" Then Value = VB6.Format(Value, "yyyy-MM-dd")
-                    If strPDMObjRev = "bool" Then
+                    strDataType = Trim(objPdmDocs.Item(oAttr(IloopCol).systemName).DataType)
+                    If strDataType = "datetime" Then Value = VB6.Format(Value, "yyyy-MM-dd")
+                    If strDataType = "bool" Then
                       If Value = "1" Then
                         Value = "√"
                       Else
@@ -1045,13 +1045,13 @@ Public Class DocCommFunc
                       End If
                     End If
                     flagSign = True
-                    Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeSign(strObjRev, Value, oAttr(IloopCol).customerName, strNewName, objValue, False)
+                    Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeSign(strOutFile, Value, oAttr(IloopCol).customerName, strNewName, objValue, False)
                   End If
                 End If
               Next
             End If
           Next
-          Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeSign(strObjRev, "", "@@@@@", strNewName, objValue, True)
+          Call Evvovo.FenmeNo.BRL.OfficeSign.SignProcess.OfficeSign(strOutFile, "", "@@@@@", strNewName, objValue, True)
         End If
       Else '如果没有模板
         MsgBox(ResourceComm.GetResourceInfo("M_TTypeNRS"), MsgBoxStyle.Information)
@@ -1250,7 +1250,7 @@ NextAttr:
   Public Shared Function GetMarkFileInfo(ByVal wkfInsId As String, ByVal docTypeId As String, ByVal docId As String) As Collection
     Dim sql As String
     Dim obr As BaseDataReader
-    Dim docVersion As String
+    Dim markFileName As String
     Dim pos As Integer
     Dim colMarkFile As New Collection
 
@@ -1258,11 +1258,11 @@ NextAttr:
     obr = New BaseDataReader(sql)
 
     While obr.Read
-      docVersion = Trim(CStr(obr.Item("filename")))
+      markFileName = Trim(CStr(obr.Item("filename")))
 
-      pos = InStr(docVersion, docTypeId + "@")
+      pos = InStr(markFileName, docTypeId + "@")
 
-      colMarkFile.Add(Mid(docVersion, 1, pos - 1))
+      colMarkFile.Add(Mid(markFileName, 1, pos - 1))
     End While
     obr.Close()
 
