@@ -175,7 +175,7 @@ Public Class PdmDocVersion
             '删除此版本，重新计算最大版本的文件名，创建者，创建时间，备注，并更新pdmDocMaster表，更新parttodoc表。
             '更新最大版本, 创建者，创建时间，备注
             Dim maxRevision, creater, createTime, docName, fileName As String
-            Dim dbRound As BaseDataSet
+            Dim dsMaxVer As BaseDataSet
 
             '获取元数据中的其他自定义属性
             sqlStr = "select max(version) from " & docTypeID & " where " & docTypeID & ".oid='" & oid & "' and " & docTypeID & ".status='" & CStr(8) & "'"
@@ -193,12 +193,12 @@ Public Class PdmDocVersion
             End Try
 
             sqlStr = "select * from " & docTypeID & " where " & docTypeID & ".oid='" & oid & "' and " & docTypeID & ".version=" & maxRevision
-            dbRound = New BaseDataSet
-            dbRound.DbSelectFullSql(sqlStr, CType(0, BaseDataSet.SelectType))
-            docName = dbRound.CurrentDataRow().Item("name")
-            creater = dbRound.CurrentDataRow().Item("creater")
-            createTime = dbRound.CurrentDataRow().Item("createtime")
-            fileName = dbRound.CurrentDataRow().Item("filename")
+            dsMaxVer = New BaseDataSet
+            dsMaxVer.DbSelectFullSql(sqlStr, CType(0, BaseDataSet.SelectType))
+            docName = dsMaxVer.CurrentDataRow().Item("name")
+            creater = dsMaxVer.CurrentDataRow().Item("creater")
+            createTime = dsMaxVer.CurrentDataRow().Item("createtime")
+            fileName = dsMaxVer.CurrentDataRow().Item("filename")
 
             'begin：获取自定义属性
             Dim objCustomPros As New PdmDocFactories
@@ -210,7 +210,7 @@ Public Class PdmDocVersion
                     Case "name"
                     Case Else
                         If Not objProp.IsPredefined() Then
-                            otherPros = otherPros & objProp.PdmAlias & ":" & Convert.ToString(dbRound.CurrentDataRow().Item(objProp.Name)) & ";"
+                            otherPros = otherPros & objProp.PdmAlias & ":" & Convert.ToString(dsMaxVer.CurrentDataRow().Item(objProp.Name)) & ";"
                         End If
                 End Select
             Next
