@@ -309,10 +309,10 @@ Public Class PdmDocVersion
             End If
 
             objTypeAttr = g_DocType.GetTypeAttr(objTypeId)
-            If (objTypeAttr And 4) = 4 Then
+            If (objTypeAttr And DocTypeAttr.IsSystemDocType) = DocTypeAttr.IsSystemDocType Then
                 condStr = "delete from pdmrelationship where source='" & oid & "' and souver='" & version & "' and soutypename='" & g_DocType.GetTypeName(objTypeId) & "'"
                 AccessDatabase.ExecuteNonQuery(condStr)
-            ElseIf (objTypeAttr And 32) = 32 Then
+            ElseIf (objTypeAttr And DocTypeAttr.IsLibDocType) = DocTypeAttr.IsLibDocType Then
                 condStr = "delete from putoutinfo where id='" & oid & "'"
                 AccessDatabase.ExecuteNonQuery(condStr)
             End If
