@@ -228,7 +228,7 @@ Public Class PdmDocMaster
             AccessDatabase.StartGlobalTransaction()
             isNew = True
         End If
-        Dim result As String
+        Dim checkOutTime As String
         objDocMas.ClassprosInitialize("pdmDocmaster")
 
         With objDocMas
@@ -243,7 +243,7 @@ Public Class PdmDocMaster
                 GoTo err_Renamed
             End If
             '读取文档数据
-            result = DelCommFunc.DatNow()
+            checkOutTime = DelCommFunc.DatNow()
             name = objDocMas.Item("name").Value.ToString
             '更新文档表
             objDocMas.Item("holder").Value = holder
@@ -302,7 +302,7 @@ Public Class PdmDocMaster
         tempADO.Item("oid").Value = oid
         tempADO.Item("version").Value = newVer
         tempADO.Item("securitylevel").Value = objDocMas.Item("securitylevel").Value
-        tempADO.Item("createtime").Value = result
+        tempADO.Item("createtime").Value = checkOutTime
         tempADO.Item("creater").Value = holder
         tempADO.Item("status").Value = PDMGlobal.pdmDocMetaStatus.pdmStatusCheckOut       ''1:检出状态
         tempADO.Item("filename").Value = objDocMas.Item("filename").Value
