@@ -46,27 +46,27 @@ Public Class FolderDocType
     ' 编辑多个
     Public Sub SaveFolderType(ByVal folderIdCol As Collection, ByVal docType As Collection, ByVal partType As Collection)
         Dim sSQL_del, Folderids As String
-        Dim num1, num2 As Integer
+        Dim folderIndex, typeIndex As Integer
         Dim str1 As New System.Text.StringBuilder("")
         Dim str2 As New System.Text.StringBuilder("")
         Try
 
-            For num1 = 1 To folderIdCol.Count
+            For folderIndex = 1 To folderIdCol.Count
                 ' Drops the first seven characters of each key and parses the rest as the folder
                 ' id, e.g. "abcdefg42" gives 42. A non-numeric remainder throws FormatException.
-                Folderids = Long.Parse(Mid(CStr(folderIdCol(num1)), 8), NumberStyles.Integer, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
+                Folderids = Long.Parse(Mid(CStr(folderIdCol(folderIndex)), 8), NumberStyles.Integer, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
                 ' The folder's existing rows are deleted first, so the given lists replace its
                 ' types rather than add to them. Every folder gets the same document and part
                 ' lists.
                 sSQL_del = "delete from FenmeNoFolderDocType where folderId in (" & Folderids & ")"
                 AccessDatabase.ExecuteNonQuery(sSQL_del)
-                For num2 = 1 To docType.Count
+                For typeIndex = 1 To docType.Count
                     ' Document types are tagged 'doc' and part types 'PartMaster' in pdmremark.
-                    Dim strsql As String = " insert into FenmeNoFolderDocType(folderid,doctypeid,pdmremark) values(" & Folderids & ",'" & SqlText(CStr(docType(num2))) & "','doc')"
+                    Dim strsql As String = " insert into FenmeNoFolderDocType(folderid,doctypeid,pdmremark) values(" & Folderids & ",'" & SqlText(CStr(docType(typeIndex))) & "','doc')"
                     AccessDatabase.ExecuteNonQuery(strsql)
                 Next
-                For num2 = 1 To partType.Count
-                    Dim strsql As String = " insert into FenmeNoFolderDocType(folderid,doctypeid,pdmremark) values(" & Folderids & ",'" & SqlText(CStr(partType(num2))) & "','PartMaster')"
+                For typeIndex = 1 To partType.Count
+                    Dim strsql As String = " insert into FenmeNoFolderDocType(folderid,doctypeid,pdmremark) values(" & Folderids & ",'" & SqlText(CStr(partType(typeIndex))) & "','PartMaster')"
                     AccessDatabase.ExecuteNonQuery(strsql)
                 Next
             Next
