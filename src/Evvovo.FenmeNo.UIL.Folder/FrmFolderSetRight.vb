@@ -170,23 +170,23 @@ Public Class FrmFolderSetRight
 
 #Region "RoleRight AfterCheck"
     Private Sub TvRole_AfterCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TvRole.AfterCheck
-        Dim noenCurrent As TreeNode = CType(e.Node, TreeNode)
-        Dim noenChild As TreeNode
-        TvRole.SelectedNode = noenCurrent
+        Dim curNode As TreeNode = CType(e.Node, TreeNode)
+        Dim childNode As TreeNode
+        TvRole.SelectedNode = curNode
         ' Checking the role root checks or unchecks every role; each child assignment raises
         ' AfterCheck again for that child.
-        If noenCurrent.Name = "pdmrole" Then
+        If curNode.Name = "pdmrole" Then
             '所有选中角色;
-            For Each noenChild In noenCurrent.Nodes
-                noenChild.Checked = noenCurrent.Checked
+            For Each childNode In curNode.Nodes
+                childNode.Checked = curNode.Checked
             Next
         Else
             ' Person nodes under a role cannot stay checked, and on this tab GetSelectObject reads
             ' only "role__" names. Setting Checked to False raises AfterCheck once more, and that
             ' second call changes nothing.
-            If Strings.Left(noenCurrent.Name.ToString, 5) = "psn__" Then
-                If noenCurrent.Checked Then
-                    noenCurrent.Checked = False '人,设置checked为False;
+            If Strings.Left(curNode.Name.ToString, 5) = "psn__" Then
+                If curNode.Checked Then
+                    curNode.Checked = False '人,设置checked为False;
                 End If
             End If
         End If
@@ -496,7 +496,7 @@ Public Class FrmFolderSetRight
 #Region "TvRoleNodeMouseClick"
     Private Sub TvRole_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TvRole.NodeMouseClick
         If TreeViewFolder.SelectedNode Is Nothing Then Return
-        Dim intrnbCurrentFolder As Integer
+        Dim intCurrentFolder As Integer
         Dim fldPDMFolder As Evvovo.FenmeNo.BRL.Folder.PDMFolder
 
         Dim strCurrentRoleName As String = e.Node.Text
@@ -506,10 +506,10 @@ Public Class FrmFolderSetRight
         If e.Node.Name.Substring(0, 5) = "psn__" Then strCurrentRoleName = e.Node.Parent.Text
         fldPDMFolder = New Evvovo.FenmeNo.BRL.Folder.PDMFolder
         '取当前Folder的ID值;
-        intrnbCurrentFolder = CInt(Mid(TreeViewFolder.SelectedNode.Name, 8))
-        Dim intbrrRole As Integer = fldPDMFolder.GetFolderRolePower(intrnbCurrentFolder, strCurrentRoleName)
+        intCurrentFolder = CInt(Mid(TreeViewFolder.SelectedNode.Name, 8))
+        Dim intRolePower As Integer = fldPDMFolder.GetFolderRolePower(intCurrentFolder, strCurrentRoleName)
 
-        ShowRolePower(1, intbrrRole)
+        ShowRolePower(1, intRolePower)
     End Sub
 #End Region
 
@@ -970,14 +970,14 @@ Public Class FrmFolderSetRight
             Return
         ElseIf TabControl1.SelectedIndex = 2 Then
             Dim strCurrentRoleName As String
-            Dim intbrrRole As Integer
+            Dim intRolePower As Integer
             Dim myFolder As Evvovo.FenmeNo.BRL.Folder.PDMFolder
             If TvRole.SelectedNode Is Nothing Then Exit Sub
             strCurrentRoleName = TvRole.SelectedNode.Text
             If TvRole.SelectedNode.Name = "pdmrole" Or Strings.Left(TvRole.SelectedNode.Name, 5) = "psn__" Then Exit Sub
             myFolder = New Evvovo.FenmeNo.BRL.Folder.PDMFolder
-            intbrrRole = myFolder.GetFolderRolePower(intFolderId, strCurrentRoleName)
-            ShowRolePower(1, intbrrRole)
+            intRolePower = myFolder.GetFolderRolePower(intFolderId, strCurrentRoleName)
+            ShowRolePower(1, intRolePower)
         End If
 
     End Sub
