@@ -170,7 +170,7 @@ Public Class FrmFolderSetRight
 
 #Region "RoleRight AfterCheck"
     Private Sub TvRole_AfterCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TvRole.AfterCheck
-        Dim curNode As TreeNode = CType(e.Node, TreeNode)
+        Dim curNode As TreeNode = e.Node
         Dim childNode As TreeNode
         TvRole.SelectedNode = curNode
         ' Checking the role root checks or unchecks every role; each child assignment raises
@@ -411,7 +411,7 @@ Public Class FrmFolderSetRight
             tmpId = Split(Node.Name.ToString(), "__")(0)
             If tmpId = "pdmrole" Or Strings.Left(tmpId, 5) = "psn__" Then Return
 
-            TvRole.SelectedNode = CType(Node, TreeNode)
+            TvRole.SelectedNode = Node
 
             tmpNode = Node
             If tmpNode.Nodes.Count > 0 Then tmpNode.Nodes.Clear()
