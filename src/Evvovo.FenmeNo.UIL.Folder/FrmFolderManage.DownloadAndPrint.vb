@@ -133,7 +133,7 @@ Partial Public Class FrmFolderManage
                     Else
                         ''取零件文档关联的图纸文档
                         olObjs = PartCommFunc.GetPartDocFile(objId, objVer)
-                        For Each somStr As String() In olObjs
+                        For Each docInfo As String() In olObjs
                             If bSignByPro = True Then
                                 ' nProfessSignDocsIndex counts both sign-off entries and successful
                                 ' downloads. For example, three good downloads give 3 in the summary.
@@ -142,22 +142,22 @@ Partial Public Class FrmFolderManage
                                 ' stored in columns. Because the counter is incremented first, column
                                 ' and row 0 are never used.
                                 ReDim Preserve g_ProfessSignDocs(5, nProfessSignDocsIndex)
-                                g_ProfessSignDocs(1, nProfessSignDocsIndex) = somStr(0) '零件文档ID
-                                g_ProfessSignDocs(2, nProfessSignDocsIndex) = somStr(3) '零件文档版本
-                                g_ProfessSignDocs(3, nProfessSignDocsIndex) = somStr(4) '零件文档后缀名
+                                g_ProfessSignDocs(1, nProfessSignDocsIndex) = docInfo(0) '零件文档ID
+                                g_ProfessSignDocs(2, nProfessSignDocsIndex) = docInfo(3) '零件文档版本
+                                g_ProfessSignDocs(3, nProfessSignDocsIndex) = docInfo(4) '零件文档后缀名
                                 g_ProfessSignDocs(4, nProfessSignDocsIndex) = "" '零件文档原文件路径
-                                g_ProfessSignDocs(5, nProfessSignDocsIndex) = somStr(1) '零件文档图档号
-                            ElseIf (Define.g_DocType.GetTypeAttr(somStr(4)) And 64) = 64 Then
-                                If DocCommFunc.FormFileDownLoadFromDB(somStr(0), somStr(3), somStr(4), strDownPath, "") = True Then
+                                g_ProfessSignDocs(5, nProfessSignDocsIndex) = docInfo(1) '零件文档图档号
+                            ElseIf (Define.g_DocType.GetTypeAttr(docInfo(4)) And 64) = 64 Then
+                                If DocCommFunc.FormFileDownLoadFromDB(docInfo(0), docInfo(3), docInfo(4), strDownPath, "") = True Then
                                     nProfessSignDocsIndex += 1
                                 Else
                                     strErrorDoc &= objName & ControlChars.NewLine
                                 End If
                             Else
                                 strLocalFile = ""
-                                If DocCommFunc.DownLoadDoc(somStr(0), "", somStr(3), somStr(4), strLocalFile, strDownPath, "") = True Then
+                                If DocCommFunc.DownLoadDoc(docInfo(0), "", docInfo(3), docInfo(4), strLocalFile, strDownPath, "") = True Then
                                     '记录日志
-                                    BrlCommFunc.SaveToLog(somStr(0), somStr(1), somStr(4), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
+                                    BrlCommFunc.SaveToLog(docInfo(0), docInfo(1), docInfo(4), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
                                     nProfessSignDocsIndex += 1
                                 Else
                                     strErrorDoc &= objName & ControlChars.NewLine
@@ -259,10 +259,10 @@ Partial Public Class FrmFolderManage
         Dim objName As String = (currentTreeList.FocusedNode(0)).ToString
         Dim objVer As String = (currentTreeList.FocusedNode(1)).ToString
         Dim objClsId As String = currentTreeList.FocusedNode(keyClsId).ToString
-        Dim objState As String = currentTreeList.FocusedNode(7).ToString
+        Dim objHolder As String = currentTreeList.FocusedNode(7).ToString
         ' Column 7 is compared with the current user, ignoring case. When it matches, the
         ' print-right check is skipped.
-        If LCase(Define.g_PdmSystem.CurUser) <> LCase(objState) Then
+        If LCase(Define.g_PdmSystem.CurUser) <> LCase(objHolder) Then
             If Not Define.g_RightClass.IfHasObjRight2(objClsId, objId, EnumObjectRight.USER3, curFolderId, objVer) Then
                 MsgBox("您没有打印对象的权限。", MsgBoxStyle.Information)
                 Return
@@ -292,8 +292,8 @@ Partial Public Class FrmFolderManage
                         strTempClsid = "default_docclass_structure"
                         strPrnFile = DocCommFunc.GetDrwFile(strTempClsid, "1111", "")
                     End If
-                    Dim linfo As Boolean = DocCommFunc.GetFileToLocal(strTempClsid, strPrnFile, "1111", False, "", Define.g_PdmSystem.WorkFolder, "")
-                    If linfo = False Then
+                    Dim templateLoaded As Boolean = DocCommFunc.GetFileToLocal(strTempClsid, strPrnFile, "1111", False, "", Define.g_PdmSystem.WorkFolder, "")
+                    If templateLoaded = False Then
                         MsgBox("图纸没有模板，打印失败。", MsgBoxStyle.Information)
                         If My.Computer.FileSystem.FileExists(strSouFile) Then My.Computer.FileSystem.DeleteFile(strSouFile)
                         Exit Select
