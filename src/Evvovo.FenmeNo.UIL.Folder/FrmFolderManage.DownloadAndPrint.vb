@@ -147,7 +147,7 @@ Partial Public Class FrmFolderManage
                                 g_ProfessSignDocs(3, nProfessSignDocsIndex) = docInfo(4) '零件文档后缀名
                                 g_ProfessSignDocs(4, nProfessSignDocsIndex) = "" '零件文档原文件路径
                                 g_ProfessSignDocs(5, nProfessSignDocsIndex) = docInfo(1) '零件文档图档号
-                            ElseIf (Define.g_DocType.GetTypeAttr(docInfo(4)) And 64) = 64 Then
+                            ElseIf (Define.g_DocType.GetTypeAttr(docInfo(4)) And DocTypeAttr.DataInDb) = DocTypeAttr.DataInDb Then
                                 If DocCommFunc.FormFileDownLoadFromDB(docInfo(0), docInfo(3), docInfo(4), strDownPath, "") = True Then
                                     nProfessSignDocsIndex += 1
                                 Else
@@ -194,7 +194,7 @@ Partial Public Class FrmFolderManage
                         g_ProfessSignDocs(3, nProfessSignDocsIndex) = classname '文档后缀名
                         g_ProfessSignDocs(4, nProfessSignDocsIndex) = objName '文档原文件路径
                         g_ProfessSignDocs(5, nProfessSignDocsIndex) = objCode '图档号
-                    ElseIf (Define.g_DocType.GetTypeAttr(classname) And 64) = 64 Then
+                    ElseIf (Define.g_DocType.GetTypeAttr(classname) And DocTypeAttr.DataInDb) = DocTypeAttr.DataInDb Then
                         If DocCommFunc.FormFileDownLoadFromDB(objId, objVer, classname, strDownPath, "") = True Then
                             '记录日志
                             BrlCommFunc.SaveToLog(objName, objCode, EXTNAME, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
