@@ -210,7 +210,7 @@ Partial Public Class FrmFolderManage
 
             ' Type attribute bit 64 means the file is stored in the database. Such files are
             ' extracted from there; the others go through DownLoadDoc.
-            If (g_DocType.GetTypeAttr(clsId) And 64) = 64 Then '数据库中有文件
+            If (g_DocType.GetTypeAttr(clsId) And DocTypeAttr.DataInDb) = DocTypeAttr.DataInDb Then '数据库中有文件
                 strFrom = ""
                 If FormFileDownLoadFromDB(docId, CStr(vers), clsId, downPath, strFrom) Then '取出文件
                     SaveToLog(docId, docName, keyType, g_PdmSystem.CurUser, resCommon.GetResourceInfo("C_downloadFile"), True, "")
