@@ -265,21 +265,21 @@ Public Class FullTxtSearchCommFunc
             Dim sql As String
 
             For i As Integer = 1 To searchResult.Count
-                Dim Docver As String
+                Dim isPartFlag As String
                 Dim searchStr As String
-                Dim IsPart As String
+                Dim objectKey As String
                 Dim PID As String
 
                 searchStr = searchResult.Item(i).ToString
                 ' Search returns items shaped partid&&&&title&&&&ispart, so index 2 is the ispart
                 ' flag and index 0 is the key that still holds "%%%%".
-                Docver = Split(searchStr, "&&&&")(2)
-                IsPart = Split(searchStr, "&&&&")(0)
-                PID = Split(IsPart, "%%%%")(0)
+                isPartFlag = Split(searchStr, "&&&&")(2)
+                objectKey = Split(searchStr, "&&&&")(0)
+                PID = Split(objectKey, "%%%%")(0)
 
                 ' CDbl throws on a non-numeric flag, which rolls back the transaction. Flags other
                 ' than 1 or 0 are skipped.
-                If CDbl(Docver) = 1 Then        '零件
+                If CDbl(isPartFlag) = 1 Then        '零件
                     ' Several index hits can share one object ID, for example several attachments
                     ' of the same part. The existence check keeps one row per ID.
                     sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "' and userid='" & QuoteSql(curUser) & "') " _
@@ -293,7 +293,7 @@ Public Class FullTxtSearchCommFunc
                           & " and r.version =(SELECT MAX(version) From partrevision  WHERE id = goodsoid and id='" & QuoteSql(PID) & "') "
 
                     AccessDatabase.ExecuteNonQuery(sql, 0)
-                ElseIf CDbl(Docver) = 0 Then       '文件
+                ElseIf CDbl(isPartFlag) = 0 Then       '文件
                     sql = "if not exists (select id from  FenmeNoFullTextSearchResult where id='" & QuoteSql(PID) & "' and userid='" & QuoteSql(curUser) & "') " _
                     & "insert into FenmeNoFullTextSearchResult(id,version,type,name,creater,createTime,status,holder,allcustomprop,folderPath,classid,isShortcut,userid,folderId,EvvovoObjectId,supplier,filename,createsoft) " _
                     & "select p.goodsoid,d.currevision,d.doctype,d.name,d.creater,d.createtime,d.status,d.holder,d.allcustomprop,replace(f.leafnamepath,'*#$&','\'),p.goodsclsid,isshortcut " _
