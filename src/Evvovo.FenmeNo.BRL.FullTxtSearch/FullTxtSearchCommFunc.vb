@@ -146,8 +146,8 @@ Public Class FullTxtSearchCommFunc
         ' In Visual Basic, Nothing compares equal to "", so this also catches an ID that was never
         ' found.
         If partId = "" Then
-            Dim isCorrect As String = "该文件流水号出错，创建索引失败!"
-            WriteLog(isCorrect)
+            Dim logMsg As String = "该文件流水号出错，创建索引失败!"
+            WriteLog(logMsg)
             Exit Sub
         End If
 
@@ -163,11 +163,11 @@ Public Class FullTxtSearchCommFunc
                 content = ifReader.ReadToEnd()
             End Using
             FullTxtSearchCommFunc.AddDocument(writer, partId, picPath, content, isPart)
-            Dim isCorrect As String = "代号是:" & curPartCode & "的文件<" & picPath & ">建立索引成功!"
-            WriteLog(isCorrect)
+            Dim logMsg As String = "代号是:" & curPartCode & "的文件<" & picPath & ">建立索引成功!"
+            WriteLog(logMsg)
         Catch
-            Dim isCorrect As String = "代号是:" & curPartCode & "的文件<" & picPath & ">建立索引失败!"
-            WriteLog(isCorrect)
+            Dim logMsg As String = "代号是:" & curPartCode & "的文件<" & picPath & ">建立索引失败!"
+            WriteLog(logMsg)
         End Try
 
         writer.Optimize()
