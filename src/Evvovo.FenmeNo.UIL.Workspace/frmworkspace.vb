@@ -496,14 +496,14 @@ Public Class FrmWorkSpace
                     ' A path with a space is opened by association instead. Passed unquoted as a
                     ' Process.Start argument, it would reach the program as several arguments.
                     If InStr(docId, " ") > 0 Then
-                        PDMDeclare.ShellExecute(Me.Handle.ToInt32, Nothing, docId, Nothing, Nothing, 1)
+                        PDMDeclare.ShellExecute(Me.Handle.ToInt32, Nothing, docId, Nothing, Nothing, PDMDeclare.SW_SHOWNORMAL)
                     Else
                         Process.Start(FileType.createSoftDir, docId)
                     End If
 
                 End If
             Else
-                PDMDeclare.ShellExecute(Me.Handle.ToInt32, Nothing, docId, Nothing, Nothing, 1)
+                PDMDeclare.ShellExecute(Me.Handle.ToInt32, Nothing, docId, Nothing, Nothing, PDMDeclare.SW_SHOWNORMAL)
             End If
 
         Catch ex As Exception
