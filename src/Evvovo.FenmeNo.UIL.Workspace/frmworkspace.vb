@@ -685,7 +685,7 @@ Public Class FrmWorkSpace
                     ' outright.
                     If CInt(revNo) > 1 Then
                         'revNo,DocMast.DocId 数字字符串
-                        If objDoc.UndoCheckOut(objId, CType(revNo, String), strName, Define.g_PdmSystem.CurUser, clsValue) Then
+                        If objDoc.UndoCheckOut(objId, revNo, strName, Define.g_PdmSystem.CurUser, clsValue) Then
                             If Not UilCommFunc.delegateUpdateStatusInFolder Is Nothing Then
                                 'CType(revNo, Integer) - 1 表示新生成的版本上上一个小版本号
                                 UilCommFunc.delegateUpdateStatusInFolder(objId, clsValue, ResourceComm.GetResourceInfo("M_effect"), "", CStr(CType(revNo, Integer) - 1), "", "")
