@@ -385,7 +385,7 @@ Public Class FrmWorkSpace
     End Sub
     Private Sub ToolStripMenuItemDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemDownload.Click
         Dim strObjTypeID As String
-        Dim pic As String
+        Dim strExt As String
         Dim docId As String
         Dim FileName As String, path As String
 
@@ -406,7 +406,7 @@ Public Class FrmWorkSpace
             '定义变量保存零部件关联的最新的文件
             Dim colFile As Collection
             Dim vecTag As String()
-            Dim meg As String
+            Dim strDownFile As String
 
             colFile = PartCommFunc.GetPartDocFile(stroid, CType(strVer, Integer))
             path = UilCommFunc.GetFolderBrowserPath(ResourceComm.GetResourceInfo("M_obtaindwpath"), True)
@@ -415,8 +415,8 @@ Public Class FrmWorkSpace
             If path = "" Then Exit Sub
             Dim allDownloaded As Boolean = (colFile.Count > 0)
             For Each vecTag In colFile
-                meg = ""
-                If Not DocCommFunc.DownLoadDoc(vecTag(0), "", vecTag(3), vecTag(4), meg, path, "") Then allDownloaded = False
+                strDownFile = ""
+                If Not DocCommFunc.DownLoadDoc(vecTag(0), "", vecTag(3), vecTag(4), strDownFile, path, "") Then allDownloaded = False
             Next
             If Not allDownloaded Then
                 MsgBox(ResourceComm.GetResourceInfo("l") & "[ " & obj & " ] " & ResourceComm.GetResourceInfo("M_downloadfail"), MsgBoxStyle.Information)
@@ -425,7 +425,7 @@ Public Class FrmWorkSpace
             BrlCommFunc.SaveToLog(obj, "", "零件", Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True, "")
             MsgBox(ResourceComm.GetResourceInfo("l") & "[ " & obj & " ] " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
         Else
-            DocCommFunc.GetDocIDSouFile(strObjTypeID, stroid, strVer, docId, pic)
+            DocCommFunc.GetDocIDSouFile(strObjTypeID, stroid, strVer, docId, strExt)
             ' An empty docId means no source file was found for the object, so nothing is
             ' downloaded.
             If docId = "" Then
@@ -434,7 +434,7 @@ Public Class FrmWorkSpace
             End If
             FileName = ResourceComm.GetResourceInfo("M_downloadtxt")
 
-            FileName = UilCommFunc.GetFilePath(FileName, docId, "" & ResourceComm.GetResourceInfo("M_file") & " (*." & pic & ")|*." & pic, cdlSRCSave, True)
+            FileName = UilCommFunc.GetFilePath(FileName, docId, "" & ResourceComm.GetResourceInfo("M_file") & " (*." & strExt & ")|*." & strExt, cdlSRCSave, True)
 
             If Trim(FileName) = "" Then
                 Exit Sub
@@ -551,17 +551,17 @@ Public Class FrmWorkSpace
 
         If Define.g_FunctionConfig.HasWorkFlow Then
             If allWillPass Then
-                Dim rtn0 As MsgBoxResult
+                Dim intRtn As MsgBoxResult
                 ' Yes sets Approval to False and No sets it to True. After the commit, True
                 ' removes the items and reports check-in success, while False reports the workflow
                 ' message and marks the items as submitted for edit.
-                rtn0 = MsgBox(ResourceComm.GetResourceInfo("M_createappvalpro"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question)
-                If rtn0 = MsgBoxResult.Cancel Then
+                intRtn = MsgBox(ResourceComm.GetResourceInfo("M_createappvalpro"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question)
+                If intRtn = MsgBoxResult.Cancel Then
                     Me.Cursor = Cursors.Default
                     Exit Sub
-                ElseIf rtn0 = MsgBoxResult.Yes Then
+                ElseIf intRtn = MsgBoxResult.Yes Then
                     Approval = False
-                ElseIf rtn0 = MsgBoxResult.No Then
+                ElseIf intRtn = MsgBoxResult.No Then
                     Approval = True
                 End If
             Else
