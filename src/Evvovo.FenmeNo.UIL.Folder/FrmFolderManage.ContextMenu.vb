@@ -157,17 +157,17 @@ Partial Public Class FrmFolderManage
 
 
             If isNeedFileServerUpload Then
-                Dim retStr As MsgBoxResult
-                retStr = MsgBox(ResourceComm.GetResourceInfo("M_createappvalpro"), _
+                Dim intRtn As MsgBoxResult
+                intRtn = MsgBox(ResourceComm.GetResourceInfo("M_createappvalpro"), _
                     MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
                 ' Yes means create a workflow (isAllPart False) and No means plain check-in
                 ' (isAllPart True). Cancel leaves without checking anything in.
-                If retStr = MsgBoxResult.Cancel Then
+                If intRtn = MsgBoxResult.Cancel Then
                     Me.Cursor = Cursors.Default
                     Exit Sub
-                ElseIf retStr = MsgBoxResult.Yes Then
+                ElseIf intRtn = MsgBoxResult.Yes Then
                     isAllPart = False
-                ElseIf retStr = MsgBoxResult.No Then
+                ElseIf intRtn = MsgBoxResult.No Then
                     isAllPart = True
                 End If
             Else
