@@ -99,17 +99,17 @@ Partial Public Class FrmFolderManage
 			End With
 		Else
 			'提示信息
-			Dim tmpMsg As String = String.Empty
-			Dim tmpMsg1 As String = String.Empty
-			Dim str1 As String = String.Empty		  '移动失败提示信息
+			Dim moveFailMsg As String = String.Empty
+			Dim typeRejectMsg As String = String.Empty
+			Dim folderMoveMsg As String = String.Empty		  '移动失败提示信息
 			Dim strMsg As String
 			'要考虑三种情况：零件和零件关联、零件和文档关联、文档和文档关联
 			'查询得到目标目录的文档类别和零件类别
 
 			'要加载目标目录类型限制
 			Dim docTypeConfig As New Evvovo.FenmeNo.BRL.Folder.FolderDocType
-			Dim strDoc As Collection = docTypeConfig.GetFolderType(objModuleId, "doc")
-			Dim strPart As Collection = docTypeConfig.GetFolderType(objModuleId, "PartMaster")
+			Dim colDocType As Collection = docTypeConfig.GetFolderType(objModuleId, "doc")
+			Dim colPartType As Collection = docTypeConfig.GetFolderType(objModuleId, "PartMaster")
 			Dim i As Integer
 			For i = 1 To arrItems.Count
 				Dim arrObj As String() = CType(arrItems(i), String())
@@ -118,23 +118,23 @@ Partial Public Class FrmFolderManage
 					Case "partmaster"
 						' Parts are matched against the target's allowed types by type name,
 						' documents by class id; folders skip this check.
-						If Not strPart.Contains(arrObj(2)) Then
-							tmpMsg1 = tmpMsg1 & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & arrObj(2) & "】"
+						If Not colPartType.Contains(arrObj(2)) Then
+							typeRejectMsg = typeRejectMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & arrObj(2) & "】"
 							' Rejected objects are collected for one message and not moved.
 							Continue For
 						End If
 					Case Else
-						If Not strDoc.Contains(arrObj(1)) Then
-							tmpMsg1 = tmpMsg1 & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & Define.g_DocType.GetTypeName(arrObj(1)) & "】"
+						If Not colDocType.Contains(arrObj(1)) Then
+							typeRejectMsg = typeRejectMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & Define.g_DocType.GetTypeName(arrObj(1)) & "】"
 							Continue For
 						End If
 				End Select
 				Select Case LCase(arrObj(1))
 					Case "folder", "productfolder" '如果是移动目录，单独处理
 						If CInt(arrObj(3)) = objModuleId Then
-							' str1 is overwritten rather than appended, so only the last
+							' folderMoveMsg is overwritten rather than appended, so only the last
 							' folder failure is reported.
-							str1 = "<" & arrObj(0) & ">移动失败：目标文件和源文件相同。"
+							folderMoveMsg = "<" & arrObj(0) & ">移动失败：目标文件和源文件相同。"
 							Continue For
 						Else
 							Dim strId As New Collection
@@ -143,7 +143,7 @@ Partial Public Class FrmFolderManage
 							' target node is refused, so a folder cannot be moved under its
 							' own subfolder.
 							If strId.Contains(arrObj(3)) Then '目标文件夹是源文件夹的子文件夹
-								str1 = "<" & arrObj(0) & ">移动失败：目标文件夹是源文件夹的子文件夹。"
+								folderMoveMsg = "<" & arrObj(0) & ">移动失败：目标文件夹是源文件夹的子文件夹。"
 								Continue For
 							Else
 								pdmFolder.MoveFolder(CInt(arrObj(3)), objModuleId)
@@ -153,26 +153,26 @@ Partial Public Class FrmFolderManage
 						End If
 
 					Case Else
-						' A False result lists the object under tmpMsg; only successful moves
+						' A False result lists the object under moveFailMsg; only successful moves
 						' are logged.
 						If pdmFolder.MoveObject(curFolderId, objModuleId, arrObj(3), arrObj(1)) Then
 							BrlCommFunc.SaveToLog(arrObj(0), arrObj(0), arrObj(1), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_moveobj") & arrObj(0) & ResourceComm.GetResourceInfo("C_from") & UilFolderCommFunc.TiTleKeyword & "【" & curFolderId & "】" & ResourceComm.GetResourceInfo("C_to") & UilFolderCommFunc.TiTleKeyword & "【" & objModuleId & "】", True, "")
 						Else
-							tmpMsg = tmpMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & arrObj(2) & "】"
+							moveFailMsg = moveFailMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("C_object") & "【" & arrObj(0) & "】，" & ResourceComm.GetResourceInfo("C_type") & "【" & arrObj(2) & "】"
 						End If
 				End Select
 			Next
 
 			' Messages are joined in a fixed order: type rejections, failed moves, then folder
 			' errors.
-			If tmpMsg1 <> "" Then
-				strMsg = ResourceComm.GetResourceInfo("M_objnobindtar") & UilFolderCommFunc.TiTleKeyword & "，" & ResourceComm.GetResourceInfo("M_notmovetar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_under") & "：" & tmpMsg1
+			If typeRejectMsg <> "" Then
+				strMsg = ResourceComm.GetResourceInfo("M_objnobindtar") & UilFolderCommFunc.TiTleKeyword & "，" & ResourceComm.GetResourceInfo("M_notmovetar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_under") & "：" & typeRejectMsg
 			End If
-			If tmpMsg <> "" Then
-				strMsg = strMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("M_followobjbectar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_existnotmovetar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_under") & "：" & tmpMsg
+			If moveFailMsg <> "" Then
+				strMsg = strMsg & ControlChars.CrLf & ResourceComm.GetResourceInfo("M_followobjbectar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_existnotmovetar") & UilFolderCommFunc.TiTleKeyword & ResourceComm.GetResourceInfo("M_under") & "：" & moveFailMsg
 			End If
-			If str1 <> "" Then
-				strMsg = strMsg & ControlChars.CrLf & str1
+			If folderMoveMsg <> "" Then
+				strMsg = strMsg & ControlChars.CrLf & folderMoveMsg
 			End If
 			If strMsg <> "" Then
 				MsgBox(strMsg, MsgBoxStyle.Information)
