@@ -49,7 +49,7 @@ Public Class FullTxtSearchCommFunc
             While dr.Read()
                 ' Each item is a 1-based Collection holding the index key, the version, the "1"
                 ' (part) or "0" (document) flag, and the document ID, in that order.
-                Dim cdocid As New Collection
+                Dim indexItem As New Collection
                 docType = Trim(dr.Item("doctype").ToString)
                 docID = Trim(dr.Item("oid").ToString)
                 docVer = Trim(dr.Item("currevision").ToString)
@@ -60,19 +60,19 @@ Public Class FullTxtSearchCommFunc
                     ' Part attachments are keyed by part, not by document. If no part row matches,
                     ' the key is Nothing, and CreatedIndex treats that as an empty ID and skips
                     ' it.
-                    cdocid.Add(GetPartIDbyDocIDVer(docID, docVer))
-                    cdocid.Add(docVer)
-                    cdocid.Add("1")
-                    cdocid.Add(docID)
+                    indexItem.Add(GetPartIDbyDocIDVer(docID, docVer))
+                    indexItem.Add(docVer)
+                    indexItem.Add("1")
+                    indexItem.Add(docID)
                 Else
                     ' The "%%%%" separator is required: CreatedIndex takes the second part after
                     ' splitting on it, and resultToDb takes the first part as the object ID.
-                    cdocid.Add(docID & "%%%%" & Trim(dr.Item("EvvovoObjectId").ToString))
-                    cdocid.Add(docVer)
-                    cdocid.Add("0")
-                    cdocid.Add(docID)
+                    indexItem.Add(docID & "%%%%" & Trim(dr.Item("EvvovoObjectId").ToString))
+                    indexItem.Add(docVer)
+                    indexItem.Add("0")
+                    indexItem.Add(docID)
                 End If
-                GetIndexDoc.Add(cdocid)
+                GetIndexDoc.Add(indexItem)
 
             End While
 
