@@ -85,10 +85,10 @@ Public Class UilCommFunc
         Dim j As Integer
         Dim s As String
         Dim Result As String
-        Dim ddd As Integer
-        Dim cdd As Integer
-        Dim kk() As Integer
-        Dim valss() As ColumnHeader
+        Dim savedIndex As Integer
+        Dim defaultIndex As Integer
+        Dim savedIndexes() As Integer
+        Dim columns() As ColumnHeader
 
 
         Result = New String(" "c, 128)
@@ -103,23 +103,23 @@ Public Class UilCommFunc
             intColWidth = Left$(Result, InStr(Result, Chr(0)) - 1) '截取Result的前半段
             listView.Columns(i).Width = CInt(intColWidth)
 
-            cdd = i
+            defaultIndex = i
             s = CStr(i) & "__DisplayIndex"
-            strDefault = CStr(cdd)
+            strDefault = CStr(defaultIndex)
             PDMDeclare.GetPrivateProfileString(formName, s, strDefault, Result, 128, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
-            ddd = CInt(Left$(Result, InStr(Result, Chr(0)) - 1)) '截取Result的前半段
+            savedIndex = CInt(Left$(Result, InStr(Result, Chr(0)) - 1)) '截取Result的前半段
 
             'add parameter
-            ReDim Preserve kk(i)
-            ReDim Preserve valss(i)
-            kk(i) = ddd
-            valss(i) = listView.Columns(i)
+            ReDim Preserve savedIndexes(i)
+            ReDim Preserve columns(i)
+            savedIndexes(i) = savedIndex
+            columns(i) = listView.Columns(i)
         Next
         For i = 0 To listView.Columns.Count - 1
-            For j = 0 To UBound(kk)
-                If kk(j) = i Then
+            For j = 0 To UBound(savedIndexes)
+                If savedIndexes(j) = i Then
 
-                    valss(j).DisplayIndex = i
+                    columns(j).DisplayIndex = i
 
                     Exit For
                 End If
@@ -154,10 +154,10 @@ Public Class UilCommFunc
         Dim j As Integer
         Dim s As String
         Dim Result As String
-        Dim ddd As Integer
-        Dim cdd As Integer
-        Dim kk() As Integer
-        Dim valss() As DevExpress.XtraTreeList.Columns.TreeListColumn
+        Dim savedIndex As Integer
+        Dim defaultIndex As Integer
+        Dim savedIndexes() As Integer
+        Dim columns() As DevExpress.XtraTreeList.Columns.TreeListColumn
 
         Result = New String(" "c, 128)
 
@@ -168,25 +168,25 @@ Public Class UilCommFunc
             intColWidth = Left$(Result, InStr(Result, Chr(0)) - 1) '截取Result的前半段
             treeList.Columns(i).Width = CInt(intColWidth)
 
-            cdd = i
+            defaultIndex = i
             s = CStr(i) & "__DisplayIndex"
-            strDefault = CStr(cdd)
+            strDefault = CStr(defaultIndex)
             PDMDeclare.GetPrivateProfileString(formName, s, strDefault, Result, 128, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
-            ddd = CInt(Left$(Result, InStr(Result, Chr(0)) - 1)) '截取Result的前半段
+            savedIndex = CInt(Left$(Result, InStr(Result, Chr(0)) - 1)) '截取Result的前半段
 
             'add parameter
-            ReDim Preserve kk(i)
-            ReDim Preserve valss(i)
-            kk(i) = ddd
-            valss(i) = treeList.Columns(i)
+            ReDim Preserve savedIndexes(i)
+            ReDim Preserve columns(i)
+            savedIndexes(i) = savedIndex
+            columns(i) = treeList.Columns(i)
         Next
         For i = 0 To treeList.Columns.Count - 1
-            For j = 0 To UBound(kk)
-                If kk(j) = i Then
-                    If valss(j).VisibleIndex <= 0 Then
+            For j = 0 To UBound(savedIndexes)
+                If savedIndexes(j) = i Then
+                    If columns(j).VisibleIndex <= 0 Then
                         Exit For
                     End If
-                    valss(j).VisibleIndex = i
+                    columns(j).VisibleIndex = i
 
                     Exit For
                 End If
