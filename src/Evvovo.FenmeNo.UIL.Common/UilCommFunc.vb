@@ -101,7 +101,7 @@ Public Class UilCommFunc
             PDMDeclare.GetPrivateProfileString(formName, s, strDefault, Result, 128, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
 
             intColWidth = Left$(Result, InStr(Result, Chr(0)) - 1) '截取Result的前半段
-            listView.Columns(i).Width = CInt(intColWidth)
+            listView.Columns(i).Width = intColWidth
 
             defaultIndex = i
             s = CStr(i) & "__DisplayIndex"
@@ -166,7 +166,7 @@ Public Class UilCommFunc
             s = CStr(i)
             PDMDeclare.GetPrivateProfileString(formName, s, CStr(fltColWidth), Result, 128, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
             intColWidth = Left$(Result, InStr(Result, Chr(0)) - 1) '截取Result的前半段
-            treeList.Columns(i).Width = CInt(intColWidth)
+            treeList.Columns(i).Width = intColWidth
 
             defaultIndex = i
             s = CStr(i) & "__DisplayIndex"
