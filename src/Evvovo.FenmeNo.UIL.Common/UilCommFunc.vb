@@ -1954,11 +1954,11 @@ Public Class UilCommFunc
 
             Dim nodesS As New SortedList(Of String, TreeNode)
 
-            Dim childFolder3 As New PDMFolder
-            Dim key1 As String = Mid(superNode.Name, 8)
-            nodesS.Add(key1, superNode)
+            Dim folder As New PDMFolder
+            Dim superFolderId As String = Mid(superNode.Name, 8)
+            nodesS.Add(superFolderId, superNode)
 
-            Dim FolderList2 As List(Of String) = childFolder3.GetFullLeafPath(Define.g_PdmSystem.CurUser, key1)
+            Dim leafPaths As List(Of String) = folder.GetFullLeafPath(Define.g_PdmSystem.CurUser, superFolderId)
 
             Dim folderInfo As String
             Dim useChild() As String
@@ -1967,14 +1967,14 @@ Public Class UilCommFunc
             Dim folderTags() As String
 
 
-            For Each folderInfo In FolderList2
-                Dim haveinf() As String
-                haveinf = Split(folderInfo, "@@@@")
-                folderNodes = Split(haveinf(0), "*#$&")
-                folderIcons = Split(haveinf(1), "*#$&")
+            For Each folderInfo In leafPaths
+                Dim pathParts() As String
+                pathParts = Split(folderInfo, "@@@@")
+                folderNodes = Split(pathParts(0), "*#$&")
+                folderIcons = Split(pathParts(1), "*#$&")
 
-                useChild = Split(haveinf(2), "*#$&")
-                folderTags = Split(haveinf(3), "*#$&")
+                useChild = Split(pathParts(2), "*#$&")
+                folderTags = Split(pathParts(3), "*#$&")
                 Dim i As Integer
                 For i = 0 To UBound(folderNodes)
                     If Not nodesS.ContainsKey(folderNodes(i)) Then '不存在相同的键值
