@@ -1984,7 +1984,7 @@ Public Class UilCommFunc
                             node = nodesS(folderNodes(i - 1)).Nodes.Add("folder_" & folderNodes(i), folderIcons(i), 11, 11)
                         End If
                         If folderTags(i) <> "0" Then
-                            node.Tag = CStr(folderTags(i))
+                            node.Tag = folderTags(i)
                         End If
                         nodesS.Add(folderNodes(i), node)
                     End If
