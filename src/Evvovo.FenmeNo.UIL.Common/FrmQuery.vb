@@ -1326,7 +1326,7 @@ ErrHandler:
         Dim X As Integer, Y As Integer, Z As Integer, deleteBegin As Integer, num As Integer
         Dim myReturn As String
         Dim edit As Boolean '添加
-        Dim num1 As Integer
+        Dim conditionNumber As Integer
         Dim myTxt As String
         Try
             If CStr(TxtValue.Text) = "" Then
@@ -1336,7 +1336,7 @@ ErrHandler:
                     With TxtValue
                         For X = 0 To UBound(queryText, 2)
                             If queryText(8, X) = lvwSelectedItem And queryText(4, X) = CStr(m_LstNumber) Then
-                                num1 = CInt(queryText(4, X))
+                                conditionNumber = CInt(queryText(4, X))
                                 deleteBegin = X
                                 For Y = 0 To 8
                                     queryText(Y, X) = ""
@@ -1347,11 +1347,11 @@ ErrHandler:
                             If X = deleteBegin Or queryText(8, X) = lvwSelectedItem Then
                                 For Y = 0 To 8
                                     If Y = 4 Then
-                                        queryText(4, X) = CStr(num1)
-                                        If num1 = 1 Then
+                                        queryText(4, X) = CStr(conditionNumber)
+                                        If conditionNumber = 1 Then
                                             queryText(1, X) = ""
                                         End If
-                                        num1 = num1 + 1
+                                        conditionNumber = conditionNumber + 1
                                     ElseIf Y = 6 And CInt(queryText(4, X)) = 1 Then
                                         queryText(6, X) = ""
                                     Else
@@ -1430,7 +1430,7 @@ ErrHandler:
 
     Private Sub CmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
         Dim X As Integer, Y As Integer, Z As Integer, deleteBegin As Integer, num As Integer
-        Dim num1 As Integer
+        Dim conditionNumber As Integer
         Try
             If LBoxCondition.SelectedItem Is Nothing Then
                 MsgBox(ResourceComm.GetResourceInfo("M_noseleproj"), MsgBoxStyle.Information) ' "没有选择要修改的项目！")
@@ -1443,7 +1443,7 @@ ErrHandler:
                 End If
                 For X = 0 To UBound(queryText, 2)
                     If queryText(8, X) = lvwSelectedItem And queryText(4, X) = CStr(m_LstNumber) Then
-                        num1 = CInt(queryText(4, X))
+                        conditionNumber = CInt(queryText(4, X))
                         deleteBegin = X
                         For Y = 0 To 8
                             queryText(Y, X) = ""
@@ -1454,11 +1454,11 @@ ErrHandler:
                     If X = deleteBegin Or queryText(8, X) = lvwSelectedItem Then
                         For Y = 0 To 8
                             If Y = 4 Then
-                                queryText(4, X) = CStr(num1)
-                                If num1 = 1 Then
+                                queryText(4, X) = CStr(conditionNumber)
+                                If conditionNumber = 1 Then
                                     queryText(1, X) = ""
                                 End If
-                                num1 = num1 + 1
+                                conditionNumber = conditionNumber + 1
                             ElseIf Y = 6 And queryText(4, X) = CStr(1) Then
                                 queryText(6, X) = ""
                             Else
@@ -1824,7 +1824,7 @@ ErrHandler:
         Dim X As Integer, Y As Integer, Z As Integer, deleteBegin As Integer, num As Integer
         Dim myReturn As String
         Dim edit As Boolean '添加
-        Dim num1 As Integer
+        Dim conditionNumber As Integer
         Dim myTxt As String
         Try
             If CStr(TxtValue.Text) = "" Then
@@ -1835,7 +1835,7 @@ ErrHandler:
                     With TxtValue
                         For X = 0 To UBound(queryText, 2)
                             If queryText(8, X) = lvwSelectedItem And queryText(4, X) = CStr(m_LstNumber) Then
-                                num1 = CInt(queryText(4, X))
+                                conditionNumber = CInt(queryText(4, X))
                                 deleteBegin = X
                                 For Y = 0 To 8
                                     queryText(Y, X) = ""
@@ -1846,11 +1846,11 @@ ErrHandler:
                             If X = deleteBegin Or queryText(8, X) = lvwSelectedItem Then
                                 For Y = 0 To 8
                                     If Y = 4 Then
-                                        queryText(4, X) = CStr(num1)
-                                        If num1 = 1 Then
+                                        queryText(4, X) = CStr(conditionNumber)
+                                        If conditionNumber = 1 Then
                                             queryText(1, X) = ""
                                         End If
-                                        num1 = num1 + 1
+                                        conditionNumber = conditionNumber + 1
                                     ElseIf Y = 6 And CInt(queryText(4, X)) = 1 Then
                                         queryText(6, X) = ""
                                     Else
