@@ -1329,7 +1329,7 @@ ErrHandler:
         Dim conditionNumber As Integer
         Dim myTxt As String
         Try
-            If CStr(TxtValue.Text) = "" Then
+            If TxtValue.Text = "" Then
                 If LBoxCondition.SelectedItem.ToString = "<" & ResourceComm.GetResourceInfo("C_newcondition") & ">" Then Exit Sub
 
                 If LBoxCondition.SelectedIndex >= 0 Then
@@ -1827,7 +1827,7 @@ ErrHandler:
         Dim conditionNumber As Integer
         Dim myTxt As String
         Try
-            If CStr(TxtValue.Text) = "" Then
+            If TxtValue.Text = "" Then
                 If LBoxCondition.SelectedItem Is Nothing Then Exit Sub
                 If LBoxCondition.SelectedItem.ToString = "<" & ResourceComm.GetResourceInfo("C_newcondition") & ">" Then Exit Sub
 
