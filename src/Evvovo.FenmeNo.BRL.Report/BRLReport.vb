@@ -983,12 +983,12 @@ err_exec:
         partReportData2.DbSelectFullSql(reportStr2, BaseDataSet.SelectType.Fullset)
 
         While Not partReportData1.EOF
-            Dim tt As Boolean = False
+            Dim matched As Boolean = False
             partReportData2.MoveFirst()
             While Not partReportData2.EOF
                 If isSum = True Then
                     If Trim(partReportData1.CurrentDataRow("pdm_report_subid").ToString) = Trim(partReportData2.CurrentDataRow("pdm_report_subid").ToString) And partReportData1.CurrentDataRow("pdm_report_subver").ToString = partReportData2.CurrentDataRow("pdm_report_subver").ToString And CInt(partReportData1.CurrentDataRow("pdm_report_sum")) = CInt(partReportData2.CurrentDataRow("pdm_report_sum")) Then
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) = CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_sum")) <> CInt(partReportData2.CurrentDataRow("pdm_report_sum")) Then
                         count = count + 1
                         ReDim Preserve ListChange(7, count)
@@ -1004,9 +1004,9 @@ err_exec:
                         Else
                             ListChange(7, count) = Trim(partReportData1.CurrentDataRow("pdm_report_remark"))
                         End If
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) <> CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_sum")) = CInt(partReportData2.CurrentDataRow("pdm_report_sum")) Then
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) <> CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_sum")) <> CInt(partReportData2.CurrentDataRow("pdm_report_sum")) Then
                         count = count + 1
                         ReDim Preserve ListChange(7, count)
@@ -1022,11 +1022,11 @@ err_exec:
                         Else
                             ListChange(7, count) = Trim(partReportData1.CurrentDataRow("pdm_report_remark"))
                         End If
-                        tt = True
+                        matched = True
                     End If
                 ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_superid")) = Trim(partReportData2.CurrentDataRow("pdm_report_superid")) Then
                     If Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) = CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_number")) = CInt(partReportData2.CurrentDataRow("pdm_report_number")) Then
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) = CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_number")) <> CInt(partReportData2.CurrentDataRow("pdm_report_number")) Then
                         count = count + 1
                         ReDim Preserve ListChange(7, count)
@@ -1042,9 +1042,9 @@ err_exec:
                         Else
                             ListChange(7, count) = Trim(partReportData1.CurrentDataRow("pdm_report_remark"))
                         End If
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) <> CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_number")) = CInt(partReportData2.CurrentDataRow("pdm_report_number")) Then
-                        tt = True
+                        matched = True
                     ElseIf Trim(partReportData1.CurrentDataRow("pdm_report_subid")) = Trim(partReportData2.CurrentDataRow("pdm_report_subid")) And CStr(partReportData1.CurrentDataRow("pdm_report_subver")) <> CStr(partReportData2.CurrentDataRow("pdm_report_subver")) And CInt(partReportData1.CurrentDataRow("pdm_report_number")) <> CInt(partReportData2.CurrentDataRow("pdm_report_number")) Then
                         count = count + 1
                         ReDim Preserve ListChange(7, count)
@@ -1060,14 +1060,14 @@ err_exec:
                         Else
                             ListChange(7, count) = Trim(partReportData1.CurrentDataRow("pdm_report_remark"))
                         End If
-                        tt = True
+                        matched = True
                     End If
                 End If
-                If tt Then Exit While
+                If matched Then Exit While
                 partReportData2.MoveNext()
             End While
 
-            If Not tt Then
+            If Not matched Then
                 count = count + 1
                 ReDim Preserve ListChange(7, count)
                 ListChange(0, count) = Trim(partReportData1.CurrentDataRow("subEvvovoObjectId"))
@@ -1092,16 +1092,16 @@ err_exec:
         While Not partReportData2.EOF
             partReportData1.MoveFirst()
 
-            Dim tt As Boolean = False
+            Dim matched As Boolean = False
             While Not partReportData1.EOF
                 If isSum = True Then
                     If Trim(partReportData2.CurrentDataRow("pdm_report_subid")) = Trim(partReportData1.CurrentDataRow("pdm_report_subid")) Then
-                        tt = True
+                        matched = True
                         Exit While
                     End If
                 Else
                     If Trim(partReportData1.CurrentDataRow("pdm_report_superid")) = Trim(partReportData2.CurrentDataRow("pdm_report_superid")) AndAlso Trim(partReportData2.CurrentDataRow("pdm_report_subid")) = Trim(partReportData1.CurrentDataRow("pdm_report_subid")) Then
-                        tt = True
+                        matched = True
                         Exit While
                     End If
                 End If
@@ -1109,7 +1109,7 @@ err_exec:
                 partReportData1.MoveNext()
             End While
 
-            If Not tt Then
+            If Not matched Then
                 count = count + 1
                 ReDim Preserve ListChange(7, count)
                 ListChange(0, count) = Trim(partReportData2.CurrentDataRow("subEvvovoObjectId"))
