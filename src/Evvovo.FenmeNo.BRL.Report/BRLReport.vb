@@ -1680,7 +1680,7 @@ err_exec:
             Dim rds As BaseDataReader
             Dim docIds As String
             Dim propIds As String
-            Dim sl() As String
+            Dim docTypeNames() As String
             Dim data As BaseDataSet
 
             Dim colName As String
@@ -1691,9 +1691,9 @@ err_exec:
 
             oidStr = ""
             propIds = ""
-            sl = Split(docTypes, "@@")
-            For i = 1 To UBound(sl)
-                clsId = sl(i)
+            docTypeNames = Split(docTypes, "@@")
+            For i = 1 To UBound(docTypeNames)
+                clsId = docTypeNames(i)
                 docTypeId = g_DocType.GetTypeId(clsId)
                 ReportDocs.MoveFirst()
                 oidStr = ""
