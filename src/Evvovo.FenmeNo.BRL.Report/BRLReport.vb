@@ -2390,7 +2390,7 @@ err_end:
 #End Region
 #Region "Private Function"
     Private Function GetPrdToPart(ByVal prdId As String, ByVal statusId As String, ByVal viewType As Integer) As Collection
-        Dim ccVce() As String
+        Dim conditions() As String
         Dim rds, rds1 As BaseDataReader
         Dim col As New Collection
         Dim i As Integer
@@ -2420,16 +2420,16 @@ err_end:
 
         i = 1
         Do While rds.Read
-            ReDim Preserve ccVce(i)
-            ccVce(i) = Trim(rds("SpecificationID").ToString) & " " & ResourceComm.GetResourceInfo("C_equal") & " " & Trim(rds("SpecificationCode").ToString)
+            ReDim Preserve conditions(i)
+            conditions(i) = Trim(rds("SpecificationID").ToString) & " " & ResourceComm.GetResourceInfo("C_equal") & " " & Trim(rds("SpecificationCode").ToString)
             i = i + 1
         Loop
         rds.Close()
-        For i = 1 To UBound(ccVce)
+        For i = 1 To UBound(conditions)
             If AccessDatabase.DatabaseType = "sql" Then
-                sqlcommand = "select * from cfgprdcondition where condition like '%" & SqlStr(ccVce(i)) & "%' and prdid='" & SqlStr(prdId) & "' and ((viewtype band " & viewType & ")=" & viewType & ")"
+                sqlcommand = "select * from cfgprdcondition where condition like '%" & SqlStr(conditions(i)) & "%' and prdid='" & SqlStr(prdId) & "' and ((viewtype band " & viewType & ")=" & viewType & ")"
             Else
-                sqlcommand = "select * from cfgprdcondition where condition like '%" & SqlStr(ccVce(i)) & "%' and prdid='" & SqlStr(prdId) & "' and bitand(viewtype , " & viewType & ")=" & viewType & ""
+                sqlcommand = "select * from cfgprdcondition where condition like '%" & SqlStr(conditions(i)) & "%' and prdid='" & SqlStr(prdId) & "' and bitand(viewtype , " & viewType & ")=" & viewType & ""
             End If
             rds = New BaseDataReader(sqlcommand)
             If rds.HasRows Then
