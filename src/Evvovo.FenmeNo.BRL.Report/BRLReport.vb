@@ -90,8 +90,8 @@ Public Class BRLReport
     Public Function GetPrdInnerCode(ByVal prdId As String) As String
         Dim prdInnerCode As String
 
-        Dim bcf As New Product.PDMProduct()
-        prdInnerCode = bcf.GetInnerCode(prdId)
+        Dim pdmProduct As New Product.PDMProduct()
+        prdInnerCode = pdmProduct.GetInnerCode(prdId)
         Return prdInnerCode
     End Function
     ''' <summary>
