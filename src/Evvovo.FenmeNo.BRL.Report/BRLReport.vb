@@ -88,11 +88,8 @@ Public Class BRLReport
     ''' <returns>产品内码</returns>
     ''' <remarks></remarks>
     Public Function GetPrdInnerCode(ByVal prdId As String) As String
-        Dim prdInnerCode As String
-
         Dim pdmProduct As New Product.PDMProduct()
-        prdInnerCode = pdmProduct.GetInnerCode(prdId)
-        Return prdInnerCode
+        Return pdmProduct.GetInnerCode(prdId)
     End Function
     ''' <summary>
     ''' 获取所有PDM系统内部类名
