@@ -34,9 +34,9 @@ Partial Public Class FrmImport
         Dim docVersion As New PdmDocVersion
         Dim workSpace As PdmWorkSpace
         Dim ObjState As String = String.Empty
-        Dim g_LifeCycleStateItem As String
-        Dim CheckOutState As String
-        Dim partState As String
+        Dim partVer As String
+        Dim checkOutOwner As String
+        Dim partDbId As String
         SaveOBJ = False
         ' The document save, part link, workspace entry and log entry share this transaction. It
         ' is committed only when the save itself succeeded.
@@ -56,14 +56,14 @@ Partial Public Class FrmImport
                     ' An empty result means no part matches partId. This, like a part that is not
                     ' checked out, is only reported and does not stop the document save from
                     ' committing.
-                    partState = PartCommFunc.GetPropValue(partId, "id", 0)
-                    If partState = "" Then
+                    partDbId = PartCommFunc.GetPropValue(partId, "id", 0)
+                    If partDbId = "" Then
                         LvInfo.Items.Add(ResourceComm.GetResourceInfo("l") & " 【" & partId & "】 不存在。")
                         LvInfo.Items(LvInfo.Items.Count - 1).ForeColor = Color.Red
                         LvInfo.Refresh()
                     Else
-                        If BrlCommFunc.CheckObjEdit(partState, g_LifeCycleStateItem, CheckOutState, ObjState, True) = True Then '零件已检出
-                            DocCommFunc.PartRelatedDoc(partState, g_LifeCycleStateItem, curObj("oid").Value.ToString, curObj("version").Value.ToString, curObj.ClassName, g_PdmSystem.CurUser, Trim(curObj("name").Value.ToString), 1)
+                        If BrlCommFunc.CheckObjEdit(partDbId, partVer, checkOutOwner, ObjState, True) = True Then '零件已检出
+                            DocCommFunc.PartRelatedDoc(partDbId, partVer, curObj("oid").Value.ToString, curObj("version").Value.ToString, curObj.ClassName, g_PdmSystem.CurUser, Trim(curObj("name").Value.ToString), 1)
                             LvInfo.Items.Add(ResourceComm.GetResourceInfoReplace("C_Fdl") & " 【" & partId & "】 " & ResourceComm.GetResourceInfo("M_TRScs"))
                             LvInfo.Refresh()
                         Else
