@@ -127,15 +127,15 @@ Partial Public Class FrmImport
         Dim blnArrayTemp As Boolean
         Dim colPartProp As New Collection
         Dim partName As String = String.Empty
-        Dim strLifeCycleStateItem As String = ""
-        Dim strClassProp As String = String.Empty
-        Dim g_LifeCycleStateItem As String = String.Empty
-        Dim CheckOutState As String = String.Empty
+        Dim holder As String = ""
+        Dim partDbId As String = String.Empty
+        Dim partVer As String = String.Empty
+        Dim checkOutOwner As String = String.Empty
         Dim partTypeSet As String = String.Empty
-        Dim newName As String = ""
+        Dim status As String = ""
         Dim partId As String
         Dim ColValue As Collection
-        Dim arrLifeCycle As String
+        Dim partClass As String
         Dim arrPart As String(,)
         Dim arrPartType As Collection
         Dim colTypeProp As Collection
@@ -240,19 +240,19 @@ Partial Public Class FrmImport
                 SetOnlyValue("1", partTypeSet, Me.DataGridViewDoc.Rows(i))
                 ' The Tag of the first cell, not its value, is what the existence, class and edit
                 ' checks and the saves use.
-                strClassProp = CStr(Me.DataGridViewDoc.Rows(i).Cells(0).Tag)
+                partDbId = CStr(Me.DataGridViewDoc.Rows(i).Cells(0).Tag)
                 ' This is read again after SetOnlyValue, which receives this row, so the messages
                 ' below use the cell's current value.
                 partId = CStr(Me.DataGridViewDoc.Rows(i).Cells(0).Value)
 
-                If PartCommFunc.CheckPartForExist(strClassProp, 0, strLifeCycleStateItem, "") = True Then '零件存在
-                    arrLifeCycle = PartCommFunc.GetPartClass(strClassProp)
+                If PartCommFunc.CheckPartForExist(partDbId, 0, holder, "") = True Then '零件存在
+                    partClass = PartCommFunc.GetPartClass(partDbId)
                     ' An existing part's stored class differs from the row's type here. With
                     ' partTypeUpdateSet "1" the stored class is kept and the row is updated. Any
                     ' other setting skips the row.
-                    If partTypeSet <> arrLifeCycle Then
+                    If partTypeSet <> partClass Then
                         If partTypeUpdateSet = "1" Then
-                            partTypeSet = arrLifeCycle
+                            partTypeSet = partClass
                         Else
                             Me.LvInfo.Items.Add("")
                             Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfoReplace("M_LineCPart") & " 【" & partId & "】 " & ResourceComm.GetResourceInfo("M_HadCDfcltNOp")) ''零件存在，类型变化的零件不允许更新，不予更新
@@ -263,7 +263,7 @@ Partial Public Class FrmImport
                     End If
                     ' Only a part that CheckObjEdit reports as editable is updated. Otherwise the
                     ' row is reported and skipped.
-                    If BrlCommFunc.CheckObjEdit(strClassProp, g_LifeCycleStateItem, CheckOutState, newName, True) = True Then '零件存在，已被检出
+                    If BrlCommFunc.CheckObjEdit(partDbId, partVer, checkOutOwner, status, True) = True Then '零件存在，已被检出
                         Me.LvInfo.Items.Add("")
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfoReplace("M_LineCPart") & " 【" & partId & "】 " & ResourceComm.GetResourceInfo("M_HadReNew")) ''零件存在，已被检出，再次检出，可以更新零件
                         Me.LvInfo.Refresh()
@@ -280,9 +280,9 @@ Partial Public Class FrmImport
                         For j = 1 To colPartProp.Count
                             ColValue.Add(Me.DataGridViewDoc.Rows(i).Cells(CType(colPartProp(j), ClassProperty).Name).Value)
                         Next
-                        ' CInt throws if g_LifeCycleStateItem is not numeric, which ends the
+                        ' CInt throws if partVer is not numeric, which ends the
                         ' import through the catch.
-                        PartCommFunc.UpdatePart(strClassProp, CInt(g_LifeCycleStateItem), colPartProp, ColValue, partTypeSet, partName, partId)
+                        PartCommFunc.UpdatePart(partDbId, CInt(partVer), colPartProp, ColValue, partTypeSet, partName, partId)
                         ''输出信息提示
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("l") & " 【" & partId & "】 " & ResourceComm.GetResourceInfo("C_ReNewS") & "。")
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
@@ -305,7 +305,7 @@ Partial Public Class FrmImport
                         ColValue.Add(Me.DataGridViewDoc.Rows(i).Cells(CType(colPartProp(j), ClassProperty).Name).Value)
                     Next
                     ''计数器、零件及子类处理
-                    If PartCommFunc.CreateSinglePart(strClassProp, partId, partName, partTypeSet, colPartProp, ColValue) = 2 Then
+                    If PartCommFunc.CreateSinglePart(partDbId, partId, partName, partTypeSet, colPartProp, ColValue) = 2 Then
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("l") & " 【" & partId & "】 " & ResourceComm.GetResourceInfoReplace("M_NewELProOr"))
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).ForeColor = Color.Red
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
@@ -314,7 +314,7 @@ Partial Public Class FrmImport
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("l") & " 【" & partId & "】 " & ResourceComm.GetResourceInfo("M_NewScs"))
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
                         Me.LvInfo.Refresh()
-                        pdmFolder.InsertObj(strClassProp, 1, "PartMaster", ResourceComm.GetResourceInfo("l"), FolderId, "", 0)
+                        pdmFolder.InsertObj(partDbId, 1, "PartMaster", ResourceComm.GetResourceInfo("l"), FolderId, "", 0)
                     End If
                 End If
             Next
