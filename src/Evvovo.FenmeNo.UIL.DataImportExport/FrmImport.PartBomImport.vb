@@ -81,13 +81,13 @@ Partial Public Class FrmImport
             Dim partVer As String = ""
             Dim partName As String
             Dim partClass As String
-            Dim partLName As String = ""
-            Dim TypeLevel As String = ""
+            Dim checkOutOwner As String = ""
+            Dim holder As String = ""
             Dim attrName As String
             Dim ColValue As Collection
             Dim number As Double
             Dim Serial As Integer
-            Dim TypeRoot As String = ""
+            Dim status As String = ""
             Dim docId As String
             Dim docVer As Integer
             Dim docTypeRoot As String
@@ -161,7 +161,7 @@ Partial Public Class FrmImport
                         ' number shown in messages.
                         objId = DataGridViewPart.Rows(j).Cells(0).Tag
                         partID = DataGridViewPart.Rows(j).Cells(0).Value
-                        If PartCommFunc.CheckPartForExist(objId, 0, TypeLevel, "") = True Then
+                        If PartCommFunc.CheckPartForExist(objId, 0, holder, "") = True Then
                             Dim partClassOld As String = PartCommFunc.GetPartClass(objId)
                             If partClass <> partClassOld Then
                                 If partTypeUpdateSet = "1" Then
@@ -178,7 +178,7 @@ Partial Public Class FrmImport
                             ' When the part cannot be edited, only the update is skipped. The
                             ' row still goes on to the BOM step, and bDocChange stays False so
                             ' attachments are skipped.
-                            If BrlCommFunc.CheckObjEdit(objId, partVer, partLName, TypeRoot, True) = True Then
+                            If BrlCommFunc.CheckObjEdit(objId, partVer, checkOutOwner, status, True) = True Then
                                 bDocChange = True
                                 lvInfo.Items.Add("")
                                 ' The line number shown is the grid position (j + 1), not the
@@ -264,7 +264,7 @@ Partial Public Class FrmImport
                             If rootDocPath <> DataGridViewPart.Rows(j).Cells(1).Tag.ToString Then
                                 rootDocPath = DataGridViewPart.Rows(j).Cells(1).Tag.ToString
                                 rootDocName = DataGridViewPart.Rows(j).Cells(1).Value.ToString
-                                If BrlCommFunc.CheckObjEdit(rootDocPath, partVer, partLName, TypeRoot, True) = True Then
+                                If BrlCommFunc.CheckObjEdit(rootDocPath, partVer, checkOutOwner, status, True) = True Then
                                     isDataRet = True
                                     pdmPart = New PDMPart
                                     pdmPart.PartID = rootDocPath
