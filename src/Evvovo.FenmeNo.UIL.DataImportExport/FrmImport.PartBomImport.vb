@@ -103,8 +103,8 @@ Partial Public Class FrmImport
 
             Dim bDocChange As Boolean = False
             Dim pdmPart As PDMPart
-            Dim rootDocPath As String = ""
-            Dim rootDocName As String = ""
+            Dim parentPartId As String = ""
+            Dim parentPartName As String = ""
 
             ' Rows are processed in the order of their row header numbers (1, 2, 3…), not
             ' their grid position, so sorting the grid does not change the import order. Each
@@ -261,17 +261,17 @@ Partial Public Class FrmImport
                             ' therefore be consecutive in header order. If a parent reappears
                             ' after a different parent, DeleteSubPart runs again and removes
                             ' the links added for it earlier in this import.
-                            If rootDocPath <> DataGridViewPart.Rows(j).Cells(1).Tag.ToString Then
-                                rootDocPath = DataGridViewPart.Rows(j).Cells(1).Tag.ToString
-                                rootDocName = DataGridViewPart.Rows(j).Cells(1).Value.ToString
-                                If BrlCommFunc.CheckObjEdit(rootDocPath, partVer, checkOutOwner, status, True) = True Then
+                            If parentPartId <> DataGridViewPart.Rows(j).Cells(1).Tag.ToString Then
+                                parentPartId = DataGridViewPart.Rows(j).Cells(1).Tag.ToString
+                                parentPartName = DataGridViewPart.Rows(j).Cells(1).Value.ToString
+                                If BrlCommFunc.CheckObjEdit(parentPartId, partVer, checkOutOwner, status, True) = True Then
                                     isDataRet = True
                                     pdmPart = New PDMPart
-                                    pdmPart.PartID = rootDocPath
+                                    pdmPart.PartID = parentPartId
                                     pdmPart.Ver = partVer
-                                    DeleteSubPart(rootDocPath, partVer, 0)
+                                    DeleteSubPart(parentPartId, partVer, 0)
                                 Else
-                                    lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_NCgNBOM"))
+                                    lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FJ") + " 【" & parentPartName & "】 " + ResourceComm.GetResourceInfo("M_NCgNBOM"))
                                     lvInfo.Items(lvInfo.Items.Count - 1).ForeColor = Color.Red
                                     lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                     lvInfo.Refresh()
@@ -281,10 +281,10 @@ Partial Public Class FrmImport
                             Else
                                 ' isDataRet carries the first row's edit check to the later
                                 ' rows of the same parent. Those rows are skipped with the
-                                ' same message without checking again. rootDocPath has already
+                                ' same message without checking again. parentPartId has already
                                 ' been updated, so a failed parent still counts as seen.
                                 If isDataRet = False Then
-                                    lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_NCgNBOM"))
+                                    lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FJ") + " 【" & parentPartName & "】 " + ResourceComm.GetResourceInfo("M_NCgNBOM"))
                                     lvInfo.Items(lvInfo.Items.Count - 1).ForeColor = Color.Red
                                     lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                     lvInfo.Refresh()
@@ -323,11 +323,11 @@ Partial Public Class FrmImport
                                 ColValue.Add(DataGridViewPart.Rows(j).Cells(ColMainBom.Item(k).ToString).Value)
                             Next
                             If pdmPart.AddSubWithViewType(objId, 0, number, ColMainBom, ColValue, Serial, True) Then
-                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 " + ResourceComm.GetResourceInfo("M_BOMScs"))
+                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & parentPartName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 " + ResourceComm.GetResourceInfo("M_BOMScs"))
                                 lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                 lvInfo.Refresh()
                             Else
-                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & rootDocName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 建立BOM关系失败。")
+                                lvInfo.Items.Add(ResourceComm.GetResourceInfo("M_FdFJ") + " 【" & parentPartName & "】 " + ResourceComm.GetResourceInfo("M_AndSJ") + " 【" & partID & "】 建立BOM关系失败。")
                                 lvInfo.Items(lvInfo.Items.Count - 1).ForeColor = Color.Red
                                 lvInfo.Items(lvInfo.Items.Count - 1).EnsureVisible()
                                 lvInfo.Refresh()
