@@ -42,12 +42,12 @@ Partial Public Class FrmImport
         Dim strSub, strSuper, strSuperid, strsubid, strNotInString As String
         Dim Isok As Boolean
         Dim rtValue As Boolean
-        Dim rtnValue As String
+        Dim status As String
         Dim arrInfo(,) As String
         Dim arrnum As Integer
         Dim IsInArr As Boolean
         Dim strnum, strVer As String
-        Dim strPartno As String
+        Dim checkOutOwner As String
         Dim strViewId, strNotInIdString, strNotInVerString As String
 
 
@@ -62,8 +62,8 @@ Partial Public Class FrmImport
         strNotInString = String.Empty
         strNotInIdString = String.Empty
         strNotInVerString = String.Empty
-        strPartno = String.Empty
-        rtnValue = String.Empty
+        checkOutOwner = String.Empty
+        status = String.Empty
         strVer = String.Empty
 
         ' Column 0 is never filled; entries start at index 1 and arrnum always points to the
@@ -212,7 +212,7 @@ Partial Public Class FrmImport
                 End If
 
                 '检查是否可编辑
-                If BrlCommFunc.CheckObjEdit(strSuper, strVer, strPartno, rtnValue, True) Then
+                If BrlCommFunc.CheckObjEdit(strSuper, strVer, checkOutOwner, status, True) Then
 
                     part = New PDMPart
                     part.PartID = strSuper
