@@ -52,7 +52,7 @@ Partial Public Class FrmImport
 
 
         '其余属性
-        Dim ALL As Collection
+        Dim propNames As Collection
         '用于存储所有的属性值
         Dim AllDataCells As Collection
         Dim objVal As Object
@@ -88,7 +88,7 @@ Partial Public Class FrmImport
 
             '获取第一个需导入的列索引
             '首先进行赋值
-            ALL = New Collection
+            propNames = New Collection
 
             ' Column 0 is skipped. Only user-defined part properties are collected, and
             ' "number" is left out because the quantity is passed separately.
@@ -96,7 +96,7 @@ Partial Public Class FrmImport
                 If Define.g_GetPartProp.Contains(Me.DataGridViewDoc.Columns(i).Name) _
                     AndAlso (CType(Define.g_GetPartProp.Item(Me.DataGridViewDoc.Columns(i).Name), ClassProperty).IsUserDefine _
                     And Me.DataGridViewDoc.Columns(i).Name <> "number") Then
-                    ALL.Add(Me.DataGridViewDoc.Columns(i).Name)
+                    propNames.Add(Me.DataGridViewDoc.Columns(i).Name)
                 End If
             Next
 
@@ -222,17 +222,17 @@ Partial Public Class FrmImport
 
                     AllDataCells = New Collection
 
-                    For j = 1 To ALL.Count
+                    For j = 1 To propNames.Count
 
-                        ' Values are added in the same order as the names in ALL, so the two
+                        ' Values are added in the same order as the names in propNames, so the two
                         ' collections pair up by position.
-                        AllDataCells.Add(Me.DataGridViewDoc.Rows(i).Cells(ALL(j).ToString).Value)
+                        AllDataCells.Add(Me.DataGridViewDoc.Rows(i).Cells(propNames(j).ToString).Value)
 
                     Next
 
                     ' The Tag and serial go with the child. Only successful adds are recorded
                     ' for the removal step.
-                    If part.AddSubWithViewType(strSub, 0, sparerow, ALL, AllDataCells, strserial, True) Then
+                    If part.AddSubWithViewType(strSub, 0, sparerow, propNames, AllDataCells, strserial, True) Then
                         Me.LvInfo.Items.Add("")
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("M_LBOMScs"))
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
