@@ -118,7 +118,7 @@ Partial Public Class FrmImport
         Dim pdmdoc As PdmDocFactories
         Dim oid As String = String.Empty
         Dim version As String = String.Empty
-        Dim nmCmp As String = String.Empty
+        Dim checkOutOwner As String = String.Empty
         Dim fName As String
         Dim optype As PDMGlobal.OpType
         Dim j As Integer
@@ -129,7 +129,7 @@ Partial Public Class FrmImport
         Dim folderpath As String = String.Empty
         version = String.Empty
         fName = String.Empty
-        Dim bLock As String = String.Empty
+        Dim status As String = String.Empty
         Try
             pdmdoc = New PdmDocFactories
             pdmdoc.ClsId = ClsId
@@ -230,7 +230,7 @@ Partial Public Class FrmImport
 
                     ' If the document cannot be edited, the row is only logged in red and
                     ' nothing is written.
-                    If BrlCommFunc.CheckObjEdit(oid, version, nmCmp, bLock, False) Then
+                    If BrlCommFunc.CheckObjEdit(oid, version, checkOutOwner, status, False) Then
                         optype = PDMGlobal.OpType.opupdateDoc
                         ' CInt throws on a non-numeric version, which stops all remaining rows
                         ' through the Catch.
