@@ -176,7 +176,7 @@ Err:
        Dim stVal As Double
        Dim SerialNumber As Integer
        Dim PartID As String = String.Empty
-       Dim DocID As String = String.Empty
+       Dim cause As String = String.Empty
        Dim ColCategorie As Collection
        Dim PropColl As Collection
        Dim ObjColl As Collection
@@ -188,7 +188,7 @@ Err:
        Dim PartVer As String = String.Empty
        Dim SerialCol As Integer
        Dim ListCount As Integer
-       Dim F_Tmp1 As String = String.Empty
+       Dim status As String = String.Empty
 
        ' Column 0 is a placeholder, so parents start at index 1 and ListCount is always the next
        ' free column.
@@ -337,7 +337,7 @@ Err:
                                Else
                                    ' The parent must be editable before any link is added.
                                    ' Otherwise the row is rejected and nothing is written for it.
-                                   If CheckEdit(PartID, PartVer, DocID, F_Tmp1, True) = True Then
+                                   If CheckEdit(PartID, PartVer, cause, status, True) = True Then
 
 
                                        '注意需判断能否成功插入数据,主要是看能否被编辑,如果不能被编辑,就不能插入.
