@@ -139,7 +139,7 @@ Partial Public Class FrmExcelImport
         Dim class_security As ClassSecurityLevel
         Try
             Dim iOid, iCls As Integer
-            Dim v_N As String = String.Empty
+            Dim partId As String = String.Empty
             Dim iDoc As Integer
             iDoc = 1
             Dim log(,) As String
@@ -183,9 +183,9 @@ Partial Public Class FrmExcelImport
                 curOBJ.Item("oid").Value = LvData.Items(j).SubItems(iOid).Text
                 filename = LvData.Items(j).SubItems(iFilename).Text
                 ' An iCls of 0 is treated as no "id" mapping, so a mapping to column 0 is ignored.
-                ' v_N keeps the value from the last row that set it.
+                ' partId keeps the value from the last row that set it.
                 If iCls > 0 Then
-                    v_N = LvData.Items(j).SubItems(iCls).Text
+                    partId = LvData.Items(j).SubItems(iCls).Text
                 End If
                 ' Rows with a blank oid are logged and skipped; the progress bar has already
                 ' advanced for them.
@@ -257,7 +257,7 @@ Partial Public Class FrmExcelImport
                                     isChangeFileName = True '将变更文件名通知文件属性页
                                 End If
                             End If
-                            If SaveOBJ(v_N, iMode, filename, log, iDoc, "") Then
+                            If SaveOBJ(partId, iMode, filename, log, iDoc, "") Then
                                 ReDim Preserve log(3, iDoc)
                                 log(1, iDoc) = ResourceComm.GetResourceInfo("C_ReNTPryF")
                                 log(2, iDoc) = ""
@@ -363,7 +363,7 @@ Partial Public Class FrmExcelImport
                                         log(3, iDoc) = ""
                                         iDoc += 1
                                     Else
-                                        If SaveOBJ(v_N, iMode, filename, log, iDoc, TvObj.SelectedNode.Name.Trim) Then
+                                        If SaveOBJ(partId, iMode, filename, log, iDoc, TvObj.SelectedNode.Name.Trim) Then
                                             ReDim Preserve log(3, iDoc + 1)
                                             log(1, iDoc) = ResourceComm.GetResourceInfo("C_CreaseTF")
                                             log(2, iDoc) = ""
