@@ -165,7 +165,7 @@ Partial Public Class FrmExcelImport
             Dim iMode As OpType
             Dim filename As String = String.Empty
             Dim FileExt As String
-            Dim Hig As Integer
+            Dim slashPos As Integer
             Dim V_log As String = String.Empty
             Dim V_rev As String = String.Empty
             Dim V_version As String = String.Empty
@@ -236,19 +236,19 @@ Partial Public Class FrmExcelImport
                                     End If
                                 Next
                             Next
-                            ' Example: "C:\docs\a.DWG" gives Hig = 7, file name "a.DWG" and
-                            ' extension "dwg" after LCase. Without a backslash Hig is -1 and the
-                            ' whole text is the file name. Hig = 0 only for a path starting with
+                            ' Example: "C:\docs\a.DWG" gives slashPos = 7, file name "a.DWG" and
+                            ' extension "dwg" after LCase. Without a backslash slashPos is -1 and the
+                            ' whole text is the file name. slashPos = 0 only for a path starting with
                             ' "\".
-                            Hig = filename.LastIndexOf("\")
-                            If Hig <> Len(filename) - 1 And Trim(filename) <> "" Then
-                                curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
+                            slashPos = filename.LastIndexOf("\")
+                            If slashPos <> Len(filename) - 1 And Trim(filename) <> "" Then
+                                curOBJ.Item("filename").Value = filename.Substring(slashPos + 1)
                                 ' With no dot the extension is empty.
                                 If filename.LastIndexOf(".") <> -1 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1) Else FileExt = ""
                                 ' Here a path starting with "\" keeps the new file name but leaves
                                 ' the file type unchanged. The extension is not checked against
                                 ' known types.
-                                If Hig = 0 Then
+                                If slashPos = 0 Then
                                 Else
                                     FileExt = LCase(FileExt)
                                     Dim fileformat As pdmfileType
@@ -308,19 +308,19 @@ Partial Public Class FrmExcelImport
                         curOBJ.Item("status").Value = pdmDocMetaStatus.Working
 
 
-                        Hig = filename.LastIndexOf("\")
-                        If Hig = Len(filename) - 1 Or Trim(filename) = "" Then
+                        slashPos = filename.LastIndexOf("\")
+                        If slashPos = Len(filename) - 1 Or Trim(filename) = "" Then
                             ReDim Preserve log(3, iDoc)
                             log(1, iDoc) = ResourceComm.GetResourceInfo("C_NMeetingNOp")
                             log(2, iDoc) = ""
                             log(3, iDoc) = ""
                             iDoc += 1
                         Else
-                            curOBJ.Item("filename").Value = filename.Substring(Hig + 1)
+                            curOBJ.Item("filename").Value = filename.Substring(slashPos + 1)
                             If filename.LastIndexOf(".") <> -1 Then FileExt = filename.Substring(filename.LastIndexOf(".") + 1) Else FileExt = ""
                             ' For a new document, a path starting with "\" rejects the row
                             ' instead.
-                            If Hig = 0 Then
+                            If slashPos = 0 Then
                                 ReDim Preserve log(3, iDoc)
                                 log(1, iDoc) = ResourceComm.GetResourceInfo("C_NNameNOp")
                                 log(2, iDoc) = ""
