@@ -166,8 +166,8 @@ Partial Public Class FrmExcelImport
             Dim filename As String = String.Empty
             Dim FileExt As String
             Dim slashPos As Integer
-            Dim V_log As String = String.Empty
-            Dim V_rev As String = String.Empty
+            Dim cause As String = String.Empty
+            Dim status As String = String.Empty
             Dim V_version As String = String.Empty
             For j = 0 To LvData.Items.Count - 1
                 Progress.Increment(1)
@@ -212,7 +212,7 @@ Partial Public Class FrmExcelImport
                         log(3, iDoc) = ""
                         iDoc += 1
 
-                        If CheckEdit(Trim(curOBJ.Item("oid").Value.ToString), V_version, V_log, V_rev, False) = True Then
+                        If CheckEdit(Trim(curOBJ.Item("oid").Value.ToString), V_version, cause, status, False) = True Then
                             iMode = OpType.MOD_OBJ
                             ' 文档增版
                             curOBJ.Item("version").Value = CInt(V_version)
@@ -272,7 +272,7 @@ Partial Public Class FrmExcelImport
                             End If
                         Else
                             ReDim Preserve log(3, iDoc)
-                            log(1, iDoc) = V_log & ResourceComm.GetResourceInfo("C_NReNNOp")
+                            log(1, iDoc) = cause & ResourceComm.GetResourceInfo("C_NReNNOp")
                             log(2, iDoc) = ""
                             log(3, iDoc) = ""
                             iDoc = iDoc + 1
