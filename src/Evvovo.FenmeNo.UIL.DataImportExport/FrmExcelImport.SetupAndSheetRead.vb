@@ -185,13 +185,13 @@ Partial Public Class FrmExcelImport
     '****************************************************************
     Private Function GetPropRel(ByVal objSheet As Excel.Worksheet, ByRef totalEnd As String) As Boolean
         '定义结束列
-        Dim c3 As Integer
+        Dim endCol As Integer
         '定义循环计数器
         Dim iIndex As Integer
         If Not Trim(filename) = "" And System.IO.File.Exists(filename) Then
             Me.Cursor = Cursors.WaitCursor
             ' A failed Find returns Nothing and .Address raises an error; Resume Next skips it, so
-            ' totalEnd stays empty and c3 stays 0, and both are caught below.
+            ' totalEnd stays empty and endCol stays 0, and both are caught below.
             On Error Resume Next
             '获取数据表结束行
             totalEnd = objSheet.Cells.Find("pdmend*", , Excel.XlFindLookIn.xlFormulas, Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext, False).Address
@@ -202,8 +202,8 @@ Partial Public Class FrmExcelImport
                 Exit Function
             End If
             '获取数据表结束列
-            c3 = objSheet.Cells.Find("pdmcolend*", , Excel.XlFindLookIn.xlFormulas, Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext, False).Column
-            If c3 = Nothing Then
+            endCol = objSheet.Cells.Find("pdmcolend*", , Excel.XlFindLookIn.xlFormulas, Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext, False).Column
+            If endCol = Nothing Then
                 MsgBox(ResourceComm.GetResourceInfo("C_FDftREnd"), MsgBoxStyle.Information)
                 Me.Cursor = Cursors.Default
                 GetPropRel = False
@@ -214,7 +214,7 @@ Partial Public Class FrmExcelImport
             ' The part-type header scan runs only when objType is "part".
             If objType = "part" Then
                 '-判断部件类型列是否在模板中
-                For iIndex = 1 To c3
+                For iIndex = 1 To endCol
                     objCell = objSheet.Cells(1, iIndex)
                     If objCell.Text.ToString.Trim = ResourceComm.GetResourceInfoReplace("C_parttype") Then
                         bPartType = True
@@ -229,7 +229,7 @@ Partial Public Class FrmExcelImport
             Dim j As Integer
             Dim celString As String
 
-            For j = 1 To c3
+            For j = 1 To endCol
                 objCell = objSheet.Cells(1, j)
                 celString = objCell.Text.ToString.Trim
                 For iIndex = 1 To UBound(propId, 1)
@@ -248,8 +248,8 @@ Partial Public Class FrmExcelImport
             ' propRel columns: 1 header, 2 property name, 3 caption, 4 Excel column, 5 ListView
             ' column index. Row 0 is never filled; matches fill rows 1, 2, … in sheet column
             ' order.
-            ReDim propRel(c3 - 1, 5)
-            For j = 1 To c3
+            ReDim propRel(endCol - 1, 5)
+            For j = 1 To endCol
                 objCell = objSheet.Cells(1, j)
                 celString = objCell.Text.ToString.Trim
                 If celString.ToString.Trim <> "" Then
