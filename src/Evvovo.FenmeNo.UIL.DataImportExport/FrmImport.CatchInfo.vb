@@ -46,7 +46,7 @@ Partial Public Class FrmImport
         Dim descript As String = "("
         Dim partDescript As String = ""
         Dim partName As String
-        Dim ilength As Integer
+        Dim dotPos As Integer
         Dim autoPartType As String
         Dim rowTag As String
 
@@ -308,9 +308,9 @@ Partial Public Class FrmImport
 
             ' Without a dot, extLower stays "" and the rows go through duplicate merging, not
             ' library matching.
-            ilength = InStrRev(localFile, ".")
-            If ilength <> 0 Then
-                extLower = LCase(Mid(localFile, ilength + 1))
+            dotPos = InStrRev(localFile, ".")
+            If dotPos <> 0 Then
+                extLower = LCase(Mid(localFile, dotPos + 1))
             Else
                 MsgBox(ResourceComm.GetResourceInfo("M_extfileextnotcorr"), MsgBoxStyle.Information)
             End If
