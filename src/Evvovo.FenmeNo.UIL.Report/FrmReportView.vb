@@ -282,7 +282,7 @@ NextProp:
         Dim kk As Integer
         Dim strcls As String = ""
         Dim tmpcls As String = ""
-        Dim kiscls As Integer
+        Dim bracePos As Integer
         Dim paramTransType As Integer
         Dim nmodify As Integer
         ' In view mode OK only closes the dialog. Any StrType other than view, modify or new
@@ -322,10 +322,10 @@ NextProp:
                         ' classes. Tags A, A, B give 2 and A, B, A give 3. A value of 1 means
                         ' every output field carries one tag, so cross-class was ticked with
                         ' fields from a single class only.
-                        kiscls = InStr(1, Me.LNow.Items.Item(i), "{")
-                        ' For "Name{Part}", kiscls is 5 and Mid takes 10 - 5 - 1 = 4 characters
+                        bracePos = InStr(1, Me.LNow.Items.Item(i), "{")
+                        ' For "Name{Part}", bracePos is 5 and Mid takes 10 - 5 - 1 = 4 characters
                         ' from position 6, giving "Part" without the closing brace.
-                        strcls = Mid(Me.LNow.Items.Item(i), kiscls + 1, Len(Me.LNow.Items.Item(i)) - kiscls - 1)
+                        strcls = Mid(Me.LNow.Items.Item(i), bracePos + 1, Len(Me.LNow.Items.Item(i)) - bracePos - 1)
                         If tmpcls <> Trim(strcls) Then
                             kk = kk + 1
                         End If
