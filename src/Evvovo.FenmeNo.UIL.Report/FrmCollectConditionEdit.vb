@@ -230,8 +230,8 @@ Friend Class FrmCollectConditionEdit
         End If
 #End Region
 
-        Dim I1 As ListViewItem = ListViewCollectCondition.Items.Add(Logic)
-        I1.SubItems.Add(where)
+        Dim item As ListViewItem = ListViewCollectCondition.Items.Add(Logic)
+        item.SubItems.Add(where)
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdOk.Click
