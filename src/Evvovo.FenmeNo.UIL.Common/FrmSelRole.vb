@@ -385,7 +385,7 @@ Public Class FrmSelRole
     End Sub
 
     '找到所有被选择的节点
-    Private Sub LoopOrg(ByVal node As TreeNode, ByVal m_isMessage As Boolean)
+    Private Sub LoopOrg(ByVal node As TreeNode, ByVal forMessage As Boolean)
         Dim nodeTemp As TreeNode
 
         '不能为空
@@ -398,7 +398,7 @@ Public Class FrmSelRole
         While Not (nodeTemp Is Nothing)
             '找到所有挂勾选的节点
             If nodeTemp.Checked Then
-                If m_isMessage Then
+                If forMessage Then
                     If Strings.Left(nodeTemp.Name.Trim, 5) = "psn__" Then '人员(名称加前缀psn)
                         orgSel = orgSel & Mid$(nodeTemp.Name.ToString, 6) & ","
                         orgUserName = orgUserName & nodeTemp.Text.ToString.Trim & ","
@@ -428,7 +428,7 @@ Public Class FrmSelRole
     End Sub
 
     '找到所有被选择的节点
-    Private Sub LoopRole(ByVal node As TreeNode, ByVal m_isMessage As Boolean)
+    Private Sub LoopRole(ByVal node As TreeNode, ByVal forMessage As Boolean)
         Dim nodeTemp As TreeNode
 
         '不能为空
@@ -439,14 +439,14 @@ Public Class FrmSelRole
         Try
             '遍历所有节点
             For Each nodeTemp In node.Nodes
-                LoopRole(nodeTemp, m_isMessage)
+                LoopRole(nodeTemp, forMessage)
                 If nodeTemp.Checked Then
-                    If m_isMessage Then
+                    If forMessage Then
                         If Strings.Left(nodeTemp.Name, 5) = "psn__" Then
                             roleSel = roleSel & Mid$(nodeTemp.Name, 6, nodeTemp.Name.Length - 6) & ","
                             roleUserName = roleUserName & nodeTemp.Text.ToString.Trim & ","
                         ElseIf Strings.Left(nodeTemp.Name, 5) = "role__" Then
-                            LoopRole(nodeTemp, m_isMessage)
+                            LoopRole(nodeTemp, forMessage)
                         End If
                     Else
                         '将节点加到返回字符串上
