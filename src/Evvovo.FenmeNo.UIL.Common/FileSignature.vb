@@ -287,12 +287,12 @@ Public Class FileSignature
         End If
 
         If intProeCount >= 1 Then
-            Dim proemodFile1 As String
-            proemodFile1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", "")
+            Dim appPath As String
+            appPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\PDMS\PDM2008", "APPLICATIONPATH", "")
 
             ' Opening in append mode and closing only ensures the file exists. ProeSignProcess has
             ' already written its content.
-            Dim wr As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(proemodFile1 & "\filetemp\SignInfos.txt", True, Text.Encoding.GetEncoding("gb2312"))
+            Dim wr As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(appPath & "\filetemp\SignInfos.txt", True, Text.Encoding.GetEncoding("gb2312"))
             wr.Close()
             PDMDeclare.ShellExecute(0, Nothing, strProeFile(1), Nothing, Nothing, CInt(ShowWindowStyle.Normal))
         End If
