@@ -37,7 +37,7 @@ Partial Public Class FrmImport
         Dim i, j As Integer
         Dim lngRow, lngCol, lngColSub, lngColState, lngColSerial, lngUBound As Integer
         Dim sparerow As Double
-        Dim strserial As Integer
+        Dim serial As Integer
         Dim strSQL As String
         Dim strSub, strSuper, strSuperid, strsubid, strNotInString As String
         Dim Isok As Boolean
@@ -167,14 +167,14 @@ Partial Public Class FrmImport
                     If Me.IsUpdate Then
                         ' When updating without a serial column, the row header value is used
                         ' as the serial number.
-                        strserial = Me.DataGridViewDoc.Rows(i).HeaderCell.Value
+                        serial = Me.DataGridViewDoc.Rows(i).HeaderCell.Value
                     Else
-                        strserial = 0
+                        serial = 0
                     End If
                 Else
                     ' An empty serial cell gives serial 0.
                     Try
-                        strserial = IIf(CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value) = "", 0, CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value))
+                        serial = IIf(CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value) = "", 0, CStr(Me.DataGridViewDoc.Rows(i).Cells(lngColSerial).Value))
                     Catch exSerial As Exception
                         Me.LvInfo.Items.Add("")
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & exSerial.Message)
@@ -232,7 +232,7 @@ Partial Public Class FrmImport
 
                     ' The Tag and serial go with the child. Only successful adds are recorded
                     ' for the removal step.
-                    If part.AddSubWithViewType(strSub, 0, sparerow, propNames, AllDataCells, strserial, True) Then
+                    If part.AddSubWithViewType(strSub, 0, sparerow, propNames, AllDataCells, serial, True) Then
                         Me.LvInfo.Items.Add("")
                         Me.LvInfo.Items.Add(ResourceComm.GetResourceInfo("M_di") & "  " & (i + 1) & "  " & ResourceComm.GetResourceInfo("M_LBOMScs"))
                         Me.LvInfo.Items(Me.LvInfo.Items.Count - 1).EnsureVisible()
