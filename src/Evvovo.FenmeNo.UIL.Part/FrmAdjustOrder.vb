@@ -16,7 +16,7 @@ Friend Class FrmAdjustOrder
 	End Sub
 	Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
 		Dim i As Integer
-		Dim xx As String
+		Dim subPartId As String
 		
 		' All serial updates share one transaction, so any failure rolls back every row and leaves
 		' the dialog open.
@@ -24,10 +24,10 @@ Friend Class FrmAdjustOrder
 		Try
 			For i = 0 To LvPart.Items.Count - 1
 				'更新序号
-				xx = LvPart.Items.Item(i).Name.Substring(4)
+				subPartId = LvPart.Items.Item(i).Name.Substring(4)
 				' The saved serial is the row's current 1-based position, whatever number it had
 				' when loaded.
-				PartCommFunc.UpdateSubPartSerial(ObjPart.PartID, ObjPart.Ver, xx, i + 1)
+				PartCommFunc.UpdateSubPartSerial(ObjPart.PartID, ObjPart.Ver, subPartId, i + 1)
 			Next
 
 			AccessDatabase.CommitGlobalTransaction()
