@@ -287,14 +287,14 @@ Partial Public Class FrmCreatePart
         ''设置零件类别
         strTmp = objCurPart.GetValue("type").ToString
 
-        Dim taskI As Integer
-        For taskI = 0 To cboType.Items.Count - 1
+        Dim typeIndex As Integer
+        For typeIndex = 0 To cboType.Items.Count - 1
             ' An empty type selects only the blank item. A non-empty type selects the first item
             ' containing it, ignoring case, so "gear" would also match "Gearbox" if that comes
             ' first.
-            If (strTmp = "" And GetItemString(cboType, taskI) = strTmp) Or _
-                (strTmp <> "" And InStr(1, GetItemString(cboType, taskI), strTmp, vbTextCompare) > 0) Then
-                cboType.SelectedIndex = taskI
+            If (strTmp = "" And GetItemString(cboType, typeIndex) = strTmp) Or _
+                (strTmp <> "" And InStr(1, GetItemString(cboType, typeIndex), strTmp, vbTextCompare) > 0) Then
+                cboType.SelectedIndex = typeIndex
                 Exit For
             End If
         Next
