@@ -48,9 +48,9 @@ Partial Public Class FrmPSM
         ' The first three characters of a tag give the node type: "prt", "prd", "grp", "fun",
         ' "doc" or "lst".
         Dim curType As String = VB.Left(tvPS.SelectedNode.Tag.ToString, 3)
-        Dim ob As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+        Dim typeItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         ' Only a leaf menu item creates a part; an item that has a submenu does nothing.
-        If ob.DropDownItems.Count <> 0 Then Exit Sub
+        If typeItem.DropDownItems.Count <> 0 Then Exit Sub
         newSubPart = Nothing
         ' The collection starts empty on each call. SaveNewSubGroupPart does nothing if it is
         ' still empty after the dialog.
@@ -58,9 +58,9 @@ Partial Public Class FrmPSM
         myNewPart = New FrmCreateData
         myNewPart.FolderId = superFolderId
         myNewPart.operate = [Declare].PDMGlobal.OpType.create
-        myNewPart.ObjTypeId = ob.Text
+        myNewPart.ObjTypeId = typeItem.Text
         myNewPart.IsPart = True
-        myNewPart.Text = "新建" + ob.Text
+        myNewPart.Text = "新建" + typeItem.Text
         ' ShowDialog blocks, so saving runs only after the creation dialog has closed, whether or
         ' not anything was created.
         myNewPart.ShowDialog(Me)
