@@ -444,12 +444,12 @@ Err:
         Dim objProperty As Collection
         Dim strDes As String = ""
         Dim intIndex As Integer
-        Dim vp As Integer
+        Dim numberCol As Integer
         Dim rowOfpart As Integer
 
         Dim subPartItem As PDMPart
 
-        Dim colName As String
+        Dim statusCode As String
 
         Dim bNoshowright As Boolean
 
@@ -493,8 +493,8 @@ Err:
                     ' 结束进入单元格时开始的编辑，否则 Mono 移开时把编辑框的旧文本写回下面填的值
                     Me.dgvSub.EndEdit()
                     If propertyItem.Name = "status" Then
-                        colName = subPartItem.GetValue("status")
-                        Select Case colName
+                        statusCode = subPartItem.GetValue("status")
+                        Select Case statusCode
                             Case "1", "0"
                                 dgvSub.Rows(rowOfpart).Cells(intIndex).Value = ResourceComm.GetResourceInfo("M_effect")
                             Case "2"
@@ -509,7 +509,7 @@ Err:
 
 
                     If propertyItem.Name = "number" Then
-                        vp = intIndex
+                        numberCol = intIndex
                         ' A quantity of "0" is shown as "1".
                         If dgvSub.Rows(rowOfpart).Cells(intIndex).Value.ToString = "0" Then
                             dgvSub.Rows(rowOfpart).Cells(intIndex).Value = "1"
