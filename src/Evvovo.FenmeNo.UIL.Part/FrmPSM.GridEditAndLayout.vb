@@ -163,13 +163,13 @@ Partial Public Class FrmPSM
             ' Every item is stored followed by "<$@$>", so text after the last delimiter is never
             ' added; a missing value leaves the collection empty.
             If strTmp <> "" Then
-                Dim pot As Integer = InStr(strTmp, "<$@$>")
-                While (pot > 0)
-                    attrSet.Add(Microsoft.VisualBasic.Left(strTmp, pot - 1))
-                    ' Removing the pot - 1 item characters plus the 5-character delimiter leaves
-                    ' Len - pot - 4; for "A<$@$>B<$@$>", pot is 2 and Right keeps "B<$@$>".
-                    strTmp = Microsoft.VisualBasic.Right(strTmp, Len(strTmp) - pot - 4)
-                    pot = InStr(strTmp, "<$@$>")
+                Dim delimPos As Integer = InStr(strTmp, "<$@$>")
+                While (delimPos > 0)
+                    attrSet.Add(Microsoft.VisualBasic.Left(strTmp, delimPos - 1))
+                    ' Removing the delimPos - 1 item characters plus the 5-character delimiter leaves
+                    ' Len - delimPos - 4; for "A<$@$>B<$@$>", delimPos is 2 and Right keeps "B<$@$>".
+                    strTmp = Microsoft.VisualBasic.Right(strTmp, Len(strTmp) - delimPos - 4)
+                    delimPos = InStr(strTmp, "<$@$>")
                 End While
             End If
 
