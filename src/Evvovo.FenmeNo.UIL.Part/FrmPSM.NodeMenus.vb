@@ -119,12 +119,12 @@ Partial Public Class FrmPSM
 
                 If Microsoft.VisualBasic.Left(tvPS.SelectedNode.Parent.Tag.ToString, 3) <> "prd" Then
                     ' This uses the same "<prefix>__<PartID>__<Ver>" split, applied to the owning
-                    ' parent. For example, "prt__P100__2" becomes "P100__2", ccN = 5, PartID
+                    ' parent. For example, "prt__P100__2" becomes "P100__2", parentSepPos = 5, PartID
                     ' "P100" and Ver 2.
                     strCurNodeparenttag = Mid(strCurNodeparenttag, (InStr(strCurNodeparenttag, "__") + 2))
-                    Dim ccN As Integer = InStr(strCurNodeparenttag, "__")
-                    objCurPart1.PartID = Microsoft.VisualBasic.Left(strCurNodeparenttag, ccN - 1)
-                    objCurPart1.Ver = CInt(Microsoft.VisualBasic.Mid(strCurNodeparenttag, ccN + 2))
+                    Dim parentSepPos As Integer = InStr(strCurNodeparenttag, "__")
+                    objCurPart1.PartID = Microsoft.VisualBasic.Left(strCurNodeparenttag, parentSepPos - 1)
+                    objCurPart1.Ver = CInt(Microsoft.VisualBasic.Mid(strCurNodeparenttag, parentSepPos + 2))
                     ' The parent is loaded with the same property set, configuration and date
                     ' filters as the current part, so both are read under the same configuration.
                     objCurPart1.PartProperty = colPartProperty
@@ -150,13 +150,13 @@ Partial Public Class FrmPSM
 
         End If
         ' The tag is split as "<prefix>__<PartID>__<Ver>". For example, "prt__P100__3" becomes
-        ' "P100__3" after the first cut, then cN = 5, so PartID is "P100" and Ver is 3. A tag
+        ' "P100__3" after the first cut, then sepPos = 5, so PartID is "P100" and Ver is 3. A tag
         ' without both "__" separators makes Left get a negative length and throw, and a
         ' non-numeric version makes CInt throw.
         strCurNode = Microsoft.VisualBasic.Mid(strCurNode, (InStr(strCurNode, "__") + 2))
-        Dim cN As Integer = InStr(strCurNode, "__")
-        objCurPart.PartID = Microsoft.VisualBasic.Left(strCurNode, cN - 1)
-        objCurPart.Ver = CInt(Microsoft.VisualBasic.Mid(strCurNode, cN + 2))
+        Dim sepPos As Integer = InStr(strCurNode, "__")
+        objCurPart.PartID = Microsoft.VisualBasic.Left(strCurNode, sepPos - 1)
+        objCurPart.Ver = CInt(Microsoft.VisualBasic.Mid(strCurNode, sepPos + 2))
         objCurPart.PartProperty = colPartProperty
         objCurPart.Cfg = objCfg
         objCurPart.IsCfg = bCfg
@@ -226,15 +226,15 @@ Partial Public Class FrmPSM
             ' split the same way into strLevel.
             strCurNode = tvPS.SelectedNode.Tag.ToString()
             strCurNode = Mid(strCurNode, InStr(strCurNode, "__") + 2)
-            Dim cNx As Integer = InStr(strCurNode, "__")
-            Dim strObjType As String = Microsoft.VisualBasic.Left(strCurNode, cNx - 1)
-            Dim objSelfId As String = Microsoft.VisualBasic.Mid(strCurNode, cNx + 2)
+            Dim docSepPos As Integer = InStr(strCurNode, "__")
+            Dim strObjType As String = Microsoft.VisualBasic.Left(strCurNode, docSepPos - 1)
+            Dim objSelfId As String = Microsoft.VisualBasic.Mid(strCurNode, docSepPos + 2)
 
 
             strCurNode = tvPS.SelectedNode.Name.ToString()
             strCurNode = Mid(strCurNode, InStr(strCurNode, "__") + 2)
-            cNx = InStr(strCurNode, "__")
-            strLevel = Microsoft.VisualBasic.Left(strCurNode, cNx - 1)
+            docSepPos = InStr(strCurNode, "__")
+            strLevel = Microsoft.VisualBasic.Left(strCurNode, docSepPos - 1)
             Dim strObjId1 As String = ""
             Dim strSelfIdTemp As String = ""
             Dim strObjTypeTemp As String = "0"
