@@ -625,9 +625,7 @@ Public Class PDMBrowser
         If BrowserType.Substring(0, 1) = "@" Then
             BrowserType = BrowserType.Substring(1, Len(BrowserType) - 1)
         End If
-        Dim strBrowser As String
-        strBrowser = BrowserName & "@##" & BrowserType
-        Return strBrowser
+        Return BrowserName & "@##" & BrowserType
     End Function
 
 #Region "手写签名"
