@@ -328,7 +328,7 @@ Partial Public Class FrmCreatePart
             fgdDocuExtraType.Col = 1
             For j = 1 To fgdDocuExtraType.Rows - 1
                 fgdDocuExtraType.Row = j
-                colNewDocAttr.Add(Trim(CType(fgdDocuExtraType.Text, String)))
+                colNewDocAttr.Add(Trim(fgdDocuExtraType.Text))
                 strDocExtent = strDocExtent + CType(colAttr.Item(j), ClassProperty).PdmAlias + ":" + Trim(fgdDocuExtraType.Text) + ";"
             Next
 
