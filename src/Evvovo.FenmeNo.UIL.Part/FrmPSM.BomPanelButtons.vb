@@ -306,7 +306,7 @@ err_:
         Me.Cursor = Cursors.Arrow
         If MsgBox(ResourceComm.GetResourceInfo("M_CheckResultIn") & " [" & strFile & "] " & ResourceComm.GetResourceInfo("M_CkNow"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             '运行记事本
-            PDMDeclare.ShellExecute(Me.Handle.ToInt32, vbNullString, strFile, vbNullString, vbNullString, 1)
+            PDMDeclare.ShellExecute(Me.Handle.ToInt32, vbNullString, strFile, vbNullString, vbNullString, PDMDeclare.SW_SHOWNORMAL)
 
         End If
     End Sub
