@@ -123,7 +123,7 @@ Partial Public Class FrmPSM
             objSub.iGroupType = 0
             objSub.ShowDialog()
             If objSub.bCancel = False Then '如果单击“取消”后，就不再进行刷新等操作
-                '修正2009/02/26：  2008业务新需求，添加零部件时可实现关联
+                '添加零部件时可实现关联
                 bp.ProductCommFunc.AddPrdSub(strTemp, objSub.strId, viewType)
                 ''刷新到自动变更
                 If g_FunctionConfig.HasView Then
@@ -233,7 +233,7 @@ Partial Public Class FrmPSM
                             colProperty.Add(strProperty)
                         End If
                     Next
-                    ViewtypeCommFunc.AutoChangeViewtype(tempSuperId, tempSuperVer, tempSubId, tempNum, tempRemark, 0, viewType, viewtypeAutoCols, "num", 0, colProperty) '修正2011/09/30
+                    ViewtypeCommFunc.AutoChangeViewtype(tempSuperId, tempSuperVer, tempSubId, tempNum, tempRemark, 0, viewType, viewtypeAutoCols, "num", 0, colProperty)
                 ElseIf frmProperty.InObj.ClsId = "parttogroup" Then
 
                 ElseIf frmProperty.InObj.ClsId = "grouptopart" Then
