@@ -137,9 +137,7 @@ Partial Public Class FrmPSM
         If CustomResourceControlPartProp.Focused Then
             CustomResourceControlPartProp_Leave(Nothing, Nothing)
         End If
-        '原因：在关闭十一层窗口的时候 光标焦点在零件属性中，
-        '        技术现场需求是点击X关闭窗口时，先掉焦点事件，然后在执行该窗体刷新语句。
-        '   修改内容详细解释如下：：为了解决该综合类型：零件属性焦点不释放问题 在关闭窗体的时候出现这种情况
+        '关闭窗口时焦点可能仍在零件属性等控件中，先执行其离开焦点事件，再刷新窗体。
         If CustomResourceControlSubPart.Focused Then
             CustomResourceControlSubPart_Leave(Nothing, Nothing)
         End If
