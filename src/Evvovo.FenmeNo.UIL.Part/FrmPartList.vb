@@ -516,7 +516,7 @@ lerr:
         Dim strclass As String
         Dim strErrorPartList As String
         Dim idx As Integer
-        Dim coversionobj As Boolean
+        Dim isAddVer As Boolean
         Dim checkVersion As Integer
         Try
             If bMultiSel Then
@@ -524,9 +524,9 @@ lerr:
                 ' them out in place and needs right 1024. Cancel stops before any row is touched.
                 Dim ires As MsgBoxResult = MsgBox(ResourceComm.GetResourceInfoReplace("M_cheoupartwhecrenewver"), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
                 If ires = MsgBoxResult.Yes Then
-                    coversionobj = True
+                    isAddVer = True
                 ElseIf ires = MsgBoxResult.No Then
-                    coversionobj = False
+                    isAddVer = False
                 Else
                     Exit Sub
                 End If
@@ -547,11 +547,11 @@ lerr:
                     If strStatus = ResourceComm.GetResourceInfo("C_checkout") Or strStatus = ResourceComm.GetResourceInfo("C_disuse") Then
                         strAlreadyId = strAlreadyId & strid & vbLf
                     Else
-                        If coversionobj Then '升版检出
+                        If isAddVer Then '升版检出
                             If (g_RightClass.GetObjARight("partmaster", strid, sVer) And 4) > 0 Then
                                 errstr = PartCommFunc.CheckBeforeCheckout(strid, CInt(sVer), strclass, checkVersion)
                                 If errstr = "" Then
-                                    errstr = PartCommFunc.CheckoutPart(strid, "", strclass, checkVersion, coversionobj)
+                                    errstr = PartCommFunc.CheckoutPart(strid, "", strclass, checkVersion, isAddVer)
                                     If errstr <> "" Then
                                         strErrorIds = strErrorIds & strid & vbLf
                                     Else
@@ -572,7 +572,7 @@ lerr:
                             If (g_RightClass.GetObjARight("partmaster", strid, sVer) And 1024) > 0 Then
                                 errstr = PartCommFunc.CheckBeforeCheckout(strid, CInt(sVer), strclass, checkVersion)
                                 If errstr = "" Then
-                                    errstr = PartCommFunc.CheckoutPart(strid, "", strclass, checkVersion, coversionobj)
+                                    errstr = PartCommFunc.CheckoutPart(strid, "", strclass, checkVersion, isAddVer)
                                     If errstr <> "" Then
                                         strErrorIds = strErrorIds & strid & vbLf
                                     Else
@@ -613,23 +613,23 @@ lerr:
                         If ires = MsgBoxResult.Cancel Then
                             Exit Sub
                         ElseIf ires = MsgBoxResult.No Then
-                            coversionobj = False
+                            isAddVer = False
                         Else
-                            coversionobj = True
+                            isAddVer = True
                         End If
                     ElseIf (accessRight And 1024) <> 1024 And (accessRight And 4) = 4 Then
                         Dim ires As MsgBoxResult = MsgBox(ResourceComm.GetResourceInfoReplace("M_WheLitVerofDetePart") & " [" & sourceId & "]?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                         If ires = MsgBoxResult.No Then
                             Exit Sub
                         Else
-                            coversionobj = True
+                            isAddVer = True
                         End If
                     ElseIf (accessRight And 1024) = 1024 And (accessRight And 4) <> 4 Then
                         Dim ires As MsgBoxResult = MsgBox(ResourceComm.GetResourceInfoReplace("M_WheNoLitVerofDetePart") & " [" & sourceId & "]?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                         If ires = MsgBoxResult.No Then
                             Exit Sub
                         Else
-                            coversionobj = False
+                            isAddVer = False
                         End If
                     Else
                         MsgBox(ResourceComm.GetResourceInfoReplace("M_ThePartNoPerToCheckout") & " [" & sourceId & "]", MsgBoxStyle.Information)
@@ -641,7 +641,7 @@ lerr:
                     Exit Sub
                 End If
 
-                errstr = PartCommFunc.CheckoutPart(sourceId, "", strclass, checkVersion, coversionobj)
+                errstr = PartCommFunc.CheckoutPart(sourceId, "", strclass, checkVersion, isAddVer)
                 ' newVersion is the version created by the checkout. It is set into the row and
                 ' used as the part version when linked drawings are moved to their new document
                 ' versions.
@@ -649,7 +649,7 @@ lerr:
                 If errstr = "" Then
                     ' An in-place checkout ends here, so linked drawings are offered only when a
                     ' new version was made.
-                    If Not coversionobj Then
+                    If Not isAddVer Then
                         lvPart.FocusedItem.SubItems(lvPart.Columns("status").Index).Text = ResourceComm.GetResourceInfo("C_checkout")
                         MsgBox(ResourceComm.GetResourceInfo("l") & " [ " & sourceId & " ] " & ResourceComm.GetResourceInfo("M_NoLitVerofDeteCheckoutCom"), MsgBoxStyle.Information)
                         Exit Sub
