@@ -46,20 +46,20 @@ Partial Public Class FrmAllCheckout
 
         For i = 0 To LvPartList.SelectedItems.Count - 1
 
-            Dim l_nTempMaster As String
-            l_nTempMaster = LvPartList.SelectedItems(i).Name
+            Dim partId As String
+            partId = LvPartList.SelectedItems(i).Name
 
 
 
             Dim lVer As Integer
 
             Dim lRight As Integer
-            lVer = GetPartMaxVer(l_nTempMaster)
+            lVer = GetPartMaxVer(partId)
 
-            Dim nTempId As String
+            Dim partName As String
             ' SubItems(0) is the item text, so SubItems(1) is the second column, filled from item
             ' 3 in InitLv.
-            nTempId = LvPartList.SelectedItems(i).SubItems(1).Text
+            partName = LvPartList.SelectedItems(i).SubItems(1).Text
 
 
             Dim nNewver As String
@@ -67,22 +67,22 @@ Partial Public Class FrmAllCheckout
                 ' A new version needs right bit 4 on the current highest version; a plain checkout
                 ' needs bit 1024. A part without the right is skipped with no notice, and the
                 ' completion message still shows.
-                lRight = g_RightClass.GetObjARight("partmaster", l_nTempMaster, CStr(lVer)) And 4
+                lRight = g_RightClass.GetObjARight("partmaster", partId, CStr(lVer)) And 4
                 ' Version written to the folder status, e.g. highest version 3 gives "4".
                 nNewver = CStr(lVer + 1)
 
 
             Else
-                lRight = g_RightClass.GetObjARight("partmaster", l_nTempMaster, CStr(lVer)) And 1024
+                lRight = g_RightClass.GetObjARight("partmaster", partId, CStr(lVer)) And 1024
                 nNewver = CStr(lVer)
             End If
             If lRight > 0 Then
-                CheckoutPart(l_nTempMaster, "", nTempId, lVer, bNewVer)
+                CheckoutPart(partId, "", partName, lVer, bNewVer)
                 If bSendMessage Then
                     SendPartBorrowMessage(LvPartList.SelectedItems(i).Text)
                 End If
                 If Not (delegateUpdateStatusInFolder Is Nothing) Then
-                    delegateUpdateStatusInFolder.Invoke(l_nTempMaster, "", GetResourceInfo("C_checkout"), _
+                    delegateUpdateStatusInFolder.Invoke(partId, "", GetResourceInfo("C_checkout"), _
                                                     g_PdmSystem.CurUser, nNewver, "", Format(Now(), "yyyy-MM-dd HH:mm:ss"))
                 End If
 
