@@ -193,11 +193,11 @@ Public Class FrmAddSubPart
             End If
         ElseIf parttype = 1 Then
             Dim myFrmGroup As New FrmGrpOrFunSEL
-            Dim i As DialogResult
+            Dim dlgResult As DialogResult
             myFrmGroup.StrType = "grp"
             myFrmGroup.Viewtype = ViewType
-            i = myFrmGroup.ShowDialog
-            If i = DialogResult.OK Then
+            dlgResult = myFrmGroup.ShowDialog
+            If dlgResult = DialogResult.OK Then
                 txtId.Text = myFrmGroup.StrName
                 grpSuperId = myFrmGroup.SuperId
                 grpSuperVer = myFrmGroup.SuperVer
@@ -205,11 +205,11 @@ Public Class FrmAddSubPart
             myFrmGroup.Dispose()
         ElseIf parttype = 2 Then
             Dim myFrmGroup As New FrmGrpOrFunSEL
-            Dim i As DialogResult
+            Dim dlgResult As DialogResult
             myFrmGroup.StrType = "fun"
             myFrmGroup.Viewtype = ViewType
-            i = myFrmGroup.ShowDialog
-            If i = DialogResult.OK Then
+            dlgResult = myFrmGroup.ShowDialog
+            If dlgResult = DialogResult.OK Then
                 txtId.Text = myFrmGroup.StrName
                 grpSuperId = myFrmGroup.SuperId
                 grpSuperVer = myFrmGroup.SuperVer
