@@ -184,15 +184,15 @@ Partial Public Class FrmPSM
         CustomResourceControlSubPart.Visible = False
     End Sub
     Private Sub mnupoppartcfgManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupoppartcfgManual.Click
-        Dim b As Boolean
+        Dim hasOptionGroup As Boolean
         For Each objSubGroup As PDMPartGroup In objCurPart.SubGroup
             ' Manual configuration opens only if at least one subgroup has GroupType 0.
             If objSubGroup.GroupType = 0 Then
-                b = True
+                hasOptionGroup = True
                 Exit For
             End If
         Next
-        If b = True Then
+        If hasOptionGroup = True Then
             Cursor = Cursors.WaitCursor
             Dim frmCfg As New FrmManualCFG
             frmCfg.ObjPart = objCurPart
