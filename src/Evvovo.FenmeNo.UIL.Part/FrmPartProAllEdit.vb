@@ -317,18 +317,18 @@ Errz:
         ' that sets it, or this test stops working.
         If ColorTranslator.ToOle(fgPartList.CellBackColor) = RGB(218, 226, 237) Then Exit Sub '如果活动单元格为不可编辑的灰色，则不可编辑
 
-        Dim cus() As String
+        Dim comboValues() As String
 
         If fgPartList.Col > 3 Then
 
             ' Column k + 3 holds property k, so Col - 3 indexes PartproEdit. Columns 1 to 3 go to
             ' the plain text box below.
-            If CType(g_GetPartProp(PartproEdit(0, fgPartList.Col - 3)), ClassProperty).IsCombox(cus) Then
+            If CType(g_GetPartProp(PartproEdit(0, fgPartList.Col - 3)), ClassProperty).IsCombox(comboValues) Then
                 Dim i As Integer
                 cbInput.Items.Clear()
-                ' The list starts at index 1, so element 0 of cus is never shown.
-                For i = 1 To UBound(cus)
-                    cbInput.Items.Add(cus(i))
+                ' The list starts at index 1, so element 0 of comboValues is never shown.
+                For i = 1 To UBound(comboValues)
+                    cbInput.Items.Add(comboValues(i))
                 Next
                 '若是combo box，显示combo box，隐藏texbox：
                 txtEdit.Visible = False
@@ -959,7 +959,7 @@ Errz:
         ' Writes objPart into the last grid row, which callers keep blank, then adds a new blank
         ' row at the end. Callers drop that trailing row once all parts are in.
         Dim k As Integer
-        Dim iRight As Boolean
+        Dim isReadOnlyRow As Boolean
         Dim index As Integer
         index = Me.fgPartList.Rows - 1
         Me.fgPartList.set_RowHeight(index, 320)
@@ -972,7 +972,7 @@ Errz:
         ' In workflow mode every row is treated as checked out by the current user, without asking
         ' PartAssRight.
         If isWorkflow = True Then
-            iRight = False
+            isReadOnlyRow = False
             Me.fgPartList.set_TextMatrix(index, PropNums + 6, "CheckoutBySelf")
             Me.fgPartList.set_TextMatrix(index, 0, "*" & CStr(index))
         Else
@@ -980,15 +980,15 @@ Errz:
             ' grey every property cell. Result 0 marks the row with "*" so clicks can edit it. The
             ' second test calls PartAssRight again, so the state may be read twice.
             If Me.PartAssRight(fgPartList.get_TextMatrix(index, 1)) = 1 Then                            '判断状态
-                iRight = True
+                isReadOnlyRow = True
                 Me.fgPartList.set_TextMatrix(index, PropNums + 6, "CheckoutByOther")                '标识：已被他人锁定
                 Me.fgPartList.set_TextMatrix(index, 0, CStr(index))                                                  '标识：未锁定
             ElseIf Me.PartAssRight(fgPartList.get_TextMatrix(index, 1)) = 2 Then
-                iRight = True
+                isReadOnlyRow = True
                 Me.fgPartList.set_TextMatrix(index, PropNums + 6, "Effective")                              '标识：已检入
                 Me.fgPartList.set_TextMatrix(index, 0, CStr(index))                                                  '标识：未锁定
             Else
-                iRight = False
+                isReadOnlyRow = False
                 Me.fgPartList.set_TextMatrix(index, PropNums + 6, "CheckoutBySelf")                       '标识：己锁定
                 Me.fgPartList.set_TextMatrix(index, 0, "*" & CStr(index))                                           '标识：己锁定
 
@@ -1009,7 +1009,7 @@ Errz:
 
         For k = 1 To PropNums
             fgPartList.set_TextMatrix(index, CInt(PartproEdit(2, k)), objPart.GetValue(PartproEdit(0, k)))
-            If iRight Then
+            If isReadOnlyRow Then
                 fgPartList.Row = index
                 fgPartList.Col = CInt(PartproEdit(2, k))
                 fgPartList.CellBackColor = ColorTranslator.FromOle(RGB(218, 226, 237))
