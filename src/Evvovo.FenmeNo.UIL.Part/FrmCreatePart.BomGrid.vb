@@ -68,11 +68,11 @@ Partial Public Class FrmCreatePart
         Next i
 
         '从系统中重新获取正确的零件类型
-        Dim strHWNDPartType As String = g_PartTypeProcess.GetPartType(txtPartId.Text, "", False)
+        Dim systemPartType As String = g_PartTypeProcess.GetPartType(txtPartId.Text, "", False)
         ' The category chosen in the dialog must equal the system's category for this id. On a
         ' mismatch the id is cleared and the import stops.
-        If cboType.Text <> strHWNDPartType Then
-            MsgBox(GetResourceInfoReplace("M_ExtPartClassifyIs") & "【" & strHWNDPartType & "】" & GetResourceInfo("M_NotConCurrSetCate"), MsgBoxStyle.Information)
+        If cboType.Text <> systemPartType Then
+            MsgBox(GetResourceInfoReplace("M_ExtPartClassifyIs") & "【" & systemPartType & "】" & GetResourceInfo("M_NotConCurrSetCate"), MsgBoxStyle.Information)
             txtPartId.Text = ""
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Exit Sub
