@@ -107,7 +107,7 @@ Partial Public Class FrmCreatePart
         If define.g_ClientConfig.SjVer = True Then
 
             Dim colPartid As New Collection
-            Dim empId As String
+            Dim disusedIds As String
 
             '实物版本需检查是否取消过的零件编号
             For i = 1 To fgdDocContents.Rows - 1
@@ -117,11 +117,11 @@ Partial Public Class FrmCreatePart
             Next
             Dim ColDisusedPart As Collection = GetColDisusedPart(colPartid)
             If ColDisusedPart.Count <> 0 Then
-                empId = ""
+                disusedIds = ""
                 For i = 1 To ColDisusedPart.Count
-                    empId = empId + vbLf + ColDisusedPart.Item(i).ToString
+                    disusedIds = disusedIds + vbLf + ColDisusedPart.Item(i).ToString
                 Next
-                MsgBox(ResourceComm.GetResourceInfoReplace("M_ThePartBeenDisuse") & vbLf & empId, MsgBoxStyle.Information)
+                MsgBox(ResourceComm.GetResourceInfoReplace("M_ThePartBeenDisuse") & vbLf & disusedIds, MsgBoxStyle.Information)
                 Cursor = Cursors.Default
                 Exit Function
             End If
