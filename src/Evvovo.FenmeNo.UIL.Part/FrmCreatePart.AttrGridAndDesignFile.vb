@@ -42,7 +42,7 @@ Partial Public Class FrmCreatePart
     Private Sub fgdDocuExtraType_ClickEvent(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles fgdDocuExtraType.ClickEvent
         Dim strName As String
         Dim strPropId As String
-        Dim strPdt() As String
+        Dim comboValues() As String
         '判断第0行，只能选择是否简码
         If fgdDocuExtraType.Row = 0 Then
             Me.cmdImport.Focus()
@@ -66,7 +66,7 @@ Partial Public Class FrmCreatePart
         '显示提示信息
         ToolTip1.SetToolTip(fgdDocuExtraType, fgdDocuExtraType.Text)
         '首先判读是否为组合框
-        If (CType(Define.g_GetPartProp(strPropId), ClassProperty).IsCombox(strPdt)) Then
+        If (CType(Define.g_GetPartProp(strPropId), ClassProperty).IsCombox(comboValues)) Then
             '隐藏输入文本框及生成简码按钮
             tbInput.Visible = False
             tbInput.Enabled = False
@@ -75,9 +75,9 @@ Partial Public Class FrmCreatePart
             Me.CustomResourceControl1.Visible = False
             cbInput.Items.Clear()
             Dim i As Integer
-            ' Element 0 of strPdt is never listed.
-            For i = 1 To UBound(strPdt)
-                cbInput.Items.Add(strPdt(i))
+            ' Element 0 of comboValues is never listed.
+            For i = 1 To UBound(comboValues)
+                cbInput.Items.Add(comboValues(i))
             Next
             '设置Combox的位置及大小
             cbInput.Top = Me.fgdDocuExtraType.Top + _
