@@ -181,11 +181,11 @@ Partial Public Class FrmPSM
                    End If
                Else
                    BrlCommFunc.SaveToLog(strPartID, PartCommFunc.GetPartName(strPartID, 0), strPartType, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_checkin") & strPartType, True, "")
-                   Dim bRtn As String = AccessDatabase.ExecuteTransTasks()
+                   Dim strErrMsg As String = AccessDatabase.ExecuteTransTasks()
                    ' ExecuteTransTasks returns an empty string on success, otherwise the error
                    ' text.
-                   If bRtn <> "" Then
-                       MsgBox(ResourceComm.GetResourceInfo("M_CheckinFail") & bRtn)
+                   If strErrMsg <> "" Then
+                       MsgBox(ResourceComm.GetResourceInfo("M_CheckinFail") & strErrMsg)
                        Exit Sub
                    Else
                        If autoPromote Then
