@@ -39,9 +39,9 @@ Partial Public Class FrmPSM
         nodeA = Me.tvPS.SelectedNode
         If nodeA Is Nothing Then Exit Sub
 
-        Dim strcfgskind As String = CStr(nodeA.Tag)
+        Dim strPrdID As String = CStr(nodeA.Tag)
         ' The Tag must contain "__", and the text after the first one is passed as the product ID.
-        strcfgskind = Mid(strcfgskind, InStr(strcfgskind, "__") + 2)
+        strPrdID = Mid(strPrdID, InStr(strPrdID, "__") + 2)
         Dim strPartID As String = ""
 
         Me.Cursor = Cursors.WaitCursor
@@ -56,7 +56,7 @@ Partial Public Class FrmPSM
 
         Dim frmResult As New FrmCfgResult
         frmResult.ViewType = viewType
-        frmResult.PrdID = strcfgskind
+        frmResult.PrdID = strPrdID
         frmResult.InnerCode = Trim(objCfg.InnerCode)
         frmResult.StatusID = Trim(objCfg.StatusId)
         frmResult.PartID = strPartID
