@@ -484,7 +484,7 @@ Partial Public Class FrmPSM
         tvPS.EndUpdate()
     End Sub
     Private Sub cmdSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
-        Dim s As String = txtSearch.Text
+        Dim searchText As String = txtSearch.Text
 
         If tvPS.Nodes.Count = 0 Then
             MsgBox(ResourceComm.GetResourceInfo("M_CurrStruNoNodeSeaInval"), MsgBoxStyle.Information)
@@ -495,7 +495,7 @@ Partial Public Class FrmPSM
 
         ' Matches from an earlier search are cleared, because ExpandTv only appends.
         searchObject.Clear()
-        ExpandAllChildTreeNode(s)
+        ExpandAllChildTreeNode(searchText)
         If searchObject.Count = 0 Then
             ButtonSearchNext.Enabled = False
             MsgBox(ResourceComm.GetResourceInfo("M_NotFindEligNode"), MsgBoxStyle.Information)
