@@ -173,7 +173,7 @@ Partial Public Class FrmPSM
         returnValue = True
         Return returnValue
 messageString:
-        If msg Then MsgBox(partFileString, 0)
+        If msg Then MsgBox(partFileString, MsgBoxStyle.OkOnly)
         Return returnValue
     End Function
 
