@@ -427,8 +427,8 @@ Public Class ConfigurationChildCondition
     Public Sub Init(ByVal Condition As String)
         Dim i As Integer
         Dim StartToParse As Short
-        Dim ChangeForm As String
-        Dim SystemCode As String
+        Dim token As String
+        Dim currentChar As String
         Dim Logic As String
         Dim id As String
         Dim operatorName As String
@@ -440,7 +440,7 @@ Public Class ConfigurationChildCondition
         operatorName = ""
         Code = ""
         Bracket = ""
-        SystemCode = ""
+        currentChar = ""
         m_strCondition = Condition
         m_iChildNum = 0
         ' A text of two characters or fewer leaves zero rows.
@@ -450,37 +450,37 @@ Public Class ConfigurationChildCondition
         ' starts at 1 because the first row has no logic. Tokens are separated by spaces and
         ' cannot contain them.
         StartToParse = 1
-        ChangeForm = ""
+        token = ""
         For i = 1 To Len(m_strCondition)
-            SystemCode = Mid(m_strCondition, i, 1)
-            If SystemCode = " " Then
-                If ChangeForm <> "" Then
+            currentChar = Mid(m_strCondition, i, 1)
+            If currentChar = " " Then
+                If token <> "" Then
                     If StartToParse = 0 Then
-                        Logic = ChangeForm
-                        ChangeForm = ""
+                        Logic = token
+                        token = ""
                         StartToParse = 1
                     ElseIf StartToParse = 1 Then
-                        id = ChangeForm
-                        ChangeForm = ""
+                        id = token
+                        token = ""
                         StartToParse = 2
                     ElseIf StartToParse = 2 Then
-                        operatorName = ChangeForm
-                        ChangeForm = ""
+                        operatorName = token
+                        token = ""
                         StartToParse = 3
                     ElseIf StartToParse = 3 Then
-                        Code = ChangeForm
-                        ChangeForm = ""
+                        Code = token
+                        token = ""
                         StartToParse = 4
                     End If
                 End If
             Else
                 ' Brackets are collected in any state and belong to the row being built,
                 ' whether they are written before the spec id or after the code.
-                If SystemCode = "(" Then
-                    Bracket = Bracket & SystemCode
+                If currentChar = "(" Then
+                    Bracket = Bracket & currentChar
                 Else
-                    If SystemCode = ")" Then
-                        Bracket = Bracket & SystemCode
+                    If currentChar = ")" Then
+                        Bracket = Bracket & currentChar
                     Else
                         ' A row is stored only when the next row's first character arrives, so
                         ' a ")" written after the code has already been collected. Example: "a
@@ -494,7 +494,7 @@ Public Class ConfigurationChildCondition
                             m_strLogic(m_iChildNum - 1) = Logic
                             m_strCode(m_iChildNum - 1) = Code
                             m_strBracket(m_iChildNum - 1) = Bracket
-                            ChangeForm = ""
+                            token = ""
                             id = ""
                             operatorName = ""
                             Logic = ""
@@ -502,16 +502,16 @@ Public Class ConfigurationChildCondition
                             Bracket = ""
                             StartToParse = 0
                         End If
-                        ChangeForm = ChangeForm & SystemCode
+                        token = token & currentChar
                     End If
                 End If
             End If
         Next i
 
         ' State 3 means the text ended right after the code with no trailing space. The code
-        ' is still held in ChangeForm.
+        ' is still held in token.
         If StartToParse = 4 Or StartToParse = 3 Then
-            If StartToParse = 3 Then Code = ChangeForm
+            If StartToParse = 3 Then Code = token
             m_iChildNum = m_iChildNum + 1
             ReDim Preserve m_strCode(m_iChildNum), m_strSpecId(m_iChildNum), m_strOperator(m_iChildNum), m_strLogic(m_iChildNum), m_strBracket(m_iChildNum)
             m_strSpecId(m_iChildNum - 1) = id
