@@ -13,9 +13,7 @@ Public Class ClassDef
 
     Public Property Id() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("id").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("id").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("id") = Trim(value)
@@ -23,9 +21,7 @@ Public Class ClassDef
     End Property
     Public Property Name() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("name").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("name").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("name") = Trim(value)
@@ -33,9 +29,7 @@ Public Class ClassDef
     End Property
     Public Property Attr() As Integer
         Get
-            Dim my_data As Integer
-            my_data = Tables(defDB).Rows(CurrentRow)("attr")
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("attr")
         End Get
         Set(ByVal value As Integer)
             Tables(defDB).Rows(CurrentRow)("attr") = value
@@ -43,9 +37,7 @@ Public Class ClassDef
     End Property
     Public Property PropTable() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("propTable").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("propTable").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("propTable") = Trim(value)
@@ -54,9 +46,7 @@ Public Class ClassDef
     ' 面向对象-数据库代号
     Public Property PropDB() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("propDB").ToString()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("propDB").ToString()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("propDB") = Trim(value)
@@ -65,9 +55,7 @@ Public Class ClassDef
 
     Public ReadOnly Property FullPropTable() As String
         Get
-            Dim szTableName As String
-            szTableName = PropTable
-            Return szTableName
+            Return PropTable
         End Get
     End Property
     Public ReadOnly Property Props() As ClassProps
@@ -90,9 +78,7 @@ Public Class ClassHierarchy
 
     Public Property ClassId() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("class") = Trim(value)
@@ -100,9 +86,7 @@ Public Class ClassHierarchy
     End Property
     Public Property ClassChild() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("classChild").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("classChild").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("classChild") = Trim(value)
@@ -476,9 +460,7 @@ Public Class ClassProps
 
     Public Property ClassId() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("class") = Trim(value)
@@ -486,9 +468,7 @@ Public Class ClassProps
     End Property
     Public Property Prop() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("prop").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("prop").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("prop") = Trim(value)
@@ -496,9 +476,7 @@ Public Class ClassProps
     End Property
     Public Property Name() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("name").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("name").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("name") = Trim(value)
@@ -506,9 +484,7 @@ Public Class ClassProps
     End Property
     Public Property DataType() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("dataType").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("dataType").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("dataType") = Trim(value)
@@ -516,9 +492,7 @@ Public Class ClassProps
     End Property
     Public Property Length() As Short
         Get
-            Dim my_data As Short
-            my_data = Tables(defDB).Rows(CurrentRow)("length")
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("length")
         End Get
         Set(ByVal value As Short)
             Tables(defDB).Rows(CurrentRow)("length") = value
@@ -526,9 +500,7 @@ Public Class ClassProps
     End Property
     Public Property DefaultValue() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("defaultValue").ToString()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("defaultValue").ToString()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("defaultValue") = value
@@ -536,9 +508,7 @@ Public Class ClassProps
     End Property
     Public Property Attr() As Integer
         Get
-            Dim my_data As Integer
-            my_data = Tables(defDB).Rows(CurrentRow)("attr")
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("attr")
         End Get
         Set(ByVal value As Integer)
             Tables(defDB).Rows(CurrentRow)("attr") = value
@@ -546,9 +516,7 @@ Public Class ClassProps
     End Property
     Public Property Remark() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("remark").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("remark").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("remark") = Trim(value)
@@ -557,9 +525,7 @@ Public Class ClassProps
 
     Public Property DispIndex() As Integer
         Get
-            Dim my_data As Integer
-            my_data = Tables(defDB).Rows(CurrentRow)("dispIndex")
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("dispIndex")
         End Get
         Set(ByVal value As Integer)
             Tables(defDB).Rows(CurrentRow)("dispIndex") = value
@@ -567,9 +533,7 @@ Public Class ClassProps
     End Property
     Public Property InputParam() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("inputParam").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("inputParam").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("inputParam") = Trim(value)
@@ -599,9 +563,7 @@ Public Class ClassSecurityLevel
 
     Public Property ClsId() As String
         Get
-            Dim my_data As String
-            my_data = Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("class").ToString().Trim()
         End Get
         Set(ByVal value As String)
             Tables(defDB).Rows(CurrentRow)("class") = value
@@ -609,9 +571,7 @@ Public Class ClassSecurityLevel
     End Property
     Public Property SecurityLevel() As Integer
         Get
-            Dim my_data As Integer
-            my_data = Tables(defDB).Rows(CurrentRow)("securityLevel")
-            Return my_data
+            Return Tables(defDB).Rows(CurrentRow)("securityLevel")
         End Get
         Set(ByVal value As Integer)
             Tables(defDB).Rows(CurrentRow)("securityLevel") = value
