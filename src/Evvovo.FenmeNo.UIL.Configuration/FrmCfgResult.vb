@@ -87,7 +87,7 @@ Public Class FrmCfgResult
         InitText()
         Dim i, j As Integer
         Dim strArr() As String
-        Dim partName, strPartId As String
+        Dim strPartId, strPartName As String
         Dim version As Integer
         Dim v() As String
         Try
@@ -96,13 +96,13 @@ Public Class FrmCfgResult
             ' then reads the gathered rows back from pdm_bom_cfg for the current user and host.
             Call Cfg.DelBomCFG()
             If m_PrdID = "" Then
-                strPartId = BRL.Part.PartCommFunc.GetPartName(m_partId, 0)
+                strPartName = BRL.Part.PartCommFunc.GetPartName(m_partId, 0)
 
                 version = m_partVer
-                partName = m_partId
+                strPartId = m_partId
                 ' This caption is reused as the title text in the Excel export.
-                Me.GroupBox1.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("l") + "_" + partName + "_" + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationConditionTable") + "："
-                Call Cfg.GetBomCFG(partName, strPartId, version, m_statusID, m_InnerCode, m_Viewtype)
+                Me.GroupBox1.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("l") + "_" + strPartId + "_" + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_ConfigurationConditionTable") + "："
+                Call Cfg.GetBomCFG(strPartId, strPartName, version, m_statusID, m_InnerCode, m_Viewtype)
                 Call Cfg.CheckRecord()
             Else
                 Me.GroupBox1.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_product") + " [" + m_PrdID + "] " + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_UsedAllConfigurationVarAndValue")
@@ -113,17 +113,17 @@ Public Class FrmCfgResult
                     If Not ar Is Nothing Then
                         j = 0
                         For Each obj As ArrayList In ar
-                            partName = obj(1).ToString.Trim
-                            strPartId = BRL.Part.PartCommFunc.GetPartName(obj(1).ToString.Trim, 0)
+                            strPartId = obj(1).ToString.Trim
+                            strPartName = BRL.Part.PartCommFunc.GetPartName(obj(1).ToString.Trim, 0)
                             objProps.ClsId = "partrevision"
                             objProps.ClassprosInitialize()
                             ' Every revision row of the part is gathered, not one chosen version.
                             ' A version value that CInt cannot convert throws and ends the whole
                             ' load.
-                            Dim c As Collection = objProps.GetObjColWhere(" id='" + Replace(partName, "'", "''") + "'")
+                            Dim c As Collection = objProps.GetObjColWhere(" id='" + Replace(strPartId, "'", "''") + "'")
                             If Not c Is Nothing Then
                                 For i = 1 To c.Count
-                                    Call Cfg.GetBomCFG(partName, strPartId, CInt(CType(c(i), ColProperties)("version").Value), m_statusID, m_InnerCode, m_Viewtype)
+                                    Call Cfg.GetBomCFG(strPartId, strPartName, CInt(CType(c(i), ColProperties)("version").Value), m_statusID, m_InnerCode, m_Viewtype)
                                     j += 1
                                 Next
                             End If
@@ -136,8 +136,8 @@ Public Class FrmCfgResult
                     strArr = Split(m_partId, "@")
                     For i = 0 To UBound(strArr)
                         v = Split(strArr(i), ",")
-                        strPartId = BRL.Part.PartCommFunc.GetPartName(v(0), 0)
-                        Call Cfg.GetBomCFG(v(0), strPartId, CInt(v(v.Length - 1)), m_statusID, m_InnerCode, m_Viewtype)
+                        strPartName = BRL.Part.PartCommFunc.GetPartName(v(0), 0)
+                        Call Cfg.GetBomCFG(v(0), strPartName, CInt(v(v.Length - 1)), m_statusID, m_InnerCode, m_Viewtype)
                     Next
                 End If
             End If
