@@ -178,7 +178,7 @@ Public Class FrmCFGStatus
         Dim aryValue As ArrayList
         Dim aryGroup As ArrayList
         Dim strName As String
-        Dim strGroupName As String
+        Dim strValueLabel As String
         Dim strConfigCode As String
         Dim objConfigurationCode As New PDMConfiguration
         Dim objNode As DevExpress.XtraTreeList.Nodes.TreeListNode
@@ -249,11 +249,11 @@ Public Class FrmCFGStatus
                         ' split back into the code on save. With an empty code the label is the
                         ' bare name.
                         If aryConfigurationCode(0).ToString <> "" Then
-                            strGroupName = aryConfigurationCode(1).ToString.Trim & "(" & aryConfigurationCode(0).ToString.Trim & ")"
+                            strValueLabel = aryConfigurationCode(1).ToString.Trim & "(" & aryConfigurationCode(0).ToString.Trim & ")"
                         Else
-                            strGroupName = aryConfigurationCode(1).ToString.Trim
+                            strValueLabel = aryConfigurationCode(1).ToString.Trim
                         End If
-                        objNode = Me.TlCfgStatus.AppendNode(New Object() {"", "", strGroupName, CheckState.Unchecked}, supernode)
+                        objNode = Me.TlCfgStatus.AppendNode(New Object() {"", "", strValueLabel, CheckState.Unchecked}, supernode)
                         objNode.Tag = strConfigCode
 
                         If arrUsedCode Is Nothing Then
@@ -268,7 +268,7 @@ Public Class FrmCFGStatus
                                     ' Ignores case and surrounding spaces, comparing the label
                                     ' with field 2 plus field 3 in parentheses. The first match is
                                     ' enough.
-                                    If strGroupName.ToString.Trim.ToLower = aryConfig(2).ToString.Trim.ToLower & "(" & aryConfig(3).ToString.Trim.ToLower & ")" Then
+                                    If strValueLabel.ToString.Trim.ToLower = aryConfig(2).ToString.Trim.ToLower & "(" & aryConfig(3).ToString.Trim.ToLower & ")" Then
                                         objNode.SetValue(3, True)
                                         Exit For
                                     End If
