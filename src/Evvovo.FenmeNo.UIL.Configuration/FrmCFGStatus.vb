@@ -334,7 +334,7 @@ Public Class FrmCFGStatus
                     ' shows as blank.
                     Me.TxtStatusID.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(1).ToString
                     Me.TxtStatusName.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(2).ToString
-                    Me.TxtRemark.Text = CStr(If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
+                    Me.TxtRemark.Text = If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString).ToString
                     Me.TxtStatusID.Enabled = False
                 Else
                     ' Copy is handled only when IsNew is also True; with IsNew False the form
@@ -351,7 +351,7 @@ Public Class FrmCFGStatus
 
                         Me.TxtStatusID.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(1).ToString
                         Me.TxtStatusName.Text = (CType(CfgStatus.Item(0), ArrayList)).Item(2).ToString
-                        Me.TxtRemark.Text = CStr(If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString)).ToString
+                        Me.TxtRemark.Text = If((CType(CfgStatus.Item(0), ArrayList)).Item(4) Is Nothing, "", (CType(CfgStatus.Item(0), ArrayList)).Item(4).ToString).ToString
                         Me.TxtStatusID.Enabled = False
 
                     Else                                                '新建
