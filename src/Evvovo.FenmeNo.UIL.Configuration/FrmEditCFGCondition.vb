@@ -221,7 +221,7 @@ Friend Class FrmEditCFGCondition
             objCol.ClassprosInitialize()
             ' LIKE '%' matches every row with a non-null specification id. The ordering by code
             ' fixes the order of values in CmbValue.
-            Dim items1 As Collection = objCol.GetObjColWhere(" CfgSpecificationID like '" & CStr("%") & "' " & " order by code")
+            Dim items1 As Collection = objCol.GetObjColWhere(" CfgSpecificationID like '" & "%" & "' " & " order by code")
             iCurSpecDefault = 0
             j = 0
             If Not items1 Is Nothing Then
