@@ -871,9 +871,9 @@ Friend Class FrmEditCFGCondition
     End Sub
 
     Private Sub TxtValue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtValue.KeyPress
-        ' Only digits and backspace (ChrW(8)) can be typed, so the value can only be an unsigned
+        ' Only digits and backspace (Keys.Back) can be typed, so the value can only be an unsigned
         ' whole number.
-        If Char.IsDigit(e.KeyChar) Or e.KeyChar = ChrW(8) Then
+        If Char.IsDigit(e.KeyChar) Or e.KeyChar = ChrW(Keys.Back) Then
             e.Handled = False
         Else
             e.Handled = True
