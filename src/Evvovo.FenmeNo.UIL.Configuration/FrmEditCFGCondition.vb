@@ -368,11 +368,11 @@ Friend Class FrmEditCFGCondition
     ''' to match it.
     ''' </summary>
     Private Sub ShowSpec()
-        Dim StrCondition As String
-        Dim Strchild As String
+        Dim strLogic As String
+        Dim strId As String
         Dim strValue As String
         Dim strOperator As String
-        Dim iii As Integer
+        Dim specPos As Integer
 
         Try
             If iCurPos < 0 Then
@@ -389,13 +389,13 @@ Friend Class FrmEditCFGCondition
             CmbOperator.Enabled = True
             CmbLogic.Enabled = True
 
-            objChild.getValue(iCurPos, StrCondition, Strchild, strOperator, strValue)
+            objChild.getValue(iCurPos, strLogic, strId, strOperator, strValue)
             ' The first row has no logic link to a previous row, so CmbLogic is disabled there.
             If iCurPos <> 0 Then
                 CmbLogic.Enabled = True
-                If Trim(StrCondition) = ResourceComm.GetResourceInfo("C_and") Then
+                If Trim(strLogic) = ResourceComm.GetResourceInfo("C_and") Then
                     CmbLogic.SelectedIndex = 0
-                ElseIf Trim(StrCondition) = ResourceComm.GetResourceInfo("C_or") Then
+                ElseIf Trim(strLogic) = ResourceComm.GetResourceInfo("C_or") Then
                     CmbLogic.SelectedIndex = 1
                 Else
                     MsgBox(ResourceComm.GetResourceInfo("M_SubConditionHaveErrorCannotBeWithBeforeSubConditonOccurLogic") & "!", MsgBoxStyle.Information)
@@ -404,20 +404,20 @@ Friend Class FrmEditCFGCondition
                 CmbLogic.Enabled = False
             End If
 
-            iCurSpec = Find(specId, Trim(Strchild))
-            iii = Find(arrCurSpec, specId(iCurSpec))
+            iCurSpec = Find(specId, Trim(strId))
+            specPos = Find(arrCurSpec, specId(iCurSpec))
 
             ' iCurSpecPos is assigned before CmbSpec.SelectedIndex so the change handler exits
             ' early and keeps the row's own value.
-            If iii >= 0 Then
-                iCurSpecPos = iii
-                CmbSpec.SelectedIndex = iii
+            If specPos >= 0 Then
+                iCurSpecPos = specPos
+                CmbSpec.SelectedIndex = specPos
             Else
                 ' Changing the group runs CmbCfgGroup_SelectedIndexChanged, which reloads
                 ' arrCurSpec and resets iCurSpec. Both indexes are therefore looked up again
                 ' afterwards.
                 CmbCfgGroup.SelectedIndex = Find(arrGroup, specGroup(iCurSpec))
-                iCurSpec = Find(specId, Strchild.Trim.ToString)
+                iCurSpec = Find(specId, strId.Trim.ToString)
                 iCurSpecPos = Find(arrCurSpec, specId(iCurSpec))
                 CmbSpec.SelectedIndex = iCurSpecPos
             End If
