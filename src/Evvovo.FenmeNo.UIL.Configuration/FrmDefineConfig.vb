@@ -692,7 +692,7 @@ Public Class FrmDefineConfig
     End Sub
 
     Private Sub DelGroup()
-        Dim i1 As Integer
+        Dim removedIndex As Integer
         Dim gname As String
         Dim alnode As New ArrayList
         Dim alSpec As New ArrayList
@@ -749,7 +749,7 @@ Public Class FrmDefineConfig
                 gname = Me.TvType.SelectedNode.Tag.ToString
                 Me.TvType.Nodes.Remove(Me.TvType.SelectedNode)
             ElseIf state = 5 Then
-                i1 = Me.LvValue.FocusedItem.Index
+                removedIndex = Me.LvValue.FocusedItem.Index
                 gname = Me.LvValue.FocusedItem.Tag.ToString
                 Me.LvValue.Items.Remove(Me.LvValue.FocusedItem)
             End If
@@ -763,13 +763,13 @@ Public Class FrmDefineConfig
             Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(gname, "", ResourceComm.GetResourceInfo("C_confdimgrou"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "") 'cfg_set20072006
             ' With n rows left, index i keeps focus only while i < n-1; otherwise focus goes to
             ' i-1. Deleting index 2 of five rows leaves four and focuses index 2, while deleting
-            ' index 3 or 4 focuses index 2 or 3. In state 3, i1 stays 0, so the first row gets
+            ' index 3 or 4 focuses index 2 or 3. In state 3, removedIndex stays 0, so the first row gets
             ' focus.
             If Me.LvValue.Items.Count > 0 Then
-                If Me.LvValue.Items.Count - 1 > i1 Then
-                    Me.LvValue.FocusedItem = Me.LvValue.Items(i1)
+                If Me.LvValue.Items.Count - 1 > removedIndex Then
+                    Me.LvValue.FocusedItem = Me.LvValue.Items(removedIndex)
                 Else
-                    Me.LvValue.FocusedItem = Me.LvValue.Items(Math.Max(i1 - 1, 0))
+                    Me.LvValue.FocusedItem = Me.LvValue.Items(Math.Max(removedIndex - 1, 0))
                 End If
             End If
             Me.nodCur = Me.TvType.SelectedNode
@@ -783,7 +783,7 @@ Public Class FrmDefineConfig
     Private Sub DelSpec()
         Dim pdmConfig As New PDMConfiguration
         If MsgBox(ResourceComm.GetResourceInfo("M_TheOperationWillDelConfigurationVarGroupAndItsContainConfigurationVarOptionalIfC"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
-        Dim i3 As Integer
+        Dim removedIndex As Integer
         'cfg_set20000404 增加条件下重复删除的报警
         Dim nodeCur As TreeNode
         Dim speName As String
@@ -807,8 +807,8 @@ Public Class FrmDefineConfig
                 nodeCur = Me.TvType.SelectedNode.Parent
                 Me.TvType.Nodes.Remove(Me.TvType.SelectedNode)
             ElseIf state = 6 Then
-                i3 = Me.LvValue.FocusedItem.Index
-                Me.LvValue.Items.RemoveAt(i3)
+                removedIndex = Me.LvValue.FocusedItem.Index
+                Me.LvValue.Items.RemoveAt(removedIndex)
             End If
             DelItem(astrSpec, speName) 'cfg_set 20000515 添加删除的函数
             cSpecNumber = cSpecNumber - 1 'cfg_set 20000515 添加删除的函数
@@ -820,10 +820,10 @@ Public Class FrmDefineConfig
             End If
             Evvovo.FenmeNo.BRL.Common.BrlCommFunc.SaveToLog(speName, "", ResourceComm.GetResourceInfo("C_confidim"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "")   'cfg_set20072006
             If Me.LvValue.Items.Count > 0 Then
-                If Me.LvValue.Items.Count - 1 > i3 Then
-                    Me.LvValue.FocusedItem = Me.LvValue.Items(i3)
+                If Me.LvValue.Items.Count - 1 > removedIndex Then
+                    Me.LvValue.FocusedItem = Me.LvValue.Items(removedIndex)
                 Else
-                    Me.LvValue.FocusedItem = Me.LvValue.Items(Math.Max(i3 - 1, 0))
+                    Me.LvValue.FocusedItem = Me.LvValue.Items(Math.Max(removedIndex - 1, 0))
                 End If
             End If
             Me.nodCur = Me.TvType.SelectedNode
