@@ -102,7 +102,7 @@ Public Class FrmManualCFG
         Dim items As ListViewItem
         Dim optpartGrp As PDMPartGroup
         Dim objsubpart As Collection
-        Dim i As PDMPart
+        Dim subPart As PDMPart
         Dim lvtemp As ColumnHeader
 
         Dim intStatus As Integer
@@ -119,7 +119,7 @@ Public Class FrmManualCFG
                 optpartGrp.ViewType = m_Viewtype
                 '该可选部件组所包含的子部件
                 objsubpart = optpartGrp.SubPart
-                For Each i In objsubpart
+                For Each subPart In objsubpart
                     ' Part rows also carry the group name as text, so the text-sorted list
                     ' keeps them beside their group header.
                     items = LvPart.Items.Add(optpartGrp.Name)
@@ -129,7 +129,7 @@ Public Class FrmManualCFG
                     For Each lvtemp In LvPart.Columns
                         If lvtemp.Index <> 0 Then
                             If lvtemp.Name = "status" Then
-                                intStatus = CType(i.GetValue("status"), Integer)
+                                intStatus = CType(subPart.GetValue("status"), Integer)
                                 If intStatus = 1 Or intStatus = 0 Then
                                     items.SubItems.Add(ResourceComm.GetResourceInfo("M_effect"))
                                 ElseIf intStatus = 2 Then
@@ -141,10 +141,10 @@ Public Class FrmManualCFG
                                 ' A missing value is shown as a single space. On save, such a
                                 ' cell under version or number fails conversion and jumps to
                                 ' ErrHandle.
-                                If i.GetValue(lvtemp.Name) Is Nothing Then
+                                If subPart.GetValue(lvtemp.Name) Is Nothing Then
                                     items.SubItems.Add(" ")
                                 Else
-                                    items.SubItems.Add(i.GetValue(lvtemp.Name.ToString.Trim))
+                                    items.SubItems.Add(subPart.GetValue(lvtemp.Name.ToString.Trim))
                                 End If
                             End If
                         End If
