@@ -104,7 +104,7 @@ Public Class FrmEditConfig
     End Property
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        Dim instD As New BRL.Configuration.PDMConfiguration
+        Dim pdmConfig As New BRL.Configuration.PDMConfiguration
         Try
             ' This runs before validateinputstr, so brackets and inner spaces are rejected before
             ' any empty or duplicate check and before any database lookup.
@@ -117,7 +117,7 @@ Public Class FrmEditConfig
                 If m_style = 1 And m_isNew Then
                     ' The group name is passed as a complete quoted literal; O'Neil becomes
                     ' 'O''Neil'.
-                    instD.AddCFGGroup("'" & SqlText(textbox1.Text.Trim.ToString) & "'")
+                    pdmConfig.AddCFGGroup("'" & SqlText(textbox1.Text.Trim.ToString) & "'")
                     Dim strTransact As String
                     Dim strContent As String
                     strTransact = GetResourceInfo("C_confdimgrou")       '配置变量组
@@ -147,7 +147,7 @@ Public Class FrmEditConfig
                     ' Fields are superID, id, name, the displayed type text and the remark, each
                     ' quoted with inner quotes doubled. The type is stored as the resource text
                     ' shown in ComboBox1, not as its index.
-                    instD.AddCFGArgument("'" & SqlText(m_superID) & "','" & SqlText(Trim(textbox1.Text)) & "','" & SqlText(Trim(textbox2.Text)) & "','" & SqlText(ComboBox1.Text.ToString.Trim) & "','" & SqlText(TextBox3.Text.ToString.Trim) & "'")
+                    pdmConfig.AddCFGArgument("'" & SqlText(m_superID) & "','" & SqlText(Trim(textbox1.Text)) & "','" & SqlText(Trim(textbox2.Text)) & "','" & SqlText(ComboBox1.Text.ToString.Trim) & "','" & SqlText(TextBox3.Text.ToString.Trim) & "'")
                     Dim strTransact As String
                     Dim strContent As String
                     strTransact = GetResourceInfo("C_confidim")
@@ -167,7 +167,7 @@ Public Class FrmEditConfig
                     ' The order here is value (textbox2) before id (textbox1), unlike
                     ' AddCFGArgument. The remark is passed untrimmed and the last field is the
                     ' literal null.
-                    instD.AddCFGCode("'" & SqlText(m_superID) & "','" & SqlText(Trim(textbox2.Text)) & "','" & SqlText(Trim(textbox1.Text)) & "','" & SqlText(TextBox3.Text) & "',null")
+                    pdmConfig.AddCFGCode("'" & SqlText(m_superID) & "','" & SqlText(Trim(textbox2.Text)) & "','" & SqlText(Trim(textbox1.Text)) & "','" & SqlText(TextBox3.Text) & "',null")
                     Dim strTransact As String
                     Dim strContent As String
                     strTransact = GetResourceInfo("M_ConfigurationVarGetValue")
