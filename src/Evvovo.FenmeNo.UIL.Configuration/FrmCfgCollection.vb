@@ -294,13 +294,13 @@ Public Class FrmCfgCollection
                             row = row + 1
                         End If
                     Next
-                    '2011-6-13，未使用之配置下的未使用配置变量值未导出的问题start
+                    '2011-6-13，没有任何值的配置变量也导出一行，只含ID和名称start
                     If bEx = False Then
                         objSheet.Cells(row, 1) = Me.Cfgused(i).cfgvarid
                         objSheet.Cells(row, 2) = Me.Cfgused(i).cfgvarname
                         row = row + 1
                     End If
-                    '2011-6-13，未使用之配置下的未使用配置变量值未导出的问题end
+                    '2011-6-13，没有任何值的配置变量也导出一行，只含ID和名称end
 
                 Next
             End If
@@ -313,7 +313,7 @@ Public Class FrmCfgCollection
                             bEx = True
                         End If
 
-                        '2011-6-13，未使用之配置下的未使用配置变量值未导出的问题start
+                        '2011-6-13，未使用配置变量的每个值都导出，并在第5列标明是否使用start
                         If Trim(Me.CfgValue(j).cfgvarid) = Trim(CfgUnused(i).cfgvarid) Then
                             objSheet.Cells(row, 1) = Me.CfgUnused(i).cfgvarid
                             objSheet.Cells(row, 2) = Me.CfgUnused(i).cfgvarname
@@ -327,7 +327,7 @@ Public Class FrmCfgCollection
                             End If
                             row = row + 1
                         End If
-                        '2011-6-13，未使用之配置下的未使用配置变量值未导出的问题end
+                        '2011-6-13，未使用配置变量的每个值都导出，并在第5列标明是否使用end
 
                     Next
                     If bEx = False Then
