@@ -60,7 +60,7 @@ Partial Friend Class FrmSignImg
 
     Private Sub cmdOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOpen.Click
         '选择素材文件
-        Dim str1 As String
+        Dim extension As String
 
         Try
             cdgImgOpen.CheckPathExists = True
@@ -82,8 +82,8 @@ Partial Friend Class FrmSignImg
                 End If
 
                 For i As Integer = lvSign.Items.Count - 1 To 0 Step -1   '如果该用户存在同类型的章，则自动先从列表中删掉
-                    str1 = LCase(strImgFile.Substring(strImgFile.LastIndexOf(".") + 1))
-                    If InStr(lvSign.Items(i).Text, str1) > 0 Then
+                    extension = LCase(strImgFile.Substring(strImgFile.LastIndexOf(".") + 1))
+                    If InStr(lvSign.Items(i).Text, extension) > 0 Then
                         lvSign.Items(i).Remove()
                     End If
                 Next
@@ -115,7 +115,7 @@ Partial Friend Class FrmSignImg
 
     Private Sub cmdUpdate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUpdate.Click
 
-        Dim str2 As String
+        Dim filePath As String
         Dim resid As String
 
         If Trim(strImgFile) = "" Then
@@ -128,15 +128,15 @@ Partial Friend Class FrmSignImg
                 ' Nothing and are not uploaded again.
                 If Not lvSign.Items(i).Tag Is Nothing Then
 
-                    str2 = lvSign.Items(i).Tag.ToString
-                    If LCase(str2.Substring(str2.LastIndexOf(".") + 1)) = "sgn" Then  '区分sgn笔迹图型
+                    filePath = lvSign.Items(i).Tag.ToString
+                    If LCase(filePath.Substring(filePath.LastIndexOf(".") + 1)) = "sgn" Then  '区分sgn笔迹图型
                         ' The "__sgn" suffix keeps signature files apart from bitmap seals under
                         ' the same person.
                         resid = CommFunc.FreeSignImgID(PsnId) & "__sgn"
                     Else
                         resid = CommFunc.FreeSignImgID(PsnId)
                     End If
-                    If Not FileLoadFromDB.File_UpLoadtoDB(str2, resid, "9999", True) Then   '关键调用
+                    If Not FileLoadFromDB.File_UpLoadtoDB(filePath, resid, "9999", True) Then   '关键调用
                         '提示对话框（更新失败，请检查网络连接！）
                         MsgBox(ResourceComm.GetResourceInfo("M_UpdFailSaCheck"), MsgBoxStyle.Information)
                         ' Tag is read by the caller: "ok" after an upload succeeds, "false" after
@@ -235,8 +235,8 @@ Partial Friend Class FrmSignImg
             Exit Sub
         End If
         Dim strFileName As String
-        Dim ext As String = lvSign.FocusedItem.Text
-        If LCase(ext.Substring(ext.LastIndexOf(".") + 1)) = "sgn" Then
+        Dim sealFileName As String = lvSign.FocusedItem.Text
+        If LCase(sealFileName.Substring(sealFileName.LastIndexOf(".") + 1)) = "sgn" Then
             MsgBox(ResourceComm.GetResourceInfo("M_NoSuppImgDisplay"), MsgBoxStyle.Information)
             Exit Sub
         End If
