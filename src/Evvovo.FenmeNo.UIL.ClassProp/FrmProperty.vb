@@ -713,7 +713,7 @@ Public Class FrmProperty
         If txt_x.Tag.ToString = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_RespectiveOrg") & "：" Then
             i = 0
         End If
-        If i = 13 Or i = 9 Then '回车或TAB键
+        If i = Keys.Enter Or i = Keys.Tab Then '回车或TAB键
             '转到下一控件
             If index = Eno Then   '实际控件数
 
