@@ -17,7 +17,7 @@ Public Class FrmProperty
 
     Private lineNum As Integer
     Private Eno As Integer  ' valid Controls num
-    Private tt As String
+    Private initialText As String
     Private proIndex() As Integer
     Private oldPassWord As String
     Private oldTxtPassWord As String
@@ -155,7 +155,7 @@ Public Class FrmProperty
         txtPassword.Tag = -1
         Eno = 0
         linesCount = 0
-        tt = ""
+        initialText = ""
 
         For Each pro In InObj
             linesCount = linesCount + 1
@@ -370,9 +370,9 @@ Public Class FrmProperty
                     oneTxt.BackColor = ColorTranslator.FromOle(&H8000000F)
                 End If
 
-                ' tt concatenates the starting text of every field. On Edit, cmdOK builds the same
+                ' initialText concatenates the starting text of every field. On Edit, cmdOK builds the same
                 ' concatenation and skips the update when nothing differs.
-                tt = tt & Trim(oneTxt.Text)
+                initialText = initialText & Trim(oneTxt.Text)
             Else
                 ' Hidden properties get fixed values. Creator and create time are filled only for
                 ' new objects, and security level is left alone for class ids starting with "prd".
@@ -456,7 +456,7 @@ Public Class FrmProperty
                 oneTxt.Text = ""
             End If
 
-            tt = tt & Trim(oneTxt.Text)
+            initialText = initialText & Trim(oneTxt.Text)
         End If
 
         '窗口客户区的高度
@@ -940,7 +940,7 @@ Public Class FrmProperty
                 InObj.EditObj()
                 ' StrComp returns 0 when the strings are equal. An unchanged Edit therefore jumps
                 ' past UpdateObj and does not raise ProOkClick.
-                If StrComp(alltxt, tt) Then
+                If StrComp(alltxt, initialText) Then
                     strReturn = InObj.UpdateObj
                 Else
                     GoTo label1
