@@ -138,16 +138,16 @@ Partial Public Class FrmClassDefine
 
     '保存文档类型
     Private Sub SaveDoc()
-        Dim soft As String
-        Dim DocFolder As String
+        Dim counterId As String
+        Dim createSoft As String
         Dim FtpStorage As String '文档存储方式
         Dim Id As String = CommFunc.FilterStr(txtId.Text)
         Dim DocName As String = CommFunc.FilterStr(txtName.Text)
         Dim newid As String
         Dim iDocControl As Integer 'doctype的Control属性
 
-        soft = CboCounter.txtCounter.Text
-        DocFolder = CboCreateSoft.Text
+        counterId = CboCounter.txtCounter.Text
+        createSoft = CboCreateSoft.Text
         ' Database storage uses the fixed vault name, so the empty-storage check below can only
         ' fail for FTP.
         If RBDatabase.Checked Then
@@ -195,8 +195,8 @@ Partial Public Class FrmClassDefine
             Exit Sub
         End If
 
-        ' An empty folder needs confirmation, and No cancels the save.
-        If DocFolder = "" Then
+        ' An empty creating-software choice needs confirmation, and No cancels the save.
+        If createSoft = "" Then
             If MsgBox(ResourceComm.GetResourceInfo("M_affectcad"), _
                                    MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
         End If
@@ -224,9 +224,9 @@ Partial Public Class FrmClassDefine
             ' A top-level type passes False and an empty parent. A child type passes True and its
             ' parent id.
             If superDocId = "" Then
-                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, False, "", FtpStorage, soft, DocFolder)
+                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, False, "", FtpStorage, counterId, createSoft)
             Else
-                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, True, superDocId, FtpStorage, soft, DocFolder)
+                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, True, superDocId, FtpStorage, counterId, createSoft)
             End If
 
             ' An empty return means success. Any other value is the error text, which is shown as
@@ -258,7 +258,7 @@ Partial Public Class FrmClassDefine
                 MsgBox(newid, MsgBoxStyle.Information)
             End If
         ElseIf Operate = PDMGlobal.OpType.OP_MODIFY Then
-            newid = BRL.Config.ConfigCommFunc.UpdateDocType(Id, DocName, className, soft, DocFolder)
+            newid = BRL.Config.ConfigCommFunc.UpdateDocType(Id, DocName, className, counterId, createSoft)
             If newid = "" Then
                 BrlCommFunc.SaveToLog(Id, DocName, "图文档设置", Define.g_PdmSystem.CurUser, "修改图文档类型", True, "")
                 className = DocName
