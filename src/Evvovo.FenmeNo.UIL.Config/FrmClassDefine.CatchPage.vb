@@ -189,8 +189,8 @@ Partial Public Class FrmClassDefine
         ' There is nothing to download while no title fields are loaded.
         If DGDoc.Rows.Count = 0 Then MsgBox(ResourceComm.GetResourceInfo("M_currTunodw"), MsgBoxStyle.Information) : Exit Sub
         Dim DefaultFilePath_structure As String
-        Dim fileName As String
-        Dim fileExtent As String
+        Dim localFolder As String
+        Dim localFileName As String
         Dim outPutFilePath As String
         Dim fileSourName As String
         Dim tempStr As String
@@ -207,12 +207,12 @@ Partial Public Class FrmClassDefine
         tempStr = Mid(fileSourName, InStrRev(fileSourName, ".") + 1)
         outPutFilePath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), fileSourName, ResourceComm.GetResourceInfo("M_file") & " (*. " & tempStr & ")|*." & tempStr, SaveFileDlg, True)
         If outPutFilePath = "" Then Exit Sub
-        ' fileName gets the folder and fileExtent the file name (split at the last "\" or "/"), so "C:\out\a.dwg" gives "C:\out"
+        ' localFolder gets the folder and localFileName the file name (split at the last "\" or "/"), so "C:\out\a.dwg" gives "C:\out"
         ' and "a.dwg".
-        fileName = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
-        fileExtent = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
+        localFolder = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
+        localFileName = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
 
-        If DocCommFunc.GetFileToLocal(DefaultFilePath_structure, fileExtent, "1111", False, "", fileName, "") Then
+        If DocCommFunc.GetFileToLocal(DefaultFilePath_structure, localFileName, "1111", False, "", localFolder, "") Then
             MsgBox(ResourceComm.GetResourceInfo("C_template") & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
         End If
     End Sub
@@ -453,8 +453,8 @@ next2:
     Private Sub cmdTemDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdTemDown.Click
         If Me.chkTemplete.Checked = False Then MsgBox(ResourceComm.GetResourceInfo("M_tuTypetemno"), MsgBoxStyle.Information) : Exit Sub
         Dim DefaultFilePath_template As String
-        Dim fileName As String
-        Dim fileExtent As String
+        Dim localFolder As String
+        Dim localFileName As String
         Dim outPutFilePath As String
         Dim fileSourName As String
         Dim tempStr As String
@@ -466,10 +466,10 @@ next2:
         tempStr = Mid(fileSourName, InStrRev(fileSourName, ".") + 1)
         outPutFilePath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_downloadtxt"), fileSourName, ResourceComm.GetResourceInfo("M_file") & " (*. " & tempStr & ")|*." & tempStr, SaveFileDlg, True)
         If outPutFilePath = "" Then Exit Sub
-        fileName = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
-        fileExtent = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
+        localFolder = Mid(outPutFilePath, 1, InStrRev(Replace(outPutFilePath, "/", "\"), "\") - 1)
+        localFileName = Mid(outPutFilePath, InStrRev(Replace(outPutFilePath, "/", "\"), "\") + 1)
 
-        If DocCommFunc.GetFileToLocal(DefaultFilePath_template, fileExtent, "1111", False, "", fileName, "") Then
+        If DocCommFunc.GetFileToLocal(DefaultFilePath_template, localFileName, "1111", False, "", localFolder, "") Then
             MsgBox(ResourceComm.GetResourceInfo("C_template") & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
         End If
     End Sub
