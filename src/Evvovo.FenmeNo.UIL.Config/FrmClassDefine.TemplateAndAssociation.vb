@@ -31,11 +31,11 @@ Partial Public Class FrmClassDefine
         ' no dot gives the whole name back, since InStrRev returns 0.
         ext = LCase(Strings.Right(fname, Len(fname) - InStrRev(fname, ".")))
         ' Only the exact extensions doc and xls choose the other viewer mode. Extensions such as
-        ' docx fall to 0.
+        ' docx fall to None.
         If ext = "doc" Or ext = "xls" Then
-            PDMView.BrowserTypeSelect = 8
+            PDMView.BrowserTypeSelect = UIL.Browser.PDMBrowser.BrowserType.PDM_DOC
         Else
-            PDMView.BrowserTypeSelect = 0
+            PDMView.BrowserTypeSelect = UIL.Browser.PDMBrowser.BrowserType.None
         End If
         PDMView.ShowFile()
         cmdTemApply.Enabled = True
