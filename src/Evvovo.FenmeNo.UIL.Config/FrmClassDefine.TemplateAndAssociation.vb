@@ -418,7 +418,7 @@ Partial Public Class FrmClassDefine
     Private Sub FillDocType()
         Dim i As Integer
         Dim lvItem As ListViewItem
-        Dim docType As String
+        Dim counterId As String
         Dim tui As String
         Dim ColDocType(,) As String = g_DocType.ColDocType
         '开始枚举
@@ -443,8 +443,8 @@ Partial Public Class FrmClassDefine
             End If
             lvItem.SubItems.Add(tui)
             ' The last column shows the counter id looked up by the class id in the first column.
-            docType = g_DocType.GetCounterID(lvItem.Text)
-            lvItem.SubItems.Add(docType)
+            counterId = g_DocType.GetCounterID(lvItem.Text)
+            lvItem.SubItems.Add(counterId)
         Next
     End Sub
 
