@@ -248,8 +248,8 @@ Partial Public Class FrmClassDefine
     End Sub
 
     Private Sub ToolStripMenuItemAttrModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemAttrModify.Click
-        Dim flag As Boolean = False
-        Dim Num As Integer = 0
+        Dim isLastOnlyAttr As Boolean = False
+        Dim otherOnlyCount As Integer = 0
         Dim attrId As String = Me.CustomListViewClassAttribute.FocusedItem.Text
         If Me.classType = "doc" Then
             '如果不编号的唯一属性的数量大于0说明现在的文档其它属性作为序号则此属性不能作为序号
@@ -258,22 +258,22 @@ Partial Public Class FrmClassDefine
                 ' only needs to know whether one exists. The flag is True only when no other
                 ' attribute is unique, which lets this one act as the last unique attribute.
                 If item.SubItems("IsOnly").Text = "是" And item.Text <> attrId Then
-                    Num += 1
+                    otherOnlyCount += 1
                     Exit For
                 End If
             Next
         End If
-        If Num > 0 Then
-            flag = False
+        If otherOnlyCount > 0 Then
+            isLastOnlyAttr = False
         Else
-            flag = True
+            isLastOnlyAttr = True
         End If
         ' An attribute that IsAllowEdit rejects still opens in modify mode, but with
         ' isBaseAttr True.
         If IsAllowEdit(attrId) Then
-            Me.CreateFrmClassAttributeEditInstance(PDMGlobal.OpType.isModify, Me.props(attrId), False, flag)
+            Me.CreateFrmClassAttributeEditInstance(PDMGlobal.OpType.isModify, Me.props(attrId), False, isLastOnlyAttr)
         Else
-            Me.CreateFrmClassAttributeEditInstance(PDMGlobal.OpType.isModify, Me.props(attrId), True, flag)
+            Me.CreateFrmClassAttributeEditInstance(PDMGlobal.OpType.isModify, Me.props(attrId), True, isLastOnlyAttr)
         End If
 
     End Sub
