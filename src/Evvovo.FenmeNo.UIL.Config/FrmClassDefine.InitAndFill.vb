@@ -213,11 +213,11 @@ Partial Public Class FrmClassDefine
                 If Define.g_FunctionConfig.HasSecurity = True Then GBStorage.Visible = False
 
                 '--默认提前进程软件（后面根据用户选择再重新决定是否显示）
-                Dim isArray As Collection = BrlCommFunc.GetIntegratedSoft()
+                Dim softNames As Collection = BrlCommFunc.GetIntegratedSoft()
                 CboCreateSoft.Items.Add("")
                 ' A VB Collection is 1-based, so the loop runs from 1 to Count.
-                For i As Integer = 1 To isArray.Count
-                    CboCreateSoft.Items.Add(isArray.Item(i))
+                For i As Integer = 1 To softNames.Count
+                    CboCreateSoft.Items.Add(softNames.Item(i))
                 Next
 
             Case "prd"
