@@ -155,15 +155,15 @@ Public Class FrmPolicySet
     Private Sub ToolStripButtonDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDelete.Click
         If Me.ListViewPolicy.SelectedItems.Count > 0 Then
             If MsgBox(ResourceComm.GetResourceInfo("M_confdelpoltemp"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                Dim mo As String = ""
+                Dim usingOrg As String = ""
                 ' A non-empty result names the organisation using the template, which blocks its
                 ' deletion.
                 For Each temp As ListViewItem In Me.ListViewPolicy.SelectedItems()
-                    mo = Policy.PolicyCommfunc.TemplateIsUsing(temp.SubItems(1).Text)
-                    If mo = "" Then
+                    usingOrg = Policy.PolicyCommfunc.TemplateIsUsing(temp.SubItems(1).Text)
+                    If usingOrg = "" Then
                         temp.Remove()
                     Else
-                        MsgBox(ResourceComm.GetResourceInfo("M_delfalirestem") + temp.SubItems(1).Text + ResourceComm.GetResourceInfo("M_beorg") + mo + ResourceComm.GetResourceInfo("M_useorgdelpol"), MsgBoxStyle.Information)
+                        MsgBox(ResourceComm.GetResourceInfo("M_delfalirestem") + temp.SubItems(1).Text + ResourceComm.GetResourceInfo("M_beorg") + usingOrg + ResourceComm.GetResourceInfo("M_useorgdelpol"), MsgBoxStyle.Information)
                         ' Items removed earlier in this loop stay removed, and the renumbering
                         ' below still runs.
                         Exit For
