@@ -654,17 +654,17 @@ Public Class ColProperties
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetGridGroup() As Collection
-        Dim maxCol As Collection
+        Dim gridNames As Collection
         Dim sqlstr As String = "SELECT distinct gridname FROM classprops where class ='" & Replace(m_ClsId, "'", "''") & "'"
         Dim Reader As New BaseDataReader(sqlstr)
-        maxCol = New Collection
+        gridNames = New Collection
         While Reader.Read
             If Not IsDBNull(Reader.Item("gridname")) AndAlso Reader.Item("gridname").ToString <> "" Then
-                maxCol.Add(Reader.Item("gridname").ToString)
+                gridNames.Add(Reader.Item("gridname").ToString)
             End If
         End While
         Reader.Close()
-        Return maxCol
+        Return gridNames
     End Function
 
     ''' <summary>
@@ -673,17 +673,17 @@ Public Class ColProperties
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetPropertyTeam() As Collection
-        Dim maxCol As Collection
+        Dim groupNames As Collection
         Dim sqlstr As String = "SELECT distinct attrgroup FROM classprops where class ='" & Replace(m_ClsId, "'", "''") & "'"
         Dim Reader As New BaseDataReader(sqlstr)
-        maxCol = New Collection
+        groupNames = New Collection
         While Reader.Read
             If Not IsDBNull(Reader.Item("attrgroup")) AndAlso Reader.Item("attrgroup").ToString <> "" Then
-                maxCol.Add(Reader.Item("attrgroup").ToString)
+                groupNames.Add(Reader.Item("attrgroup").ToString)
             End If
         End While
         Reader.Close()
-        Return maxCol
+        Return groupNames
     End Function
 
     ''' <summary>
