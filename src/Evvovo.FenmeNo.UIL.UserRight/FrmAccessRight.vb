@@ -256,7 +256,7 @@ Public Class FrmAccessRight
                 item = .Items.Add(objects.GetValue(LvObject.Columns.Item(0).Name).ToString.Trim)
                 For j = 1 To .Columns.Count - 1
                     ' A DBNull still adds an empty subitem. This keeps SubItems aligned with
-                    ' column indexes, which 693 and 770 depend on.
+                    ' column indexes, which the rights menu handlers below depend on.
                     If IsDBNull(objects.GetValue(.Columns(j).Name)) Then            '空列
                         item.SubItems.Add("")
                     Else                                                             '非空列
@@ -394,13 +394,13 @@ Public Class FrmAccessRight
         strOldText = TvClass.SelectedNode.Text
         If TvClass.SelectedNode.Name = "partrevision" Then
             ' The part revision node stores and shows the security level of class partmaster, as
-            ' built at 378.
+            ' built in InitTvClass.
             FrmSetSL.clsId = "partmaster"
         Else
             FrmSetSL.clsId = TvClass.SelectedNode.Name
         End If
 
-        ' The node text has the form name + " 【" + label + ":" + level + "】" (see 401 and 665).
+        ' The node text has the form name + " 【" + label + ":" + level + "】" (see LoopDocType and below).
         ' Cutting two characters before the marker drops the space as well: for "Drawing
         ' 【Level:3】" the marker starts at 9, so Left(…, 7) gives "Drawing".
         strName = Strings.Left(strOldText, InStr(strOldText, "【" + ResourceComm.GetResourceInfo("M_seculevel")) - 2)   '类型的名称
