@@ -33,7 +33,7 @@ Public Class FrmRoleDef
 
 #Region "Windows 窗体函数 "
     Private Sub cmdApply_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdApply.Click
-        Dim select_Renamed As String, rMenuId As String
+        Dim mainMenuId As String, rMenuId As String
         Dim isSysAdmin As Boolean           '设置权限的角色是否是系统管理员角色
 
         ' Works out whether this save keeps the role-define item checked under a checked
@@ -41,10 +41,10 @@ Public Class FrmRoleDef
         ' rule below is skipped.
         For i As Integer = 1 To UBound(arrM, 2)
             If CBool(arrM(3, i)) Then
-                select_Renamed = arrM(1, i)
-                If LCase(select_Renamed) = "mnuresponsibility" Then
+                mainMenuId = arrM(1, i)
+                If LCase(mainMenuId) = "mnuresponsibility" Then
                     For Each item As MenuItem In menuX
-                        If item.MenuParID = select_Renamed And item.Checked AndAlso item.MenuID = "mnuSecurityRoleDefine" Then
+                        If item.MenuParID = mainMenuId And item.Checked AndAlso item.MenuID = "mnuSecurityRoleDefine" Then
                             isSysAdmin = True
                             Exit For
                         End If
@@ -76,13 +76,13 @@ Public Class FrmRoleDef
         ' unchecked is dropped.
         For i As Integer = 1 To UBound(arrM, 2)
             If CBool(arrM(3, i)) Then
-                select_Renamed = arrM(1, i)
+                mainMenuId = arrM(1, i)
                 For Each item As MenuItem In menuX
-                    If item.MenuParID = select_Renamed And item.Checked Then
+                    If item.MenuParID = mainMenuId And item.Checked Then
                         rMenuId = item.MenuID
                         ' Stored as "parentId,menuId", the pair InitSelectedFun compares against
                         ' when loading.
-                        obj.ObjectTwo = CStr(Trim(select_Renamed)) + "," + CStr(Trim(rMenuId))
+                        obj.ObjectTwo = CStr(Trim(mainMenuId)) + "," + CStr(Trim(rMenuId))
                         obj.CreateRelation()
                     End If
                 Next
@@ -175,23 +175,23 @@ Public Class FrmRoleDef
     ''' <summary>
     ''' Lists the sub-menus of one main menu and rebuilds subIndex to match the list.
     ''' </summary>
-    Private Sub InitSubMenu(ByVal mid_Renamed As String)
+    Private Sub InitSubMenu(ByVal mainMenuId As String)
         Dim anItem As MenuItem
-        Dim a_Renamed As Integer
+        Dim menuIndex As Integer
         Dim fg As Integer
         lstSubMenu.Items.Clear()
 
         fg = 1
-        For a_Renamed = fg To menuX.Count
-            anItem = menuX.Item(a_Renamed)
-            If anItem.MenuParID = mid_Renamed Then
+        For menuIndex = fg To menuX.Count
+            anItem = menuX.Item(menuIndex)
+            If anItem.MenuParID = mainMenuId Then
                 ' Without security configured, mnuSecuritySet is neither shown nor selectable.
                 If Not g_FunctionConfig.HasSecurity And anItem.MenuID = "mnuSecuritySet" Then
                     Continue For
                 End If
                 lstSubMenu.Items.Add(anItem.MenuName)
                 ReDim Preserve subIndex(lstSubMenu.Items.Count)		  '动态数组下标
-                subIndex(lstSubMenu.Items.Count) = a_Renamed				  '记录索引
+                subIndex(lstSubMenu.Items.Count) = menuIndex				  '记录索引
                 If anItem.Checked Then
                     lstSubMenu.SetItemChecked(lstSubMenu.Items.Count - 1, True) '选中
                 End If
@@ -455,13 +455,13 @@ Public Class FrmRoleDef
 
         Dim anItem As MenuItem
         Dim index As Integer = e.Index
-        Dim a_Renamed As Integer
+        Dim menuIndex As Integer
 
         cmdApply.Enabled = True
 
-        a_Renamed = subIndex(index + 1)
+        menuIndex = subIndex(index + 1)
 
-        anItem = menuX.Item(a_Renamed)
+        anItem = menuX.Item(menuIndex)
         If e.CurrentValue = CheckState.Checked Then
             anItem.Checked = False
         Else
