@@ -82,7 +82,7 @@ Public Class FrmRoleDef
                         rMenuId = item.MenuID
                         ' Stored as "parentId,menuId", the pair InitSelectedFun compares against
                         ' when loading.
-                        obj.ObjectTwo = CStr(Trim(mainMenuId)) + "," + CStr(Trim(rMenuId))
+                        obj.ObjectTwo = Trim(mainMenuId) + "," + Trim(rMenuId)
                         obj.CreateRelation()
                     End If
                 Next
@@ -240,7 +240,7 @@ Public Class FrmRoleDef
             prop.GetObj(idr.ToString())
             item = lvFunRole.Items.Add(prop.Item("id").Value.ToString, 0)
             For i = 0 To (lvFunRole.Columns.Count - 2)
-                objClsProperty = prop.Item(CStr(lvFunRole.Columns(i + 1).Name))
+                objClsProperty = prop.Item(lvFunRole.Columns(i + 1).Name)
                 If InStr(1, objClsProperty.DataType, "datetime") > 0 Then
                     item.SubItems.Add(Format(IIf(IsDBNull(objClsProperty.Value), "", objClsProperty.Value), "yyyy-MM-dd HH:mm:ss"))
                 Else
@@ -267,7 +267,7 @@ Public Class FrmRoleDef
             ' 更 新
             If (lvFunRole.FocusedItem IsNot Nothing) Then
                 For i = 0 To lvFunRole.Columns.Count - 2
-                    lvFunRole.FocusedItem.SubItems(1 + i).Text = IIf(IsDBNull(frmProperty.InObj.Item(CStr(lvFunRole.Columns(1 + i).Name)).Value), "", frmProperty.InObj.Item(CStr(lvFunRole.Columns(1 + i).Name)).Value).ToString()
+                    lvFunRole.FocusedItem.SubItems(1 + i).Text = IIf(IsDBNull(frmProperty.InObj.Item(lvFunRole.Columns(1 + i).Name).Value), "", frmProperty.InObj.Item(lvFunRole.Columns(1 + i).Name).Value).ToString()
                 Next i
             End If
 
@@ -275,7 +275,7 @@ Public Class FrmRoleDef
             ' 追 加
             item = lvFunRole.Items.Add((frmProperty.InObj.Item("id").Value).ToString, 0)
             For i = 0 To lvFunRole.Columns.Count - 2
-                item.SubItems.Add((IIf(IsDBNull(frmProperty.InObj.Item(CStr(lvFunRole.Columns(1 + i).Name)).Value), "", frmProperty.InObj.Item(CStr(lvFunRole.Columns(1 + i).Name)).Value)).ToString)
+                item.SubItems.Add((IIf(IsDBNull(frmProperty.InObj.Item(lvFunRole.Columns(1 + i).Name).Value), "", frmProperty.InObj.Item(lvFunRole.Columns(1 + i).Name).Value)).ToString)
             Next i
 
             item.Selected = True
@@ -315,7 +315,7 @@ Public Class FrmRoleDef
             If (role.GetTwoObject(rstList) = True) Then
                 For i = 1 To UBound(rstList)
                     For Each anItem In menuX
-                        If CStr(anItem.MenuParID & "," & anItem.MenuID) = rstList(i) Then
+                        If (anItem.MenuParID & "," & anItem.MenuID) = rstList(i) Then
                             anItem.Checked = True
 
 
