@@ -33,7 +33,7 @@ Friend Class FrmRelatedObject
 
 	Private Sub ChkSelAll_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkSelAll.CheckStateChanged
         Dim item As ListViewItem
-		If ChkSelAll.CheckState = 1 Then
+		If ChkSelAll.CheckState = CheckState.Checked Then
             For Each item In LvRelObj.Items
                 item.Checked = True
             Next
@@ -42,7 +42,7 @@ Friend Class FrmRelatedObject
             Next
 			' The two select-all boxes are exclusive to match the one-list rule enforced on OK.
 			' Setting this state fires the other box's handler, which just clears its list again.
-			chkselsys.CheckState = 0
+			chkselsys.CheckState = CheckState.Unchecked
 		Else
             For Each item In LvRelObj.Items
                 item.Checked = False
@@ -52,7 +52,7 @@ Friend Class FrmRelatedObject
 
 	Private Sub chkselsys_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkselsys.CheckStateChanged
         Dim item As ListViewItem
-		If chkselsys.CheckState = 1 Then
+		If chkselsys.CheckState = CheckState.Checked Then
             For Each item In LvRelObj0.Items
                 item.Checked = True
             Next
@@ -61,7 +61,7 @@ Friend Class FrmRelatedObject
             Next
 			' Mirror of ChkSelAll: selecting every row of one list clears the other list and its
 			' select-all box.
-			ChkSelAll.CheckState = 0
+			ChkSelAll.CheckState = CheckState.Unchecked
 		Else
             For Each item In LvRelObj0.Items
                 item.Checked = False
@@ -71,7 +71,7 @@ Friend Class FrmRelatedObject
 
 	Private Sub ChkSou_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkSou.CheckStateChanged
 
-		If ChkSou.CheckState = 1 Then
+		If ChkSou.CheckState = CheckState.Checked Then
 			DisplayRelObj(True)
 		Else
 			DisplayRelObj(False)
@@ -143,7 +143,7 @@ Friend Class FrmRelatedObject
                     ' source row. Such repeats are skipped here because Collection.Add below
                     ' throws on an existing key. Collection keys match case-insensitively, which
                     ' this LCase comparison mirrors.
-                    If ChkSou.CheckState = 1 Then
+                    If ChkSou.CheckState = CheckState.Checked Then
                         For Each tmpRelObj In RelObjs
                             If VB.LCase(VB.Trim(item.Text)) = VB.LCase(VB.Trim(CStr(tmpRelObj("objid")))) Then
                                 isexist = True
@@ -227,7 +227,7 @@ Friend Class FrmRelatedObject
         InitLv(IsPartObj, ChkSou.Checked)
 
         RelObjs = Nothing
-        If ChkSou.CheckState = 1 Then
+        If ChkSou.CheckState = CheckState.Checked Then
             DisplayRelObj(True)
         Else
             DisplayRelObj(False)
@@ -393,25 +393,25 @@ Friend Class FrmRelatedObject
             ' width evenly. Part revision has 6 columns, plus 3 with the source columns, giving 9.
             ' The other part layout has 4, giving 7 with source. For example, a list 630 px wide
             ' with 9 columns gives 70 px each.
-            If ChkSou.CheckState = 1 And IsPartObj Then
+            If ChkSou.CheckState = CheckState.Checked And IsPartObj Then
                 membercolumn.Width = LvRelObj.Width / 9
-            ElseIf ChkSou.CheckState = 1 And IsPartObj = False Then
+            ElseIf ChkSou.CheckState = CheckState.Checked And IsPartObj = False Then
                 membercolumn.Width = LvRelObj.Width / 7
-            ElseIf ChkSou.CheckState = 0 And IsPartObj Then
+            ElseIf ChkSou.CheckState = CheckState.Unchecked And IsPartObj Then
                 membercolumn.Width = LvRelObj.Width / 6
-            ElseIf ChkSou.CheckState = 0 And IsPartObj = False Then
+            ElseIf ChkSou.CheckState = CheckState.Unchecked And IsPartObj = False Then
                 membercolumn.Width = LvRelObj.Width / 4
             End If
         Next
         If VB.LCase(clsid) = "prj" Or VB.LCase(clsid) = "partrevision" Or IsPrdObj Then
             For Each membercolumn In LvRelObj0.Columns
-                If ChkSou.CheckState = 1 And IsPartObj Then
+                If ChkSou.CheckState = CheckState.Checked And IsPartObj Then
                     membercolumn.Width = LvRelObj0.Width / 9
-                ElseIf ChkSou.CheckState = 1 And IsPartObj = False Then
+                ElseIf ChkSou.CheckState = CheckState.Checked And IsPartObj = False Then
                     membercolumn.Width = LvRelObj0.Width / 7
-                ElseIf ChkSou.CheckState = 0 And IsPartObj Then
+                ElseIf ChkSou.CheckState = CheckState.Unchecked And IsPartObj Then
                     membercolumn.Width = LvRelObj0.Width / 6
-                ElseIf ChkSou.CheckState = 0 And IsPartObj = False Then
+                ElseIf ChkSou.CheckState = CheckState.Unchecked And IsPartObj = False Then
                     membercolumn.Width = LvRelObj0.Width / 4
                 End If
             Next
