@@ -316,28 +316,28 @@ Partial Public Class FrmSetRight
 #Region "   #property> Menu <#      "
 
     ''' <summary>
-    ''' In the focused row, the text is the property name, sub item 2 is the class id, and sub item
-    ''' 3 is the further key passed to both deletes. The localized "M_allPart" row removes the
+    ''' In the focused row, the text is the property name, sub item 2 is the operator, and sub item
+    ''' 3 is the value passed to both deletes. The localized "M_allPart" row removes the
     ''' role's whole partmaster right and all its part edit entries, instead of a single property.
     ''' </summary>
     Private Sub DeletePropRightToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeletePropRightToolStripMenuItem.Click
         Dim itemx As ListViewItem
 
         itemx = lvPartProp.FocusedItem
-        Dim clsId As String
+        Dim propOperate As String
         Dim strPartProp As String = Trim(itemx.Text)
-        clsId = Trim(itemx.SubItems(2).Text)
-        Dim strProature As String = Trim(itemx.SubItems(3).Text)
+        propOperate = Trim(itemx.SubItems(2).Text)
+        Dim propValue As String = Trim(itemx.SubItems(3).Text)
         Try
             If strPartProp = Resource.GetResourceInfoReplace("M_allPart") Then
                 g_RightClass.DeleteRoleRight(m_roleId, "partmaster")
             Else
-                g_RightClass.DeletePropPower("partprop", m_roleId, strPartProp, strProature, clsId)
+                g_RightClass.DeletePropPower("partprop", m_roleId, strPartProp, propValue, propOperate)
             End If
             If strPartProp = Resource.GetResourceInfoReplace("M_allPart") Then
                 g_RightClass.DeletePropEdit("part", m_roleId, "", "", "", "")
             Else
-                g_RightClass.DeletePropEdit("part", m_roleId, "", strPartProp, strProature, clsId)
+                g_RightClass.DeletePropEdit("part", m_roleId, "", strPartProp, propValue, propOperate)
             End If
             ' Reloads the list so the deleted row disappears.
             Call InitPartPropLv()
