@@ -377,15 +377,15 @@ Public Class FrmOrg
         Dim OrgOrgRel As New OrgOrgRel
         Dim OrgCls As ColProperties
         Dim No As TreeNode
-        Dim tNode As String
+        Dim orgId As String
 
         If Node.Name <> VROOT Then
-            tNode = Mid(Node.Name, 2, Len(Node.Name) - 1)
+            orgId = Mid(Node.Name, 2, Len(Node.Name) - 1)
         Else
-            tNode = Node.Name
+            orgId = Node.Name
         End If
-        CurrentOrg.OrgId = tNode
-        OrgOrgRel.ObjectOne = tNode
+        CurrentOrg.OrgId = orgId
+        OrgOrgRel.ObjectOne = orgId
         ' Clearing first removes the dummy child and any earlier load, so expanding again does not
         ' duplicate nodes.
         Node.Nodes.Clear()
@@ -402,7 +402,7 @@ Public Class FrmOrg
                     If Org.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Or CurrentOrg.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Then
                         ' Child nodes are named "A" plus the org id and get an "AA" dummy child so
                         ' they can be expanded. Find throws if no node has that name.
-                        No = tvOrg.Nodes.Find(IIf(tNode = VROOT, VROOT, "A" & tNode), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                        No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                         '创建虚节点
                         No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                     End If
@@ -410,13 +410,13 @@ Public Class FrmOrg
                     If Org.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Or CurrentOrg.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Then
                         ' 工程组，只有设置nHasProject，才能见到
                         If Define.g_FunctionConfig.HasProject Then
-                            No = tvOrg.Nodes.Find(IIf(tNode = VROOT, VROOT, "A" & tNode), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                            No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                             '创建虚节点
                             No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                         End If
 
                     Else
-                        No = tvOrg.Nodes.Find(IIf(tNode = VROOT, VROOT, "A" & tNode), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
+                        No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
                         '创建虚节点
                         No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
                     End If
@@ -478,18 +478,18 @@ Public Class FrmOrg
     End Sub
     Private Sub TvOrg_NodeClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvOrg.NodeMouseClick
         Dim No As TreeNode
-        Dim tNode As String
+        Dim orgId As String
         No = eventArgs.Node
         tvOrg.SelectedNode = No
         Call ShowPersons()
         Call SetToolbar(No)
         LastNode = No
         If No.Name <> VROOT Then
-            tNode = Mid(No.Name, 2, Len(No.Name) - 1)
+            orgId = Mid(No.Name, 2, Len(No.Name) - 1)
         Else
-            tNode = No.Name
+            orgId = No.Name
         End If
-        CurrentOrg.OrgId = tNode
+        CurrentOrg.OrgId = orgId
 
 
     End Sub
@@ -524,17 +524,17 @@ Public Class FrmOrg
     End Sub
 
     Private Sub InitLvPerson()
-        Dim ribvn As ClassProperty
-        Dim blh As New ColProperties
-        blh.ClsId = "psn"         ' //个人人员
-        blh.ClassprosInitialize()
+        Dim personProp As ClassProperty
+        Dim personProps As New ColProperties
+        personProps.ClsId = "psn"         ' //个人人员
+        personProps.ClassprosInitialize()
         Me.lvperson.Columns.Clear()
-        For Each ribvn In blh
-            If ribvn.IsPassword = False Then
-                If LCase(Trim(ribvn.Name)) <> "status" Then
+        For Each personProp In personProps
+            If personProp.IsPassword = False Then
+                If LCase(Trim(personProp.Name)) <> "status" Then
                     ' Password and status fields get no column. 800 twips is about 53 pixels at 96
                     ' DPI.
-                    Me.lvperson.Columns.Add(ribvn.Name, ribvn.PdmAlias, CInt(VB6.TwipsToPixelsX(800)))
+                    Me.lvperson.Columns.Add(personProp.Name, personProp.PdmAlias, CInt(VB6.TwipsToPixelsX(800)))
                 End If
             End If
 
@@ -559,7 +559,7 @@ Public Class FrmOrg
     End Sub
     Private Sub DeleteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripButton.Click, DelOrgToolStripMenuItem.Click
         Dim no As TreeNode
-        Dim pp As New PDMProject
+        Dim project As New PDMProject
         Dim strLog As String
         Dim FlowModel As String
         no = tvOrg.SelectedNode
@@ -579,9 +579,9 @@ Public Class FrmOrg
 
             ' Single quotes are doubled so the org id stays a valid SQL string literal. Any
             ' project that uses this org as its project org blocks the delete.
-            pp.DbSelect("where proorg='" & Replace(CurrentOrg.OrgId, "'", "''") & "'", BaseDataSet.SelectType.SELECT_SIMPLE)
-            If Not pp.EOF Then
-                MsgBox(ResourceComm.GetResourceInfo("M_theorg") & ResourceComm.GetResourceInfo("M_exProject") & " [ " & pp.Id & " ] ，" & ResourceComm.GetResourceInfo("M_notbeDel") & "。", MsgBoxStyle.Exclamation)
+            project.DbSelect("where proorg='" & Replace(CurrentOrg.OrgId, "'", "''") & "'", BaseDataSet.SelectType.SELECT_SIMPLE)
+            If Not project.EOF Then
+                MsgBox(ResourceComm.GetResourceInfo("M_theorg") & ResourceComm.GetResourceInfo("M_exProject") & " [ " & project.Id & " ] ，" & ResourceComm.GetResourceInfo("M_notbeDel") & "。", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
         End If
