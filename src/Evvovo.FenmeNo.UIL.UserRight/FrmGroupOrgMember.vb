@@ -49,14 +49,14 @@ Public Class FrmGroupOrgMember
     End Sub
 
     Private Sub cmdDel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDel.Click
-        Dim strc As String
+        Dim managerId As String
         Dim i As Short
         Dim StrObj As String
         Dim objOrg As User.OrgSele
         If lstDes.SelectedItems.Count > 0 Then
             If Not IsWkf And OperObj <> "right" Then
                 Dim strOrgId As String = FrmOrg.CurrentOrg.OrgId
-                User.UserCommFunc.GetOrgManager(strOrgId, strc, "")
+                User.UserCommFunc.GetOrgManager(strOrgId, managerId, "")
             End If
             ' Backwards for the same reason as in CmdAdd_Click.
             For i = lstDes.Items.Count - 1 To 0 Step -1
@@ -65,7 +65,7 @@ Public Class FrmGroupOrgMember
                     If Not IsWkf And OperObj <> "right" Then
                         ' The text before the first four-space run is compared with the manager
                         ' returned above, ignoring case.
-                        If LCase(strc) = LCase(Mid(StrObj, 1, InStr(1, StrObj, "    ") - 1)) Or LCase(strc) = LCase(Mid(StrObj, 1, InStr(1, StrObj, "    ") - 1)) Then
+                        If LCase(managerId) = LCase(Mid(StrObj, 1, InStr(1, StrObj, "    ") - 1)) Or LCase(managerId) = LCase(Mid(StrObj, 1, InStr(1, StrObj, "    ") - 1)) Then
                             MsgBox(ResourceComm.GetResourceInfo("M_orgleader"), MsgBoxStyle.Information)
                             ' The manager's entry stays in lstDes and the loop goes on with the
                             ' other selected items.
