@@ -163,19 +163,19 @@ Friend Class FrmComponentAccessRight
         '判断将要填充的是“部件”的文档权限还是文档信息的文档权限
         If Me.lvActors.FocusedItem Is Nothing Then Exit Sub
         Dim curItem As ListViewItem
-        Dim strText, strTag, strRight As String
+        Dim nodeType, strTag, strRight As String
         Dim pos As Integer
         ' A node must be selected in TvPs. The first three characters of its Tag, "prt" or "doc",
         ' decide which list shows the actor's mask; the other list is cleared.
-        strText = Strings.Left(TvPs.SelectedNode.Tag.ToString(), 3)
+        nodeType = Strings.Left(TvPs.SelectedNode.Tag.ToString(), 3)
 
         curItem = Me.lvActors.FocusedItem
         strTag = curItem.Tag.ToString()
-        ' strRight is everything before the first "__" and strText1 is everything after it. The
+        ' strRight is everything before the first "__" and expiryText is everything after it. The
         ' Tag must contain "__", or Left gets a length of -1 and throws.
         strRight = Strings.Left(strTag, InStr(strTag, "__") - 1)
-        Dim strText1 As String = Strings.Right(strTag, Len(strTag) - Len(strRight) - 2)
-        Select Case strText
+        Dim expiryText As String = Strings.Right(strTag, Len(strTag) - Len(strRight) - 2)
+        Select Case nodeType
             Case "prt"
                 '填充部件操作权限
                 For pos = 0 To lvPart.Items.Count - 1
@@ -207,7 +207,7 @@ Friend Class FrmComponentAccessRight
                 Next
         End Select
         ' An empty expiry means the right does not expire, so the date controls are hidden.
-        If strText1 = "" Then
+        If expiryText = "" Then
             chkDate.CheckState = CheckState.Unchecked
             Label1.Visible = False
             DTRight.Visible = False
@@ -216,7 +216,7 @@ Friend Class FrmComponentAccessRight
             Label1.Visible = True
             DTRight.Visible = True
             ' The stored expiry text is parsed with CDate under the current culture.
-            DTRight.Value = CDate(strText1)
+            DTRight.Value = CDate(expiryText)
         End If
 
     End Sub
