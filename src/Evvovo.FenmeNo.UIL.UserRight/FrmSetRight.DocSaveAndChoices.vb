@@ -25,7 +25,7 @@ Partial Public Class FrmSetRight
 
     '保存对象权限
     Private Function SaveDocPower() As Boolean
-        Dim operation As String
+        Dim ownerId As String
 
         '如果没选择则退出
         If lvDocView.FocusedItem Is Nothing Then
@@ -48,8 +48,8 @@ Partial Public Class FrmSetRight
             Dim lsv As ListViewItem
             For Each lsv In lvDocView.Items
                 If lsv.Checked = True Then
-                    If Define.g_RightClass.CheckRolePower(m_roleId, Trim(lsv.Text), Trim(lsv.SubItems(1).Text), rights, operation) = False Then
-                        MsgBox(GetResourceInfo("C_user") + " [" + operation + "] " + GetResourceInfo("M_editobjclass") + Trim(lsv.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
+                    If Define.g_RightClass.CheckRolePower(m_roleId, Trim(lsv.Text), Trim(lsv.SubItems(1).Text), rights, ownerId) = False Then
+                        MsgBox(GetResourceInfo("C_user") + " [" + ownerId + "] " + GetResourceInfo("M_editobjclass") + Trim(lsv.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
                         Return False
                     End If
                 End If
