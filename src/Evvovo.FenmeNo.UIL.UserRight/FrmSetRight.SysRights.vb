@@ -185,7 +185,7 @@ Partial Public Class FrmSetRight
                                 ' Column names were built as "<bit>,<key>", so the first field is
                                 ' the right's bit value. A key must keep that form or this lookup
                                 ' breaks.
-                                arrWords = Split(Trim(CType(Me.lvSys.Columns(j), System.Windows.Forms.ColumnHeader).Name), ",")
+                                arrWords = Split(Trim(Me.lvSys.Columns(j).Name), ",")
                                 ' CShort throws an OverflowException if power exceeds 32767. The
                                 ' six bits tested here only reach 63.
                                 If (CShort(power) And CShort(arrWords(0))) = CShort(arrWords(0)) Then
