@@ -409,7 +409,7 @@ Public Class FrmRoleAssign
         ' The two lists share the frame width less 80 pixels for the buttons and gaps. A frame 671
         ' wide gives CInt(591 / 2), which is 296 because of banker's rounding.
         lvSou.Width = CInt((fraRoleSelect.Width - 80) / 2)
-        Me.cmdAdd.Left = CType(lvSou.Left + lvSou.Width + 15, Integer)
+        Me.cmdAdd.Left = lvSou.Left + lvSou.Width + 15
         Me.cmdRemove.Left = cmdAdd.Left
 
         ' The add and remove buttons sit 15 pixels right of lvSou, and lvDes starts 15 pixels
