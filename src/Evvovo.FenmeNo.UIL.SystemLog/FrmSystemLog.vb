@@ -115,7 +115,7 @@ Public Class FrmSystemLog
                 Return
             End If
             System.Windows.Forms.Clipboard.Clear()
-            System.Windows.Forms.Clipboard.SetText(CType(Me.copyName.Trim(), [String]))
+            System.Windows.Forms.Clipboard.SetText(Me.copyName.Trim())
         Catch ex As Exception
         End Try
     End Sub
