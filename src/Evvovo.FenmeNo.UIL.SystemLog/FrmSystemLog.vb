@@ -268,7 +268,7 @@ Public Class FrmSystemLog
         Dim lvit As ListViewItem
 
         ' Only Enter (character 13) starts a search.
-        If Asc(e.KeyChar) <> 13 Then
+        If Asc(e.KeyChar) <> Keys.Enter Then
             Exit Sub
         End If
         Me.LvLog.SetOrder(SortOrder.Ascending, colIndex)
