@@ -379,7 +379,7 @@ Public Class FrmUsers
         Dim lvItemSearch As System.Windows.Forms.ListViewItem
 
         ' Only Enter, character code 13, starts a search.
-        If eventKeyAscii <> 13 Then Exit Sub
+        If eventKeyAscii <> Keys.Enter Then Exit Sub
 
         ' The list is sorted ascending on the search column first, so the first prefix match found
         ' is the lowest one in that column's order.
