@@ -488,7 +488,7 @@ Public Class FrmUsers
         Dim objPartProperty As Collection
         Dim objProperty As Collection
         Dim bAdmin As Boolean
-        Dim Obi() As PDMGlobal.RightsObj
+        Dim objectRights() As PDMGlobal.RightsObj
 
         If lvPerson.FocusedItem Is Nothing Then
             MsgBox(ResourceComm.GetResourceInfo("M_selectAgain"), MsgBoxStyle.Information)
@@ -508,8 +508,8 @@ Public Class FrmUsers
             objFrom = Right.ObjRightCol
             objPartProperty = Right.PartPropCol
             objProperty = Right.PropRightCol
-            bAdmin = UserCommFunc.GetUserObjAccessRight(Obi, strPsn)
-            BRL.OfficeSign.PDMOffice.RightsOutPut(strPrivFileName, objFrom, objPartProperty, objProperty, bAdmin, Obi)
+            bAdmin = UserCommFunc.GetUserObjAccessRight(objectRights, strPsn)
+            BRL.OfficeSign.PDMOffice.RightsOutPut(strPrivFileName, objFrom, objPartProperty, objProperty, bAdmin, objectRights)
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
