@@ -258,9 +258,9 @@ Public Class FrmEnvironmentSet
         Try
             ' A row without a Tag throws here. The exception is swallowed, so that row header
             ' stays blank.
-            Dim rowIdx As String = DgvSoftPath.Rows(e.RowIndex).Tag.ToString()
+            Dim fileTypeName As String = DgvSoftPath.Rows(e.RowIndex).Tag.ToString()
             Using brush As New SolidBrush(DgvSoftPath.RowHeadersDefaultCellStyle.ForeColor)
-                e.Graphics.DrawString(rowIdx.ToString(System.Globalization.CultureInfo.CurrentUICulture), DgvSoftPath.DefaultCellStyle.Font, brush, e.RowBounds.Location.X + 10, e.RowBounds.Location.Y + 4)
+                e.Graphics.DrawString(fileTypeName.ToString(System.Globalization.CultureInfo.CurrentUICulture), DgvSoftPath.DefaultCellStyle.Font, brush, e.RowBounds.Location.X + 10, e.RowBounds.Location.Y + 4)
             End Using
         Catch ex As Exception
             Return
