@@ -201,7 +201,7 @@ Partial Public Class RightGet
     ''' property rights, product or workflow rights, then role rights.
     ''' </summary>
     Public Function IfHasObjRight2(ByVal objClass As String, ByVal obj As String, ByVal right As Integer, ByVal folderId As Integer, Optional ByVal version As String = "1") As Boolean
-        Dim returnValue As Boolean
+        Dim hasCondition As Boolean
         If objClass = "" Or obj = "" Then  '如果没有传入对象名，则任何人都没有权限
             IfHasObjRight2 = False
             Exit Function
@@ -320,14 +320,14 @@ Partial Public Class RightGet
 
                 '如果所有文件夹中没有找到指定文件夹，则如果对象是零件的话，表示按属性能否有权，如果没有再检查按职责所得权限，如果还没有，则无权。
                 If Trim(LCase(objClass)) = "partmaster" AndAlso Me.PartPropCol.Count <> 0 Then  '如果该文档属于零件，则将该零件所包含的属性的权限放到该零件上
-                    objRight = GetObjPropRight("partmaster", obj, version, returnValue)
+                    objRight = GetObjPropRight("partmaster", obj, version, hasCondition)
                     If (objRight And right) = right Then
                         IfHasObjRight2 = True
                     Else
                         IfHasObjRight2 = False
                     End If
                     '如果按零件属性已经有权，不再判断
-                    If returnValue = True Then
+                    If hasCondition = True Then
                         Exit Function
                     End If
                 End If
