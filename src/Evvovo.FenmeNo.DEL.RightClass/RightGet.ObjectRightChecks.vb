@@ -125,8 +125,8 @@ Partial Public Class RightGet
                         ' Each entry is a string array of folder id and right value. Exit For
                         ' leaves only the inner loop, so the rights of every matched folder are
                         ' combined with Or.
-                        If colFolder.Item(count1).ToString = CType(CType(m_colFolderRight(count2), String()), String())(0) Then
-                            objRight = objRight Or CInt(CType(CType(m_colFolderRight(count2), String()), String())(1))
+                        If colFolder.Item(count1).ToString = CType(m_colFolderRight(count2), String())(0) Then
+                            objRight = objRight Or CInt(CType(m_colFolderRight(count2), String())(1))
                             m_isFolderRight = True
                             Exit For
                         End If
