@@ -101,13 +101,13 @@ Partial Public Class RightGet
                     tmpSTR = "select securitylevel from  " & m_clsTable & " where upper(oid)='" & UCase(Replace(obj, "'", "''")) & "'"
                 End If
             End If
-            Dim Cmd1 As New BaseDataReader(tmpSTR)
-            If Cmd1.Read Then
+            Dim levelReader As New BaseDataReader(tmpSTR)
+            If levelReader.Read Then
                 ' A null level counts as 0, and if no row is found the level stays 0, so the check
                 ' below does not stop an object that has no level.
-                ObjSeclevel = CInt(IIf(IsDBNull(Cmd1("securitylevel")), 0, Cmd1("securitylevel")))
+                ObjSeclevel = CInt(IIf(IsDBNull(levelReader("securitylevel")), 0, levelReader("securitylevel")))
             End If
-            Cmd1.Close()
+            levelReader.Close()
             ' The user's level must be at least the object's level.
             If userSeclevel < ObjSeclevel Then
                 Return False
@@ -117,7 +117,7 @@ Partial Public Class RightGet
             If Not (Left(Trim(LCase(objClass)), 3) = "prd") And Not (Left(Trim(LCase(objClass)), 6) = "prdcat") And Not Trim(objClass) = "wkf" And Not (Trim(Left(LCase(objClass), 4)) = "view") AndAlso (right <> 16 And right <> 32 And right <> 64 And right <> 128 And right <> 512) Then
                 Dim colFolder As Collection = GetObjFolder(obj, objClass)
                 objRight = 0
-                Dim m_isFolderRight As Boolean
+                Dim isFolderRight As Boolean
                 Dim count1 As Integer
                 For count1 = 1 To colFolder.Count
                     Dim count2 As Integer
@@ -127,14 +127,14 @@ Partial Public Class RightGet
                         ' combined with Or.
                         If colFolder.Item(count1).ToString = CType(m_colFolderRight(count2), String())(0) Then
                             objRight = objRight Or CInt(CType(m_colFolderRight(count2), String())(1))
-                            m_isFolderRight = True
+                            isFolderRight = True
                             Exit For
                         End If
                     Next
                 Next
                 ' Once any folder has matched, the folder rights decide the result; otherwise the
                 ' checks go on below.
-                If m_isFolderRight Then
+                If isFolderRight Then
                     If (objRight And right) = right Then
                         Return True
                     Else
@@ -209,9 +209,9 @@ Partial Public Class RightGet
             Else
                 Cmd = "select * from funrolepower where upper(funroleid)='" & UCase(Replace(UserRole.Item(count4).ToString, "'", "''")) & "' and upper(objtype)='" & UCase(Replace(objType, "'", "''")) & "'"
             End If
-            Dim Cmd4 As New BaseDataReader(Cmd)
-            If Cmd4.Read Then objRight = objRight Or CInt(Cmd4("power"))
-            Cmd4.Close()
+            Dim powerReader As New BaseDataReader(Cmd)
+            If powerReader.Read Then objRight = objRight Or CInt(powerReader("power"))
+            powerReader.Close()
         Next
 
         GetWkpRight = objRight
