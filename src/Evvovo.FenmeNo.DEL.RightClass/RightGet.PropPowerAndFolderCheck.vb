@@ -226,7 +226,7 @@ Partial Public Class RightGet
             End If
             Exit Function
         Else
-            Dim rsName As Data.BaseDataReader
+            Dim levelReader As Data.BaseDataReader
             Dim strSql As String
             Dim objSecLevel As Integer
             Dim objValue As String = Replace(obj, "'", "''")
@@ -289,15 +289,15 @@ Partial Public Class RightGet
                     End If
                 End If
             End If
-            rsName = New Data.BaseDataReader(strSql)
+            levelReader = New Data.BaseDataReader(strSql)
             ' When no row is found, objSecLevel stays 0, so the level check below never denies a
             ' missing object.
             Try
-                If rsName.Read Then
-                    objSecLevel = rsName.Item("securitylevel")
+                If levelReader.Read Then
+                    objSecLevel = levelReader.Item("securitylevel")
                 End If
             Finally
-                rsName.Close()
+                levelReader.Close()
             End Try
 
             ' A user whose level equals the object's level passes this check.
