@@ -737,7 +737,7 @@ Public Class UserCommFunc
         Dim returnStrId As String
         Dim Value As String
         ' 过程开始
-        While CStr(orgId) <> VROOT
+        While orgId <> VROOT
             Value = orgId
             orgId = GetSuperOrg(orgId)
         End While
@@ -771,7 +771,7 @@ Public Class UserCommFunc
             ' 得到组织的所有上级组织（不包括根节点）
             GetUserForOrg(orgId, user)
             superOrg = GetSuperOrg(orgId)
-            While CStr(superOrg) <> VROOT
+            While superOrg <> VROOT
                 ' 得到组织的所有上级组织（不包括根节点）
                 GetUserForOrg(superOrg, user)
                 superOrg = GetSuperOrg(superOrg)
