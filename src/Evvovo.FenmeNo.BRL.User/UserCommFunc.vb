@@ -734,15 +734,13 @@ Public Class UserCommFunc
     ''' </summary>
     Public Shared Function GetBranchIDByOrgId(ByVal orgId As String) As String
 
-        Dim returnStrId As String
         Dim Value As String
         ' 过程开始
         While orgId <> VROOT
             Value = orgId
             orgId = GetSuperOrg(orgId)
         End While
-        returnStrId = Value
-        GetBranchIDByOrgId = returnStrId
+        GetBranchIDByOrgId = Value
     End Function
 
     Public Shared Function GetUserForCompany(ByVal userId As String) As Microsoft.VisualBasic.Collection
