@@ -18,9 +18,7 @@ Public Class FunRole
     End Function
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Dim newEnum As IEnumerator
-        newEnum = m_Col.GetEnumerator()
-        GetEnumerator = newEnum
+        Return m_Col.GetEnumerator()
     End Function
     '构件类型标识
 
