@@ -14,8 +14,7 @@ Public Class Person
     '用于允许 For...Each 语法
     Public Function GetEnumerator() As System.Collections.IEnumerator _
              Implements System.Collections.IEnumerable.GetEnumerator
-        Dim objEnumerator As System.Collections.IEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
     ''' <summary>
