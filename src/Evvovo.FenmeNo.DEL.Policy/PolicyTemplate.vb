@@ -20,11 +20,9 @@ Public Class PolicyTemplate
     End Sub
     Public Property Name() As String
         Get
-            Dim strResult As String
             ' ToString turns a DBNull name into an empty string, so a null column never comes back
             ' as Nothing.
-            strResult = CurrentDataRow().Item("name").ToString()
-            Return strResult
+            Return CurrentDataRow().Item("name").ToString()
         End Get
         Set(ByVal Value As String)
             CurrentDataRow().Item("name") = Value
@@ -32,11 +30,9 @@ Public Class PolicyTemplate
     End Property
     Public Property Contents() As String
         Get
-            Dim strResult As String
             ' A null Contents column reads as an empty string. IIf evaluates both arguments, so
             ' the row item is read even when it holds DBNull.
-            strResult = CStr(IIf(IsDBNull(CurrentDataRow().Item("Contents")), "", CurrentDataRow().Item("Contents")))
-            Return strResult
+            Return CStr(IIf(IsDBNull(CurrentDataRow().Item("Contents")), "", CurrentDataRow().Item("Contents")))
         End Get
         Set(ByVal Value As String)
             CurrentDataRow().Item("Contents") = Value
