@@ -7,9 +7,9 @@ Public Class LiveUpDateCommFunc
     Shared REG_Path As String = "SOFTWARE" & "\" & Common.Resource.ResourceComm.GetResourceInfo("C_evvovo") & "\FenmeNo"
     Public Shared Sub AutoCopyLiveUpdateFiles()
         Try
-            Dim llive As FileInfo
-            Dim Tilive As FileInfo
-            Dim Tilive1 As FileInfo
+            Dim installedInfo As FileInfo
+            Dim liveDllInfo As FileInfo
+            Dim liveExeInfo As FileInfo
 
             Dim liveDLL As String
             Dim liveEXE As String
@@ -27,9 +27,9 @@ Public Class LiveUpDateCommFunc
                         If IO.File.Exists(liveDLL) Then
                             InstallPath = path + "\TiAutoUpgrade.dll"
                             If (IO.File.Exists(InstallPath)) Then
-                                llive = New FileInfo(InstallPath)
-                                Tilive = New FileInfo(liveDLL)
-                                If (Not llive.Length = Tilive.Length) Or (Not CStr(llive.LastWriteTime) = CStr(Tilive.LastWriteTime)) Then
+                                installedInfo = New FileInfo(InstallPath)
+                                liveDllInfo = New FileInfo(liveDLL)
+                                If (Not installedInfo.Length = liveDllInfo.Length) Or (Not CStr(installedInfo.LastWriteTime) = CStr(liveDllInfo.LastWriteTime)) Then
                                     File.Copy(liveDLL, InstallPath, True)
                                 End If
                             Else
@@ -41,9 +41,9 @@ Public Class LiveUpDateCommFunc
                         If IO.File.Exists(liveEXE) Then
                             InstallPath = path + "\TiAutoUpgrade.exe"
                             If (IO.File.Exists(InstallPath)) Then
-                                llive = New FileInfo(InstallPath)
-                                Tilive1 = New FileInfo(liveEXE)
-                                If (Not llive.Length = Tilive1.Length) Or (Not CStr(llive.LastWriteTime) = CStr(Tilive1.LastWriteTime)) Then
+                                installedInfo = New FileInfo(InstallPath)
+                                liveExeInfo = New FileInfo(liveEXE)
+                                If (Not installedInfo.Length = liveExeInfo.Length) Or (Not CStr(installedInfo.LastWriteTime) = CStr(liveExeInfo.LastWriteTime)) Then
                                     File.Copy(liveEXE, InstallPath, True)
                                 End If
                             Else
@@ -107,9 +107,9 @@ Public Class LiveUpDateCommFunc
 
     Public Shared Function AutoLiveUpdate(ByVal needCallBack As Boolean) As Boolean
         Try
-            Dim HostName As System.Net.IPAddress() = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList
+            Dim hostAddresses As System.Net.IPAddress() = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList
             Dim cmdFileName As String = "C:\loc_Scanfile.xml"
-            If HostName.Length = 0 Then
+            If hostAddresses.Length = 0 Then
                 MsgBox(Common.Resource.ResourceComm.GetResourceInfo("M_NotInstallNetWorkcard"), MsgBoxStyle.Information)
                 Return False
             ElseIf Define.g_AutoUpdateFTP.ftpAddress <> "" And Define.g_AutoUpdateFTP.ftpUser <> "" And Define.g_AutoUpdateFTP.ftpUserPassword <> "" Then
