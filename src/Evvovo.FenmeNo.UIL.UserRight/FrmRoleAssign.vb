@@ -151,8 +151,8 @@ Public Class FrmRoleAssign
         Dim PersonTemp As Evvovo.FenmeNo.DEL.User.Person
         Dim ClsProp As Evvovo.FenmeNo.DEL.ClassProp.ColProperties
         Dim sID As String
-        Dim pp As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
-        Dim I As ListViewItem
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim item As ListViewItem
         Dim col As System.Windows.Forms.ColumnHeader
         '新建人员类
         PersonTemp = New Evvovo.FenmeNo.DEL.User.Person
@@ -167,18 +167,18 @@ Public Class FrmRoleAssign
 
             ' The item text fills column 0, which is why the loop below skips index 0. Each value
             ' is added in column order so it lines up with its header.
-            I = lvUser.Items.Add(CType(ClsProp("id").Value, String))
+            item = lvUser.Items.Add(CType(ClsProp("id").Value, String))
             '将人员相关信息保存在ListView列表中
             For Each col In lvUser.Columns
-                pp = ClsProp(col.Name)
+                prop = ClsProp(col.Name)
 
-                If pp.IsPassword() = False And col.Index <> 0 Then
-                    If InStr(1, LCase(pp.DataType), "datetime") > 0 Then
+                If prop.IsPassword() = False And col.Index <> 0 Then
+                    If InStr(1, LCase(prop.DataType), "datetime") > 0 Then
                         ' A DBNull value is shown as empty. A datetime value is shown as
                         ' "yyyy-MM-dd HH:mm", for example "2020-01-02 03:04".
-                        I.SubItems.Add(Format(IIf(IsDBNull(pp.Value), Nothing, pp.Value), "yyyy-MM-dd HH:mm"))
+                        item.SubItems.Add(Format(IIf(IsDBNull(prop.Value), Nothing, prop.Value), "yyyy-MM-dd HH:mm"))
                     Else
-                        I.SubItems.Add(IIf(IsDBNull(pp.Value), Nothing, pp.Value))
+                        item.SubItems.Add(IIf(IsDBNull(prop.Value), Nothing, prop.Value))
                     End If
                 End If
             Next
@@ -197,7 +197,7 @@ Public Class FrmRoleAssign
     Private Sub InitLv(ByVal LV As System.Windows.Forms.ListView, ByVal clsid As String)
 
         Dim ClsProp As Evvovo.FenmeNo.DEL.ClassProp.ColProperties
-        Dim pp As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
         Dim lvWidth As Integer
         Dim col As System.Windows.Forms.ColumnHeader
         ' Every column gets the same fixed width of 160 pixels.
@@ -207,13 +207,13 @@ Public Class FrmRoleAssign
         ClsProp.ClsId = clsid
         ClsProp.ClassprosInitialize()
         LV.Columns.Clear()
-        For Each pp In ClsProp
+        For Each prop In ClsProp
 
-            If pp.IsPassword() = False Then
+            If prop.IsPassword() = False Then
                 ' The status property and password properties never get a column, so the fill
                 ' loops never add a value for them.
-                If LCase(Trim(pp.Name)) <> "status" Then
-                    col = LV.Columns.Add(pp.Name, pp.PdmAlias, lvWidth)
+                If LCase(Trim(prop.Name)) <> "status" Then
+                    col = LV.Columns.Add(prop.Name, prop.PdmAlias, lvWidth)
                 End If
             End If
         Next
@@ -230,8 +230,8 @@ Public Class FrmRoleAssign
         Dim FunRoleTemp As Evvovo.FenmeNo.BRL.User.FunRole
         Dim ClsProp As Evvovo.FenmeNo.DEL.ClassProp.ColProperties
         Dim sID As String
-        Dim pp As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
-        Dim I As ListViewItem
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim item As ListViewItem
         Dim col As System.Windows.Forms.ColumnHeader
 
         '新建角色类
@@ -251,23 +251,23 @@ Public Class FrmRoleAssign
         For Each sID In FunRoleTemp
             ClsProp.GetObj(sID)
 
-            I = lvSou.Items.Add(CType(ClsProp("id").Value, String))
+            item = lvSou.Items.Add(CType(ClsProp("id").Value, String))
             '将角色相关信息保存在ListView列表中
             For Each col In lvSou.Columns
 
-                pp = ClsProp(col.Name)
+                prop = ClsProp(col.Name)
 
-                If pp.IsPassword() = False And col.Index <> 0 Then
-                    If InStr(1, LCase(pp.DataType), "datetime") > 0 Then
-                        I.SubItems.Add(Format(IIf(IsDBNull(pp.Value), Nothing, pp.Value), "yyyy-MM-dd HH:mm"))
+                If prop.IsPassword() = False And col.Index <> 0 Then
+                    If InStr(1, LCase(prop.DataType), "datetime") > 0 Then
+                        item.SubItems.Add(Format(IIf(IsDBNull(prop.Value), Nothing, prop.Value), "yyyy-MM-dd HH:mm"))
                     Else
-                        I.SubItems.Add(IIf(IsDBNull(pp.Value), Nothing, pp.Value))
+                        item.SubItems.Add(IIf(IsDBNull(prop.Value), Nothing, prop.Value))
                     End If
                 End If
 
             Next
             ' No role starts selected, so only the roles that InitLvDes selects are moved.
-            I.Selected = False
+            item.Selected = False
         Next
 
     End Sub
