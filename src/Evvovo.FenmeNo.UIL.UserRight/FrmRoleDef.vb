@@ -229,15 +229,15 @@ Public Class FrmRoleDef
         Dim item As System.Windows.Forms.ListViewItem
         Dim prop As New ColProperties
         Dim objClsProperty As ClassProperty
-        Dim idr As Object
+        Dim roleId As Object
         prop.ClsId = clsidFRL
         prop.ClassprosInitialize()
 
         obj.LoadAllId()
         ' Column 0 holds the id as the item text, and columns 1 to Count - 1 become sub-items,
         ' hence the loop to Count - 2.
-        For Each idr In obj
-            prop.GetObj(idr.ToString())
+        For Each roleId In obj
+            prop.GetObj(roleId.ToString())
             item = lvFunRole.Items.Add(prop.Item("id").Value.ToString, 0)
             For i = 0 To (lvFunRole.Columns.Count - 2)
                 objClsProperty = prop.Item(lvFunRole.Columns(i + 1).Name)
@@ -537,12 +537,12 @@ Public Class FrmRoleDef
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' A right click on empty space offers only Add; a right click on a row offers only the
             ' row actions.
-            Dim menu As System.Windows.Forms.ListViewItem = lvFunRole.GetItemAt(e.X, e.Y)
+            Dim hitItem As System.Windows.Forms.ListViewItem = lvFunRole.GetItemAt(e.X, e.Y)
             RoleDefContextMenuStrip.Left = Me.Left + e.X        '菜单定位
             RoleDefContextMenuStrip.Top = Me.Top + e.Y
             Me.ContextMenuStrip = RoleDefContextMenuStrip       '指定菜单
             RoleDefContextMenuStrip.Visible = True
-            If menu Is Nothing Then
+            If hitItem Is Nothing Then
                 AddRoleToolStripMenuItem.Visible = True
                 EditRoleDefToolStripMenuItem.Visible = False
                 DelRoleToolStripMenuItem.Visible = False
