@@ -22,7 +22,7 @@ Partial Public Class RightGet
         Dim aryFolders() As String
         ReDim aryFolders(2)
 
-        Dim ID As Integer
+        Dim roleIndex As Integer
         Dim tSql As String
         Dim dtrTemp As Common.Data.BaseDataReader
 
@@ -32,8 +32,8 @@ Partial Public Class RightGet
 
         ' roleId is read from index 1 to roleCount. With roleCount 0 only the per-user rows
         ' below are read.
-        For ID = 1 To roleCount
-            tSql = "select * from FenmeNoFolderPower where pdmroleid='" + EscapeSqlText(roleId(ID)) + "'"
+        For roleIndex = 1 To roleCount
+            tSql = "select * from FenmeNoFolderPower where pdmroleid='" + EscapeSqlText(roleId(roleIndex)) + "'"
             dtrTemp = New Common.Data.BaseDataReader(tSql)
             Do While dtrTemp.Read
                 If m_colFolderRight.Contains(dtrTemp.Item("pdmfolderid")) Then
