@@ -734,13 +734,13 @@ Public Class UserCommFunc
     ''' </summary>
     Public Shared Function GetBranchIDByOrgId(ByVal orgId As String) As String
 
-        Dim Value As String
+        Dim branchId As String
         ' 过程开始
         While orgId <> VROOT
-            Value = orgId
+            branchId = orgId
             orgId = GetSuperOrg(orgId)
         End While
-        GetBranchIDByOrgId = Value
+        GetBranchIDByOrgId = branchId
     End Function
 
     Public Shared Function GetUserForCompany(ByVal userId As String) As Microsoft.VisualBasic.Collection
