@@ -40,19 +40,19 @@ Public Class FrmSystemLog
 
     Private Sub FrmSystemLog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call InitText()
-        Dim m_objectView As DEL.ClassProp.ColProperties
+        Dim logProps As DEL.ClassProp.ColProperties
         Dim obj As Collection = New Collection
-        m_objectView = New DEL.ClassProp.ColProperties
+        logProps = New DEL.ClassProp.ColProperties
         ToolStrip_Top.Enabled = False
         ToolStrip_PrePage.Enabled = False
         ToolStrip_End.Enabled = False
         ToolStrip_NextPage.Enabled = False
         ToolStrip_Whole.Enabled = False
-        m_objectView.ClsId = "syslog"
+        logProps.ClsId = "syslog"
         '初始化
-        m_objectView.ClassprosInitialize()
+        logProps.ClassprosInitialize()
         '取出符合条件的记录集
-        obj = m_objectView.GetObjColWhere("")
+        obj = logProps.GetObjColWhere("")
         If Not obj Is Nothing AndAlso obj.Count > 0 Then
             '记录条数
             logCount = obj.Count
@@ -359,7 +359,7 @@ Public Class FrmSystemLog
     End Sub
 
     Private Sub TsbClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsbClear.Click
-        Dim m_sysLog As SysLog = New SysLog
+        Dim logTable As SysLog = New SysLog
         Try
             If Me.LvLog.Items.Count = 0 Then
                 MsgBox(ResourceComm.GetResourceInfo("M_noImpdata"), MsgBoxStyle.Information)
@@ -368,7 +368,7 @@ Public Class FrmSystemLog
             If MsgBox(ResourceComm.GetResourceInfo("M_confclear"), MsgBoxStyle.YesNo + MsgBoxStyle.Question) = vbYes Then
                 ' An empty condition deletes every log row. The clear is logged after the delete,
                 ' so that entry survives it.
-                m_sysLog.DbDelete("")                                             '清空日志
+                logTable.DbDelete("")                                             '清空日志
                 Me.labelCount.Text = ResourceComm.GetResourceInfo("M_current") + ResourceComm.GetResourceInfo("M_logging") + "：0  " + ResourceComm.GetResourceInfo("M_tiao")
                 Call SaveToLog("", "", ResourceComm.GetResourceInfo("M_logging"), g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_logClear"), True, g_PdmSystem.Host)
             Else
