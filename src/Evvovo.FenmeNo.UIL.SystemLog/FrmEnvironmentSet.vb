@@ -111,7 +111,7 @@ Public Class FrmEnvironmentSet
 
     '读取环境设置
     Private Sub FrmEnvironmentSet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim pdmprocess() As pdmfileType             '定义文件类型数组
+        Dim fileTypes() As pdmfileType             '定义文件类型数组
         Dim i As Integer
         Dim j As Integer
         Dim Person(,) As String
@@ -121,7 +121,7 @@ Public Class FrmEnvironmentSet
         Try
             InitText()
 
-            pdmprocess = Define.g_FileType.ColFileType
+            fileTypes = Define.g_FileType.ColFileType
 
             '保存用户的软件启动设置
             DgvSoftPath.TopLeftHeaderCell.Value = ResourceComm.GetResourceInfo("C_softName")
