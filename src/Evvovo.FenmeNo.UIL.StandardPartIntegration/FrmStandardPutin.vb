@@ -577,13 +577,13 @@ L2:
         CType(curOBJ("EvvovoObjectId"), ClassProperty).Value = docID
         On Error GoTo L0
         ' op keeps its default 0 here, so the add-new branch runs with version "1".
-        If op = 0 And Not bNewDoc Then
+        If op = PDMGlobal.OpType.AddNew And Not bNewDoc Then
             CType(curOBJ("version"), ClassProperty).Value = "1"
             bNewDoc = DocCommFunc.AddNewDoc(curOBJ, False)
-        ElseIf op = 3 Then
+        ElseIf op = PDMGlobal.OpType.PDMReadOnly Then
             MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & docID & " ] " & ResourceComm.GetResourceInfo("M_alexiandeffcheckout"), MsgBoxStyle.Information)
             Return 0
-        ElseIf op = 1 And Not bNewDoc Then
+        ElseIf op = PDMGlobal.OpType.Modify And Not bNewDoc Then
             Dim docversion1 As New PdmDocVersion
             CType(curOBJ("version"), ClassProperty).Value = docVersion
             CType(curOBJ("version"), ClassProperty).Frozen()
@@ -591,7 +591,7 @@ L2:
         End If
         If bNewDoc Then
             If Not g_DocType.IsPartAttachment(curOBJ.ClsId, True) Then
-                If op = 2 Or op = 0 Then
+                If op = PDMGlobal.OpType.addcon Or op = PDMGlobal.OpType.AddNew Then
                     ws.AddNew(CStr(CType(curOBJ("oid"), ClassProperty).Value), docVersion, curOBJ.ClassName, docName, g_PdmSystem.CurUser, "", False)
                 Else
                     ws.UpdateName(CStr(CType(curOBJ("oid"), ClassProperty).Value), docVersion, curOBJ.ClassName, docName)
