@@ -238,10 +238,10 @@ Public Class FrmStandardPutin
     End Sub
 
     Private Sub ToolStripButtonOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonOk.Click
-        Dim sDocId As String, sFileName As String, sDocTypeId As String, sDocName As String
+        Dim sDocId As String, sDocTypeName As String, sDocTypeId As String, sDocName As String
         Dim sPartCode As String, sPartName As String
         Dim isAsm As String
-        Dim iReturn As Integer, iReturn1 As Integer, i As Integer, iTmp As String
+        Dim iReturn As Integer, iReturn1 As Integer, i As Integer, sDocFile As String
         Dim listDocAttr As Collection = New Collection, listPartAttr As Collection = New Collection
         Dim lvItem As ListViewItem
         Dim sPartNewCode As String, ribbonCColPart As Collection = New Collection   'get code、name、type value from spitin windows
@@ -261,7 +261,7 @@ Public Class FrmStandardPutin
             MsgBox(ResourceComm.GetResourceInfo("M_selestorimgpagetype"), MsgBoxStyle.Information)
             Exit Sub
         End If
-        sFileName = IntegrationCommFunc.DocTypeFileName
+        sDocTypeName = IntegrationCommFunc.DocTypeFileName
         sDocTypeId = IntegrationCommFunc.DocTypeId
         If (FolderTree1.Text = vbNullString) Then   '存储数据目录
             MsgBox(ResourceComm.GetResourceInfoReplace("M_selestordatadir"))
@@ -276,7 +276,7 @@ Public Class FrmStandardPutin
             Exit Sub
         End If
         If Not IsHaveRightCreateSelDoc() Then
-            MsgBox(ResourceComm.GetResourceInfoReplace("M_seledatadirnobindimt") & "【" & sFileName & "】，" & ResourceComm.GetResourceInfo("M_cantcrethisimgdoc"), MsgBoxStyle.Information)
+            MsgBox(ResourceComm.GetResourceInfoReplace("M_seledatadirnobindimt") & "【" & sDocTypeName & "】，" & ResourceComm.GetResourceInfo("M_cantcrethisimgdoc"), MsgBoxStyle.Information)
             Exit Sub
         End If
         fileCollection = Nothing
@@ -304,8 +304,8 @@ Public Class FrmStandardPutin
                 sPartCode = lvItem.SubItems(1).Text
                 sPartName = lvItem.SubItems(2).Text
                 '取得对应图文档文件名称
-                iTmp = LVSearch.Items.Item(0).SubItems(LVSearch.Columns(ResourceComm.GetResourceInfo("C_corrimgdoc")).Index).Text
-                sDocId = GetOid(iTmp)
+                sDocFile = LVSearch.Items.Item(0).SubItems(LVSearch.Columns(ResourceComm.GetResourceInfo("C_corrimgdoc")).Index).Text
+                sDocId = GetOid(sDocFile)
                 sDocName = sDocId
 
                 ' Only this CAD tool sets fileType here. For any other tool, the field keeps
@@ -317,24 +317,24 @@ Public Class FrmStandardPutin
                 If iReturn = 2 Or iReturn = 3 Then '零件不存在，未标记或已同步
 
                     ' A path already handled in this submit is neither stored nor uploaded again.
-                    If Not IsExistDoc(iTmp) Then '不存在
+                    If Not IsExistDoc(sDocFile) Then '不存在
                         If DocCommFunc.DocIsExisted(sDocName) = False Then  '图文档不存在
-                            ret = SaveDocToPDM(iTmp, sDocId, sDocName, sFileName, "1", fileType.fileId) '直接存储 
+                            ret = SaveDocToPDM(sDocFile, sDocId, sDocName, sDocTypeName, "1", fileType.fileId) '直接存储 
                             If ret = 0 Then
                                 MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & sDocId & " ] " & ResourceComm.GetResourceInfo("M_storfail"), MsgBoxStyle.Information)
                                 GoTo L1
                             End If
                             ' Documents whose type is a part attachment are not filed into the
                             ' folder.
-                            If Not g_DocType.IsPartAttachment(sFileName, False) Then            'add doc into folder
+                            If Not g_DocType.IsPartAttachment(sDocTypeName, False) Then            'add doc into folder
                                 If FolderTree1.Text <> vbNullString Then  '存储数据目录不为空时插入图样到目录树
-                                    m_pdmFolder.InsertObj(sDocId, 1, sDocTypeId, sFileName, FolderTree1.Tag, "", 0)
+                                    m_pdmFolder.InsertObj(sDocId, 1, sDocTypeId, sDocTypeName, FolderTree1.Tag, "", 0)
                                 End If
                             End If
                         Else  '图文档存在  
                             '提示已存储是否上传                           
                             If MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & sDocId & " ] " & ResourceComm.GetResourceInfo("M_imgexiststor"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                                If Not DocCommFunc.UpLoadFile(iTmp, sDocId, "1", sDocTypeId) Then
+                                If Not DocCommFunc.UpLoadFile(sDocFile, sDocId, "1", sDocTypeId) Then
                                     MsgBox(ResourceComm.GetResourceInfo("M_imgdocuploadfail"))
                                     GoTo L1
                                 End If
@@ -342,7 +342,7 @@ Public Class FrmStandardPutin
                         End If
                     End If
                     ''''''''''修改storagename用于OLE打开''''''
-                    fileCollection.Add(iTmp, , , )
+                    fileCollection.Add(sDocFile, , , )
                     ' sFile keeps the id of the first stored drawing. It is used later as the
                     ' assembly parent for the other files.
                     If fileCollection.Count = 1 Then
@@ -422,7 +422,7 @@ Public Class FrmStandardPutin
                     ' '修改零件属性
                     PartCommFunc.UpdatePart(sPartCode, "1", ribbonCColPart, listPartAttr, sPartType, sPartName, sPartCode)
                     'Update Doc 
-                    If Not IsExistDoc(iTmp) Then '该文档没有提交
+                    If Not IsExistDoc(sDocFile) Then '该文档没有提交
                         Dim sId As String = StandardPartIntegrationCommFunc.IsChangedDocId(sPartCode, sDocId)
                         ' A non-empty result replaces the drawing id that is uploaded for this
                         ' part.
@@ -431,18 +431,18 @@ Public Class FrmStandardPutin
                             sDocId = sId
                         End If
                         If MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & sDocId & " ] " & ResourceComm.GetResourceInfo("M_imgexiststor"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                            If Not DocCommFunc.UpLoadFile(iTmp, sDocId, "1", sDocTypeId) Then
+                            If Not DocCommFunc.UpLoadFile(sDocFile, sDocId, "1", sDocTypeId) Then
                                 MsgBox(ResourceComm.GetResourceInfo("M_imgdocuploadfail"))
                                 GoTo L1
                             End If
                         End If
                         ''''''''''修改storagename用于OLE打开''''''
-                        fileCollection.Add(iTmp, , , )
+                        fileCollection.Add(sDocFile, , , )
                     End If
                 End If
                 'add relation for doc and part
                 If iReturn = 2 Or iReturn = 3 Then
-                    If Not DocCommFunc.PartRelatedDoc(sPartCode, "1", sDocId, "1", sFileName, g_PdmSystem.CurUser, sDocName, 1) Then
+                    If Not DocCommFunc.PartRelatedDoc(sPartCode, "1", sDocId, "1", sDocTypeName, g_PdmSystem.CurUser, sDocName, 1) Then
                         MsgBox(ResourceComm.GetResourceInfoReplace("M_partandimgrelcfail"), MsgBoxStyle.Information)
                         GoTo L1
                     End If
@@ -459,23 +459,23 @@ Public Class FrmStandardPutin
         '结束遍历
         For i = 1 To standardDoc.Count      '循环标准件
             ''修改文档 如果入库的标准件在以前已经入库则不再更新，否则更新
-            iTmp = Trim(standardDoc(i))
-            sDocId = GetOid(iTmp)
+            sDocFile = Trim(standardDoc(i))
+            sDocId = GetOid(sDocFile)
             sDocName = sDocId
-            If Not IsExistDoc(iTmp) Then
-                If Not DocCommFunc.SaveDocAssembly(sFile, "1", sDocId, "1", GetClassID(sFileName)) Then
+            If Not IsExistDoc(sDocFile) Then
+                If Not DocCommFunc.SaveDocAssembly(sFile, "1", sDocId, "1", GetClassID(sDocTypeName)) Then
                     MsgBox(ResourceComm.GetResourceInfo("M_creimgdocrelfail"), MsgBoxStyle.Information)
                     GoTo L1
                 End If
                 If DocCommFunc.IsPartUsed(sDocId) Then   '图文档已使用
-                    ret = SaveDocToPDM(iTmp, sDocId, sDocName, sFileName, "1", fileType.fileId) '直接存储                        
+                    ret = SaveDocToPDM(sDocFile, sDocId, sDocName, sDocTypeName, "1", fileType.fileId) '直接存储                        
                     If ret = 0 Then
                         MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & sDocId & " ] " & ResourceComm.GetResourceInfo("M_storfail"), MsgBoxStyle.Information)
                         GoTo L1
                     End If
                 Else
                     If MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " [ " & sDocId & " ] " & ResourceComm.GetResourceInfo("M_instorexistimg"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then  '提示已存储是否上传
-                        If Not DocCommFunc.UpLoadFile(iTmp, sDocId, "1", sDocTypeId) Then
+                        If Not DocCommFunc.UpLoadFile(sDocFile, sDocId, "1", sDocTypeId) Then
                             MsgBox(ResourceComm.GetResourceInfo("M_imgdocuploadfail"))
                             GoTo L1
                         End If
@@ -483,7 +483,7 @@ Public Class FrmStandardPutin
                 End If
                 ' The path is recorded so that a repeated path in standardDoc is processed only
                 ' once.
-                fileCollection.Add(iTmp, , , )
+                fileCollection.Add(sDocFile, , , )
             End If
         Next
         AccessDatabase.CommitGlobalTransaction()       '提交事务
