@@ -980,9 +980,9 @@ Next_I:
 
         viewType = m_viewType
         If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-            sqlString = "select superid from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+            sqlString = "select superid from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
         Else
-            sqlString = "select superid from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(CInt(m_partVer)) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(m_viewType)
+            sqlString = "select superid from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(m_partVer) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(m_viewType)
         End If
         rs = New Data.BaseDataReader(sqlString)
         If rs.HasRows = True Then     '可以处理成更新操作(不需要弹出提示框)
@@ -997,9 +997,9 @@ Next_I:
                     Next
                 End If
                 If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                    sqlString = sqlString & "[number]=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+                    sqlString = sqlString & "[number]=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
                 Else
-                    sqlString = sqlString & "pdmnumber=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+                    sqlString = sqlString & "pdmnumber=" & CStr(fNumber) & " where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
                 End If
                 AccessDatabase.ExecuteNonQuery(sqlString)
                 AddSubWithViewType = True
@@ -1013,9 +1013,9 @@ Next_I:
             rs.Close()
             If serialNoSet = 0 Then
                 If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                    sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer - 1)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(viewType)
+                    sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer - 1) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(viewType)
                 Else
-                    sqlString = "select serial from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(CInt(m_partVer - 1)) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(viewType)
+                    sqlString = "select serial from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(m_partVer - 1) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(viewType)
                 End If
 
                 rs = New Data.BaseDataReader(sqlString)
@@ -1025,9 +1025,9 @@ Next_I:
                 Else
                     rs.Close()
                     If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                        sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and viewtype=" & CStr(viewType) & " order by serial desc"
+                        sqlString = "select serial from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and viewtype=" & CStr(viewType) & " order by serial desc"
                     Else
-                        sqlString = "select serial from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(CInt(m_partVer)) & " and viewtype=" & CStr(viewType) & " order by serial desc"
+                        sqlString = "select serial from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(m_partVer) & " and viewtype=" & CStr(viewType) & " order by serial desc"
                     End If
 
 
@@ -1057,7 +1057,7 @@ Next_I:
             If Right(sqlString, 1) = "," Then
                 sqlString = Left(sqlString, Len(sqlString) - 1)
             End If
-            sqlString = sqlString & ") values ('" & SqlStr(m_partId) & "'," & CStr(CInt(m_partVer)) _
+            sqlString = sqlString & ") values ('" & SqlStr(m_partId) & "'," & CStr(m_partVer) _
                         & ",'" & SqlStr(subId) & "'," & "0," & CStr(fNumber) & "," & CStr(nSerialNo) & "," & CStr(m_viewType) & ","
             If colAttr IsNot Nothing Then
                 For i = 1 To colAttrValue.Count
@@ -1072,9 +1072,9 @@ Next_I:
                 colViewtype = Define.g_View.GetAutoViewtypeCol1(m_viewType)
                 For i = 1 To colViewtype.Count
                     If AccessDatabase.DatabaseType = "sql" Then     '对master视图
-                        sqlString = "select superid from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(CInt(colViewtype.Item(i)))
+                        sqlString = "select superid from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(CInt(colViewtype.Item(i)))
                     Else
-                        sqlString = "select superid from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(CInt(m_partVer)) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(CInt(colViewtype.Item(i)))
+                        sqlString = "select superid from parttopart where upper(superid)='" + SqlStr(UCase(m_partId)) + "' and superver=" + CStr(m_partVer) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and viewtype=" & CStr(CInt(colViewtype.Item(i)))
                     End If
                     rs = New Data.BaseDataReader(sqlString)
                     If rs.HasRows = False Then
@@ -1086,7 +1086,7 @@ Next_I:
                             sqlString = "insert into parttopart(superid,superver,subid,subver,pdmnumber,serial," & strAttr & "viewtype) select superid,superver,subid,subver,pdmnumber,serial," & strAttr & CStr(CInt(colViewtype.Item(i)))
                         End If
 
-                        sqlString = sqlString & " from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(CInt(m_partVer)) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
+                        sqlString = sqlString & " from parttopart where superid='" + SqlStr(m_partId) + "' and superver=" + CStr(m_partVer) & " and subid='" & SqlStr(subId) & "' and viewtype=" & CStr(m_viewType)
 
                         AccessDatabase.ExecuteNonQuery(sqlString)
                     Else
@@ -1104,9 +1104,9 @@ Next_I:
         Dim sqlString As String
 
         If AccessDatabase.DatabaseType = "sql" Then
-            sqlString = "select number,remark,serial from parttopart where superid='" + SqlStr(Me.PartID) + "' and superver=" + CStr(CInt(Me.Ver)) & " and subid='" & SqlStr(subId) & "' and (viewtype=" & CStr(viewType) & ")"
+            sqlString = "select number,remark,serial from parttopart where superid='" + SqlStr(Me.PartID) + "' and superver=" + CStr(Me.Ver) & " and subid='" & SqlStr(subId) & "' and (viewtype=" & CStr(viewType) & ")"
         Else
-            sqlString = "select pdmnumber,remark,serial from parttopart where upper(superid)='" + SqlStr(UCase(Me.PartID)) + "' and superver=" + CStr(CInt(Me.Ver)) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and (viewtype=" & CStr(viewType) & ")"
+            sqlString = "select pdmnumber,remark,serial from parttopart where upper(superid)='" + SqlStr(UCase(Me.PartID)) + "' and superver=" + CStr(Me.Ver) & " and upper(subid)='" & SqlStr(UCase(subId)) & "' and (viewtype=" & CStr(viewType) & ")"
         End If
 
 
