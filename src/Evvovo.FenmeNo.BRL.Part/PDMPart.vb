@@ -898,9 +898,9 @@ Next_I:
     'out true 求出来的版本
     '     false 不需要的
     Private Function CheckVer(ByVal setDate As Date) As Boolean
-        Dim dflag As Date
-        dflag = CDate(m_strDate)
-        If dflag > setDate Then
+        Dim configDate As Date
+        configDate = CDate(m_strDate)
+        If configDate > setDate Then
             CheckVer = True
         Else
             CheckVer = False
