@@ -159,10 +159,8 @@ Partial Public Class PartCommFunc
             Dim ds As New BaseDataSet("partrevision")
             ds.DbSelect(sSql)
             If ds.RecordCount = 0 Then
-                Dim _upgrade As String
                 Dim _curver As String = ResourceComm.GetResourceInfo("C_rev")
-                _upgrade = ResourceComm.GetResourceInfoReplace("M_ErrorNotFindPart") + " [ " & id & " ] " & ResourceComm.GetResourceInfo("M_of") & _curver & ver
-                Return _upgrade
+                Return ResourceComm.GetResourceInfoReplace("M_ErrorNotFindPart") + " [ " & id & " ] " & ResourceComm.GetResourceInfo("M_of") & _curver & ver
             End If
             cln = New Collection
             clnCol = New Collection
