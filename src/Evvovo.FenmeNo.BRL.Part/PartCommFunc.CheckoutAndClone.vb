@@ -113,7 +113,7 @@ Partial Public Class PartCommFunc
         Dim cln As Collection
         Dim clnCol As Collection
         Dim i, newVer As Integer
-        Dim mattr As Short
+        Dim partClass As Short
         Dim esecuLevel As Short
         Dim clsPro As ClassProperty
         Dim cprops As ColProperties = New ColProperties
@@ -146,7 +146,7 @@ Partial Public Class PartCommFunc
                 sPartName = Trim(dr.Item("Name").ToString())
                 sPartProp = Trim(dr.Item("allcustomprop").ToString())
                 esecuLevel = dr.Item("securityLevel")
-                mattr = dr.Item("Class")
+                partClass = dr.Item("Class")
             Finally
                 dr.Close()
             End Try
@@ -213,7 +213,7 @@ Partial Public Class PartCommFunc
 
             sSql = "insert into pmaster(id,name,class,attr,securitylevel,holder,allcustomprop)"
             sSql = sSql & " values('" & QuoteText(newId) & "', '" &
-                QuoteText(sPartName) & "'," & mattr & ", 1," & esecuLevel & ",'" &
+                QuoteText(sPartName) & "'," & partClass & ", 1," & esecuLevel & ",'" &
                 QuoteText(g_PdmSystem.CurUser) & "','" & QuoteText(sPartProp) & "')"
 
             AccessDatabase.ExecuteNonQuery(sSql)
@@ -247,7 +247,7 @@ Partial Public Class PartCommFunc
         Dim pg As PDMPartGroup
 
         Dim p As PDMPart
-        Dim p1 As PDMPart
+        Dim childPart As PDMPart
         Dim g As PDMPartGroup
 
         Dim cln As Collection
@@ -260,7 +260,7 @@ Partial Public Class PartCommFunc
         Dim sSql As String
 
         Dim newVerchar As String
-        Dim p2 As PDMPart
+        Dim newPart As PDMPart
         Dim numb As Integer
 
         Try
@@ -301,13 +301,13 @@ Partial Public Class PartCommFunc
             End If
 
 
-            p2 = New PDMPart '顶层零件
-            p2.PartID = newId
-            p2.Ver = newVer
-            p2.PartProperty = g_GetPartProp
-            p2.IsCfg = False
-            p2.BDate = False
-            p2.GetProperty()
+            newPart = New PDMPart '顶层零件
+            newPart.PartID = newId
+            newPart.Ver = newVer
+            newPart.PartProperty = g_GetPartProp
+            newPart.IsCfg = False
+            newPart.BDate = False
+            newPart.GetProperty()
 
             p = New PDMPart
             p.PartID = id
@@ -323,17 +323,17 @@ Partial Public Class PartCommFunc
             numb = 1
 
             '取原零件的子零件
-            For Each p1 In p.SubPart("")
-                p2.AddSub(0, p1.PartID, 0, p1.Number, p1.Remark, CShort(numb), p1.ViewType)
+            For Each childPart In p.SubPart("")
+                newPart.AddSub(0, childPart.PartID, 0, childPart.Number, childPart.Remark, CShort(numb), childPart.ViewType)
                 numb = numb + 1
             Next
 
             'add new vesion part sub part
             For Each g In p.SubGroup
                 If g.GroupType = 0 Then
-                    p2.AddSub(1, g.Name, 0, g.Number, g.Remark, 0, g.ViewType)
+                    newPart.AddSub(1, g.Name, 0, g.Number, g.Remark, 0, g.ViewType)
                 Else
-                    p2.AddSub(2, g.Name, 0, g.Number, g.Remark, 1, g.ViewType)
+                    newPart.AddSub(2, g.Name, 0, g.Number, g.Remark, 1, g.ViewType)
                 End If
 
                 pg = New PDMPartGroup
@@ -345,8 +345,8 @@ Partial Public Class PartCommFunc
                 pg.PartProperty = g_GetPartProp
                 pg.IsCfg = False
                 pg.BDate = False
-                For Each p1 In g.SubPart
-                    pg.AddSub(p1.PartID, p1.Ver, p1.Number, p1.Remark, p1.ViewType)
+                For Each childPart In g.SubPart
+                    pg.AddSub(childPart.PartID, childPart.Ver, childPart.Number, childPart.Remark, childPart.ViewType)
                 Next
             Next
 
@@ -362,7 +362,7 @@ Partial Public Class PartCommFunc
         Dim sSql As String
         Dim tmpPartID As String
         Dim dr As BaseDataReader
-        Dim p1 As PDMPart
+        Dim productPart As PDMPart
         Try
             If AccessDatabase.DatabaseType = "sql" Then
                 sSql = "select * from producttopart where prdid='" & QuoteText(id) & "' and (viewtype=" & viewType & ") order by partid"
@@ -378,20 +378,20 @@ Partial Public Class PartCommFunc
                     End If
                 End If
 
-                p1 = New PDMPart
+                productPart = New PDMPart
 
-                p1.PartID = tmpPartID
-                p1.Ver = 0
-                p1.Number = 0
-                p1.PartProperty = colProperty
-                p1.Cfg = objCfg
-                p1.IsCfg = cfg
-                p1.BDate = isDate
-                p1.BDocDate = isDocDate
-                p1.CfgDate = cfgDate
-                If p1.GetProperty() = True Then
+                productPart.PartID = tmpPartID
+                productPart.Ver = 0
+                productPart.Number = 0
+                productPart.PartProperty = colProperty
+                productPart.Cfg = objCfg
+                productPart.IsCfg = cfg
+                productPart.BDate = isDate
+                productPart.BDocDate = isDocDate
+                productPart.CfgDate = cfgDate
+                If productPart.GetProperty() = True Then
 
-                    mRetCol.Add(p1, p1.PartID)
+                    mRetCol.Add(productPart, productPart.PartID)
                 End If
             End While
             dr.Close()
