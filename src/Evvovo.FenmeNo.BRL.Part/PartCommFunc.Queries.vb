@@ -33,7 +33,7 @@ Partial Public Class PartCommFunc
         Dim tableNameO, tableNameU As String
         Dc_BaseDc = AccessDatabase.CreateConnection
         Dc_BaseDc.Open()
-        Dim ph As DbTransaction = Dc_BaseDc.BeginTransaction
+        Dim transaction As DbTransaction = Dc_BaseDc.BeginTransaction
         partId = Replace(partId, "'", "''")
         Try
 
@@ -45,7 +45,7 @@ Partial Public Class PartCommFunc
                 sqlstr = "create table tempO" & g_PdmSystem.CurUser & "(o_id varchar(64),o_version int,o_level int,o_number float null, o_remark varchar(256) null,o_superid varchar(64) null, o_superver int null)"
                 tableNameO = "tempO" & g_PdmSystem.CurUser
             End If
-            AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+            AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
             If AccessDatabase.DatabaseType = "sql" Then
                 sqlstr = "create table #tempU(u_superid varchar(64),u_superver int,u_subid varchar(64),u_subver int,u_number float,u_remark varchar(256),u_level int,delFlag int,u_rel varchar(1000))"
                 tableNameU = "#tempU"
@@ -53,7 +53,7 @@ Partial Public Class PartCommFunc
                 sqlstr = "create table tempU" & g_PdmSystem.CurUser & "(u_superid varchar(64),u_superver int,u_subid varchar(64),u_subver int,u_number float,u_remark varchar(256),u_level int,delFlag int,u_rel varchar(1000))"
                 tableNameU = "tempU" & g_PdmSystem.CurUser
             End If
-            AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+            AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
             '生成u表
             '加一层
             level = 1
@@ -78,7 +78,7 @@ Partial Public Class PartCommFunc
                         " from v_TempP v where v.subid='" & partId & "' and v.subver=" & ver & " and v.viewtype=" & viewType
                 End If
             End If
-            AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+            AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
             If bHigh Then
                 If AccessDatabase.DatabaseType = "sql" Then
                     sqlstr = "insert into #tempU(u_superid ,u_superver ,u_subid ,u_subver ,u_number ,u_remark ,u_level ,delFlag,u_rel )" & _
@@ -100,12 +100,12 @@ Partial Public Class PartCommFunc
                         " from v_TempG v where v.subid='" & partId & "' and v.subver=" & ver & " and v.tviewtype=" & viewType
                 End If
             End If
-            AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+            AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
 
             If bSingle = False Then
                 Do
                     '递归
-                    dr = New BaseDataReader("select * from " & tableNameU & " where delFlag=0", ph)
+                    dr = New BaseDataReader("select * from " & tableNameU & " where delFlag=0", transaction)
                     If Not dr.HasRows Then
                         dr.Close()
                         Exit Do
@@ -115,7 +115,7 @@ Partial Public Class PartCommFunc
                     '上一层已完成,下面加入该层的零件
                     level = level + 1
                     '标示上一层已经查询
-                    AccessDatabase.ExecuteNonQuery("update " & tableNameU & " set delflag=1 where delflag=0", ph)
+                    AccessDatabase.ExecuteNonQuery("update " & tableNameU & " set delflag=1 where delflag=0", transaction)
                     If bHigh Then
                         If AccessDatabase.DatabaseType = "sql" Then
                             sqlstr = "insert into #tempU(u_superid ,u_superver ,u_subid ,u_subver ,u_number,u_remark ,u_level, " & _
@@ -143,7 +143,7 @@ Partial Public Class PartCommFunc
                               " from v_TempP v," & tableNameU & " u where v.subid=u.u_superid  and u.delflag=1 and v.viewtype=" & viewType
                         End If
                     End If
-                    AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+                    AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
                     If bHigh Then
                         If AccessDatabase.DatabaseType = "sql" Then
                             sqlstr = "insert into #tempU(u_superid ,u_superver ,u_subid ,u_subver ,u_number,u_remark ,u_level, " & _
@@ -171,12 +171,12 @@ Partial Public Class PartCommFunc
                             " from v_TempG v," & tableNameU & " u where v.subid=u.u_superid  and u.delflag=1 and v.tviewtype=" & viewType
                         End If
                     End If
-                    AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+                    AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
                     '上一层已经查询完成,设置flag=2
                     '设置rel为空
                     AccessDatabase.ExecuteNonQuery("update " & tableNameU & " set u_rel='' where delflag=1 and " & _
-                        "(u_superid in (select u_subid from " & tableNameU & " where delflag=0))", ph)
-                    AccessDatabase.ExecuteNonQuery("update " & tableNameU & " set delflag=2 where delflag=1", ph)
+                        "(u_superid in (select u_subid from " & tableNameU & " where delflag=0))", transaction)
+                    AccessDatabase.ExecuteNonQuery("update " & tableNameU & " set delflag=2 where delflag=1", transaction)
                 Loop
             End If
             If AccessDatabase.DatabaseType = "sql" Then
@@ -184,7 +184,7 @@ Partial Public Class PartCommFunc
             Else
                 sqlstr = "select * from " & tableNameU & " where u_rel<>' '"
             End If
-            dr = New BaseDataReader(sqlstr, ph)
+            dr = New BaseDataReader(sqlstr, transaction)
             While dr.Read
                 rel = Trim(dr("u_rel").ToString)
                 '解析rel插入o表
@@ -210,7 +210,7 @@ Partial Public Class PartCommFunc
                 sqlstr = "insert into " & tableNameO & " (o_id,o_version,o_level,o_superid,o_superver) " & _
                     "values( '" & Replace(CType(colResult(i), String())(0), "'", "''") & "','" & Replace(CType(colResult(i), String())(1), "'", "''") & "','" & Replace(CType(colResult(i), String())(2), "'", "''") & "','" & _
                     Replace(CType(colResult(i), String())(3), "'", "''") & "','" & Replace(CType(colResult(i), String())(4), "'", "''") & "') "
-                AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+                AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
             Next
             If AccessDatabase.DatabaseType = "sql" Then
                 sqlstr = "update " & tableNameO & " set o_number=u_number,o_remark=u_remark from " & _
@@ -223,14 +223,14 @@ Partial Public Class PartCommFunc
                      "o_remark=(select u_remark from " & tableNameU & " u where o.o_id=u.u_subid " & _
                      " and o.o_superid=u.u_superid and o.o_superver=u.u_superver and rownum=1)"
             End If
-            AccessDatabase.ExecuteNonQuery(sqlstr, 0, ph)
+            AccessDatabase.ExecuteNonQuery(sqlstr, 0, transaction)
             '查找所有产品表的零件
             If AccessDatabase.DatabaseType = "sql" Then
                 sqlstr = "select u.*,p.* from " & tableNameU & " u,producttopart p where u.u_rel<>'' and p.partid=u.u_superid" & " and p.viewtype=" & viewType
             Else
                 sqlstr = "select u.*,p.* from " & tableNameU & " u,producttopart p where u.u_rel<>' ' and p.partid=u.u_superid" & " and p.viewtype=" & viewType
             End If
-            dr = New BaseDataReader(sqlstr, ph)
+            dr = New BaseDataReader(sqlstr, transaction)
             While dr.Read
                 ReDim arrTemp(1)
                 arrTemp(0) = Trim(dr("prdid").ToString)
@@ -241,22 +241,22 @@ Partial Public Class PartCommFunc
 
             sqlstr = "select * from " & tableNameO & " o,partrevision p where o.o_id=p.id and o.o_version=p.version"
             ds = New BaseDataSet("temp")
-            ds.DbSelectFullSql(sqlstr, ph)
-            AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", ph)
-            AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", ph)
-            ph.Commit()
+            ds.DbSelectFullSql(sqlstr, transaction)
+            AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", transaction)
+            AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", transaction)
+            transaction.Commit()
         Catch ex As Exception
             If AccessDatabase.DatabaseType <> "sql" Then
                 Try
-                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", ph)
+                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameU & "", transaction)
                 Catch
                 End Try
                 Try
-                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", ph)
+                    AccessDatabase.ExecuteNonQuery("drop table " & tableNameO & "", transaction)
                 Catch
                 End Try
             End If
-            ph.Rollback()
+            transaction.Rollback()
             Throw (ex)
         Finally
             Dc_BaseDc.Close()
