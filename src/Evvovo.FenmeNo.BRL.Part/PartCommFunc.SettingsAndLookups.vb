@@ -410,7 +410,7 @@ Partial Public Class PartCommFunc
     Public Shared Function PartHasPublicDoc(ByVal partId As String, ByVal docId As String, ByVal ver As String, ByRef otherPublicDocPart As Collection) As Boolean
         Dim sSql As String
         Dim reader As BaseDataReader
-        Dim otherP As New Collection
+        Dim otherPart As New Collection
         Dim result As Boolean = False
         sSql = "select count(*) from parttodoc where docid='" & Replace(docId, "'", "''") & "' and docversion=" & CInt(ver) - 1 & " and partid<>'" & Replace(partId, "'", "''") & "'"
         reader = New BaseDataReader(sSql)
@@ -425,13 +425,13 @@ Partial Public Class PartCommFunc
             sSql = "select partid,max(PartVersion) as PartVersion ,docID,DocVersion,TypeName,DocCreater,DocName,Viewtype from parttodoc where docid='" & Replace(docId, "'", "''") & "' and docversion=" & CInt(ver) - 1 & " and partid<>'" & Replace(partId, "'", "''") & "' group by partid,docID,DocVersion,TypeName,DocCreater,DocName,Viewtype"
             reader = New BaseDataReader(sSql)
             While reader.Read
-                otherP = New Collection
-                otherP.Add(reader("partid").ToString, "partid")
-                otherP.Add(reader("partversion").ToString, "partversion")
-                otherP.Add(reader("typename").ToString, "typename")
-                otherP.Add(reader("docid").ToString, "docid")
-                otherP.Add(reader("docversion").ToString, "docversion")
-                otherPublicDocPart.Add(otherP, reader("partid").ToString)
+                otherPart = New Collection
+                otherPart.Add(reader("partid").ToString, "partid")
+                otherPart.Add(reader("partversion").ToString, "partversion")
+                otherPart.Add(reader("typename").ToString, "typename")
+                otherPart.Add(reader("docid").ToString, "docid")
+                otherPart.Add(reader("docversion").ToString, "docversion")
+                otherPublicDocPart.Add(otherPart, reader("partid").ToString)
             End While
             reader.Close()
         End If
