@@ -733,7 +733,7 @@ Public Class IntegrationCommFunc
     '获得pro/e与系统的关系，返回drw的文件名
     Public Shared Function GetProeDrw(ByVal mainFile As String) As String
         Dim docoid, docVer As String
-        Dim proedrw, dir1, drwname As String
+        Dim proedrw, dir1 As String
         Dim rightversion, lastVersion As Integer
         ' An empty name, or one without a dot, returns Nothing.
         If (mainFile) = "" Or InStrRev(mainFile, ".") <= 0 Then
@@ -762,8 +762,7 @@ Public Class IntegrationCommFunc
             Loop
             ' Returns the folder-qualified name with the highest suffix found. For example,
             ' with abc.drw.1 and abc.drw.2 present the result is c:\w\abc.drw.2.
-            drwname = proedrw & lastVersion
-            Return drwname
+            Return proedrw & lastVersion
         Else
             Return ""
         End If
