@@ -290,7 +290,7 @@ Public Class IntegrationCommFunc
         Dim sql As String
         Dim sLName As String
         Dim downloadfile As String
-        Dim lprdlc As String
+        Dim localFilePath As String
         Try
             sql = "select *, cadcontent as content from cadpsnworkspace where caduserid='" & g_PdmSystem.CurUser & "' and cadfilename='" & SqlText(cadFilename) & "' and pdmpsnfolder=" & SqlNumber(folderId)
             reader = New BaseDataReader(sql)
@@ -302,10 +302,10 @@ Public Class IntegrationCommFunc
             End If
             '若是客户端的工作目录则先检查客户端文件是否存在，若存在则提示
             If lpdir = g_PdmSystem.WorkFolder Then
-                lprdlc = lpdir & "\" & cadFilename
-                If My.Computer.FileSystem.FileExists(lprdlc) Then
-                    If MsgBox(ResourceComm.GetResourceInfo("M_WorkDirectoryHadFile") & " [" & lprdlc & "]，" & ResourceComm.GetResourceInfo("M_IfCover"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        My.Computer.FileSystem.DeleteFile(lprdlc)
+                localFilePath = lpdir & "\" & cadFilename
+                If My.Computer.FileSystem.FileExists(localFilePath) Then
+                    If MsgBox(ResourceComm.GetResourceInfo("M_WorkDirectoryHadFile") & " [" & localFilePath & "]，" & ResourceComm.GetResourceInfo("M_IfCover"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                        My.Computer.FileSystem.DeleteFile(localFilePath)
                     Else
                         DealDownloadFromWk = ""
                         reader.Close()
@@ -647,15 +647,15 @@ Public Class IntegrationCommFunc
         ' existing bytes.
         Dim cm As New SqlCommand("UPDATETEXT cadpsnworkspace.cadcontent @Pointer @Offset @Delete @Bytes")
         Dim size As Integer = ChunkSize
-        Dim parameter1, parameter2, parameter3 As SqlParameter
+        Dim offsetParameter, bytesParameter, deleteParameter As SqlParameter
         Dim para As SqlParameter
         para = cm.Parameters.Add("@Pointer", SqlDbType.Binary, 16)
         para.Value = pointer
-        parameter2 = cm.Parameters.Add("@Bytes", SqlDbType.Image, size)
-        parameter1 = cm.Parameters.Add("@Offset", SqlDbType.Int, 8)
-        parameter1.Value = 0
-        parameter3 = cm.Parameters.Add("@Delete", SqlDbType.Int, 4)
-        parameter3.Value = 1
+        bytesParameter = cm.Parameters.Add("@Bytes", SqlDbType.Image, size)
+        offsetParameter = cm.Parameters.Add("@Offset", SqlDbType.Int, 8)
+        offsetParameter.Value = 0
+        deleteParameter = cm.Parameters.Add("@Delete", SqlDbType.Int, 4)
+        deleteParameter.Value = 1
         Try
             stream = New FileStream(fileName, FileMode.Open, FileAccess.Read)
             reader = New BinaryReader(stream)  ' Open the disk file.
@@ -664,16 +664,16 @@ Public Class IntegrationCommFunc
             buffer = reader.ReadBytes(size)
             offset = 0
             Do While (buffer.Length > 0)
-                parameter2.Value = buffer
+                bytesParameter.Value = buffer
                 cm.Connection = transaction.Connection
                 cm.Transaction = transaction
                 cm.ExecuteNonQuery()
-                parameter3.Value = 0
+                deleteParameter.Value = 0
                 ' The offset grows by the full block size each time. Only the last block can
                 ' be shorter, so before every call the offset equals the number of bytes
                 ' already sent.
                 offset = offset + size
-                parameter1.Value = offset
+                offsetParameter.Value = offset
                 buffer = reader.ReadBytes(size)
             Loop
             reader.Close()
@@ -733,7 +733,7 @@ Public Class IntegrationCommFunc
     '获得pro/e与系统的关系，返回drw的文件名
     Public Shared Function GetProeDrw(ByVal mainFile As String) As String
         Dim docoid, docVer As String
-        Dim proedrw, dir1 As String
+        Dim proedrw, drwFile As String
         Dim rightversion, lastVersion As Integer
         ' An empty name, or one without a dot, returns Nothing.
         If (mainFile) = "" Or InStrRev(mainFile, ".") <= 0 Then
@@ -746,19 +746,19 @@ Public Class IntegrationCommFunc
         ' example, c:\w\abc.prt. becomes c:\w\abc.drw., so Dir then lists abc.drw.1, abc.drw.2
         ' and so on.
         proedrw = Left(docoid, Len(docoid) - 4) & "drw."
-        dir1 = Dir(proedrw & "*")
-        If dir1 <> "" Then
+        drwFile = Dir(proedrw & "*")
+        If drwFile <> "" Then
             ' The suffix after the last dot is converted to Integer, so the comparison is
             ' numeric and 10 beats 9. A non-numeric suffix throws InvalidCastException.
-            rightversion = Right(dir1, Len(dir1) - InStrRev(dir1, "."))
+            rightversion = Right(drwFile, Len(drwFile) - InStrRev(drwFile, "."))
             lastVersion = rightversion
-            dir1 = Dir()
-            Do While dir1 <> ""
-                rightversion = Right(dir1, Len(dir1) - InStrRev(dir1, "."))
+            drwFile = Dir()
+            Do While drwFile <> ""
+                rightversion = Right(drwFile, Len(drwFile) - InStrRev(drwFile, "."))
                 If rightversion > lastVersion Then
                     lastVersion = rightversion
                 End If
-                dir1 = Dir()
+                drwFile = Dir()
             Loop
             ' Returns the folder-qualified name with the highest suffix found. For example,
             ' with abc.drw.1 and abc.drw.2 present the result is c:\w\abc.drw.2.
@@ -1114,40 +1114,40 @@ Public Class IntegrationCommFunc
     End Sub
     '-----从客户端的mod文件中提取参数
     Public Shared Sub GetParaName(ByRef paraName() As String, ByRef docIdIndex As Integer, ByRef paraNum As Integer)
-        Dim FileName As Integer
-        Dim Y As String
+        Dim fileNumber As Integer
+        Dim line As String
         Dim index As Integer
-        FileName = FreeFile()
+        fileNumber = FreeFile()
         Dim mdlFile As String = IntegrationCommFunc.GetSWPath() & "\" & ResourceComm.GetResourceInfo("M_Three") & ".txt"
         ' FileOpen is outside the Try, so a failed open has nothing to close.
-        FileOpen(FileName, mdlFile, OpenMode.Input)
+        FileOpen(fileNumber, mdlFile, OpenMode.Input)
 
         Try
             index = 0
-            Do While Not EOF(FileName)
+            Do While Not EOF(fileNumber)
 
-                Y = Trim(LineInput(FileName))
+                line = Trim(LineInput(fileNumber))
 
                 ' Only the first recognized section is read, and Exit Do stops the scan.
                 ' paraName must be sized by the caller; an index past its bound throws.
-                Select Case Y
+                Select Case line
 
                     Case "<" & ResourceComm.GetResourceInfoReplace("M_partProperty") & ">"  '"<零件属性>":
 
-                        Do While Y <> "<" & ResourceComm.GetResourceInfo("C_end") & ">"  '"<结束>"
+                        Do While line <> "<" & ResourceComm.GetResourceInfo("C_end") & ">"  '"<结束>"
 
-                            Y = Trim(LineInput(FileName))
+                            line = Trim(LineInput(fileNumber))
 
                             ' The tag line itself is not stored. The line after it is stored,
                             ' and its position becomes docIdIndex.
-                            If Y = "<" & ResourceComm.GetResourceInfo("C_tupro") & ">" Then  '"<图档属性>"
+                            If line = "<" & ResourceComm.GetResourceInfo("C_tupro") & ">" Then  '"<图档属性>"
 
-                                Y = Trim(LineInput(FileName))
+                                line = Trim(LineInput(fileNumber))
                                 docIdIndex = index
                             End If
 
-                            If Y <> "" Then
-                                paraName(index) = Y
+                            If line <> "" Then
+                                paraName(index) = line
                                 index += 1
                             End If
                         Loop
@@ -1158,19 +1158,19 @@ Public Class IntegrationCommFunc
                     Case "<" & ResourceComm.GetResourceInfo("C_detailpro") & ">"  '"<明细属性>"
                         ' A missing end tag makes LineInput read past end of file and throw.
                         ' The file is still closed in Finally.
-                        Y = Trim(LineInput(FileName))
-                        Do While Y <> "<" & ResourceComm.GetResourceInfo("C_end") & ">"  '"<结束>"
+                        line = Trim(LineInput(fileNumber))
+                        Do While line <> "<" & ResourceComm.GetResourceInfo("C_end") & ">"  '"<结束>"
 
-                            If Y <> "" Then
+                            If line <> "" Then
 
                                 ' Keeps the second comma field; for example, a,b,c gives b. A
                                 ' line without a comma throws IndexOutOfRangeException. The
                                 ' end tag is not stored here.
-                                paraName(index) = Split(Y, ",")(1)
+                                paraName(index) = Split(line, ",")(1)
                                 index += 1
                             End If
 
-                            Y = Trim(LineInput(FileName))
+                            line = Trim(LineInput(fileNumber))
                         Loop
                         paraNum = index
                         Exit Do
@@ -1182,7 +1182,7 @@ Public Class IntegrationCommFunc
             Throw ex
 
         Finally
-            FileClose(FileName)
+            FileClose(fileNumber)
 
         End Try
 
