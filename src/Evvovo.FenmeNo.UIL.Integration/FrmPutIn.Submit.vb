@@ -92,16 +92,16 @@ Partial Public Class FrmPutIn
         Dim SubPart As Integer
         Dim nValue As Integer = 0
         If ChkDoc.Checked Then
-            doc = 1
+            doc = createdoc
         End If
         If ChkPart.Checked Then
-            part = 2
+            part = createpart
         End If
         If Me.ChkPartDoc.Checked Then
-            Partdoc = 4
+            Partdoc = createpartdoc
         End If
         If ChkSubPart.Checked Then
-            SubPart = 8
+            SubPart = createsubpart
         End If
 
         nValue = doc + part + Partdoc + SubPart
