@@ -24,7 +24,7 @@ Partial Public Class FrmPutIn
         Dim Result As Boolean
         Result = False
         Dim docId As String
-        Dim ver As Integer
+        Dim catchResult As Integer
 
         ' These fixed paths are where the extraction steps write title-block and BOM output. Later
         ' reads depend on these exact names.
@@ -71,8 +71,8 @@ Partial Public Class FrmPutIn
 
         ' Only a return value of 1 counts as success. Any other value shows a message and returns
         ' False.
-        ver = PDMDeclare.CatchProc(My.Application.Info.DirectoryPath & "\ADINIT.DAT", modFile, Trim(filename))
-        If ver <> 1 Then
+        catchResult = PDMDeclare.CatchProc(My.Application.Info.DirectoryPath & "\ADINIT.DAT", modFile, Trim(filename))
+        If catchResult <> 1 Then
             MsgBox(ResourceComm.GetResourceInfo("M_custeminquestion"), MsgBoxStyle.Information)
             Result = False
             Return Result
@@ -130,11 +130,11 @@ Partial Public Class FrmPutIn
         ' The selection is expected as "Name(Id)" with ")" as its last character. "Drawing(12)"
         ' gives Pos 8, id Mid(9, 11-8-1) = "12" and name "Drawing". Without "(", both fields keep
         ' their earlier values.
-        Dim str1 As String = Trim(docTypeSelName)
-        Pos = InStr(1, str1, "(", CompareMethod.Binary)
+        Dim docTypeText As String = Trim(docTypeSelName)
+        Pos = InStr(1, docTypeText, "(", CompareMethod.Binary)
         If Pos > 0 Then
-            docTypeId = Mid(str1, Pos + 1, Len(str1) - Pos - 1)
-            docTypeName = Mid(str1, 1, Pos - 1)
+            docTypeId = Mid(docTypeText, Pos + 1, Len(docTypeText) - Pos - 1)
+            docTypeName = Mid(docTypeText, 1, Pos - 1)
         End If
 
         Dim schVer As Integer
@@ -334,7 +334,7 @@ L2:
         ModifySubParts = False
 
         Dim partNo As String = id, partName As String = name, idExist As Boolean
-        Dim type As String = sType, num1 As Double = num, remarks As String = strRemark
+        Dim type As String = sType, quantity As Double = num, remarks As String = strRemark
         Dim ver As Integer
         ver = PartCommFunc.GetPartVer(partNo, idExist, "")
 
@@ -356,7 +356,7 @@ L2:
                 PartCommFunc.UpdatePart(partNo, ver, colAttr, colValues, type, partName, objectId)
             End If
         End If
-        objPart.AddSubWithViewType(partNo, 0, num1, colBomAttr, colBomAttrValue, SerialNo, True)
+        objPart.AddSubWithViewType(partNo, 0, quantity, colBomAttr, colBomAttrValue, SerialNo, True)
         Return True
 L0:
         Return ModifySubParts
