@@ -52,7 +52,7 @@ Partial Public Class FrmPutIn
 
         ' An error while copying columns stops the update, and False is returned.
         Try
-            Dim strKey, strFieldName As String
+            Dim strKey, strDataType As String
             ' Column 0 is skipped here; its text goes to EvvovoObjectId after the loop.
             For intColIndex = 1 To lvDoc.Columns.Count - 1
                 If lvDoc.Columns(intColIndex).Name = "drwfilename" Then
@@ -70,8 +70,8 @@ Partial Public Class FrmPutIn
                             propDocument("filename").Value = strFileName
                         End If
                     Else
-                        strFieldName = propDocument(lvDoc.Columns(intColIndex).Name).DataType
-                        If strFieldName = "varchar" Or strFieldName = "char" Or strFieldName = "text" Or strFieldName = "datetime" Then
+                        strDataType = propDocument(lvDoc.Columns(intColIndex).Name).DataType
+                        If strDataType = "varchar" Or strDataType = "char" Or strDataType = "text" Or strDataType = "datetime" Then
                             propDocument(lvDoc.Columns(intColIndex).Name).Value = lvDoc.Items(itemIndex - 1).SubItems(intColIndex).Text
                         Else
                             ' Non-text fields are written only when the cell is numeric; otherwise
@@ -116,9 +116,9 @@ Partial Public Class FrmPutIn
         propDocument.ClsId = strTypeId
         propDocument.ClassName = clsname
         propDocument.ClassprosInitialize("")
-        Dim strFieldName As String = propDocument(PropID).DataType
+        Dim strDataType As String = propDocument(PropID).DataType
         ' datetime counts as text here, as in ModifyDoc.
-        If strFieldName = "varchar" Or strFieldName = "char" Or strFieldName = "text" Or strFieldName = "datetime" Then
+        If strDataType = "varchar" Or strDataType = "char" Or strDataType = "text" Or strDataType = "datetime" Then
             Return True
         Else
             Return False
@@ -333,7 +333,7 @@ CreateNewDocEnd:
         Dim bomheadinformation, bodyinformation As String
         Dim eb1 As CAXAINFOLib.EBInfo = New CAXAINFOLib.EBInfo
         Dim tempvariant As String '将抓取的Caxa文件头放入临时变量
-        Dim aa As String
+        Dim bomRow As String
         Dim sw2 As IO.StreamWriter = Nothing
         Dim blnOpened As Boolean = False
         Try
@@ -359,14 +359,14 @@ CreateNewDocEnd:
             sw2.WriteLine(Soufile)
             sw2.WriteLine("headb") '使用写头文件的函数
             sw2.WriteLine(tempnum)
-            Dim aaa As String
+            Dim headerEntry As String
             ' Header entries are separated by "&" and each is "key^value", written as two lines.
             ' For example "A^1&B^2" gives A, 1, B, 2. An entry without "^" is dropped.
             While InStr(tempvariant, "&") > 0
-                aaa = Strings.Left(tempvariant, InStr(tempvariant, "&") - 1)
-                If InStr(aaa, "^") > 0 Then
-                    sw2.WriteLine(Strings.Left(aaa, InStr(aaa, "^") - 1))
-                    sw2.WriteLine(Strings.Right(aaa, Len(aaa) - InStr(aaa, "^")))
+                headerEntry = Strings.Left(tempvariant, InStr(tempvariant, "&") - 1)
+                If InStr(headerEntry, "^") > 0 Then
+                    sw2.WriteLine(Strings.Left(headerEntry, InStr(headerEntry, "^") - 1))
+                    sw2.WriteLine(Strings.Right(headerEntry, Len(headerEntry) - InStr(headerEntry, "^")))
                 End If
                 tempvariant = Strings.Right(tempvariant, Len(tempvariant) - InStr(tempvariant, "&"))
             End While
@@ -401,12 +401,12 @@ CreateNewDocEnd:
             ' d.
             While InStr(bodyinformation, "&") > 0
                 sw2.WriteLine("---->" & num)
-                aa = Strings.Left(bodyinformation, InStr(bodyinformation, "&") - 1)
-                While InStr(aa, "^") > 0
-                    sw2.WriteLine(Strings.Left(aa, InStr(aa, "^") - 1))
-                    aa = Strings.Right(aa, Len(aa) - InStr(aa, "^"))
+                bomRow = Strings.Left(bodyinformation, InStr(bodyinformation, "&") - 1)
+                While InStr(bomRow, "^") > 0
+                    sw2.WriteLine(Strings.Left(bomRow, InStr(bomRow, "^") - 1))
+                    bomRow = Strings.Right(bomRow, Len(bomRow) - InStr(bomRow, "^"))
                 End While
-                sw2.WriteLine(aa)
+                sw2.WriteLine(bomRow)
                 bodyinformation = Strings.Right(bodyinformation, Len(bodyinformation) - InStr(bodyinformation, "&"))
                 num = num + 1
             End While
