@@ -39,9 +39,9 @@ Partial Public Class FrmPutIn
         fType = g_FileType.GetFileType(SoftUseStyle.Soft, "createsoft")
         filetype = fType.fileId
 
-        Dim docPathName As String, message As String, num As Integer
+        Dim checkedOutOid As String, checkedOutTypeId As String, checkedOutVer As Integer
         If SoftUseStyle.IsTwoDimension Then
-            Call IsCheckOutDoc(strDocfilename, docPathName, num, message)
+            Call IsCheckOutDoc(strDocfilename, checkedOutOid, checkedOutVer, checkedOutTypeId)
             Me.ChkDoc.Enabled = True
             Me.ChkPart.Enabled = True
             Me.ChkPartDoc.Enabled = True
@@ -127,21 +127,21 @@ L0:
         partSets = New Collection
         '   将strItemFilename中的数据读入 partArray
         Dim intLoc1 As Integer
-        Dim strx As String
-        Dim stry As String
+        Dim strRest As String
+        Dim strEntry As String
         intLoc1 = InStr(strItemFilename, "<&&>")
-        strx = strItemFilename
+        strRest = strItemFilename
         Do While intLoc1 > 0
-            stry = Microsoft.VisualBasic.Left(strx, intLoc1 - 1)
-            Call analyseStr(stry)
+            strEntry = Microsoft.VisualBasic.Left(strRest, intLoc1 - 1)
+            Call analyseStr(strEntry)
 
             ' Drops the text up to and including the 4-character "<&&>" separator. Example:
             ' "ab<&&>cd" gives intLoc1 = 3 and 8 - 3 - 3 = 2, so "cd" remains.
-            strx = Microsoft.VisualBasic.Right(strx, Len(strx) - intLoc1 - 3)
-            intLoc1 = InStr(strx, "<&&>")
+            strRest = Microsoft.VisualBasic.Right(strRest, Len(strRest) - intLoc1 - 3)
+            intLoc1 = InStr(strRest, "<&&>")
         Loop
-        stry = strx
-        Call analyseStr(stry)
+        strEntry = strRest
+        Call analyseStr(strEntry)
         intLoc1 = InStr(strBomFileName, "<$@$>")
         If intLoc1 > 0 Then
             '修改为操作strBomFileName
@@ -151,16 +151,16 @@ L0:
             partArrayTemp(0, 2) = "1"
             ' "<$@$>" is 5 characters, hence the extra -4. Text before the first separator is
             ' skipped, and row 0 is filled from the first part record instead.
-            strx = Microsoft.VisualBasic.Right(strBomFileName, Len(strBomFileName) - intLoc1 - 4)
-            intLoc1 = InStr(strx, "<$@$>")
+            strRest = Microsoft.VisualBasic.Right(strBomFileName, Len(strBomFileName) - intLoc1 - 4)
+            intLoc1 = InStr(strRest, "<$@$>")
             partArrayNum = 1
             Do While intLoc1 > 0
-                stry = Microsoft.VisualBasic.Left(strx, intLoc1 - 1)
-                Call analyseBom(stry)
-                strx = Microsoft.VisualBasic.Right(strx, Len(strx) - intLoc1 - 4)
-                intLoc1 = InStr(strx, "<$@$>")
+                strEntry = Microsoft.VisualBasic.Left(strRest, intLoc1 - 1)
+                Call analyseBom(strEntry)
+                strRest = Microsoft.VisualBasic.Right(strRest, Len(strRest) - intLoc1 - 4)
+                intLoc1 = InStr(strRest, "<$@$>")
             Loop
-            Call analyseBom(strx)
+            Call analyseBom(strRest)
         Else
             partArrayTemp(0, 0) = partSets.Item(1)(0)
             partArrayTemp(0, 1) = "0"
@@ -212,20 +212,20 @@ L0:
         NameToPindex.Add(tempArray)
     End Sub
     Private Sub analyseBom(ByVal strBom As String)
-        Dim tempst, goalst As String, num As String
+        Dim tempst, childKey As String, num As String
         Dim partName As String, parentName As String
         Dim i As Integer
         Dim tempLoc As Integer
         tempLoc = InStr(strBom, "@->")
         ' A BOM entry reads child key "@->" parent key "@->" quantity. If a key appears more than
         ' once in NameToPindex, the last match wins.
-        goalst = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
+        childKey = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
         strBom = Microsoft.VisualBasic.Right(strBom, Len(strBom) - tempLoc - 2)
         tempLoc = InStr(strBom, "@->")
         tempst = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
         num = Microsoft.VisualBasic.Right(strBom, Len(strBom) - tempLoc - 2)
         For i = 1 To NameToPindex.Count
-            If NameToPindex.Item(i)(0) = goalst Then
+            If NameToPindex.Item(i)(0) = childKey Then
                 partName = NameToPindex.Item(i)(1)
             End If
             If NameToPindex.Item(i)(0) = tempst Then
