@@ -35,7 +35,7 @@ Partial Public Class FrmPutIn
         Dim docContentX As DocContent
 
         Dim partIsExisted As Boolean
-        Dim strPartCode As String
+        Dim strTypeText As String
         Dim LvpItem As New ListViewItem
         Dim strName As String
         Dim firstCharacter As String
@@ -48,7 +48,7 @@ Partial Public Class FrmPutIn
         Dim CheckoutTime As String
         Dim remarkIsEx As Boolean
         Dim remark As String
-        Dim Username As String
+        Dim partIdSet As String
         Dim partTypeSet As String
         Dim i As Integer
         Dim k As Integer
@@ -185,25 +185,25 @@ Partial Public Class FrmPutIn
             remark = LvpItem.SubItems(LvPart.Columns("remark").Index).Text
         End If
 
-        Username = BrlCommFunc.GetUserOption("system", "system", "PartIdSet")
+        partIdSet = BrlCommFunc.GetUserOption("system", "system", "PartIdSet")
         ' "2" always replaces the number with a new code; "3" does so only when the title gave
         ' none. The document item takes the same number.
-        If Username = "2" Then    '2--工具生成模式
+        If partIdSet = "2" Then    '2--工具生成模式
             LvpItem.Text = OrdinalCode.GetCode("3")
             If lvDoc.Items.Count > 0 Then lvDoc.Items(0).Text = LvpItem.Text
-        ElseIf Username = "3" Then '3--标题存在模式
+        ElseIf partIdSet = "3" Then '3--标题存在模式
             If LvpItem.Text = "" Then  '如果标题中不存在，则直接使用编码工具获取编号
                 LvpItem.Text = OrdinalCode.GetCode("3")
                 If lvDoc.Items.Count > 0 Then lvDoc.Items(0).Text = LvpItem.Text
             End If
         End If
 
-        strPartCode = LvpItem.SubItems(typeTag).Text
+        strTypeText = LvpItem.SubItems(typeTag).Text
         partTypeSet = BrlCommFunc.GetUserOption("system", "system", "CatchPartTypeSet")
 
         ' The type is derived when CatchPartTypeSet is "2" or the type cell is empty. A
         ' characteristic column missing from the list counts as "".
-        If partTypeSet = "2" Or strPartCode = "" Then
+        If partTypeSet = "2" Or strTypeText = "" Then
             If LvPart.Columns.ContainsKey(firstCharacter) = True Then
                 ChaFirstData = LvpItem.SubItems(LvPart.Columns(firstCharacter).Index).Text
             Else
@@ -286,16 +286,16 @@ Partial Public Class FrmPutIn
                 End If
             Next
 
-            If Username = "2" Then   '2--工具生成模式
+            If partIdSet = "2" Then   '2--工具生成模式
                 LvpItem.Text = OrdinalCode.GetCode("3")
-            ElseIf Username = "3" Then '3--标题存在模式
+            ElseIf partIdSet = "3" Then '3--标题存在模式
                 If LvpItem.Text = "" Then  '如果标题中不存在，则直接使用编码工具获取编号
                     LvpItem.Text = OrdinalCode.GetCode("3")
                 End If
             End If
 
-            strPartCode = LvpItem.SubItems(typeTag).Text
-            If partTypeSet = "2" Or strPartCode = "" Then
+            strTypeText = LvpItem.SubItems(typeTag).Text
+            If partTypeSet = "2" Or strTypeText = "" Then
                 If LvPart.Columns.ContainsKey(firstCharacter) = True Then
                     ChaFirstData = LvpItem.SubItems(LvPart.Columns(firstCharacter).Index).Text
                 Else
@@ -328,18 +328,18 @@ Partial Public Class FrmPutIn
 
         '检测零件是否已存在，设置已经存在时的零件为红色
         For k = 0 To LvPart.Items.Count - 1
-            Dim partName As String
+            Dim partNo As String
             ' Only SetOnlyValue sets Name, so a part with an empty type keeps an empty Name
             ' here.
-            partName = LvPart.Items(k).Name
-            Dim partId As Integer
-            partId = 0
+            partNo = LvPart.Items(k).Name
+            Dim partVer As Integer
+            partVer = 0
 
-            Dim partStatus As String
-            Dim partOid As String
-            partOid = ""
+            Dim dbId As String
+            Dim holder As String
+            holder = ""
 
-            partIsExisted = PartCommFunc.CheckPartForExist(partName, partId, partOid, partStatus)
+            partIsExisted = PartCommFunc.CheckPartForExist(partNo, partVer, holder, dbId)
             If partIsExisted Then
                 ' An existing part turns red unless CheckObjEdit returns True for it.
                 If Not BrlCommFunc.CheckObjEdit(LvPart.Items(k).Name, CheckoutStatus, CheckoutUser, CheckoutTime, True) Then     '如果零件没有存在未签入但已经检出的文档，则将零件项变为红色
