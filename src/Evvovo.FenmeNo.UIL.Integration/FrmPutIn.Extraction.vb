@@ -75,17 +75,17 @@ Partial Public Class FrmPutIn
 
         '调用run_ugtopv.bat来转换排版文件
         'run_ugtopv.bat zfj.exp -honour_structure  -config="D:\UGII\PVTRANS\tessUG.config" -force_output_dir="D:\UGII"
-        Dim RU As New System.Diagnostics.ProcessStartInfo(exePath, _
+        Dim startInfo As New System.Diagnostics.ProcessStartInfo(exePath, _
         """" & fileName & """ -honour_structure " & _
            " -config=""" & configPath & """ -force_output_dir=""" & outputdir & """")
 
-        RU.WindowStyle = ProcessWindowStyle.Hidden
-        Dim OCRProcess As Process
-        OCRProcess = Process.Start(RU)
+        startInfo.WindowStyle = ProcessWindowStyle.Hidden
+        Dim translateProcess As Process
+        translateProcess = Process.Start(startInfo)
         ' Blocks until the batch file ends, so the converted output is in place before the caller
         ' continues.
-        OCRProcess.WaitForExit()
-        OCRProcess.Dispose()
+        translateProcess.WaitForExit()
+        translateProcess.Dispose()
         Return ""
     End Function
 #End Region
