@@ -82,7 +82,7 @@ Partial Public Class FrmPutIn
 
         Dim proc As System.Diagnostics.Process
 
-        Dim Drving, driv As String
+        Dim rarArgs, parentDir As String
 
         Dim WinRarPath As String
 
@@ -105,11 +105,11 @@ Partial Public Class FrmPutIn
         ' A further backslash in the parent directory means it is not a drive root, so recursion
         ' (-r) and stored-path exclusion (-ep) are added.
         If InStr(bodyFileNameRFullPath, "\", CompareMethod.Binary) > 0 Then
-            driv = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
-            If InStr(driv, "\") > 0 Then
-                Drving = " a  -r -ep "
+            parentDir = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
+            If InStr(parentDir, "\") > 0 Then
+                rarArgs = " a  -r -ep "
             Else
-                Drving = " a  "
+                rarArgs = " a  "
             End If
         End If
 
@@ -119,7 +119,7 @@ Partial Public Class FrmPutIn
             Kill(bodyFileNameR)
         End If
 
-        proc = System.Diagnostics.Process.Start(WinRarPath, Drving & " """ & bodyFileNameR & """ """ & crtlFileNamePath & """")
+        proc = System.Diagnostics.Process.Start(WinRarPath, rarArgs & " """ & bodyFileNameR & """ """ & crtlFileNamePath & """")
         ' Blocks the calling thread until WinRAR exits.
         proc.WaitForExit()
     End Function
@@ -133,14 +133,14 @@ Partial Public Class FrmPutIn
         Dim bodyFileNameR As String
         Dim crtlFileName As String = ""
         Dim crtlFileNamePath As String = ""
-        Dim driv As String
+        Dim parentDir As String
         Dim bodyFileNameRFullPath As String
         Dim bodyFileNameLFullPath As String
         Dim fileListFileName As String
         Dim fileListFileNameFullPath As String
         Dim fileListWriter As IO.StreamWriter
         Dim proc As System.Diagnostics.Process
-        Dim Drving As String
+        Dim rarArgs As String
         Dim WinRarPath As String
         TranslateZIP = ""
         fileListFileName = "zipFileList.lst"
@@ -161,11 +161,11 @@ Partial Public Class FrmPutIn
         End If
 
         If InStr(bodyFileNameRFullPath, "\", CompareMethod.Binary) > 0 Then
-            driv = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
-            If InStr(driv, "\") > 0 Then
-                Drving = " a  -r -ep "
+            parentDir = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
+            If InStr(parentDir, "\") > 0 Then
+                rarArgs = " a  -r -ep "
             Else
-                Drving = " a  "
+                rarArgs = " a  "
             End If
         End If
 
@@ -191,7 +191,7 @@ Partial Public Class FrmPutIn
         End If
         ' The "@" prefix makes WinRAR read the files to pack from the list file, one path per
         ' line.
-        proc = System.Diagnostics.Process.Start(WinRarPath, Drving & " """ & bodyFileNameR & """ ""@" & fileListFileNameFullPath & """")
+        proc = System.Diagnostics.Process.Start(WinRarPath, rarArgs & " """ & bodyFileNameR & """ ""@" & fileListFileNameFullPath & """")
         proc.WaitForExit()
     End Function
 
@@ -206,7 +206,7 @@ Partial Public Class FrmPutIn
         Dim crtlFileName As String = ""
         Dim crtlFileNamePath As String = ""
 
-        Dim driv As String
+        Dim parentDir As String
 
         Dim bodyFileNameRFullPath As String
         Dim bodyFileNameLFullPath As String
@@ -217,7 +217,7 @@ Partial Public Class FrmPutIn
         Dim fileListWriter As IO.StreamWriter
         Dim proc As System.Diagnostics.Process
 
-        Dim Drving As String
+        Dim rarArgs As String
 
         Dim WinRarPath As String
         TranslateDRWZIP = ""
@@ -240,11 +240,11 @@ Partial Public Class FrmPutIn
         End If
 
         If InStr(bodyFileNameRFullPath, "\", CompareMethod.Binary) > 0 Then
-            driv = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
-            If InStr(driv, "\") > 0 Then
-                Drving = " a  -r -ep "
+            parentDir = Microsoft.VisualBasic.Left(bodyFileNameRFullPath, InStrRev(bodyFileNameRFullPath, "\") - 1)
+            If InStr(parentDir, "\") > 0 Then
+                rarArgs = " a  -r -ep "
             Else
-                Drving = " a  "
+                rarArgs = " a  "
             End If
         End If
 
@@ -268,7 +268,7 @@ Partial Public Class FrmPutIn
             Kill(bodyFileNameR)
         End If
 
-        proc = System.Diagnostics.Process.Start(WinRarPath, Drving & " """ & bodyFileNameR & """ ""@" & fileListFileNameFullPath & """")
+        proc = System.Diagnostics.Process.Start(WinRarPath, rarArgs & " """ & bodyFileNameR & """ ""@" & fileListFileNameFullPath & """")
         proc.WaitForExit()
     End Function
     ''' <summary>
