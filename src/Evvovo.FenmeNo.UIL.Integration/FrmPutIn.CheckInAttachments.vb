@@ -159,13 +159,13 @@ Partial Public Class FrmPutIn
 
         If IntegrationCommFunc.SoftUseStyle.Soft = "UNIGRAPHICS" And LCase(fType.attachView) = "jt" Then
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            Dim str As String
-            str = TranslateJT(strDocfilename)
+            Dim strTranslateMsg As String
+            strTranslateMsg = TranslateJT(strDocfilename)
             Me.Cursor = System.Windows.Forms.Cursors.Default
             ' A non-empty result is the translator's error message, and the check-in stops before
             ' any database work.
-            If str <> "" Then
-                MsgBox(str, MsgBoxStyle.Information)
+            If strTranslateMsg <> "" Then
+                MsgBox(strTranslateMsg, MsgBoxStyle.Information)
                 taskProg.EndProgress()
                 Exit Sub
             End If
@@ -320,10 +320,10 @@ Partial Public Class FrmPutIn
                             strTranslateFile = Strings.Left(strDocfilename, InStrRev(strDocfilename, ".")) & fType.attachView
                         Else
                             If blnZIPForFolder Then
-                                Dim strstrTranslatefile As String
-                                strstrTranslatefile = TranslateZIPForFolder(strDocfilename)
-                                If strstrTranslatefile <> "" Then
-                                    MsgBox(strstrTranslatefile, MsgBoxStyle.Information)
+                                Dim strTranslateMsg As String
+                                strTranslateMsg = TranslateZIPForFolder(strDocfilename)
+                                If strTranslateMsg <> "" Then
+                                    MsgBox(strTranslateMsg, MsgBoxStyle.Information)
                                     taskProg.EndProgress()
                                     GoTo errExit
                                 End If

@@ -68,7 +68,7 @@ Partial Public Class FrmPutIn
         Dim intSldSub As Integer
         Dim tempstr As String
         Dim itemNameDoc As String
-        Dim strFileNamePro As String
+        Dim strDrwZipMsg As String
         Dim strTranslateMsg As String
 
         For i = 0 To lvDoc.Items.Count - 1
@@ -214,10 +214,10 @@ Partial Public Class FrmPutIn
                                 ' An empty result means the conversion worked. The zip is then
                                 ' expected under "_DRW" with a "_DRW.zip" suffix, and if it is
                                 ' missing it is simply not uploaded.
-                                strFileNamePro = TranslateDRWZIP(pictureName)
-                                If strFileNamePro <> "" Then
+                                strDrwZipMsg = TranslateDRWZIP(pictureName)
+                                If strDrwZipMsg <> "" Then
                                     utTask.EndProgress()
-                                    MsgBox(strFileNamePro, MsgBoxStyle.Information)
+                                    MsgBox(strDrwZipMsg, MsgBoxStyle.Information)
                                     GoTo FuncErrorDeal
                                 Else
                                     GetFilePathAndFileName(pictureName, strFilePath_DRW, strFileName_DRW)
@@ -288,10 +288,10 @@ Partial Public Class FrmPutIn
                                     GoTo FuncErrorDeal
                                 Else
                                     If SoftUseStyle.Soft = "PROENGINEER" Then
-                                        strFileNamePro = TranslateDRWZIP(pictureName)
-                                        If strFileNamePro <> "" Then
+                                        strDrwZipMsg = TranslateDRWZIP(pictureName)
+                                        If strDrwZipMsg <> "" Then
                                             utTask.EndProgress()
-                                            MsgBox(strFileNamePro, MsgBoxStyle.Information)
+                                            MsgBox(strDrwZipMsg, MsgBoxStyle.Information)
                                             GoTo FuncErrorDeal
                                         Else
                                             GetFilePathAndFileName(pictureName, strFilePath_DRW, strFileName_DRW)

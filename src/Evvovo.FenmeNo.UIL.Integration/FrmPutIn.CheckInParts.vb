@@ -83,8 +83,8 @@ Partial Public Class FrmPutIn
         Dim strDefine As String = BrlCommFunc.GetUserOption("system", "system", "PartTypeUpdateSet") '取用户选项之值
         Dim strDocPath As String = ""
         Dim strDRWPath As String = ""
-        Dim strSetPre As String = ""
-        Dim strRefVersionId As String
+        Dim strTranslateMsg As String = ""
+        Dim strDrwZipMsg As String
         Dim strRealDocVerId As String
         Dim strAttachmentFilename As String
         Dim strCheckOutAttach As String
@@ -161,10 +161,10 @@ Partial Public Class FrmPutIn
         If IntegrationCommFunc.SoftUseStyle.Soft = "UNIGRAPHICS" And LCase(fType.attachView) = "jt" Then
 
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            strSetPre = TranslateJT(strDocfilename)
+            strTranslateMsg = TranslateJT(strDocfilename)
             Me.Cursor = System.Windows.Forms.Cursors.Default
-            If strSetPre <> "" Then
-                MsgBox(strSetPre, MsgBoxStyle.Information)
+            If strTranslateMsg <> "" Then
+                MsgBox(strTranslateMsg, MsgBoxStyle.Information)
                 tp.EndProgress()
                 Exit Sub
             End If
@@ -172,9 +172,9 @@ Partial Public Class FrmPutIn
 
         '电子档是ZIP的，开始处理转换上传
         If IntegrationCommFunc.SoftUseStyle.Soft = "PROENGINEER" And LCase(fType.attachView) = "zip" Then
-            strSetPre = TranslateZIP(strDocfilename)
-            If strSetPre <> "" Then
-                MsgBox(strSetPre, MsgBoxStyle.Information)
+            strTranslateMsg = TranslateZIP(strDocfilename)
+            If strTranslateMsg <> "" Then
+                MsgBox(strTranslateMsg, MsgBoxStyle.Information)
                 tp.EndProgress()
                 Exit Sub
             End If
@@ -337,10 +337,10 @@ Partial Public Class FrmPutIn
                             End If
                             If IntegrationCommFunc.SoftUseStyle.Soft = "PROENGINEER" Then
                                 '2012-7-10 将已经压缩过的二维图上传到文件服务器
-                                strRefVersionId = TranslateDRWZIP(strAttachmentFilename)  '压缩图纸文件
-                                If strRefVersionId <> "" Then
+                                strDrwZipMsg = TranslateDRWZIP(strAttachmentFilename)  '压缩图纸文件
+                                If strDrwZipMsg <> "" Then
                                     tp.EndProgress()
-                                    MsgBox(strRefVersionId, MsgBoxStyle.Information)
+                                    MsgBox(strDrwZipMsg, MsgBoxStyle.Information)
                                     GoTo DBError2
                                 End If
                                 GetFilePathAndFileName(strAttachmentFilename, strDocPath, strDRWPath)
@@ -412,10 +412,10 @@ Partial Public Class FrmPutIn
                                 End If
                                 If IntegrationCommFunc.SoftUseStyle.Soft = "PROENGINEER" Then
                                     '2012-7-10 将已经压缩过的二维图上传到文件服务器
-                                    strRefVersionId = TranslateDRWZIP(strAttachmentFilename)   '压缩图纸文件
-                                    If strRefVersionId <> "" Then
+                                    strDrwZipMsg = TranslateDRWZIP(strAttachmentFilename)   '压缩图纸文件
+                                    If strDrwZipMsg <> "" Then
                                         tp.EndProgress()
-                                        MsgBox(strRefVersionId, MsgBoxStyle.Information)
+                                        MsgBox(strDrwZipMsg, MsgBoxStyle.Information)
                                         GoTo DBError2
                                     End If
                                     GetFilePathAndFileName(strAttachmentFilename, strDocPath, strDRWPath)
