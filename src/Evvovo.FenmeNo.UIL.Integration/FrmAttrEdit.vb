@@ -132,7 +132,7 @@ Public Class FrmAttrEdit
                 DataGridViewAttr.Rows(0).Cells(1).Value = arr(0)
                 DataGridViewAttr.Rows(1).Cells(1).Value = arr(2)
 
-                Dim s0 As String
+                Dim customerName As String
                 Dim i, j As Integer
                 Dim pdm As New PDMPart
                 pdm.PartID = arr(10)
@@ -147,12 +147,12 @@ Public Class FrmAttrEdit
                 For i = 1 To UBound(dictArr)
                     If dictArr(i).type = "2" Then
                         If dictArr(i).systemName <> "" And dictArr(i).systemName <> "id" And dictArr(i).systemName <> "name" Then
-                            s0 = dictArr(i).customerName
+                            customerName = dictArr(i).customerName
                             tmpStr = pdm.GetValue(dictArr(i).systemName)
                             If tmpStr <> "" Then
                                 ' Only the first row with a matching title is filled.
                                 For j = 2 To (DataGridViewAttr.Rows.Count - 1)
-                                    If CStr(DataGridViewAttr.Rows(j).Cells(0).Value) = s0 Then
+                                    If CStr(DataGridViewAttr.Rows(j).Cells(0).Value) = customerName Then
                                         DataGridViewAttr.Rows(j).Cells(1).Value = tmpStr
                                         Exit For
                                     End If
@@ -251,22 +251,22 @@ Public Class FrmAttrEdit
     Private Sub SetOnlyValue(ByVal typeId As String, ByVal clsId As String)
 
         Dim cmdText As String = "("
-        Dim cmdText0 As String = ""
+        Dim propValues As String = ""
         Dim collValue As Collection = BrlCommFunc.GetAllOnlyProp(clsId)
 
         cmdText = "("
-        cmdText0 = ""
+        propValues = ""
         For Each val As String In collValue
             ' For properties A and B this builds
             ' "(iif(isnull(A),'',trim(cstr(A)))+'@#$%'+...+'@#$%'+)". The trailing "+" is cut
             ' below.
             cmdText = cmdText + "iif(isnull(" + val + "),'',trim(cstr(" + val + ")))+'@#$%'+"
             If systemNameCol.Contains(val) Then
-                cmdText0 = cmdText0 & CStr(DataGridViewAttr.Rows(systemNameCol.Item(val)).Cells(1).Value) & "@#$%"
+                propValues = propValues & CStr(DataGridViewAttr.Rows(systemNameCol.Item(val)).Cells(1).Value) & "@#$%"
             Else
-                ' A property with no grid row still adds an empty segment, so cmdText0 keeps the
+                ' A property with no grid row still adds an empty segment, so propValues keeps the
                 ' same positions as cmdText.
-                cmdText0 = cmdText0 + "@#$%"
+                propValues = propValues + "@#$%"
             End If
         Next
 
@@ -276,7 +276,7 @@ Public Class FrmAttrEdit
         Dim ifOnly As Boolean
         Dim partNumberValue As String = ""
         Dim exceptionValue As String = ""
-        ifOnly = BrlCommFunc.PropValueIsOnly(typeId, clsId, cmdText, cmdText0, partNumberValue, exceptionValue)
+        ifOnly = BrlCommFunc.PropValueIsOnly(typeId, clsId, cmdText, propValues, partNumberValue, exceptionValue)
 
         ' A duplicate overwrites row 0 with exceptionValue. A unique set gets a new code only if
         ' row 0 is blank.
