@@ -107,10 +107,10 @@ Public Class FrmDocAttrEdit
         Me.Icon = ResourceComm.GetResourceICO("ICO_SYSTEM")
     End Sub
     Private Sub InitCboDocType()
-        Dim TypeCode As String
+        Dim fileExt As String
         If Oper = PDMGlobal.OpType.Add Then
-            TypeCode = Microsoft.VisualBasic.Right(fileName, Len(fileName) - InStrRev(fileName, "."))
-            fileTypeId = Define.g_FileType.GetFileType(TypeCode, "ext").fileId
+            fileExt = Microsoft.VisualBasic.Right(fileName, Len(fileName) - InStrRev(fileName, "."))
+            fileTypeId = Define.g_FileType.GetFileType(fileExt, "ext").fileId
         End If
 
     End Sub

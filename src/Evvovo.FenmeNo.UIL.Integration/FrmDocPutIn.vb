@@ -16,12 +16,12 @@ Public Class FrmDocPutIn
     ''' The folder is saved on every close, including Cancel, so the next session reopens it.
     ''' </summary>
     Private Sub FrmDocPutIn_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim intFolder As String
+        Dim folderId As String
 
         If Me.FolderTree1.Text <> "" Then
-            intFolder = Me.FolderTree1.Tag.ToString
+            folderId = Me.FolderTree1.Tag.ToString
             PDMDeclare.WritePrivateProfileString(Me.Name & "__folder", "name", Me.FolderTree1.Text, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
-            PDMDeclare.WritePrivateProfileString(Me.Name & "__folder", "id", intFolder, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
+            PDMDeclare.WritePrivateProfileString(Me.Name & "__folder", "id", folderId, My.Application.Info.DirectoryPath & "\FenmeNoConfig.ini")
         End If
     End Sub
 

@@ -52,7 +52,7 @@ Public Class FrmDownLoadParas
         tempdocoid = docTypeSelId
 
         Dim tempFile As String
-        Dim pFile As String
+        Dim localPath As String
         ' The type's own template is "<id>_structure". When GetDrwFile returns "", the shared
         ' default template is used.
         tempFile = tempdocoid & "_structure"
@@ -63,14 +63,14 @@ Public Class FrmDownLoadParas
         End If
         filetype = Mid(fileName, InStrRev(fileName, ".") + 1)
         If IntegrationCommFunc.SoftUseStyle.IsTwoDimension Then
-            pFile = My.Application.Info().DirectoryPath
+            localPath = My.Application.Info().DirectoryPath
             localFileName = "structure.mod"
         Else
-            pFile = IntegrationCommFunc.GetSWPath()
+            localPath = IntegrationCommFunc.GetSWPath()
             localFileName = ResourceComm.GetResourceInfo("M_Three") & ".txt"
         End If
         ' IsLoad is set before Dispose so the caller can read the result after the dialog is gone.
-        If DocCommFunc.GetFileToLocal(tempFile, localFileName, "1111", False, "", pFile, "") = True Then
+        If DocCommFunc.GetFileToLocal(tempFile, localFileName, "1111", False, "", localPath, "") = True Then
             IsLoad = True
             Dispose()
         Else

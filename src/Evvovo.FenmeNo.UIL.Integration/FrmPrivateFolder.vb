@@ -299,15 +299,15 @@ ErrorHandler:
 
     Private Sub mnuPsnEditFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPsnEditFolder.Click
         Try
-            Dim fileName As String
+            Dim folderName As String
             Dim folderId As Integer
-            Dim orgId As Integer
+            Dim folderParentId As Integer
 
             Dim treeNode As TreeNode
 
             treeNode = tvPsn.SelectedNode.Parent
             ' The parent folder id is passed along with the id of the folder being renamed.
-            orgId = CInt(Microsoft.VisualBasic.Right(treeNode.Name, Len(treeNode.Name) - 7))
+            folderParentId = CInt(Microsoft.VisualBasic.Right(treeNode.Name, Len(treeNode.Name) - 7))
             folderId = CInt(Microsoft.VisualBasic.Right(tvPsn.SelectedNode.Name, Len(tvPsn.SelectedNode.Name) - 7))
 
             Dim fNew As New Evvovo.FenmeNo.UIL.Common.FrmInputName
@@ -316,15 +316,15 @@ ErrorHandler:
             fNew.StrMsg = ResourceComm.GetResourceInfo("M_InputFilesNm")
             fNew.StrInput = tvPsn.SelectedNode.Text
             If fNew.ShowDialog() = DialogResult.OK Then
-                fileName = fNew.StrInput
+                folderName = fNew.StrInput
             Else
                 Exit Sub
             End If
 
             ' An empty name leaves the folder unchanged.
-            If fileName <> "" Then
-                If IntegrationCommFunc.DealMnuPsnEdit(fileName, orgId, folderId) = True Then
-                    tvPsn.SelectedNode.Text = fileName
+            If folderName <> "" Then
+                If IntegrationCommFunc.DealMnuPsnEdit(folderName, folderParentId, folderId) = True Then
+                    tvPsn.SelectedNode.Text = folderName
                 End If
             End If
 
