@@ -187,9 +187,9 @@ Public Class FenmeNoIface
 
         ''系统文件（如任务文件、比较结果文件、打印文件等）直接入库
         If bSysfile = True Then
-            Dim myZr As New FrmDocPutIn
-            myZr.fileName = fileName
-            myZr.ShowDialog()
+            Dim myFrmDocPutIn As New FrmDocPutIn
+            myFrmDocPutIn.fileName = fileName
+            myFrmDocPutIn.ShowDialog()
             Exit Function
         End If
 
@@ -503,14 +503,14 @@ listening:
 
 #Region "protel"
     Private Sub ProcessUg(ByVal strInput As String)
-        Dim njxz As String
+        Dim partListText As String
 
         ''提取章节信息
-        Dim searchPath As String = Microsoft.VisualBasic.Left(strInput, InStr(strInput, "<@ug@>", CompareMethod.Text) - 1)
+        Dim bomListText As String = Microsoft.VisualBasic.Left(strInput, InStr(strInput, "<@ug@>", CompareMethod.Text) - 1)
         ' "<@ug@>" is six characters, so the text after it is Len minus the marker position
         ' minus 5. For "a<@ug@>bc" (length 9, marker at 2), Right takes 9-2-5 = 2 characters,
         ' giving "bc".
-        njxz = Microsoft.VisualBasic.Right(strInput, Len(strInput) - InStr(strInput, "<@ug@>", CompareMethod.Text) - 5)
+        partListText = Microsoft.VisualBasic.Right(strInput, Len(strInput) - InStr(strInput, "<@ug@>", CompareMethod.Text) - 5)
 
         ''提取零件装配关系
         Dim i As Integer
@@ -519,8 +519,8 @@ listening:
         Dim strPart As String
 
         partSets = New Collection
-        i = InStr(njxz, "<&&>", CompareMethod.Text)
-        temp = njxz
+        i = InStr(partListText, "<&&>", CompareMethod.Text)
+        temp = partListText
         While i > 0
             strPart = Microsoft.VisualBasic.Left(temp, i - 1)
             analyseStr(strPart)
@@ -534,14 +534,14 @@ listening:
         strPart = temp
         analyseStr(strPart)
         ''保存零件装配关系到数组
-        i = InStr(searchPath, "<$@$>", CompareMethod.Text)
+        i = InStr(bomListText, "<$@$>", CompareMethod.Text)
         If i > 0 Then
             ' Row 0 is always the root: the first part entry, parent "0", and "1" in column 2.
             ' analyseBom then appends rows from index 1.
             partArray(0, 0) = CType(partSets(1), String())(0)
             partArray(0, 1) = "0"
             partArray(0, 2) = "1"
-            temp = Microsoft.VisualBasic.Right(searchPath, Len(searchPath) - i - 4)
+            temp = Microsoft.VisualBasic.Right(bomListText, Len(bomListText) - i - 4)
             i = InStr(temp, "<$@$>", CompareMethod.Text)
             partArrayNum = 1
             While i > 0
@@ -796,16 +796,16 @@ listening:
     End Function
 
     Private Function isHaveTypeName(ByVal docTypeId As String) As Boolean
-        Dim retCollection As Boolean = False
+        Dim bFound As Boolean = False
         Dim candiDocTypes As Collection = g_DocType.GetDocTypeByCreateSoft(SoftUseStyle.Soft)
         Dim i As Integer
         For i = 1 To candiDocTypes.Count
             If docTypeId = CType(candiDocTypes(i), String())(0) Then
-                retCollection = True
+                bFound = True
                 Exit For
             End If
         Next
-        Return retCollection
+        Return bFound
     End Function
 
     '调用当前CAD软件对应的零件。软件集成中调用pdm零件的过程
@@ -983,17 +983,17 @@ listening:
 
     Private Sub addDocArray(ByVal strDocID As String, ByVal strFileName As String)
         Dim i As Integer
-        Dim bNeedAdd As Boolean
+        Dim bExists As Boolean
 
         For i = 0 To docArrayNum - 1 Step 1
             If docArray(i, 0) = strDocID And docArray(i, 1) = strFileName Then
-                ' bNeedAdd is True when the same id and file pair is already stored, and the
+                ' bExists is True when the same id and file pair is already stored, and the
                 ' duplicate is then skipped. docArray holds 201 entries.
-                bNeedAdd = True
+                bExists = True
                 Exit For
             End If
         Next
-        If Not bNeedAdd Then
+        If Not bExists Then
             docArray(docArrayNum, 0) = strDocID
             docArray(docArrayNum, 1) = strFileName
 
