@@ -16,7 +16,7 @@ Public Class FrmProperty
     Public ByPsn As Boolean     '是否改签名
 
     Private lineNum As Integer
-    Private Eno As Integer  ' valid Controls num
+    Private fieldCount As Integer  ' valid Controls num
     Private initialText As String
     Private proIndex() As Integer
     Private oldPassWord As String
@@ -101,8 +101,8 @@ Public Class FrmProperty
         Static isInit As Boolean '是否初始化开关创建控件
         Static sngX0 As Single '单位y长度，单位x长度
         Static sngmax As Single
-        Static sngWitchY As Single
-        Static sngWitchX As Single
+        Static sngLabelTopOffset As Single
+        Static sngTextTopOffset As Single
         Dim oneProValues() As String
         Dim arrOrg(,) As String
         Dim linesCount As Integer '行数统计
@@ -122,8 +122,8 @@ Public Class FrmProperty
             sngX0 = lbX0.Width / Len(Trim(lbX0.Text)) '汉字所占的长度
             ' This offsets the label inside a 30-pixel row. A 12-pixel label gives 30 - 9 = 21, so
             ' a row starting at picbox height 30 puts the label at top 9.
-            sngWitchY = 30 - (ControlHeight - lbX0.Height) / 2
-            sngWitchX = 30 - (ControlHeight - txtX0.Height) / 2
+            sngLabelTopOffset = 30 - (ControlHeight - lbX0.Height) / 2
+            sngTextTopOffset = 30 - (ControlHeight - txtX0.Height) / 2
             lbX0.Visible = False
             txtX0.Visible = False
             cobX.Visible = False
@@ -153,14 +153,14 @@ Public Class FrmProperty
         picbox.Left = 0
         picbox.Height = 0
         txtPassword.Tag = -1
-        Eno = 0
+        fieldCount = 0
         linesCount = 0
         initialText = ""
 
         For Each pro In InObj
             linesCount = linesCount + 1
             If pro.IsSystem = False And LCase(pro.Name) <> "securitylevel" Then
-                Eno = Eno + 1
+                fieldCount = fieldCount + 1
                 If Not isInit Then
                     oneLabel = New Label
                     oneTxt = New TextBox
@@ -170,14 +170,14 @@ Public Class FrmProperty
 
                 ' The event handlers use TabIndex as the key into proIndex. Changing tab order
                 ' here breaks every property lookup.
-                oneTxt.TabIndex = Eno
+                oneTxt.TabIndex = fieldCount
                 picbox.Controls.Add(oneTxt)
                 picbox.Controls.Add(oneLabel)
                 AddHandler oneTxt.Leave, AddressOf txtX_Leave
                 AddHandler oneTxt.Enter, AddressOf txtX_Enter
                 AddHandler oneTxt.KeyPress, AddressOf txtX_KeyPress
 
-                ReDim Preserve proIndex(Eno)
+                ReDim Preserve proIndex(fieldCount)
 
                 If pro.IsSingle Then
                     oneTxt.MaxLength = pro.Length
@@ -194,8 +194,8 @@ Public Class FrmProperty
                 ' proIndex maps a field's ordinal (its Tag and TabIndex) to the property's 1-based
                 ' position in InObj. linesCount also counts hidden system properties, so the two
                 ' numbers differ once any property is skipped. Every handler looks properties up
-                ' through this array, so TabIndex must stay equal to Eno.
-                proIndex(Eno) = linesCount
+                ' through this array, so TabIndex must stay equal to fieldCount.
+                proIndex(fieldCount) = linesCount
                 oneLabel.Left = 8
                 oneLabel.Width = sngmax
 
@@ -210,7 +210,7 @@ Public Class FrmProperty
 
                 ' cmdOK treats the textboxes tagged "1" and "2" as the id and name fields. The
                 ' first two visible properties are therefore expected in that order.
-                oneTxt.Tag = Eno
+                oneTxt.Tag = fieldCount
                 ' Controls are later found by property name through picbox.Controls(name), as in
                 ' the sign, password, combo and date handlers.
                 oneTxt.Name = pro.Name
@@ -271,12 +271,12 @@ Public Class FrmProperty
                 End If
 
                 ' The first field reserves an extra empty row at the top.
-                If Eno = 1 Then
+                If fieldCount = 1 Then
                     picbox.Height = picbox.Height + ControlHeight
                 End If
 
-                oneLabel.Top = picbox.Height - sngWitchY
-                oneTxt.Top = picbox.Height - sngWitchX
+                oneLabel.Top = picbox.Height - sngLabelTopOffset
+                oneTxt.Top = picbox.Height - sngTextTopOffset
                 ' Each field advances the running height by its own height plus 10, so tall fields
                 ' push the rest down.
                 picbox.Height = picbox.Height + oneTxt.Height + 10
@@ -323,7 +323,7 @@ Public Class FrmProperty
                     txtPassword.MaxLength = oneTxt.MaxLength
                     ' KeyPress compares against this Tag to move focus into the confirm box after
                     ' the password field. A Tag of -1 means no password field exists.
-                    txtPassword.Tag = Eno
+                    txtPassword.Tag = fieldCount
 
                     If Operation = Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.Print Then
                         oneTxt.ReadOnly = True
@@ -403,7 +403,7 @@ Public Class FrmProperty
         If InObj.ClsId = "psn" Then
             '输入人员的所属机构
             linesCount = linesCount + 1
-            Eno = Eno + 1
+            fieldCount = fieldCount + 1
 
             If Not isInit Then
                 oneLabel = New Label
@@ -415,16 +415,16 @@ Public Class FrmProperty
             picbox.Controls.Add(oneTxt)
             picbox.Controls.Add(oneLabel)
 
-            ReDim Preserve proIndex(Eno)
+            ReDim Preserve proIndex(fieldCount)
 
             oneTxt.MaxLength = 255
-            proIndex(Eno) = linesCount
+            proIndex(fieldCount) = linesCount
             oneLabel.Left = 8
             oneLabel.Width = sngmax
-            oneLabel.Top = picbox.Height - sngWitchY
+            oneLabel.Top = picbox.Height - sngLabelTopOffset
             oneLabel.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_RespectiveOrg") & "："
             oneTxt.Left = sngmax + 8
-            oneTxt.Top = picbox.Height - sngWitchX
+            oneTxt.Top = picbox.Height - sngTextTopOffset
             oneTxt.Width = 200
 
             ' The Tag holds the label text instead of a number. txtX_Enter and KeyPress recognize
@@ -501,39 +501,39 @@ Public Class FrmProperty
         '有效性检查
         Dim txt_x As TextBox
         Dim Index As Integer
-        Dim PpsA As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
 
         txt_x = CType(sender, TextBox)
         Index = txt_x.TabIndex
 
         Try
-            PpsA = InObj.Item(proIndex(Index))
+            prop = InObj.Item(proIndex(Index))
 
             ' An empty numeric field is stored as 0. Text that cannot convert lands in the Catch,
             ' which shows a message and returns focus.
-            If PpsA.IsSingle = True Then
+            If prop.IsSingle = True Then
                 If Trim(txt_x.Text) = "" Then
-                    PpsA.Value = 0
+                    prop.Value = 0
                 Else
-                    PpsA.Value = CType(Microsoft.VisualBasic.Trim(txt_x.Text), Single)
+                    prop.Value = CType(Microsoft.VisualBasic.Trim(txt_x.Text), Single)
                 End If
-            ElseIf PpsA.IsPassword Then
+            ElseIf prop.IsPassword Then
                 ' The password field always restores the stored value here. Only txtPassword_Leave
                 ' writes a new one, after the confirmation matches.
-                PpsA.Value = oldPassWord
-            ElseIf PpsA.Name = "manager" Or PpsA.Name = "vicemanager" Then
+                prop.Value = oldPassWord
+            ElseIf prop.Name = "manager" Or prop.Name = "vicemanager" Then
                 If InStr(Trim(txt_x.Text), "(") > 0 Then
-                    PpsA.Value = Microsoft.VisualBasic.Left(Trim(txt_x.Text), InStr(Trim(txt_x.Text), "(") - 1)
+                    prop.Value = Microsoft.VisualBasic.Left(Trim(txt_x.Text), InStr(Trim(txt_x.Text), "(") - 1)
                 Else
-                    PpsA.Value = Trim(txt_x.Text)
+                    prop.Value = Trim(txt_x.Text)
                 End If
             Else
-                PpsA.Value = Trim(txt_x.Text)
+                prop.Value = Trim(txt_x.Text)
             End If
 
             ' Keeps InObj.ObjId in step with the field that holds the class id.
-            If PpsA.Name = InObj.ClsIdField Then
-                InObj.ObjId = PpsA.Value.ToString
+            If prop.Name = InObj.ClsIdField Then
+                InObj.ObjId = prop.Value.ToString
             End If
 
         Catch ex As Exception
@@ -550,7 +550,7 @@ Public Class FrmProperty
         Dim Index As Integer
         Dim OneProValues() As String
         Dim j As Integer
-        Dim PpsA As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
 
         txt_x = CType(sender, TextBox)
         Index = txt_x.TabIndex
@@ -575,42 +575,42 @@ Public Class FrmProperty
             cmdOrg.Visible = False
         End If
 
-        PpsA = InObj.Item(proIndex(Index))
-        With PpsA
+        prop = InObj.Item(proIndex(Index))
+        With prop
             ' A Nothing value is normalized to a trimmed empty string before anything reads it.
             .Value = Microsoft.VisualBasic.Trim(IIf(IsNothing(.Value), "", .Value).ToString)
         End With
 
-        If txt_x.ReadOnly AndAlso Not (PpsA.Name = "sign" And PpsA.ClsId = "psn") Then
+        If txt_x.ReadOnly AndAlso Not (prop.Name = "sign" And prop.ClsId = "psn") Then
             Exit Sub
         End If
 
         ' Properties with attribute bit 4096 get the code button. The part button is added too
         ' when the title is the new-product text.
-        If (PpsA.Attrib And 4096) = 4096 And Not txt_x.ReadOnly Then
+        If (prop.Attrib And 4096) = 4096 And Not txt_x.ReadOnly Then
             CmdSign.Visible = False
             cmdCode.Top = txt_x.Top
             cmdCode.Left = txt_x.Left + txt_x.Width + 5
-            cmdCode.Tag = PpsA.Name
+            cmdCode.Tag = prop.Name
             cmdCode.Height = txt_x.Height
             cmdCode.Visible = True
 
             If Me.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_newproduct") Then
                 cmdPart.Top = txt_x.Top
                 cmdPart.Left = cmdCode.Left + cmdCode.Width + 5
-                cmdPart.Tag = PpsA.Name
+                cmdPart.Tag = prop.Name
                 cmdPart.Height = txt_x.Height
                 cmdPart.Visible = True
             End If
 
-        ElseIf PpsA.Name = "sign" And PpsA.ClsId = "psn" Then
+        ElseIf prop.Name = "sign" And prop.ClsId = "psn" Then
             cmdCode.Visible = False
             cmdPart.Visible = False
             CmdSign.Top = txt_x.Top
             CmdSign.Left = txt_x.Left + txt_x.Width + 10
             CmdSign.Tag = CStr(Index)
             CmdSign.Visible = True
-            If PpsA.Value.ToString = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_have") Then '已写名有签名，用户可以改签名，或是改自己的签名
+            If prop.Value.ToString = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_have") Then '已写名有签名，用户可以改签名，或是改自己的签名
             Else
                 If ByPsn Then
                     CmdSign.Visible = False
@@ -622,22 +622,22 @@ Public Class FrmProperty
             CmdSign.Visible = False
         End If
 
-        If PpsA.IsPassword Then
+        If prop.IsPassword Then
             Exit Sub
         End If
 
-        If PpsA.IsCombox(OneProValues) = True Then
+        If prop.IsCombox(OneProValues) = True Then
             '枚举型
-            If PpsA.IsFromObject() Then
+            If prop.IsFromObject() Then
                 '从对象取值
-                PpsA.GetDefaultValueFromObj(OneProValues, Trim(PpsA.DefaultValue))
+                prop.GetDefaultValueFromObj(OneProValues, Trim(prop.DefaultValue))
             End If
 
             cobX.Items.Clear()
             For j = 1 To UBound(OneProValues)
                 cobX.Items.Add(Trim(OneProValues(j)))
             Next
-            If PpsA.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_Deputy") Then '副经理
+            If prop.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_Deputy") Then '副经理
                 cobX.Items.Add("")
             End If
 
@@ -654,7 +654,7 @@ Public Class FrmProperty
                 End If
             End With
 
-            If PpsA.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_chargeperson") Or PpsA.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_Deputy") Then
+            If prop.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_chargeperson") Or prop.PdmAlias = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_Deputy") Then
                 '负责人 或 副经理
                 For j = 0 To cobX.Items.Count - 1
                     ' Entries shaped as "id(name)" are matched on the part before "(".
@@ -673,9 +673,9 @@ Public Class FrmProperty
                     End If
                 Next
             End If
-            cobX.Tag = PpsA.Name
+            cobX.Tag = prop.Name
             cobX.Visible = True
-        ElseIf PpsA.IsGenerateTime Then
+        ElseIf prop.IsGenerateTime Then
             contltxtIndex = Index
             With txt_x
                 ' Subtracting the scroll value places the picker over the textbox at its scrolled
@@ -691,12 +691,12 @@ Public Class FrmProperty
                 End If
 
                 DtpX.Visible = True
-                DtpX.Tag = PpsA.Name
+                DtpX.Tag = prop.Name
                 .Visible = False
             End With
 
         Else
-            txt_x.Text = IIf(IsNothing(PpsA.Value), "", PpsA.Value).ToString
+            txt_x.Text = IIf(IsNothing(prop.Value), "", prop.Value).ToString
         End If
 
     End Sub
@@ -704,7 +704,7 @@ Public Class FrmProperty
     Private Sub txtX_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim i, index As Integer
         Dim txt_x As TextBox
-        Dim PpsA As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
         i = Asc(e.KeyChar)
         txt_x = CType(sender, TextBox)
         index = txt_x.TabIndex
@@ -715,7 +715,7 @@ Public Class FrmProperty
         End If
         If i = Keys.Enter Or i = Keys.Tab Then '回车或TAB键
             '转到下一控件
-            If index = Eno Then   '实际控件数
+            If index = fieldCount Then   '实际控件数
 
                 index = 0
             End If
@@ -743,8 +743,8 @@ Public Class FrmProperty
                 Next
             End If
         Else '限制数值输入
-            PpsA = InObj.Item(proIndex(index))
-            If PpsA.IsSingle Then
+            prop = InObj.Item(proIndex(index))
+            If prop.IsSingle Then
                 ' Fields converted to Single on leave reject letters typed into them.
                 If (i >= Microsoft.VisualBasic.Asc("A") And i <= Microsoft.VisualBasic.Asc("Z")) Or (i >= Microsoft.VisualBasic.Asc("a") And i <= Microsoft.VisualBasic.Asc("z")) Or (i >= Microsoft.VisualBasic.Asc("j") And i <= Microsoft.VisualBasic.Asc("m")) Or i = Microsoft.VisualBasic.Asc("o") Then
                     i = 0
@@ -772,7 +772,7 @@ Public Class FrmProperty
     Private Sub CmdSign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSign.Click
         '确定 ID 属性
         Dim Index As Short
-        Dim PpsA As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
+        Dim prop As Evvovo.FenmeNo.DEL.ClassProp.ClassProperty
         Dim txtId, txtSign As TextBox
         txtSign = New TextBox
         txtId = New TextBox
@@ -808,12 +808,12 @@ Public Class FrmProperty
         ' " " becomes empty.
         If oneFrm.Tag.ToString = "ok" Then
             txtSign.Text = Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_have")
-            PpsA = InObj.Item(proIndex(Index))
-            PpsA.Value = Trim(txtSign.Text)
+            prop = InObj.Item(proIndex(Index))
+            prop.Value = Trim(txtSign.Text)
         ElseIf oneFrm.Tag.ToString = "no" Then
             txtSign.Text = " "
-            PpsA = InObj.Item(proIndex(Index))
-            PpsA.Value = Trim(txtSign.Text)
+            prop = InObj.Item(proIndex(Index))
+            prop.Value = Trim(txtSign.Text)
         End If
 
         oneFrm.Close()
@@ -847,7 +847,7 @@ Public Class FrmProperty
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim w_Mesg As String
         Dim oneObjRel As Evvovo.FenmeNo.BRL.User.OrgPerRel
-        Dim tt1 As String
+        Dim orgList As String
 
         Dim id_access As TextBox
         Dim name_access As TextBox
@@ -874,7 +874,7 @@ Public Class FrmProperty
                     End If
                 End If
 
-                If IsNumeric(picbox.Controls(edts).Tag) AndAlso CInt(picbox.Controls(edts).Tag) <= Eno Then
+                If IsNumeric(picbox.Controls(edts).Tag) AndAlso CInt(picbox.Controls(edts).Tag) <= fieldCount Then
                     alltxt = alltxt + Trim(picbox.Controls(edts).Text)
                 End If
             End If
@@ -973,39 +973,39 @@ Public Class FrmProperty
             oneObjRel.ObjectTwo = InObj.Item("id").Value.ToString
             Select Case Operation
                 Case Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.[New]
-                    tt1 = orginfo.Text
-                    Do While InStr(tt1, "，") > 0
-                        oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(tt1, InStr(tt1, "，") - 1)
+                    orgList = orginfo.Text
+                    Do While InStr(orgList, "，") > 0
+                        oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(orgList, InStr(orgList, "，") - 1)
                         oneObjRel.CreateRelation()
-                        tt1 = Microsoft.VisualBasic.Right(tt1, Len(tt1) - InStr(tt1, "，"))
+                        orgList = Microsoft.VisualBasic.Right(orgList, Len(orgList) - InStr(orgList, "，"))
                     Loop
-                    If Not tt1 = "" Then
-                        oneObjRel.ObjectOne = tt1
+                    If Not orgList = "" Then
+                        oneObjRel.ObjectOne = orgList
                         oneObjRel.CreateRelation()
                     End If
                 Case Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.Edit
                     ' Every old membership is deleted, then every listed one is created. The list
                     ' is split on full-width commas, so "A，B" gives relations for A and then B.
                     If Not oldOrg = orginfo.Text Then '相关机构有改动，
-                        tt1 = oldOrg
-                        Do While InStr(tt1, "，") > 0
-                            oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(tt1, InStr(tt1, "，") - 1)
+                        orgList = oldOrg
+                        Do While InStr(orgList, "，") > 0
+                            oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(orgList, InStr(orgList, "，") - 1)
                             oneObjRel.DeleteRelation()
-                            tt1 = Microsoft.VisualBasic.Right(tt1, Len(tt1) - InStr(tt1, "，"))
+                            orgList = Microsoft.VisualBasic.Right(orgList, Len(orgList) - InStr(orgList, "，"))
                         Loop
-                        If Not tt1 = "" Then
-                            oneObjRel.ObjectOne = tt1
+                        If Not orgList = "" Then
+                            oneObjRel.ObjectOne = orgList
                             oneObjRel.DeleteRelation()
                         End If
 
-                        tt1 = orginfo.Text
-                        Do While InStr(tt1, "，") > 0
-                            oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(tt1, InStr(tt1, "，") - 1)
+                        orgList = orginfo.Text
+                        Do While InStr(orgList, "，") > 0
+                            oneObjRel.ObjectOne = Microsoft.VisualBasic.Left(orgList, InStr(orgList, "，") - 1)
                             oneObjRel.CreateRelation()
-                            tt1 = Microsoft.VisualBasic.Right(tt1, Len(tt1) - InStr(tt1, "，"))
+                            orgList = Microsoft.VisualBasic.Right(orgList, Len(orgList) - InStr(orgList, "，"))
                         Loop
-                        If Not tt1 = "" Then
-                            oneObjRel.ObjectOne = tt1
+                        If Not orgList = "" Then
+                            oneObjRel.ObjectOne = orgList
                             oneObjRel.CreateRelation()
                         End If
                     End If
