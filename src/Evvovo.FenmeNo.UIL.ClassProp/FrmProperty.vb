@@ -587,7 +587,7 @@ Public Class FrmProperty
 
         ' Properties with attribute bit 4096 get the code button. The part button is added too
         ' when the title is the new-product text.
-        If (prop.Attrib And 4096) = 4096 And Not txt_x.ReadOnly Then
+        If (prop.Attrib And Evvovo.FenmeNo.Common.Declare.PDMGlobal.EvvovoEnumAttribute.EcmsCode) = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EvvovoEnumAttribute.EcmsCode And Not txt_x.ReadOnly Then
             CmdSign.Visible = False
             cmdCode.Top = txt_x.Top
             cmdCode.Left = txt_x.Left + txt_x.Width + 5
