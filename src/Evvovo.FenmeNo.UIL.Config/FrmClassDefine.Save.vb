@@ -143,7 +143,7 @@ Partial Public Class FrmClassDefine
         Dim FtpStorage As String '文档存储方式
         Dim Id As String = CommFunc.FilterStr(txtId.Text)
         Dim DocName As String = CommFunc.FilterStr(txtName.Text)
-        Dim newid As String
+        Dim errMsg As String
         Dim iDocControl As Integer 'doctype的Control属性
 
         counterId = CboCounter.txtCounter.Text
@@ -224,14 +224,14 @@ Partial Public Class FrmClassDefine
             ' A top-level type passes False and an empty parent. A child type passes True and its
             ' parent id.
             If superDocId = "" Then
-                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, False, "", FtpStorage, counterId, createSoft)
+                errMsg = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, False, "", FtpStorage, counterId, createSoft)
             Else
-                newid = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, True, superDocId, FtpStorage, counterId, createSoft)
+                errMsg = BRL.Config.ConfigCommFunc.CreateDocType(Id, DocName, iDocControl, superDocId, True, superDocId, FtpStorage, counterId, createSoft)
             End If
 
             ' An empty return means success. Any other value is the error text, which is shown as
             ' is.
-            If newid = "" Then
+            If errMsg = "" Then
                 BrlCommFunc.SaveToLog(Id, DocName, "图文档设置", Define.g_PdmSystem.CurUser, "增加图文档类型", True, "")
                 classId = Id
                 className = DocName
@@ -255,11 +255,11 @@ Partial Public Class FrmClassDefine
                 EmptyControls()
                 Me.FillClassInfo()  '全部修改
             Else
-                MsgBox(newid, MsgBoxStyle.Information)
+                MsgBox(errMsg, MsgBoxStyle.Information)
             End If
         ElseIf Operate = PDMGlobal.OpType.OP_MODIFY Then
-            newid = BRL.Config.ConfigCommFunc.UpdateDocType(Id, DocName, className, counterId, createSoft)
-            If newid = "" Then
+            errMsg = BRL.Config.ConfigCommFunc.UpdateDocType(Id, DocName, className, counterId, createSoft)
+            If errMsg = "" Then
                 BrlCommFunc.SaveToLog(Id, DocName, "图文档设置", Define.g_PdmSystem.CurUser, "修改图文档类型", True, "")
                 className = DocName
                 MsgBox(ResourceComm.GetResourceInfoReplace("M_tuTypesavesucc"), MsgBoxStyle.Information)
@@ -267,14 +267,14 @@ Partial Public Class FrmClassDefine
                 tvModel.Nodes.Find("doc__" & Id, True)(0).Text = DocName
                 Define.InitDocType() '重新初始化文档类型
             Else
-                MsgBox(newid, MsgBoxStyle.Information)
+                MsgBox(errMsg, MsgBoxStyle.Information)
             End If
         End If
     End Sub
 
     '保存产品分类
     Private Sub SavePrdcat()
-        Dim newid As String
+        Dim errMsg As String
         Dim Id As String = CommFunc.FilterStr(txtId.Text)
         Dim Name As String = CommFunc.FilterStr(txtName.Text)
 
@@ -299,8 +299,8 @@ Partial Public Class FrmClassDefine
         End If
 
         If Operate = PDMGlobal.OpType.OP_ADD Then
-            newid = BRL.Config.ConfigCommFunc.CreatePrdCat(Id, Name, False, "")
-            If newid = "" Then
+            errMsg = BRL.Config.ConfigCommFunc.CreatePrdCat(Id, Name, False, "")
+            If errMsg = "" Then
                 classId = Id '保存classid号
                 className = Name
                 Operate = PDMGlobal.OpType.OP_MODIFY '把按钮变为修改状态
@@ -310,23 +310,23 @@ Partial Public Class FrmClassDefine
                 txtId.Enabled = False
                 FillClassAttr()
             Else
-                MsgBox(newid, vbOKOnly)
+                MsgBox(errMsg, vbOKOnly)
             End If
         ElseIf Operate = PDMGlobal.OpType.OP_MODIFY Then
             ' As for document types, the previous className must be passed before it is replaced
             ' below.
-            newid = BRL.Config.ConfigCommFunc.UpdatePrdCat(Id, Name, className)
-            If newid = "" Then
+            errMsg = BRL.Config.ConfigCommFunc.UpdatePrdCat(Id, Name, className)
+            If errMsg = "" Then
                 className = Name
                 MsgBox(ResourceComm.GetResourceInfo("M_ProBCsavesucc"), MsgBoxStyle.Information)
             Else
-                MsgBox(newid, vbOKOnly)
+                MsgBox(errMsg, vbOKOnly)
             End If
         End If
     End Sub
     '保存子类别
     Private Sub SavePrdcatSub()
-        Dim Newid As String
+        Dim errMsg As String
         Dim id As String = CommFunc.FilterStr(txtId.Text)
         Dim Name As String = CommFunc.FilterStr(txtName.Text)
         Dim Remark As String = CommFunc.FilterStr(txtRemark.Text) '描述
@@ -339,21 +339,21 @@ Partial Public Class FrmClassDefine
             Exit Sub
         End If
         If Operate = PDMGlobal.OpType.OP_ADD Then
-            Newid = BRL.Config.ConfigCommFunc.CreatePrdCatSub(id, Name, Remark)
-            If Newid = "" Then
+            errMsg = BRL.Config.ConfigCommFunc.CreatePrdCatSub(id, Name, Remark)
+            If errMsg = "" Then
                 classId = id '保存classid号
                 className = Name
                 Operate = PDMGlobal.OpType.OP_MODIFY '把按钮变为修改状态
                 MsgBox(ResourceComm.GetResourceInfo("M_ProSCsavesucc"), MsgBoxStyle.Information)
             Else
-                MsgBox(Newid, MsgBoxStyle.OkOnly)
+                MsgBox(errMsg, MsgBoxStyle.OkOnly)
             End If
         ElseIf Operate = PDMGlobal.OpType.OP_MODIFY Then
-            Newid = BRL.Config.ConfigCommFunc.UpdatePrdCatSub(Name, Remark)
-            If Newid = "" Then
+            errMsg = BRL.Config.ConfigCommFunc.UpdatePrdCatSub(Name, Remark)
+            If errMsg = "" Then
                 MsgBox(ResourceComm.GetResourceInfo("M_ProSCsavesucc"), MsgBoxStyle.Information)
             Else
-                MsgBox(Newid, vbOKOnly)
+                MsgBox(errMsg, vbOKOnly)
             End If
         End If
     End Sub
