@@ -47,8 +47,8 @@ Partial Public Class FrmClassDefine
             ' The dictionary name, the "@id@" oid and type '11' are the same keys cmdTemApply
             ' writes, so this removes what Apply stored. An empty return means success; anything
             ' else is error text to show.
-            Dim sqlStr As String = ConfigCommFunc.DeletePDMDict(classId & "__template", "@" & classId & "@", "'11'", "1111", classId)
-            If sqlStr = "" Then
+            Dim errMsg As String = ConfigCommFunc.DeletePDMDict(classId & "__template", "@" & classId & "@", "'11'", "1111", classId)
+            If errMsg = "" Then
                 Call BrlCommFunc.SaveToLog(classId, PDMView.BrowserFileName, "图文档设置", g_PdmSystem.CurUser, "删除图文档模板", True, "")
                 MsgBox(ResourceComm.GetResourceInfoReplace("M_deltempcompl"), MsgBoxStyle.Information)
                 chkTemplete.Checked = False
@@ -65,7 +65,7 @@ Partial Public Class FrmClassDefine
                     End If
                 Next i
             Else
-                MsgBox(sqlStr, MsgBoxStyle.Information)
+                MsgBox(errMsg, MsgBoxStyle.Information)
             End If
         End If
     End Sub
@@ -140,7 +140,7 @@ Partial Public Class FrmClassDefine
     End Sub
 
     Private Sub cmdCatchDel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCatchDel.Click
-        Dim sqlstr, relationId, relationOid As String
+        Dim errMsg, relationId, relationOid As String
         ' With the default box ticked, the shared default structure is deleted instead of this
         ' class's own structure, after a separate confirmation.
         If Me.chkDefault.Checked Then
@@ -158,15 +158,15 @@ Partial Public Class FrmClassDefine
 
         ' Types '1','2','3' are the extraction template entries. The class argument is empty on
         ' both branches.
-        sqlstr = ConfigCommFunc.DeletePDMDict(relationId, relationOid, "'1','2','3'", "1111", "")
-        If sqlstr = "" Then
+        errMsg = ConfigCommFunc.DeletePDMDict(relationId, relationOid, "'1','2','3'", "1111", "")
+        If errMsg = "" Then
             Call BrlCommFunc.SaveToLog(classId, relationId, "图文档设置", g_PdmSystem.CurUser, "删除提取模板", True, "")
             MsgBox(ResourceComm.GetResourceInfoReplace("M_treledelcom"), MsgBoxStyle.Information)
             DGPart.Rows.Clear()
             DGDoc.Rows.Clear()
             catchOper = AttrOper.isAdd
         Else
-            MsgBox(sqlstr, MsgBoxStyle.Information)
+            MsgBox(errMsg, MsgBoxStyle.Information)
         End If
     End Sub
 
@@ -419,7 +419,7 @@ Partial Public Class FrmClassDefine
         Dim i As Integer
         Dim lvItem As ListViewItem
         Dim counterId As String
-        Dim tui As String
+        Dim typeText As String
         Dim ColDocType(,) As String = g_DocType.ColDocType
         '开始枚举
         For i = 1 To UBound(ColDocType, 2)
@@ -428,20 +428,20 @@ Partial Public Class FrmClassDefine
             ' Column 2 is a bit mask. Bit 2 gives the drawing label, with bit 16 appended.
             ' Otherwise bits 4, 32 and 64 are tested in that order, and only the first match
             ' counts.
-            tui = ""
+            typeText = ""
             If (CInt(ColDocType(2, i)) And 2) = 2 Then '如果是能上传图文档的则建立图文档文件夹
-                tui = ResourceComm.GetResourceInfo("C_generTu")
+                typeText = ResourceComm.GetResourceInfo("C_generTu")
                 If (CInt(ColDocType(2, i)) And 16) = 16 Then
-                    tui = tui & "," & ResourceComm.GetResourceInfo("M_threedimdate")
+                    typeText = typeText & "," & ResourceComm.GetResourceInfo("M_threedimdate")
                 End If
             ElseIf (CInt(ColDocType(2, i)) And 4) = 4 Then
-                tui = ResourceComm.GetResourceInfo("M_packageorder")
+                typeText = ResourceComm.GetResourceInfo("M_packageorder")
             ElseIf (CInt(ColDocType(2, i)) And 32) = 32 Then
-                tui = ResourceComm.GetResourceInfo("M_releaseorder")
+                typeText = ResourceComm.GetResourceInfo("M_releaseorder")
             ElseIf (CInt(ColDocType(2, i)) And 64) = 64 Then
-                tui = ResourceComm.GetResourceInfo("C_form") '单据
+                typeText = ResourceComm.GetResourceInfo("C_form") '单据
             End If
-            lvItem.SubItems.Add(tui)
+            lvItem.SubItems.Add(typeText)
             ' The last column shows the counter id looked up by the class id in the first column.
             counterId = g_DocType.GetCounterID(lvItem.Text)
             lvItem.SubItems.Add(counterId)
