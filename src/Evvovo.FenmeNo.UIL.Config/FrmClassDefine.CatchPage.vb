@@ -236,23 +236,23 @@ Partial Public Class FrmClassDefine
         OpenFileDlg.ShowDialog()
         catchFile = OpenFileDlg.FileName
         Dim catchMsg, tempExtent As String
-        Dim arry_Bom() As String : Dim arry_title() As String
-        Dim bomNum, titleNum As Integer
+        Dim arry_title() As String : Dim arry_Bom() As String
+        Dim titleNum, bomNum As Integer
 
         If catchFile <> "" Then
             ' The reader is chosen by the last three characters only, in any case.
             tempExtent = LCase(Microsoft.VisualBasic.Right(catchFile, 3))
             If tempExtent = "mod" Then
-                catchMsg = UilCommFunc.GetAutoCADMod(catchFile, arry_Bom, bomNum, arry_title, titleNum)
+                catchMsg = UilCommFunc.GetAutoCADMod(catchFile, arry_title, titleNum, arry_Bom, bomNum)
             ElseIf tempExtent = "gwd" Then
-                catchMsg = UilCommFunc.GetMDSMod(catchFile, arry_Bom, bomNum, arry_title, titleNum)
+                catchMsg = UilCommFunc.GetMDSMod(catchFile, arry_title, titleNum, arry_Bom, bomNum)
             ElseIf tempExtent = "txt" Then
-                catchMsg = UilCommFunc.Get3DMod(catchFile, arry_Bom, bomNum, arry_title, titleNum)
+                catchMsg = UilCommFunc.Get3DMod(catchFile, arry_title, titleNum, arry_Bom, bomNum)
             End If
             If catchMsg = "" Then
                 ' The first array and count fill InitDG's title parameters, which load DGDoc; the
                 ' second pair fill its bom parameters, which load DGPart.
-                InitDG(arry_Bom, bomNum, arry_title, titleNum)
+                InitDG(arry_title, titleNum, arry_Bom, bomNum)
             Else
                 MsgBox(catchMsg)
             End If
@@ -325,15 +325,15 @@ Partial Public Class FrmClassDefine
         n = 0
         ' Without title rows, nothing is saved.
         If DGDoc.Rows.Count = 0 Then Exit Sub
-        Dim ndictTemp As String
+        Dim dictOid As String
         Dim strDefaultFileName As String
 
         ' The default key and file name are shared by all classes; otherwise both carry classId.
         If chkDefault.Checked = True Then
-            ndictTemp = "@default_docclass@"
+            dictOid = "@default_docclass@"
             strDefaultFileName = "default_docclass_structure"
         Else
-            ndictTemp = "@" & Me.classId & "@"
+            dictOid = "@" & Me.classId & "@"
             strDefaultFileName = Me.classId + "_structure"
         End If
 
@@ -341,7 +341,7 @@ Partial Public Class FrmClassDefine
             tempPartCol = New Collection
             For i = 0 To DGPart.Rows.Count - 1
                 ReDim Preserve attrDict(n)
-                attrDict(n).dictOid = ndictTemp : attrDict(n).type = "2"
+                attrDict(n).dictOid = dictOid : attrDict(n).type = "2"
                 attrDict(n).customerName = DGPart.Rows(i).Cells(0).Value.ToString
                 strSql = DGPart.Rows(i).Cells(1).Value
                 ' An empty cell reads as Nothing, which equals "" in VB. Such a row is stored with
@@ -385,7 +385,7 @@ next_i:
         For i = 0 To DGDoc.Rows.Count - 1
             '文档
             ReDim Preserve attrDict(n)
-            attrDict(n).dictOid = ndictTemp : attrDict(n).type = "1"
+            attrDict(n).dictOid = dictOid : attrDict(n).type = "1"
             attrDict(n).customerName = DGDoc.Rows(i).Cells(0).Value.ToString
             strSql = DGDoc.Rows(i).Cells(1).Value
             If strSql = "" Then attrDict(n).systemName = "" : GoTo next0
@@ -403,7 +403,7 @@ next0:
             '零件与文档的关系
             If g_FunctionConfig.HasPart And chkSW.Checked = False Then
                 ReDim Preserve attrDict(n)
-                attrDict(n).dictOid = ndictTemp : attrDict(n).type = "3"
+                attrDict(n).dictOid = dictOid : attrDict(n).type = "3"
                 attrDict(n).customerName = DGDoc.Rows(i).Cells(0).Value.ToString
                 strSql = DGDoc.Rows(i).Cells(2).Value
                 If strSql = "" Then attrDict(n).systemName = "" : GoTo next2
@@ -435,10 +435,10 @@ next2:
         If catchOper = AttrOper.isModify Then
             ' catchFile is the file last picked in cmdCatchSel, or "" when the dialog was
             ' cancelled.
-            strSql = ConfigCommFunc.UpdatePDMDict(ndictTemp, attrDict, catchFile, strDefaultFileName, "")
+            strSql = ConfigCommFunc.UpdatePDMDict(dictOid, attrDict, catchFile, strDefaultFileName, "")
             BrlCommFunc.SaveToLog(Me.classId, strDefaultFileName, "图文档设置", g_PdmSystem.CurUser, "修改提取模板", True, "")
         Else
-            strSql = ConfigCommFunc.CreatePDMDict(ndictTemp, attrDict, catchFile, strDefaultFileName)
+            strSql = ConfigCommFunc.CreatePDMDict(dictOid, attrDict, catchFile, strDefaultFileName)
             BrlCommFunc.SaveToLog(Me.classId, strDefaultFileName, "图文档设置", g_PdmSystem.CurUser, "新建提取模板", True, "")
         End If
         If strSql = "" Then
