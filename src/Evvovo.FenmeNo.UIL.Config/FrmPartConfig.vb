@@ -720,12 +720,12 @@ Public Class FrmPartConfig
                 Exit Sub
             End If
             Dim docDocty As New FolderDocType
-            Dim myCol1 As Collection
+            Dim folderNames As Collection
             Dim folders As String = ""
-            myCol1 = docDocty.GetFolderId(superPart, "PartMaster")
-            If myCol1.Count > 0 Then
-                For k As Integer = 1 To myCol1.Count
-                    folders = folders & "【" & myCol1.Item(k) & "】" & ControlChars.Lf & ControlChars.Cr
+            folderNames = docDocty.GetFolderId(superPart, "PartMaster")
+            If folderNames.Count > 0 Then
+                For k As Integer = 1 To folderNames.Count
+                    folders = folders & "【" & folderNames.Item(k) & "】" & ControlChars.Lf & ControlChars.Cr
                 Next
                 MsgBox(ResourceComm.GetResourceInfoReplace("M_currpartbind") & vbLf & vbCr & folders, MsgBoxStyle.Information)
                 Exit Sub
@@ -790,9 +790,9 @@ Public Class FrmPartConfig
     Private Sub ButtonSelectAttr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSelectAttr.Click
         ' Each list is built as "('a','b')" with quotes doubled, so "b'x" becomes 'b''x'. An empty
         ' list becomes "('')" so the IN list stays valid.
-        Dim insertProp As String = "("  '敏感属性
+        Dim onlyProps As String = "("  '敏感属性
         Dim sProp As String = "("    '格式："（"
-        Dim beforeProp As String = "(" '选择属性所包含的属性
+        Dim selectedProps As String = "(" '选择属性所包含的属性
         Dim isOnly As Boolean
 
         Dim item As ListViewItem
@@ -808,13 +808,13 @@ Public Class FrmPartConfig
                 If item.ForeColor <> Color.Blue Then
                     sProp = sProp & "'" & Replace(item.Text, "'", "''") & "',"
                     If item.SubItems(2).Text = "√" Then
-                        beforeProp = beforeProp & "'" & Replace(item.Text, "'", "''") & "',"
+                        selectedProps = selectedProps & "'" & Replace(item.Text, "'", "''") & "',"
                     End If
                 End If
                 ' Key attributes are collected from every row, blue ones included.
                 If item.SubItems(3).Text = "√" Then
                     isOnly = True
-                    insertProp = insertProp & "'" & Replace(item.Text, "'", "''") & "',"
+                    onlyProps = onlyProps & "'" & Replace(item.Text, "'", "''") & "',"
                 End If
             Next
 
@@ -828,21 +828,21 @@ Public Class FrmPartConfig
             ' Removes every editable attribute from the subclass. The insert below then adds back
             ' only the checked ones.
             Call ConfigCommFunc.DeleteClassAttr(Me.classId, sProp)
-            If beforeProp.Length > 1 Then
-                beforeProp = Microsoft.VisualBasic.Left(beforeProp, beforeProp.Length - 1) + ")"
+            If selectedProps.Length > 1 Then
+                selectedProps = Microsoft.VisualBasic.Left(selectedProps, selectedProps.Length - 1) + ")"
             Else
-                beforeProp = "('')"
+                selectedProps = "('')"
             End If
 
-            Call ConfigCommFunc.InsertPartChildClassAttr(Me.classId, beforeProp)
+            Call ConfigCommFunc.InsertPartChildClassAttr(Me.classId, selectedProps)
 
             If isOnly = True Then
-                insertProp = Microsoft.VisualBasic.Left(insertProp, insertProp.Length - 1) + ")"
+                onlyProps = Microsoft.VisualBasic.Left(onlyProps, onlyProps.Length - 1) + ")"
             Else
-                insertProp = "('')"
+                onlyProps = "('')"
             End If
 
-            Call ConfigCommFunc.UpdatePartChildClassOnlyAttr(Me.classId, insertProp)
+            Call ConfigCommFunc.UpdatePartChildClassOnlyAttr(Me.classId, onlyProps)
 
             AccessDatabase.CommitGlobalTransaction()
 
