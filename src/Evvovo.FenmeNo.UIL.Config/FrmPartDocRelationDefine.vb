@@ -101,7 +101,7 @@ Public Class FrmPartDocRelationDefine
         Dim I As Integer, J As Integer
         Dim ZLi As ListViewItem
         Dim ZdicPdmDictionary() As PDMGlobal.PdmDictionary
-        Dim ZDictionary As String = ""
+        Dim ZDescription As String = ""
 
         ZdicPdmDictionary = BRL.GlobalDefine.Define.g_Dictionary.PdmDict
         Me.LvPartToDoc.Items.Clear()
@@ -110,7 +110,7 @@ Public Class FrmPartDocRelationDefine
             ' list.
             For I = 1 To ZdicPdmDictionary.Length - 1
                 ZLi = Me.LvPartToDoc.Items.Add(ZdicPdmDictionary(I).partName)
-                ZDictionary = ZdicPdmDictionary(I).partName
+                ZDescription = ZdicPdmDictionary(I).partName
                 ZLi.SubItems.Add(ZdicPdmDictionary(I).objOprate)
                 ZLi.SubItems.Add(ZdicPdmDictionary(I).objDigit)
                 ZLi.SubItems.Add(ZdicPdmDictionary(I).docName)
@@ -122,13 +122,13 @@ Public Class FrmPartDocRelationDefine
                     ' # and [ in a name as pattern characters. If nothing matches, the text keeps
                     ' the bare part property name without the leading word.
                     If Me.cboPartProp.Items(J).ToString Like "*(" & ZdicPdmDictionary(I).partName & ")" Then
-                        ZDictionary = "当" & Me.cboPartProp.Items(J).ToString
+                        ZDescription = "当" & Me.cboPartProp.Items(J).ToString
                         Exit For
                     End If
                 Next J
                 For J = 0 To Me.cboDocProp.Items.Count - 1
                     If Me.cboDocProp.Items(J).ToString Like "*(" & ZdicPdmDictionary(I).docName & ")" Then
-                        ZDictionary = ZDictionary & " 与 " & Me.cboDocProp.Items(J).ToString
+                        ZDescription = ZDescription & " 与 " & Me.cboDocProp.Items(J).ToString
                         Exit For
                     End If
                 Next J
@@ -136,12 +136,12 @@ Public Class FrmPartDocRelationDefine
                 ' With no operator the description states plain equality. Otherwise the operator
                 ' and digit are appended between the two resource texts.
                 If ZdicPdmDictionary(I).objOprate = "" Then
-                    ZDictionary = ZDictionary & ResourceComm.GetResourceInfo("C_thesamenum")
+                    ZDescription = ZDescription & ResourceComm.GetResourceInfo("C_thesamenum")
                 Else
-                    ZDictionary = ZDictionary & ResourceComm.GetResourceInfo("C_thesamenum") & ZdicPdmDictionary(I).objOprate & ZdicPdmDictionary(I).objDigit & ResourceComm.GetResourceInfo("C_weithesame")
+                    ZDescription = ZDescription & ResourceComm.GetResourceInfo("C_thesamenum") & ZdicPdmDictionary(I).objOprate & ZdicPdmDictionary(I).objDigit & ResourceComm.GetResourceInfo("C_weithesame")
                 End If
-                ZDictionary = ZDictionary & "," & ResourceComm.GetResourceInfo("C_isassociate")
-                ZLi.SubItems.Add(ZDictionary)
+                ZDescription = ZDescription & "," & ResourceComm.GetResourceInfo("C_isassociate")
+                ZLi.SubItems.Add(ZDescription)
             Next
         End If
 
