@@ -7,18 +7,18 @@ Public Class FrmPropertyTeam
     Private propertyTeamID As Long
 
     Private Sub InitPropertyTeam()
-        Dim strInfo As Collection
-        Dim strBuf As String()
-        strInfo = Evvovo.FenmeNo.BRL.Document.BrlPropertyTeam.GetAllTeam()
+        Dim teamCol As Collection
+        Dim teamInfo As String()
+        teamCol = Evvovo.FenmeNo.BRL.Document.BrlPropertyTeam.GetAllTeam()
         Dim lvi As ListViewItem
-        For Each strBuf In strInfo
-            lvi = LvPropertyTeam.Items.Add(strBuf(1))
+        For Each teamInfo In teamCol
+            lvi = LvPropertyTeam.Items.Add(teamInfo(1))
             ' The two-character "ID" prefix is stripped again by Mid(..., 3) on apply, so both
             ' must change together.
-            lvi.Name = "ID" + strBuf(0)
+            lvi.Name = "ID" + teamInfo(0)
             ' Tag holds the items-shown count as a string. The selection handler calls
             ' Tag.ToString, so every item needs a non-null Tag.
-            lvi.Tag = strBuf(2)
+            lvi.Tag = teamInfo(2)
         Next
         ' Items(0) throws if GetAllTeam returns no groups.
         LvPropertyTeam.FocusedItem = LvPropertyTeam.Items(0)
