@@ -189,14 +189,14 @@ Public Class FrmPropertyPage
     ''' </summary>
     Private Sub LvPropertyTeam_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LvPropertyTeam.Leave
         Dim i As Integer
-        Dim names As String = ""
+        Dim teamIds As String = ""
         For i = 0 To Me.LvPropertyTeam.Items.Count - 1
             If Me.LvPropertyTeam.Items(i).Checked = True Then
-                names = names & Mid(Me.LvPropertyTeam.Items(i).Name, 3) & ","
+                teamIds = teamIds & Mid(Me.LvPropertyTeam.Items(i).Name, 3) & ","
             End If
         Next
-        If names <> "" Then names = Microsoft.VisualBasic.Left(names, Len(names) - 1)
-        Me.LvPropertyPage.FocusedItem.Tag = names
+        If teamIds <> "" Then teamIds = Microsoft.VisualBasic.Left(teamIds, Len(teamIds) - 1)
+        Me.LvPropertyPage.FocusedItem.Tag = teamIds
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
