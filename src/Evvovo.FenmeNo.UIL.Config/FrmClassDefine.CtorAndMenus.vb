@@ -328,7 +328,7 @@ Partial Public Class FrmClassDefine
     ''' </summary>
     Private Function IsAllowEdit(ByVal attrId As String) As Boolean
         Dim para As DEL.ClassProp.ClassProperty = props(attrId)
-        If (para.Attrib And 1) = 1 Or (para.Attrib And 2) = 2 Or (para.Attrib And 4) = 4 Then
+        If (para.Attrib And GermanAttribute.IsSystem) = GermanAttribute.IsSystem Or (para.Attrib And GermanAttribute.IsAlways) = GermanAttribute.IsAlways Or (para.Attrib And GermanAttribute.IsPartMaterial) = GermanAttribute.IsPartMaterial Then
             '基本属性不可编辑
             Return False
         Else

@@ -532,9 +532,9 @@ Public Class FrmPartConfig
     Private Function IsAllowEdit(ByVal attrId As String) As Boolean
         Dim objattr As ClassProperty
         objattr = props.Item(attrId)
-        If (objattr.Attrib And 1) = 1 _
-        Or (objattr.Attrib And 2) = 2 _
-        Or (objattr.Attrib And 4) = 4 Then
+        If (objattr.Attrib And GermanAttribute.IsSystem) = GermanAttribute.IsSystem _
+        Or (objattr.Attrib And GermanAttribute.IsAlways) = GermanAttribute.IsAlways _
+        Or (objattr.Attrib And GermanAttribute.IsPartMaterial) = GermanAttribute.IsPartMaterial Then
             Return False
         ElseIf Me.classType = "doc" And attrId = "name" Then
             Return False

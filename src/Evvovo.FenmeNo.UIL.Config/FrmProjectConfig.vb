@@ -78,9 +78,9 @@ Public Class FrmProjectConfig
         Class_Attr = props.Item(attrId)
         ' Any of the three low flag bits marks a built-in attribute, which cannot be edited or
         ' deleted; for example, Attrib = 5 has bits 1 and 4 set, so this returns False.
-        If ((Class_Attr.Attrib And &H1) = &H1) Or _
-           ((Class_Attr.Attrib And &H2) = &H2) Or _
-           ((Class_Attr.Attrib And &H4) = &H4) Then
+        If ((Class_Attr.Attrib And PDMGlobal.GermanAttribute.IsSystem) = PDMGlobal.GermanAttribute.IsSystem) Or _
+           ((Class_Attr.Attrib And PDMGlobal.GermanAttribute.IsAlways) = PDMGlobal.GermanAttribute.IsAlways) Or _
+           ((Class_Attr.Attrib And PDMGlobal.GermanAttribute.IsPartMaterial) = PDMGlobal.GermanAttribute.IsPartMaterial) Then
             Return False
         Else
             Return True
