@@ -277,7 +277,7 @@ Public Class FrmDocCreateNormal
         Dim i As Integer
         Dim op As Object
         Dim printSet As String
-        Dim Folder As String = ""
+        Dim filePath As String = ""
         Dim FileOld As String
         Dim FileNew As String
         If docTypeID = "" Then
@@ -301,7 +301,7 @@ Public Class FrmDocCreateNormal
                 ' where it lies.
                 If CStr(curOBJ.ObjId) = "" Then '说明是新建，还没有保存
                     '从服务器下载到客户端的模板，存在文件夹View目录下面
-                    Folder = FileOld
+                    filePath = FileOld
                 Else
                     '名称中不允许出现的字符"\" "/"
                     If CStr(curOBJ.ObjId).Contains("\") Or CStr(curOBJ.ObjId).Contains("/") Then
@@ -317,12 +317,12 @@ Public Class FrmDocCreateNormal
                     ' Keeps the part after the last "\". "C:\t\View\x.dwg" with ObjId "D1" becomes
                     ' WorkFolder "\D1_x.dwg".
                     strFileTitle = Mid(FileOld, i + 1, Len(FileOld))
-                    Folder = g_PdmSystem.WorkFolder + "\" + CStr(curOBJ.ObjId) + "_" + strFileTitle
-                    My.Computer.FileSystem.CopyFile(FileOld, Folder, True)
+                    filePath = g_PdmSystem.WorkFolder + "\" + CStr(curOBJ.ObjId) + "_" + strFileTitle
+                    My.Computer.FileSystem.CopyFile(FileOld, filePath, True)
                     My.Computer.FileSystem.DeleteFile(FileOld)
                 End If
 
-                FileNew = Folder
+                FileNew = filePath
                 If NewInitPDMDict(docTypeID, pdmDictArr, True, "", True, False) Then
                     haveSign = False
                     ' The dictionary array is read from index 1. Entries of type "11" with a
@@ -330,7 +330,7 @@ Public Class FrmDocCreateNormal
                     For i = 1 To UBound(pdmDictArr)
                         If pdmDictArr(i).systemName <> "" And Trim(pdmDictArr(i).type) = "11" Then
                             haveSign = True
-                            SignProcess.OfficeSign(Folder, CStr(curOBJ.Item(pdmDictArr(i).systemName).Value), pdmDictArr(i).customerName, printSet, op, False)
+                            SignProcess.OfficeSign(filePath, CStr(curOBJ.Item(pdmDictArr(i).systemName).Value), pdmDictArr(i).customerName, printSet, op, False)
                         End If
                     Next
                     If haveSign = False Then
@@ -342,7 +342,7 @@ Public Class FrmDocCreateNormal
                 isFileDirty = True
                 ' SaveOBJ derives the view-document name from strFileName, so it must point to the
                 ' template copy.
-                strFileName = Folder  '一定要赋值
+                strFileName = filePath  '一定要赋值
                 UpdateSourceFile(True)
             Else
                 MsgBox(GetResourceInfo("M_TTypeNRS"), MsgBoxStyle.Information)  '"该图文档类型不需要模板！")
@@ -356,13 +356,13 @@ Public Class FrmDocCreateNormal
             Else
                 ' Download only when the file is not already dirty. The local path is stored in
                 ' column 2 so SaveOBJ uploads it.
-                If Not GetFileToLocal(curOBJ.Item("oid").Value.ToString(), Folder, curOBJ.Item("version").Value.ToString(), True, "", "", docTypeID) Then
+                If Not GetFileToLocal(curOBJ.Item("oid").Value.ToString(), filePath, curOBJ.Item("version").Value.ToString(), True, "", "", docTypeID) Then
                     Exit Sub
                 End If
-                LvFile.Items(0).SubItems(2).Text = Folder
+                LvFile.Items(0).SubItems(2).Text = filePath
                 '编辑文件改变标志置为True,便于"确定"时上传源文件
                 isFileDirty = True
-                FileNew = Folder
+                FileNew = filePath
                 ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
             End If
         Else
@@ -373,7 +373,7 @@ Public Class FrmDocCreateNormal
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
-            '如果附件有多个，要先下载主附件，确保Folder是主附件路径（后面软件编辑或复制保存至指定路径的功能需要用到这个路径）
+            '如果附件有多个，要先下载主附件，确保filePath是主附件路径（后面软件编辑或复制保存至指定路径的功能需要用到这个路径）
             If objLvItem.Index > 0 Then
                 Dim oid As String = CType(curOBJ.Item("oid").Value, String)
                 Dim mFileName As String = ""
@@ -381,20 +381,20 @@ Public Class FrmDocCreateNormal
                     Exit Sub
                 End If
             End If
-            If Not GetFileToLocal(objLvItem.Name, Folder, curOBJ.Item("version").Value.ToString(), True, "", "", docTypeID) Then
+            If Not GetFileToLocal(objLvItem.Name, filePath, curOBJ.Item("version").Value.ToString(), True, "", "", docTypeID) Then
                 Exit Sub
             End If
-            objLvItem.SubItems(2).Text = Folder
+            objLvItem.SubItems(2).Text = filePath
             '编辑文件改变标志置为True,便于"确定"时上传源文件
             isFileDirty = True
-            FileNew = Folder
+            FileNew = filePath
             ShellExecute(Me.Handle.ToInt32, vbNullString, FileNew, vbNullString, vbNullString, SW_SHOWNORMAL)
         End If
         ' ToolStripButtonUpload is hidden in the designer; this only enables it.
         ToolStripButtonUpload.Enabled = True
         '关于多文件
-        If Folder <> "" Then
-            strFileName = Folder
+        If filePath <> "" Then
+            strFileName = filePath
         End If
         Me.Cursor = Cursors.Default
     End Sub
