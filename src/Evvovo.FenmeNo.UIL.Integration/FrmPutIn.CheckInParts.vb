@@ -48,7 +48,7 @@ Partial Public Class FrmPutIn
         Dim bCreateOK As Boolean
 
 
-        Dim lDocVer As Int32, lAttachVer As Integer '图档版本
+        Dim lDocVer As Int32, intSubQty As Integer '图档版本
 
         Dim lItem As Integer
         Dim strPartNum As String, strPartName As String, strPartType As String
@@ -68,7 +68,7 @@ Partial Public Class FrmPutIn
         Dim strSubPartNum As String
         Dim strPartTypeForUpdate As String
         Dim strPartClass As String
-        Dim strPartRevId As String
+        Dim strParentPartVer As String
         Dim strFilePath As String
         Dim strFileNoExt As String
         Dim iItemNullNum As Integer = 0
@@ -85,11 +85,11 @@ Partial Public Class FrmPutIn
         Dim strDRWPath As String = ""
         Dim strTranslateMsg As String = ""
         Dim strDrwZipMsg As String
-        Dim strRealDocVerId As String
+        Dim strEditStatus As String
         Dim strAttachmentFilename As String
         Dim strCheckOutAttach As String
         Dim strDocPathzip As String
-        Dim objpdmPart1 As PDMPart
+        Dim objParentPart As PDMPart
         Dim strParentPartNum As String, strParentPartId As String
         Dim strParentDocNum As String, strParentDocName As String, strParentVerId As String
 
@@ -270,8 +270,8 @@ Partial Public Class FrmPutIn
                     End If
                 End If
                 ' The part is updated only when CheckObjEdit reports the revision editable.
-                ' The call also fills strPartRevId.
-                If BrlCommFunc.CheckObjEdit(strPartNum, lItem, "", strPartRevId, True) Then
+                ' The call also fills strParentPartVer with the check-out status, which is not read.
+                If BrlCommFunc.CheckObjEdit(strPartNum, lItem, "", strParentPartVer, True) Then
                     PartCommFunc.UpdatePart(strPartNum, lItem, ColPartClassAttrs, ColPartAttrValues, strPartTypeForUpdate, strPartType, CStr(LvPart.Items(i).SubItems(0).Tag))
                 End If
             End If
@@ -386,7 +386,7 @@ Partial Public Class FrmPutIn
                         bBeEditedByUser = DocCommFunc.DocIsEditForAttachment(strDocName, docTypeName)
                     Else
                         '文档是否被他人或本人检出
-                        bBeEditedByUser = BrlCommFunc.CheckObjEdit(strDocName, lDocVer, "", strRealDocVerId, False)
+                        bBeEditedByUser = BrlCommFunc.CheckObjEdit(strDocName, lDocVer, "", strEditStatus, False)
                     End If
 
                     If bBeEditedByUser Then '图档是检出的：修改
@@ -461,7 +461,7 @@ Partial Public Class FrmPutIn
 
             ' The relation is written only when the part revision is editable. The part is
             ' then flagged as having a document.
-            If BrlCommFunc.CheckObjEdit(strPartNum, lItem, "", strPartRevId, True) Then
+            If BrlCommFunc.CheckObjEdit(strPartNum, lItem, "", strParentPartVer, True) Then
                 If DocCommFunc.PartRelatedDoc(strPartNum, lItem, strDocName, lDocVer, docTypeName, g_PdmSystem.CurUser, strFileTitle, 1) = False Then
                     tp.EndProgress()
                     MsgBox(GetResourceInfo("M_FdT") & " [" & strDocName & "] " & GetResourceInfoReplace("M_AndL") + " [ " & strPartNum & "] " & GetResourceInfo("M_OfRelfail") & Err.Description, MsgBoxStyle.Information)
@@ -488,12 +488,12 @@ Partial Public Class FrmPutIn
             If strParentPartNum = "0" Then
                 Continue For
             End If
-            lAttachVer = CInt(partArray(i, 2))
+            intSubQty = CInt(partArray(i, 2))
             strParentPartId = LvPart.FindItemWithText(strParentPartNum, False, 0, False).Name
-            ' strPartRevId is reused here for the parent's version.
-            strPartRevId = PartCommFunc.GetPartVer(strParentPartId, partExit, "")
+            ' strParentPartVer is reused here for the parent's version.
+            strParentPartVer = PartCommFunc.GetPartVer(strParentPartId, partExit, "")
             If partExit Then
-                If BrlCommFunc.CheckObjEdit(strParentPartId, strPartRevId, "part", strRealDocVerId, True) Then
+                If BrlCommFunc.CheckObjEdit(strParentPartId, strParentPartVer, "part", strEditStatus, True) Then
                     bEditFlag = True
                 End If
             End If
@@ -501,15 +501,15 @@ Partial Public Class FrmPutIn
             If bEditFlag Then '表示零件1检出
                 ' The parent's existing children are removed once per group. The structure
                 ' then holds only the children added by this check-in.
-                DeleteSubPart(strParentPartId, strPartRevId, g_View.CurViewValue, True)
-                objpdmPart1 = New PDMPart '定义新的partObject实例
-                objpdmPart1.PartID = strParentPartId
-                objpdmPart1.Ver = strPartRevId
-                objpdmPart1.PartProperty = g_GetPartProp '标识 得到完整的零件属性
-                objpdmPart1.IsCfg = False
-                objpdmPart1.CfgDate = False
-                ' The parent's properties are loaded before children are added to objpdmPart1.
-                objpdmPart1.GetProperty(Nothing)
+                DeleteSubPart(strParentPartId, strParentPartVer, g_View.CurViewValue, True)
+                objParentPart = New PDMPart '定义新的partObject实例
+                objParentPart.PartID = strParentPartId
+                objParentPart.Ver = strParentPartVer
+                objParentPart.PartProperty = g_GetPartProp '标识 得到完整的零件属性
+                objParentPart.IsCfg = False
+                objParentPart.CfgDate = False
+                ' The parent's properties are loaded before children are added to objParentPart.
+                objParentPart.GetProperty(Nothing)
             End If
             ' For software other than SolidWorks, the document assembly is rebuilt here in the
             ' same pass. SolidWorks document links are rebuilt later from cfgCols.
@@ -529,7 +529,7 @@ Partial Public Class FrmPutIn
                     If isPartAttachment Then
                         bEditFlagA = DocCommFunc.DocIsEditForAttachment(strParentDocNum, docTypeName)
                     Else
-                        bEditFlagA = BrlCommFunc.CheckObjEdit(strParentDocNum, strParentVerId, "doc", strRealDocVerId, False)
+                        bEditFlagA = BrlCommFunc.CheckObjEdit(strParentDocNum, strParentVerId, "doc", strEditStatus, False)
                     End If
                 End If
                 If bEditFlagA Then '如果是副档检出，则执行以下代码
@@ -540,7 +540,7 @@ Partial Public Class FrmPutIn
             End If
 1:
             If bEditFlag Then
-                objpdmPart1.AddSubWithViewType(strPartNum, 0, lAttachVer, Nothing, Nothing, 0, True)
+                objParentPart.AddSubWithViewType(strPartNum, 0, intSubQty, Nothing, Nothing, 0, True)
                 '条件判断，意为父零件在被检出的情况下，才会执行增加零件关系的动作。
             End If
 
@@ -568,7 +568,7 @@ Partial Public Class FrmPutIn
                         GoTo DBError2
                     End If
                     strPartNum = LvPart.FindItemWithText(strSubPartNum, False, 0, False).Name
-                    lAttachVer = CInt(partArray(i, 2))
+                    intSubQty = CInt(partArray(i, 2))
                     If IntegrationCommFunc.SoftUseStyle.Soft = "SOLIDWORKS" Then
                         GoTo 1
                     End If
@@ -649,7 +649,7 @@ Partial Public Class FrmPutIn
                             If isPartAttachment Then
                                 bEditFlagA = DocCommFunc.DocIsEditForAttachment(strParentDocName, docTypeName)
                             Else
-                                bEditFlagA = BrlCommFunc.CheckObjEdit(strParentDocName, strParentVerId, "", strRealDocVerId, False)
+                                bEditFlagA = BrlCommFunc.CheckObjEdit(strParentDocName, strParentVerId, "", strEditStatus, False)
                             End If
                             If Not bEditFlagA Then
                                 Continue For '如果上级档没有检出，继续下一个关联图档的检入处理
