@@ -44,7 +44,7 @@ Partial Public Class FrmPutIn
         Dim strPartCode As String
         Dim strPartName As String
         Dim blnPartMaster As Boolean
-        Dim strPartVer As Integer
+        Dim intPartVer As Integer
         Dim strSecondDocCode As String
         Dim strSecondFileName As String
         Dim strSecondDocName As String
@@ -216,7 +216,7 @@ Partial Public Class FrmPutIn
 
             ' blnPartMaster, as set by this call, decides below between creating a new part and
             ' updating the existing one.
-            strPartVer = PartCommFunc.GetPartVer(strNodeName, blnPartMaster, "")
+            intPartVer = PartCommFunc.GetPartVer(strNodeName, blnPartMaster, "")
 
             attrProp.ClsId = "PartRevision"
             attrProp.ClassprosInitialize()
@@ -274,17 +274,17 @@ Partial Public Class FrmPutIn
                 End If
 
                 '将零件属性更新到PartRevision中
-                If Not BrlCommFunc.CheckObjEdit(strNodeName, strPartVer, "", strPartMsg, True) Then
+                If Not BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartMsg, True) Then
                 Else
                     ' Attributes are written only when CheckObjEdit allows editing this version of
                     ' the part.
-                    PartCommFunc.UpdatePart(strNodeName, strPartVer, ClassAttr, Attrvalues, strPartType, strPartName, ItemPart.SubItems(0).Text)
+                    PartCommFunc.UpdatePart(strNodeName, intPartVer, ClassAttr, Attrvalues, strPartType, strPartName, ItemPart.SubItems(0).Text)
                 End If
             End If
 
             ' Documents are handled only for an editable part. A part row without a document code
             ' moves straight on to the next row.
-            If BrlCommFunc.CheckObjEdit(strNodeName, strPartVer, "", strPartMsg, True) Then
+            If BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartMsg, True) Then
                 blnRelated = False
                 blnFindGreater = False
                 blnSecondDocRelated = False
@@ -356,7 +356,7 @@ Partial Public Class FrmPutIn
                     Else
                         '判断第一个图档是否已在此零件中
                         Dim PartDocs As Collection
-                        PartDocs = PartCommFunc.GetPartDocFile(strNodeName, strPartVer)
+                        PartDocs = PartCommFunc.GetPartDocFile(strNodeName, intPartVer)
                         ' Each entry is a string array: (0) document id, (1) file name, (3)
                         ' version, (4) document type id. Matching is by file name only, without
                         ' the folder.
@@ -418,8 +418,8 @@ Partial Public Class FrmPutIn
                             ' part version 2 at document version 4 uploads document version 5. A
                             ' part at version 1 has nothing older, so its document is created new.
                             blnFindGreater = False
-                            If strPartVer > 1 Then
-                                For k = strPartVer - 1 To 1 Step -1
+                            If intPartVer > 1 Then
+                                For k = intPartVer - 1 To 1 Step -1
                                     PartDocs = PartCommFunc.GetPartDocFile(strNodeName, k)
                                     For Each strSubDoc In PartDocs
                                         If strSubDoc(1) = My.Computer.FileSystem.GetName(strDocfilename) Then
@@ -446,8 +446,8 @@ Partial Public Class FrmPutIn
                         If strSecondFileName <> "" Then
                             If Not blnSecondDocRelated Then
                                 blnSecondFindGreater = False
-                                If strPartVer > 1 Then
-                                    For k = strPartVer - 1 To 1 Step -1
+                                If intPartVer > 1 Then
+                                    For k = intPartVer - 1 To 1 Step -1
                                         PartDocs = PartCommFunc.GetPartDocFile(strNodeName, k)
                                         For Each strSubDoc In PartDocs
                                             If strSubDoc(1) = My.Computer.FileSystem.GetName(strSecondFileName) Then
@@ -477,8 +477,8 @@ Partial Public Class FrmPutIn
                         If strTranslateFile <> "" Then
                             If Not blnThirdDocRelated Then
                                 blnThirdFindGreater = False
-                                If strPartVer > 1 Then
-                                    For k = strPartVer - 1 To 1 Step -1
+                                If intPartVer > 1 Then
+                                    For k = intPartVer - 1 To 1 Step -1
                                         PartDocs = PartCommFunc.GetPartDocFile(strNodeName, k)
                                         For Each strSubDoc In PartDocs
                                             If strSubDoc(1) = My.Computer.FileSystem.GetName(strTranslateFile) Then
@@ -545,7 +545,7 @@ Partial Public Class FrmPutIn
                                     GoTo errExit
 
                                 End If
-                                DocCommFunc.PartRelatedDoc(strNodeName, strPartVer, strSecondDocCode, intDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strSecondFileName), 1)
+                                DocCommFunc.PartRelatedDoc(strNodeName, intPartVer, strSecondDocCode, intDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strSecondFileName), 1)
                             Else
                                 If blnSecondDocChanged Then
                                     If blnSecondFindGreater Then
@@ -558,7 +558,7 @@ Partial Public Class FrmPutIn
                                         GoTo errExit
                                     End If
                                 End If
-                                DocCommFunc.PartRelatedDoc(strNodeName, strPartVer, strSecondDocCode, strSecondDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strSecondFileName), 1)
+                                DocCommFunc.PartRelatedDoc(strNodeName, intPartVer, strSecondDocCode, strSecondDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strSecondFileName), 1)
                             End If
                         End If
                     End If
@@ -575,7 +575,7 @@ Partial Public Class FrmPutIn
                                     GoTo errExit
 
                                 End If
-                                DocCommFunc.PartRelatedDoc(strNodeName, strPartVer, strThirdDocCode, intDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strTranslateFile), 1)
+                                DocCommFunc.PartRelatedDoc(strNodeName, intPartVer, strThirdDocCode, intDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strTranslateFile), 1)
                             Else
                                 If blnThirdDocChanged Then
                                     If blnThirdFindGreater Then
@@ -588,7 +588,7 @@ Partial Public Class FrmPutIn
                                         GoTo errExit
                                     End If
                                 End If
-                                DocCommFunc.PartRelatedDoc(strNodeName, strPartVer, strThirdDocCode, intThirdDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strTranslateFile), 1)
+                                DocCommFunc.PartRelatedDoc(strNodeName, intPartVer, strThirdDocCode, intThirdDocVer, docTypeName, g_PdmSystem.CurUser, My.Computer.FileSystem.GetName(strTranslateFile), 1)
                             End If
                         End If
                     End If
@@ -596,14 +596,14 @@ Partial Public Class FrmPutIn
                 ' Runs for every editable part with a document, including documents already
                 ' processed for an earlier part. A failure aborts with the error description
                 ' appended.
-                If Not DocCommFunc.PartRelatedDoc(strNodeName, strPartVer, strDocId, intDocVer, docTypeName, g_PdmSystem.CurUser, strFileName, 1) Then
+                If Not DocCommFunc.PartRelatedDoc(strNodeName, intPartVer, strDocId, intDocVer, docTypeName, g_PdmSystem.CurUser, strFileName, 1) Then
                     taskProg.EndProgress()
                     MsgBox(ResourceComm.GetResourceInfo("M_FdT") + " [" + strDocId + "] " + ResourceComm.GetResourceInfoReplace("M_AndL") + " [ " & strNodeName + "] " + ResourceComm.GetResourceInfo("M_OfRelfail") + Err.Description, MsgBoxStyle.Information)
                     GoTo errExit
                 End If
 
                 '更新相关零件的图档状态
-                PartCommFunc.UpdatePartWithDocStatus(strNodeName, strPartVer, "1")
+                PartCommFunc.UpdatePartWithDocStatus(strNodeName, intPartVer, "1")
             End If
 nextPart:
         Next
