@@ -241,7 +241,7 @@ Public Class FrmStandardPutin
         Dim sDocId As String, sDocTypeName As String, sDocTypeId As String, sDocName As String
         Dim sPartCode As String, sPartName As String
         Dim isAsm As String
-        Dim iReturn As Integer, iReturn1 As Integer, i As Integer, sDocFile As String
+        Dim iReturn As Integer, iCreateResult As Integer, i As Integer, sDocFile As String
         Dim listDocAttr As Collection = New Collection, listPartAttr As Collection = New Collection
         Dim lvItem As ListViewItem
         Dim sPartNewCode As String, ribbonCColPart As Collection = New Collection   'get code、name、type value from spitin windows
@@ -250,7 +250,7 @@ Public Class FrmStandardPutin
         Dim sPartType As String
         Dim pdmWks As PdmWorkSpace
         Dim bln As Boolean
-        Dim sFile As String
+        Dim sFirstDocId As String
         If standardDoc Is Nothing Then standardDoc = New Collection
         IsChechInSuccess = False
         If Me.LVSearch.Items.Count < 1 Then
@@ -343,10 +343,10 @@ Public Class FrmStandardPutin
                     End If
                     ''''''''''修改storagename用于OLE打开''''''
                     fileCollection.Add(sDocFile, , , )
-                    ' sFile keeps the id of the first stored drawing. It is used later as the
+                    ' sFirstDocId keeps the id of the first stored drawing. It is used later as the
                     ' assembly parent for the other files.
                     If fileCollection.Count = 1 Then
-                        sFile = sDocId
+                        sFirstDocId = sDocId
                     End If
                 End If
                 '================================================================================================
@@ -384,11 +384,11 @@ Public Class FrmStandardPutin
                 If iReturn = 3 Then
                     ' A result of 3 means the code already exists and 2 means the name exists
                     ' under another code. Both roll back the whole submit.
-                    iReturn1 = PartCommFunc.CreateSinglePart(sPartCode, sPartCode, sPartName, sPartType, ribbonCColPart, listPartAttr)  '创建零件并标记
-                    If iReturn1 = 3 Then    '零件号已经存在
+                    iCreateResult = PartCommFunc.CreateSinglePart(sPartCode, sPartCode, sPartName, sPartType, ribbonCColPart, listPartAttr)  '创建零件并标记
+                    If iCreateResult = 3 Then    '零件号已经存在
                         MsgBox(ResourceComm.GetResourceInfo("l") & " [ " & sPartCode & " ] " & ResourceComm.GetResourceInfo("M_alreadyexist") & "。", MsgBoxStyle.Information)
                         GoTo L1
-                    ElseIf iReturn1 = 2 Then  '名称已经存在，而编码不同
+                    ElseIf iCreateResult = 2 Then  '名称已经存在，而编码不同
                         MsgBox(ResourceComm.GetResourceInfoReplace("C_FdLL") & " [ " & sPartCode & " ] " & ResourceComm.GetResourceInfoReplace("M_ErrCheckPartProwheCorr"), MsgBoxStyle.Information)
                         GoTo L1
                     End If
@@ -463,7 +463,7 @@ Public Class FrmStandardPutin
             sDocId = GetOid(sDocFile)
             sDocName = sDocId
             If Not IsExistDoc(sDocFile) Then
-                If Not DocCommFunc.SaveDocAssembly(sFile, "1", sDocId, "1", GetClassID(sDocTypeName)) Then
+                If Not DocCommFunc.SaveDocAssembly(sFirstDocId, "1", sDocId, "1", GetClassID(sDocTypeName)) Then
                     MsgBox(ResourceComm.GetResourceInfo("M_creimgdocrelfail"), MsgBoxStyle.Information)
                     GoTo L1
                 End If
