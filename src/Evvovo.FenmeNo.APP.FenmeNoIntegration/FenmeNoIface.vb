@@ -613,7 +613,7 @@ listening:
         Dim bDoc, bAsm As Boolean
         bAsm = False
         bDoc = False
-        Dim docFilename, asmFilename As String
+        Dim docFilename, drwFilename As String
 
 
         Try
@@ -646,42 +646,42 @@ listening:
                     If SoftUseStyle.Soft = "SOLIDWORKS" Then
                         ' Left up to and including the last "." keeps the dot, so
                         ' "C:\w\a.sldprt" becomes "C:\w\a.slddrw".
-                        asmFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "slddrw"
+                        drwFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "slddrw"
                         docFilename = Microsoft.VisualBasic.Left(temp1, InStrRev(temp1, ".", , CompareMethod.Text)) & "slddrw"
 
                     ElseIf SoftUseStyle.Soft = "UNIGRAPHICS" Then
                         ' For UNIGRAPHICS the extension is appended, not replaced: "a.prt"
                         ' looks for "a.prt.cgm".
-                        asmFilename = filename & ".cgm"
+                        drwFilename = filename & ".cgm"
                         docFilename = temp1 & ".cgm"
                     ElseIf SoftUseStyle.Soft = "PROENGINEER" Then
-                        asmFilename = GetProeDrw(filename)
-                        If InStrRev(asmFilename, "\", , CompareMethod.Text) > 0 Then
-                            docFilename = Microsoft.VisualBasic.Right(asmFilename, Len(asmFilename) - InStrRev(asmFilename, "\", , CompareMethod.Text))
+                        drwFilename = GetProeDrw(filename)
+                        If InStrRev(drwFilename, "\", , CompareMethod.Text) > 0 Then
+                            docFilename = Microsoft.VisualBasic.Right(drwFilename, Len(drwFilename) - InStrRev(drwFilename, "\", , CompareMethod.Text))
                         End If
                     ElseIf SoftUseStyle.Soft = "IDEAS" Then
-                        asmFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "mf2"
+                        drwFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "mf2"
                         docFilename = Microsoft.VisualBasic.Left(temp1, InStrRev(temp1, ".", , CompareMethod.Text)) & "mf2"
 
                     ElseIf SoftUseStyle.Soft = "SOLIDEDGE" Then
-                        asmFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "dft"
+                        drwFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "dft"
                         docFilename = Microsoft.VisualBasic.Left(temp1, InStrRev(temp1, ".", , CompareMethod.Text)) & "dft"
                     ElseIf SoftUseStyle.Soft = "INVENTOR" Then
-                        asmFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "idw"
+                        drwFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "idw"
                         docFilename = Microsoft.VisualBasic.Left(temp1, InStrRev(temp1, ".", , CompareMethod.Text)) & "idw"
                         ' INVENTOR falls back to a .dwg drawing when no .idw exists beside the
                         ' part.
-                        If Not My.Computer.FileSystem.FileExists(asmFilename) Then
-                            asmFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "dwg"
+                        If Not My.Computer.FileSystem.FileExists(drwFilename) Then
+                            drwFilename = Microsoft.VisualBasic.Left(filename, InStrRev(filename, ".", , CompareMethod.Text)) & "dwg"
                             docFilename = Microsoft.VisualBasic.Left(temp1, InStrRev(temp1, ".", , CompareMethod.Text)) & "dwg"
                         End If
                     End If
                     ' A missing drawing is not an error; only the part file itself was
                     ' required.
-                    If My.Computer.FileSystem.FileExists(asmFilename) Then
-                        If Not FileUploadFileToWk(asmFilename, docFilename, 2, "", rootId, temp1, bAsm) Then
+                    If My.Computer.FileSystem.FileExists(drwFilename) Then
+                        If Not FileUploadFileToWk(drwFilename, docFilename, 2, "", rootId, temp1, bAsm) Then
                             If Not bAsm Then
-                                MsgBox(ResourceComm.GetResourceInfo("M_savefile") & "【" & asmFilename & "】 " & ResourceComm.GetResourceInfo("M_ErrErrReason") + Err.Description)
+                                MsgBox(ResourceComm.GetResourceInfo("M_savefile") & "【" & drwFilename & "】 " & ResourceComm.GetResourceInfo("M_ErrErrReason") + Err.Description)
                             End If
                             Exit Sub
                         End If
