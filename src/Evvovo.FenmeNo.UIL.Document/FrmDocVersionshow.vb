@@ -149,7 +149,7 @@ MoveNext:
         Dim version As Integer
         Dim pdmFileName As String
         Dim DocFileName As String
-        Dim FileBath As String
+        Dim strPath As String
         Dim PrintCon As Boolean
         Dim docName As String
 
@@ -186,11 +186,11 @@ MoveNext:
             Call FileSignature.PrintDocSign(Strs, 3)
         Else
 
-            FileBath = UilCommFunc.GetFolderBrowserPath(ResourceComm.GetResourceInfo("M_obtaindwpath"), True)
+            strPath = UilCommFunc.GetFolderBrowserPath(ResourceComm.GetResourceInfo("M_obtaindwpath"), True)
 
             ' An empty path means no folder was chosen, so the cursor is restored and nothing is
             ' downloaded.
-            If FileBath = "" Then
+            If strPath = "" Then
                 Me.Cursor = Cursors.Arrow
                 Exit Sub
             End If
@@ -199,12 +199,12 @@ MoveNext:
             ' Bit 64 of the type attributes selects the download from the database.
             If (Define.g_DocType.GetTypeAttr(clsId) And DocTypeAttr.DataInDb) = DocTypeAttr.DataInDb Then
                 ' Logging and the success message happen only when the download returns True.
-                If DocCommFunc.FormFileDownLoadFromDB(Id, CStr(version), clsId, FileBath, "") Then
+                If DocCommFunc.FormFileDownLoadFromDB(Id, CStr(version), clsId, strPath, "") Then
                     BRL.Common.BrlCommFunc.SaveToLog(docId, docName, clsName, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True)
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & docId & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
             Else
-                If DocCommFunc.DownLoadDoc(Id, docName, CStr(version), clsId, strDownFile, FileBath) Then
+                If DocCommFunc.DownLoadDoc(Id, docName, CStr(version), clsId, strDownFile, strPath) Then
                     BRL.Common.BrlCommFunc.SaveToLog(docId, docName, clsName, Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_downloadFile"), True)
                     MsgBox(ResourceComm.GetResourceInfo("M_picturetxt") & " 【 " & docId & " 】 " & ResourceComm.GetResourceInfo("M_downloadsucc") & "。", MsgBoxStyle.Information)
                 End If
