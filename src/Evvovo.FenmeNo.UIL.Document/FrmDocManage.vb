@@ -96,11 +96,11 @@ Public Class FrmDocManage
                         ' labels back into codes by text, so both sides must use the same resource
                         ' keys.
                         ElseIf .Columns.Item(j).Name = "status" Then
-                            If CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = 1 Then
+                            If CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = pdmDocMetaStatus.pdmStatusCheckOut Then
                                 itmX.SubItems.Add(ResourceComm.GetResourceInfo("C_checkout"))
-                            ElseIf CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = 8 Then
+                            ElseIf CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = pdmDocMetaStatus.inpdmeffected Then
                                 itmX.SubItems.Add(ResourceComm.GetResourceInfo("M_effect"))
-                            ElseIf CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = 16 Then
+                            ElseIf CInt(objRsDoc.GetValue(.Columns.Item(j).Name)) = pdmDocMetaStatus.inpdmforbiduse Then
                                 itmX.SubItems.Add(ResourceComm.GetResourceInfo("C_disuse"))
                             Else
                                 itmX.SubItems.Add(Trim(objRsDoc.GetValue(.Columns.Item(j).Name).ToString))
@@ -246,11 +246,11 @@ Public Class FrmDocManage
             strSta = itmX.SubItems(lvSmartView.Columns("status").Index).Text
             Select Case strSta
                 Case ResourceComm.GetResourceInfo("C_checkout")
-                    intsta = 1
+                    intsta = pdmDocMetaStatus.pdmStatusCheckOut
                 Case ResourceComm.GetResourceInfo("M_effect")
-                    intsta = 8
+                    intsta = pdmDocMetaStatus.inpdmeffected
                 Case ResourceComm.GetResourceInfo("C_disuse")
-                    intsta = 16
+                    intsta = pdmDocMetaStatus.inpdmforbiduse
                 Case Else
                     ' Unknown text is taken as a numeric code. Text that is neither a known label
                     ' nor a number raises a conversion error here.
@@ -264,11 +264,11 @@ Public Class FrmDocManage
             strSta = itmX.SubItems(lvSmartView.Columns("status").Index).Text
             Select Case strSta
                 Case ResourceComm.GetResourceInfo("C_checkout")
-                    intsta = 1
+                    intsta = pdmDocMetaStatus.pdmStatusCheckOut
                 Case ResourceComm.GetResourceInfo("M_effect")
-                    intsta = 8
+                    intsta = pdmDocMetaStatus.inpdmeffected
                 Case ResourceComm.GetResourceInfo("C_disuse")
-                    intsta = 16
+                    intsta = pdmDocMetaStatus.inpdmforbiduse
                 Case Else
                     intsta = strSta
             End Select
@@ -588,18 +588,18 @@ Public Class FrmDocManage
 
             Select Case strSta
                 Case ResourceComm.GetResourceInfo("C_checkout")
-                    sta = 1
+                    sta = pdmDocMetaStatus.pdmStatusCheckOut
                 Case ResourceComm.GetResourceInfo("M_effect")
-                    sta = 8
+                    sta = pdmDocMetaStatus.inpdmeffected
                 Case ResourceComm.GetResourceInfo("C_disuse")
-                    sta = 16
+                    sta = pdmDocMetaStatus.inpdmforbiduse
                 Case Else
                     sta = strSta
             End Select
 
             ' Scrapped documents cannot be checked out and are reported together with the held
             ' ones.
-            If sta = 16 Then
+            If sta = pdmDocMetaStatus.inpdmforbiduse Then
                 strIsHoldAll &= itmX.Text & vbLf
                 GoTo isHasOnly
             End If
@@ -743,7 +743,7 @@ OpFail:
 
         ' This button toggles the state. A scrapped document (16) is restored, with No as the
         ' default answer; any other state is scrapped.
-        If sta = 16 Then
+        If sta = pdmDocMetaStatus.inpdmforbiduse Then
             res = MsgBox(ResourceComm.GetResourceInfo("M_hadfeiqorstart"), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question)
             'changestate
             If res = MsgBoxResult.Yes Then
@@ -901,7 +901,7 @@ OpFail:
         End If
 
         ' Only effective documents (status 8) can go into the personal folder.
-        If sta <> 8 Then
+        If sta <> pdmDocMetaStatus.inpdmeffected Then
             MsgBox(ResourceComm.GetResourceInfo("M_HadNEffectNBeStg"), MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -924,7 +924,7 @@ OpFail:
         End If
 
         ' Only effective documents (status 8) can be published to the board.
-        If sta <> 8 Then
+        If sta <> pdmDocMetaStatus.inpdmeffected Then
             MsgBox(ResourceComm.GetResourceInfo("M_HadNEffectNBoard"), MsgBoxStyle.Information)
             Exit Sub
         End If
