@@ -25,7 +25,7 @@ Partial Public Class FrmPutIn
     ''' <summary>
     ''' Property names from the parts-list file, at indexes 1 to N.
     ''' </summary>
-    Private c() As String
+    Private bomPropNames() As String
 
     ''' <summary>
     ''' 初始化零件清单
@@ -399,7 +399,7 @@ Partial Public Class FrmPutIn
             '读属性个数
             strLine = LineInput(intFileNum)
             needBomPropNum = CInt(strLine)
-            ReDim c(needBomPropNum + 2)
+            ReDim bomPropNames(needBomPropNum + 2)
             If needBomPropNum = 0 Then
                 FileClose(intFileNum)
                 Exit Sub
@@ -415,8 +415,8 @@ Partial Public Class FrmPutIn
             Do While Not EOF(intFileNum)
                 strLine = LineInput(intFileNum) '读文件的每一行
                 If row < needBomPropNum Then
-                    ' The names fill c(1) to c(N); a value's name is c(propRow + 1).
-                    c(row + 1) = strLine
+                    ' The names fill bomPropNames(1) to bomPropNames(N); a value's name is bomPropNames(propRow + 1).
+                    bomPropNames(row + 1) = strLine
                 End If
 
                 If row = 1 + needBomPropNum Then
@@ -442,7 +442,7 @@ Partial Public Class FrmPutIn
 
                 If col > 0 And propRow >= 0 Then
                     objProperty = New ObjProperty
-                    objProperty.name = c(propRow + 1)
+                    objProperty.name = bomPropNames(propRow + 1)
                     objProperty.value = CommFunc.ReplaceApp(strLine)
                     objProperties.Add(objProperty)
                     isFirstRow = False
