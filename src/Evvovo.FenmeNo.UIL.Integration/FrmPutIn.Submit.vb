@@ -90,7 +90,6 @@ Partial Public Class FrmPutIn
         Dim part As Integer
         Dim Partdoc As Integer
         Dim SubPart As Integer
-        Dim nValue As Integer = 0
         If ChkDoc.Checked Then
             doc = createdoc
         End If
@@ -104,8 +103,7 @@ Partial Public Class FrmPutIn
             SubPart = createsubpart
         End If
 
-        nValue = doc + part + Partdoc + SubPart
-        Return nValue
+        Return doc + part + Partdoc + SubPart
     End Function
 
    
