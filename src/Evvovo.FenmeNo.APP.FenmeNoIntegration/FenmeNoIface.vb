@@ -902,7 +902,6 @@ listening:
     Public Function DealWithDocStructor(ByVal strStructor As String) As Boolean Implements IFenmeNoInterface.DealWithDocStructor
         Dim temp As String
         Dim iDel As Integer
-        Dim bSucc As Boolean = False
 
         ' Segments are separated by "<$@$>", and the last one is parsed after the loop. A
         ' trailing "<$@$>" leaves an empty last segment, which has no "@->", so parsing it
@@ -918,8 +917,7 @@ listening:
         End While
         strRel = temp
         AnalyseDocRel(strRel)
-        bSucc = True
-        Return bSucc
+        Return True
     End Function
 
     ''分析字符串，参数分别为 文档号，零件号，文档号与零件号的顺序，是否处理零件
