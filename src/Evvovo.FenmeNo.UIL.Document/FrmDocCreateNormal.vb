@@ -299,12 +299,12 @@ Public Class FrmDocCreateNormal
 
                 ' An empty ObjId means the object is unsaved, so the downloaded template is edited
                 ' where it lies.
-                If CStr(curOBJ.ObjId) = "" Then '说明是新建，还没有保存
+                If curOBJ.ObjId = "" Then '说明是新建，还没有保存
                     '从服务器下载到客户端的模板，存在文件夹View目录下面
                     filePath = FileOld
                 Else
                     '名称中不允许出现的字符"\" "/"
-                    If CStr(curOBJ.ObjId).Contains("\") Or CStr(curOBJ.ObjId).Contains("/") Then
+                    If curOBJ.ObjId.Contains("\") Or curOBJ.ObjId.Contains("/") Then
                         MsgBox(GetResourceInfo("M_ImgDocNameNotContainBackslashCharacter"), MsgBoxStyle.Information)   '"图档代号不能包含反斜线符号！")
                         Me.Cursor = Cursors.Default
                         Exit Sub
@@ -317,7 +317,7 @@ Public Class FrmDocCreateNormal
                     ' Keeps the part after the last "\". "C:\t\View\x.dwg" with ObjId "D1" becomes
                     ' WorkFolder "\D1_x.dwg".
                     strFileTitle = Mid(FileOld, i + 1, Len(FileOld))
-                    filePath = g_PdmSystem.WorkFolder + "\" + CStr(curOBJ.ObjId) + "_" + strFileTitle
+                    filePath = g_PdmSystem.WorkFolder + "\" + curOBJ.ObjId + "_" + strFileTitle
                     My.Computer.FileSystem.CopyFile(FileOld, filePath, True)
                     My.Computer.FileSystem.DeleteFile(FileOld)
                 End If
@@ -599,12 +599,12 @@ Public Class FrmDocCreateNormal
                     End If
                 Next
                 Dim arrAssociatedObj() As Evvovo.FenmeNo.Common.Declare.PDMGlobal.ObjAssociated
-                If GetAssociatedObj(colProperty, colValue, CStr(curOBJ.ClsId), arrAssociatedObj) = True Then
+                If GetAssociatedObj(colProperty, colValue, curOBJ.ClsId, arrAssociatedObj) = True Then
                     ' arrAssociatedObj is read from index 1; entries with a blank id are skipped.
                     For i = 1 To UBound(arrAssociatedObj)
                         If Trim(arrAssociatedObj(i).objAssociatedId) <> "" Then
                             If PartRelatedDoc(arrAssociatedObj(i).objAssociatedId, arrAssociatedObj(i).objAssociatedVer, objId, ver, curOBJ.ClassName, g_PdmSystem.CurUser, objName, 1) = True Then
-                                SaveToLog(objId, objName, curOBJ.ClassName, g_PdmSystem.CurUser, GetResourceInfoReplace("M_AutoRL") + CStr(arrAssociatedObj(i).objAssociatedId) & GetResourceInfo("M_TRR"), True, "")
+                                SaveToLog(objId, objName, curOBJ.ClassName, g_PdmSystem.CurUser, GetResourceInfoReplace("M_AutoRL") + arrAssociatedObj(i).objAssociatedId & GetResourceInfo("M_TRR"), True, "")
                             End If
                         End If
                     Next
