@@ -78,7 +78,7 @@ Public Class FrmDocPutIn
         Me.Hide()
         Dim frmNewDoc As FrmDocAttrEdit
         frmNewDoc = New FrmDocAttrEdit
-        frmNewDoc.Oper = 0
+        frmNewDoc.Oper = PDMGlobal.OpType.Add
         frmNewDoc.folderId = Me.FolderTree1.Tag
         frmNewDoc.fileName = fileName
         frmNewDoc.ShowDialog()
@@ -148,7 +148,7 @@ Public Class FrmDocPutIn
         ' outcome.
         Me.Hide()
         frmNewDoc = New FrmDocAttrEdit
-        frmNewDoc.Oper = 1
+        frmNewDoc.Oper = PDMGlobal.OpType.Modify
         frmNewDoc.folderId = Me.FolderTree1.Tag
         frmNewDoc.fileName = fileName
         frmNewDoc.docOid = Me.lvFile.FocusedItem.Text
