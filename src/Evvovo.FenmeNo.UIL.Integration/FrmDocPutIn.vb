@@ -124,7 +124,7 @@ Public Class FrmDocPutIn
         Dim frmNewDoc As FrmDocAttrEdit
         Dim strDocOid As String
         Dim strCheckOutUser As String = Nothing
-        Dim strPath As String = Nothing
+        Dim strStatus As String = Nothing
         Dim blnlocked As Boolean
 
         ' FocusedItem is used here, and because MultiSelect is off there is at most one row to act
@@ -137,7 +137,7 @@ Public Class FrmDocPutIn
         strDocOid = Me.lvFile.FocusedItem.Text
 
         ' The update goes ahead only when CheckObjEdit returns True for this id and revision.
-        blnlocked = BrlCommFunc.CheckObjEdit(strDocOid, Me.lvFile.FocusedItem.SubItems(1).Text, strCheckOutUser, strPath, False)
+        blnlocked = BrlCommFunc.CheckObjEdit(strDocOid, Me.lvFile.FocusedItem.SubItems(1).Text, strCheckOutUser, strStatus, False)
 
         If blnlocked = False Then
             MsgBox(ResourceComm.GetResourceInfo("M_THadWorkfwNMdOp"), MsgBoxStyle.Information)
