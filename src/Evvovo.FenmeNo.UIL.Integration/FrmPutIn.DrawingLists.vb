@@ -43,9 +43,9 @@ Partial Public Class FrmPutIn
         Dim ChaFirstData As String  '第一个特征值
         Dim ChaSecondData As String '第二个特征值
         Dim partType As String
-        Dim CheckoutStatus As String
+        Dim CheckoutRev As String
         Dim CheckoutUser As String
-        Dim CheckoutTime As String
+        Dim CheckoutStatus As String
         Dim remarkIsEx As Boolean
         Dim remark As String
         Dim partIdSet As String
@@ -342,7 +342,7 @@ Partial Public Class FrmPutIn
             partIsExisted = PartCommFunc.CheckPartForExist(partNo, partVer, holder, dbId)
             If partIsExisted Then
                 ' An existing part turns red unless CheckObjEdit returns True for it.
-                If Not BrlCommFunc.CheckObjEdit(LvPart.Items(k).Name, CheckoutStatus, CheckoutUser, CheckoutTime, True) Then     '如果零件没有存在未签入但已经检出的文档，则将零件项变为红色
+                If Not BrlCommFunc.CheckObjEdit(LvPart.Items(k).Name, CheckoutRev, CheckoutUser, CheckoutStatus, True) Then     '如果零件没有存在未签入但已经检出的文档，则将零件项变为红色
                     LvPart.Items(k).ForeColor = Color.Red
                 End If
             End If
@@ -510,8 +510,8 @@ Partial Public Class FrmPutIn
         Dim row As Integer
         Dim col As Integer
         Dim structUser As String
-        Dim structTime As String
         Dim structStatus As String
+        Dim structRev As String
 
         Dim newDocItem As New ListViewItem
         docTypeCode = ""
@@ -592,7 +592,7 @@ Partial Public Class FrmPutIn
         '检测文档是否已存在，设置已经存在时的文档名为红色
         For row = 0 To lvDoc.Items.Count - 1
             If DocCommFunc.DocIsExisted(lvDoc.Items(row).Text) Then
-                If Not BrlCommFunc.CheckObjEdit(lvDoc.Items(row).Text, structStatus, structUser, structTime, False) Then     '如果文档没有存在未签入但已经检出的文档，则将文档项变为红色
+                If Not BrlCommFunc.CheckObjEdit(lvDoc.Items(row).Text, structRev, structUser, structStatus, False) Then     '如果文档没有存在未签入但已经检出的文档，则将文档项变为红色
                     lvDoc.Items(row).ForeColor = Color.Red
                 End If
             End If
