@@ -36,15 +36,15 @@ Partial Public Class FrmPutIn
         Dim partName As String
         Dim partType As String
         Dim docIsEdit As Boolean
-        Dim checkOutUser As String
-        Dim msg As String
+        Dim checkOutRev As String
+        Dim holder As String
         Dim i As Integer
         Dim k As Integer
         Dim bSetOK As Boolean
 
         Dim defDict As Evvovo.FenmeNo.DEL.Dictionary.DELDictionary
         Dim ex As Exception
-        Dim errMsg As String
+        Dim checkOutStatus As String
 
         ' These buffers are rebuilt on every call, so rows from an earlier fill are dropped. They
         ' hold 1001 blank-id entries (one more raises an exception, which the Catch below turns
@@ -215,7 +215,7 @@ Partial Public Class FrmPutIn
                     If isPartAttachment Then
                         docIsEdit = DocIsEditForAttachment(lvDocItem.Name, docTypeName)
                     Else
-                        docIsEdit = CheckObjEdit(lvDocItem.Name, checkOutUser, msg, errMsg, False)
+                        docIsEdit = CheckObjEdit(lvDocItem.Name, checkOutRev, holder, checkOutStatus, False)
                     End If
 
                     ' Red marks a document already in the system that cannot be edited.
@@ -291,9 +291,9 @@ SKIP:
                     ' was a duplicate.
                     lvPartItem.Tag = partId
 
-                    If CheckPartForExist(lvPartItem.Name, 0, msg, "") Then
+                    If CheckPartForExist(lvPartItem.Name, 0, holder, "") Then
                         ' Red marks an existing part that cannot be edited.
-                        If Not CheckObjEdit(lvPartItem.Name, checkOutUser, msg, errMsg, True) Then
+                        If Not CheckObjEdit(lvPartItem.Name, checkOutRev, holder, checkOutStatus, True) Then
                             lvPartItem.ForeColor = Drawing.Color.Red
                         End If
                     End If
