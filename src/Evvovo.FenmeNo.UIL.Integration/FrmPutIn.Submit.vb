@@ -347,10 +347,10 @@ L2:
                 Return False
             End If
         Else
-            Dim strUser As String
+            Dim strStatus As String
             ' An existing part is updated only if it can be edited. The sub-part link below is
             ' added either way.
-            If BrlCommFunc.CheckObjEdit(partNo, ver, "part", strUser, True) Then
+            If BrlCommFunc.CheckObjEdit(partNo, ver, "part", strStatus, True) Then
                 PartCommFunc.UpdatePart(partNo, ver, colAttr, colValues, type, partName, objectId)
             End If
         End If
@@ -364,7 +364,7 @@ L0:
                        ByVal colBomAttr As Collection, ByVal colBomAttrValue As Collection, Optional ByVal SerialNo As Integer = 0) As Boolean
         Dim partVer As Integer
         Dim strUser As String
-        Dim editUser As Integer
+        Dim editStatus As Integer
         Try
             ' Existence is checked against version 0.
             If Not PartCommFunc.CheckPartForExist(id, 0, strUser, "") Then
@@ -379,7 +379,7 @@ L0:
 
             ' If the parent cannot be edited, no link is added, but the function still returns
             ' True.
-            If BrlCommFunc.CheckObjEdit(objPart.PartID, partVer, "", editUser, True) Then
+            If BrlCommFunc.CheckObjEdit(objPart.PartID, partVer, "", editStatus, True) Then
                 objPart.AddSubWithViewType(id, 0, dblNum, colBomAttr, colBomAttrValue, SerialNo, True)
             End If
 
