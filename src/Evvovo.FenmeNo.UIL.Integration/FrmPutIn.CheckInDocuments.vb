@@ -45,7 +45,7 @@ Partial Public Class FrmPutIn
     '保存提交消息
     Private Sub SWcheckInForDoc()
         Dim isNew As Boolean, isNewPart As Boolean
-        Dim isEdit As Boolean, editer As String
+        Dim isEdit As Boolean, editStatus As String
         Dim docVer As Integer
         Dim bFound As Boolean
         Dim pictureVer As String
@@ -269,7 +269,7 @@ Partial Public Class FrmPutIn
 
                     ' When CheckObjEdit returns False the row is skipped without a message, but it
                     ' is still added to processedDoc below.
-                    If CheckObjEdit(docTid, docVer, "", editer, False) Then
+                    If CheckObjEdit(docTid, docVer, "", editStatus, False) Then
                         If Not (ModifyDoc(docTid, docVer, lvItemAdd.Index + 1)) Then
                             utTask.EndProgress()
                             MsgBox(ResourceComm.GetResourceInfo("C_ReNT") + " [" + docTid + "] " + ResourceComm.GetResourceInfo("M_FailCkAttriOr"), MsgBoxStyle.Information)
@@ -360,7 +360,7 @@ Partial Public Class FrmPutIn
                 docVer = GetDocNewVer(docTid, isNew)
                 pictureVer = CStr(GetDocNewVer(itemNameDoc, isNewPart))
                 If isNewPart Then
-                    If CheckObjEdit(itemNameDoc, pictureVer, "doc", editer, False) Then
+                    If CheckObjEdit(itemNameDoc, pictureVer, "doc", editStatus, False) Then
                         isEdit = True
                     End If
                 End If
@@ -449,7 +449,7 @@ Partial Public Class FrmPutIn
                     ' Here isNew comes from the owner's lookup, replacing the value from the
                     ' linked document just above.
                     If isNew Then
-                        If Not (CheckObjEdit(strFileName, pictureVer, "", editer, False)) Then
+                        If Not (CheckObjEdit(strFileName, pictureVer, "", editStatus, False)) Then
                             Continue For
                         End If
                     End If
