@@ -38,8 +38,8 @@ Partial Public Class FrmPutIn
         Dim intDocVer As Integer
         Dim strFileName As String
         Dim strMsg As String
-        Dim strPartMsg As String
-        Dim strEditMsg As String
+        Dim strPartStatus As String
+        Dim strEditStatus As String
         Dim strNodeName As String
         Dim strPartCode As String
         Dim strPartName As String
@@ -274,7 +274,7 @@ Partial Public Class FrmPutIn
                 End If
 
                 '将零件属性更新到PartRevision中
-                If Not BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartMsg, True) Then
+                If Not BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartStatus, True) Then
                 Else
                     ' Attributes are written only when CheckObjEdit allows editing this version of
                     ' the part.
@@ -284,7 +284,7 @@ Partial Public Class FrmPutIn
 
             ' Documents are handled only for an editable part. A part row without a document code
             ' moves straight on to the next row.
-            If BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartMsg, True) Then
+            If BrlCommFunc.CheckObjEdit(strNodeName, intPartVer, "", strPartStatus, True) Then
                 blnRelated = False
                 blnFindGreater = False
                 blnSecondDocRelated = False
@@ -635,7 +635,7 @@ nextPart:
             ' blnPartMaster now refers to the parent, as left by GetPartVer just above. Structure
             ' is rewritten only when the parent already exists and is editable.
             If blnPartMaster Then
-                If BrlCommFunc.CheckObjEdit(strSecondNodeName, strSecondPartVer, "part", strEditMsg, True) = True Then
+                If BrlCommFunc.CheckObjEdit(strSecondNodeName, strSecondPartVer, "part", strEditStatus, True) = True Then
                     blnPartEdited = True
                 End If
             End If
@@ -670,7 +670,7 @@ nextPart:
                     If isPartAttachment Then
                         blnPartChanged = DocCommFunc.DocIsEditForAttachment(strSecondDocId, docTypeName)
                     Else
-                        blnPartChanged = BrlCommFunc.CheckObjEdit(strSecondDocId, strSecondVer, "doc", strEditMsg, False)
+                        blnPartChanged = BrlCommFunc.CheckObjEdit(strSecondDocId, strSecondVer, "doc", strEditStatus, False)
                     End If
                 End If
 
@@ -800,7 +800,7 @@ nextsub:
                         If isPartAttachment Then
                             blnPartChanged = DocCommFunc.DocIsEditForAttachment(strSecondDocId, docTypeName)
                         Else
-                            blnPartChanged = BrlCommFunc.CheckObjEdit(strSecondDocId, strSecondVer, "", strEditMsg, False)
+                            blnPartChanged = BrlCommFunc.CheckObjEdit(strSecondDocId, strSecondVer, "", strEditStatus, False)
                         End If
 
                         If Not blnPartChanged Then
