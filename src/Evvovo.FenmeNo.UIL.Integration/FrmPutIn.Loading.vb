@@ -172,10 +172,10 @@ L0:
         Dim intLoc1, i As Integer
         Dim tempstr(100) As String
         Dim tempArray(2) As String
-        Dim tempsp As String
+        Dim recordKey As String
         Dim fName As String, num As String
         intLoc1 = InStr(strPart, "@->")
-        tempsp = Microsoft.VisualBasic.Left(strPart, intLoc1 - 1)
+        recordKey = Microsoft.VisualBasic.Left(strPart, intLoc1 - 1)
         ' "@->" is 3 characters, hence -2. A record reads key "@->" file name "<$@$>" number
         ' "<$@$>" fields..., and anything after the last "<$@$>" is dropped.
         strPart = Microsoft.VisualBasic.Right(strPart, Len(strPart) - intLoc1 - 2)
@@ -205,14 +205,14 @@ L0:
         tempstr(i + 1) = fName
         partSets.Add(tempstr)
 
-        tempArray(0) = tempsp
+        tempArray(0) = recordKey
         tempArray(1) = num
         ' Maps the record key to its number. analyseBom uses this to turn BOM keys into the names
         ' stored in the part table.
         NameToPindex.Add(tempArray)
     End Sub
     Private Sub analyseBom(ByVal strBom As String)
-        Dim tempst, childKey As String, num As String
+        Dim parentKey, childKey As String, num As String
         Dim partName As String, parentName As String
         Dim i As Integer
         Dim tempLoc As Integer
@@ -222,19 +222,19 @@ L0:
         childKey = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
         strBom = Microsoft.VisualBasic.Right(strBom, Len(strBom) - tempLoc - 2)
         tempLoc = InStr(strBom, "@->")
-        tempst = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
+        parentKey = Microsoft.VisualBasic.Left(strBom, tempLoc - 1)
         num = Microsoft.VisualBasic.Right(strBom, Len(strBom) - tempLoc - 2)
         For i = 1 To NameToPindex.Count
             If NameToPindex.Item(i)(0) = childKey Then
                 partName = NameToPindex.Item(i)(1)
             End If
-            If NameToPindex.Item(i)(0) = tempst Then
+            If NameToPindex.Item(i)(0) = parentKey Then
                 parentName = NameToPindex.Item(i)(1)
             End If
         Next
         ' A parent key of "0" with no matching record marks a top-level row. This is the same "0"
         ' that InitTvPSM2 treats as a root.
-        If parentName Is Nothing And tempst = "0" Then
+        If parentName Is Nothing And parentKey = "0" Then
             parentName = "0"
         End If
 
