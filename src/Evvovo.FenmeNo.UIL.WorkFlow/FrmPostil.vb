@@ -53,7 +53,7 @@ Friend Class FrmPostil
     ''' Slot 0 is never used. Slot 1 always holds the current step's comment, and the other steps'
     ''' comments follow from slot 2.
     ''' </summary>
-    Dim Apos() As PDMpostil
+    Dim postils() As PDMpostil
 #Region "窗体控件"
 
 #End Region
@@ -61,7 +61,7 @@ Friend Class FrmPostil
     Private Sub cmbPos_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbpos.SelectedIndexChanged
         If Trim(cmbpos.Text) = "" Then Exit Sub
         cmbpos.ToolTipText = cmbpos.Text
-        ' Combo index 0 is always Apos(1), because the current step's entry is inserted at the top
+        ' Combo index 0 is always postils(1), because the current step's entry is inserted at the top
         ' and the others are appended in order.
         m_Cursor = cmbpos.SelectedIndex + 1
         SetShow(m_Cursor)
@@ -106,7 +106,7 @@ Friend Class FrmPostil
 
 
     Private Sub Init()
-        ' Apos is not allocated on this path, so nothing else in the form has data to show.
+        ' postils is not allocated on this path, so nothing else in the form has data to show.
         If Trim(m_PosOBJ) = "" Or Trim(m_WkfIns) = "" Then
             m_Isabled = False
             Exit Sub
@@ -122,7 +122,7 @@ Friend Class FrmPostil
         End If
         objStepIns = Nothing
         ' This resets both slots, so repeated calls start again from an empty current entry.
-        ReDim Apos(1)
+        ReDim postils(1)
         iCur = 1
         cmbpos.Items.Clear()
         sDocID = m_ClsID & "@" & m_PosOBJ & "#" & m_ObjVer
@@ -134,50 +134,50 @@ Friend Class FrmPostil
         objPostil.DbSelect("where docID like '%" & Replace(sDocID, "'", "''") & "' and wkfIns='" & Replace(m_WkfIns, "'", "''") & "'")
         Do While Not objPostil.EOF
             If objPostil.WkfStepIns = m_WkfStepIns Then '/*可以输入的 */
-                Apos(1).id = objPostil.Id
-                Apos(1).obj = objPostil.DocId
-                Apos(1).psn = objPostil.Person
-                Apos(1).stpID = objPostil.WkfStepIns
+                postils(1).id = objPostil.Id
+                postils(1).obj = objPostil.DocId
+                postils(1).psn = objPostil.Person
+                postils(1).stpID = objPostil.WkfStepIns
                 ' A restricted comment shows the placeholder text unless this step has permission.
                 If bPopeDom Or objPostil.Popedom <> 1 Then
-                    Apos(1).content = objPostil.Content
+                    postils(1).content = objPostil.Content
                 Else
-                    Apos(1).content = ResourceComm.GetResourceInfo("M_dontacccont")
+                    postils(1).content = ResourceComm.GetResourceInfo("M_dontacccont")
                 End If
-                Apos(1).canDirty = True
-                Apos(1).curDate = objPostil.PosDate
-                Apos(1).popeDom = IIf(objPostil.Popedom = 1, True, False)
-                cmbpos.Items.Insert(0, Apos(1).id)
+                postils(1).canDirty = True
+                postils(1).curDate = objPostil.PosDate
+                postils(1).popeDom = IIf(objPostil.Popedom = 1, True, False)
+                cmbpos.Items.Insert(0, postils(1).id)
             Else
-                ReDim Preserve Apos(iCur + 1)
-                Apos(iCur + 1).id = objPostil.Id
-                Apos(iCur + 1).obj = objPostil.DocId
-                Apos(iCur + 1).psn = objPostil.Person
-                Apos(iCur + 1).stpID = objPostil.WkfStepIns
+                ReDim Preserve postils(iCur + 1)
+                postils(iCur + 1).id = objPostil.Id
+                postils(iCur + 1).obj = objPostil.DocId
+                postils(iCur + 1).psn = objPostil.Person
+                postils(iCur + 1).stpID = objPostil.WkfStepIns
                 If bPopeDom Or objPostil.Popedom <> 1 Then
-                    Apos(iCur + 1).content = objPostil.Content
+                    postils(iCur + 1).content = objPostil.Content
                 Else
-                    Apos(iCur + 1).content = ResourceComm.GetResourceInfo("M_dontacccont")
+                    postils(iCur + 1).content = ResourceComm.GetResourceInfo("M_dontacccont")
                 End If
-                Apos(iCur + 1).canDirty = False
-                Apos(iCur + 1).curDate = objPostil.PosDate
-                Apos(iCur + 1).popeDom = IIf(objPostil.Popedom = 1, True, False)
-                cmbpos.Items.Add(Apos(iCur + 1).id)
+                postils(iCur + 1).canDirty = False
+                postils(iCur + 1).curDate = objPostil.PosDate
+                postils(iCur + 1).popeDom = IIf(objPostil.Popedom = 1, True, False)
+                cmbpos.Items.Add(postils(iCur + 1).id)
                 iCur = iCur + 1
             End If
             objPostil.MoveNext()
         Loop
         '/*当前可输入的 */
-        If Apos(1).id = "" Then
+        If postils(1).id = "" Then
             ' When nothing is saved yet for this step, the entry is keyed by the step instance id,
             ' so the first save inserts a row with that id.
-            Apos(1).id = m_WkfStepIns
-            Apos(1).obj = m_WkfStepIns & "@" & m_ClsID & m_PosOBJ & "#" & m_ObjVer
-            Apos(1).psn = g_PdmSystem.CurUser
-            Apos(1).stpID = m_WkfStepIns
-            Apos(1).canDirty = True
-            Apos(1).curDate = DelCommFunc.DatNow
-            cmbpos.Items.Insert(0, Apos(1).id)
+            postils(1).id = m_WkfStepIns
+            postils(1).obj = m_WkfStepIns & "@" & m_ClsID & m_PosOBJ & "#" & m_ObjVer
+            postils(1).psn = g_PdmSystem.CurUser
+            postils(1).stpID = m_WkfStepIns
+            postils(1).canDirty = True
+            postils(1).curDate = DelCommFunc.DatNow
+            cmbpos.Items.Insert(0, postils(1).id)
         End If
         SecInit()
         '/*显示 */
@@ -223,7 +223,7 @@ Friend Class FrmPostil
         Select Case Button.Name
             Case "write"
                 '/*edit*/
-                If Apos Is Nothing Then Exit Sub
+                If postils Is Nothing Then Exit Sub
                 m_Cursor = 1
                 SetShow(m_Cursor)
                 Me.Toolbar1.Items("save").Enabled = True
@@ -242,26 +242,26 @@ Friend Class FrmPostil
             m_isDirty = False
             ' The dirty flag is cleared first, so a read-only view also closes without a prompt.
             ' Finally still restores the cursor on this exit.
-            If Apos(1).canDirty = False Then Exit Sub
+            If postils(1).canDirty = False Then Exit Sub
             ' This must match the docID form that the view, delete and download handlers build
             ' from the step id.
             sDocID = m_WkfStepIns & m_ClsID & "@" & m_PosOBJ & "#" & m_ObjVer
             objpos = New TextPostil
-            objpos.DbSelect("where id='" & Replace(Apos(1).id, "'", "''") & "'  and docid='" & Replace(sDocID, "'", "''") & "'")
+            objpos.DbSelect("where id='" & Replace(postils(1).id, "'", "''") & "'  and docid='" & Replace(sDocID, "'", "''") & "'")
             If objpos.RecordCount > 0 Then
-                objpos.Content = Apos(1).content
+                objpos.Content = postils(1).content
                 objpos.Person = g_PdmSystem.CurUser
                 objpos.PosDate = DelCommFunc.DatNow
                 objpos.Popedom = IIf(bPopeDom, 1, 0)
             Else
                 objpos.AddNew()
-                objpos.Id = Apos(1).id
+                objpos.Id = postils(1).id
                 objpos.DocId = sDocID
-                objpos.Content = Apos(1).content
+                objpos.Content = postils(1).content
                 objpos.Person = g_PdmSystem.CurUser
                 objpos.PosDate = DelCommFunc.DatNow
                 objpos.WkfIns = m_WkfIns
-                objpos.WkfStepIns = Apos(1).stpID
+                objpos.WkfStepIns = postils(1).stpID
                 objpos.Popedom = IIf(bPopeDom, 1, 0)
             End If
             objpos.Update()
@@ -281,7 +281,7 @@ Friend Class FrmPostil
     End Sub
 
     ''' <summary>
-    ''' Index 0 is ignored because Apos(0) is unused.
+    ''' Index 0 is ignored because postils(0) is unused.
     ''' </summary>
     Private Sub SetShow(ByRef iCur As Integer)
         Dim sObj As String
@@ -290,7 +290,7 @@ Friend Class FrmPostil
         If iCur = 0 Then
             Exit Sub
         End If
-        With Apos(iCur)
+        With postils(iCur)
             lbObj.Text = IIf(Trim(.obj) = "", m_PosOBJ, .obj)
             lbPsn.Text = IIf(Trim(.psn) = "", g_PdmSystem.CurUser, .psn)
             lbDate.Text = IIf(Trim(.obj) = "", Now, .curDate)
@@ -298,12 +298,12 @@ Friend Class FrmPostil
 
         txtPos.BackColor = System.Drawing.Color.White
         ' The Tag holds the Boolean, which TextChanged reads back as the string "True".
-        txtPos.ReadOnly = Not Apos(iCur).canDirty
-        txtPos.Tag = Apos(iCur).canDirty
-        ToolStripMenuItemAdd.Enabled = Apos(iCur).canDirty
-        ToolStripMenuItemDel.Enabled = Apos(iCur).canDirty
+        txtPos.ReadOnly = Not postils(iCur).canDirty
+        txtPos.Tag = postils(iCur).canDirty
+        ToolStripMenuItemAdd.Enabled = postils(iCur).canDirty
+        ToolStripMenuItemDel.Enabled = postils(iCur).canDirty
         '预加:2006-7-11
-        If Apos(iCur).canDirty Then
+        If postils(iCur).canDirty Then
             ' Keeps the combo on the current step's entry. The change event then calls SetShow(1)
             ' again, which sets index 0 again and so raises no further event.
             cmbpos.SelectedIndex = 0
@@ -312,21 +312,21 @@ Friend Class FrmPostil
         Else
             Me.Tag = ""
         End If
-        txtPos.Text = Apos(iCur).content
+        txtPos.Text = postils(iCur).content
     End Sub
 
     Private Sub txtPos_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtPos.TextChanged
         With txtPos
             ' MaxLength is 900, so this fires once the box is full; text of exactly 900 characters
-            ' is still copied into Apos(1).
+            ' is still copied into postils(1).
             If Len(.Text) >= 900 Then
                 MsgBox(ResourceComm.GetResourceInfo("M_annocontlenless900"), MsgBoxStyle.Information)
                 If Len(.Text) > 900 Then Exit Sub
             End If
             If Trim(.Tag) = "" Then Exit Sub
             If CStr(.Tag) = "True" And Not m_preDirty Then
-                ' Only Apos(1) is ever edited, because it is the only entry with canDirty True.
-                Apos(1).content = Trim(.Text)
+                ' Only postils(1) is ever edited, because it is the only entry with canDirty True.
+                postils(1).content = Trim(.Text)
                 m_isDirty = True
             End If
         End With
