@@ -36,7 +36,7 @@ Partial Public Class FrmSetRight
             Exit Function
         End If
         Dim i As Integer
-        Dim strTip As String
+        Dim ownerId As String
         Dim item As ListViewItem = lvDocForm.FocusedItem
 
         '将权限相加得到权限数
@@ -50,11 +50,11 @@ Partial Public Class FrmSetRight
             End If
         Next
 
-        ' Removing all rights is refused when CheckRolePower returns False. strTip is then shown
+        ' Removing all rights is refused when CheckRolePower returns False. ownerId is then shown
         ' in the message, and nothing has been written yet.
         If lngRights = 0 Then
-            If Not g_RightClass.CheckRolePower(Me.m_roleId, Trim(item.Text), Trim(item.SubItems(1).Text), lngRights, strTip) Then
-                MsgBox(GetResourceInfo("C_user") + " [" + strTip + "] " + GetResourceInfo("M_editobjclass") + Trim(item.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
+            If Not g_RightClass.CheckRolePower(Me.m_roleId, Trim(item.Text), Trim(item.SubItems(1).Text), lngRights, ownerId) Then
+                MsgBox(GetResourceInfo("C_user") + " [" + ownerId + "] " + GetResourceInfo("M_editobjclass") + Trim(item.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
                 Exit Function
             End If
         End If
@@ -88,7 +88,7 @@ Partial Public Class FrmSetRight
     Private Function SaveSysDocPower() As Boolean
         If lvChangeDoc.FocusedItem Is Nothing Then Exit Function
         Dim lngRights As Integer = 0
-        Dim strTip As String
+        Dim ownerId As String
 
         For i As Integer = 0 To lvChDocRight.Items.Count - 1 Step 1
             If lvChDocRight.Items(i).Checked Then
@@ -101,8 +101,8 @@ Partial Public Class FrmSetRight
             ' written. One refusal therefore leaves all of them unchanged.
             For Each item As ListViewItem In lvChangeDoc.Items
                 If item.Checked Then
-                    If Not g_RightClass.CheckRolePower(Me.m_roleId, Trim(item.Text), Trim(item.SubItems(1).Text), lngRights, strTip) Then
-                        MsgBox(GetResourceInfo("C_user") + " [" + strTip + "]" + GetResourceInfo("M_editobjclass") + Trim(item.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
+                    If Not g_RightClass.CheckRolePower(Me.m_roleId, Trim(item.Text), Trim(item.SubItems(1).Text), lngRights, ownerId) Then
+                        MsgBox(GetResourceInfo("C_user") + " [" + ownerId + "]" + GetResourceInfo("M_editobjclass") + Trim(item.SubItems(1).Text) + GetResourceInfo("M_someinstance"), MsgBoxStyle.Exclamation)
                         Return False
                     End If
                 End If
@@ -220,7 +220,7 @@ Partial Public Class FrmSetRight
     Private Function SavePartPower() As Boolean
         Dim lngRights As Integer = 0
         Dim i As Integer, newValue As String, propertyAlias As String, propertyName As String, dataType As String
-        Dim strTip As String
+        Dim ownerId As String
         Dim oper As String
         '将权限相加得到权限数
         For i = 0 To lvPartRight.Items.Count - 1 Step 1
@@ -231,8 +231,8 @@ Partial Public Class FrmSetRight
         ' Clearing every right is only tested for the plain part right. A conditional right with
         ' no rights is saved without this test.
         If lngRights = 0 And cmbpartproplst.Text = "" And cmbTag.Text = "" And cmbpartpropvalue.Text = "" Then
-            If Not g_RightClass.CheckRolePower(Me.m_roleId, "partmaster", GetResourceInfo("l"), lngRights, strTip) Then
-                MsgBox(GetResourceInfo("C_user") + " [" + strTip + "] " + GetResourceInfoReplace("C_partInstance"), MsgBoxStyle.Exclamation)
+            If Not g_RightClass.CheckRolePower(Me.m_roleId, "partmaster", GetResourceInfo("l"), lngRights, ownerId) Then
+                MsgBox(GetResourceInfo("C_user") + " [" + ownerId + "] " + GetResourceInfoReplace("C_partInstance"), MsgBoxStyle.Exclamation)
                 Return False
             End If
         End If
