@@ -22,7 +22,7 @@ Public Class FrmRoleDef
     ''' row 2 the name shown in lstMainMenu, and row 3 whether the main menu is checked (read with
     ''' CBool). Column i matches lstMainMenu index i - 1.
     ''' </summary>
-    Dim arrM(,) As String                
+    Dim mainMenus(,) As String                
     ''' <summary>
     ''' Maps a lstSubMenu position to its menuX index, offset by one. List index k is stored at
     ''' subIndex(k + 1), and slot 0 is unused. For example, if menuX items 4 and 7 are listed,
@@ -39,9 +39,9 @@ Public Class FrmRoleDef
         ' Works out whether this save keeps the role-define item checked under a checked
         ' mnuresponsibility main menu. If it does, the role can still define roles, so the shared
         ' rule below is skipped.
-        For i As Integer = 1 To UBound(arrM, 2)
-            If CBool(arrM(3, i)) Then
-                mainMenuId = arrM(1, i)
+        For i As Integer = 1 To UBound(mainMenus, 2)
+            If CBool(mainMenus(3, i)) Then
+                mainMenuId = mainMenus(1, i)
                 If LCase(mainMenuId) = "mnuresponsibility" Then
                     For Each item As MenuItem In menuX
                         If item.MenuParID = mainMenuId And item.Checked AndAlso item.MenuID = "mnuSecurityRoleDefine" Then
@@ -74,9 +74,9 @@ Public Class FrmRoleDef
 
         ' Only sub-menus under checked main menus are saved. A checked sub-menu whose main menu is
         ' unchecked is dropped.
-        For i As Integer = 1 To UBound(arrM, 2)
-            If CBool(arrM(3, i)) Then
-                mainMenuId = arrM(1, i)
+        For i As Integer = 1 To UBound(mainMenus, 2)
+            If CBool(mainMenus(3, i)) Then
+                mainMenuId = mainMenus(1, i)
                 For Each item As MenuItem In menuX
                     If item.MenuParID = mainMenuId And item.Checked Then
                         rMenuId = item.MenuID
@@ -92,7 +92,7 @@ Public Class FrmRoleDef
     End Sub
 
     ''' <summary>
-    ''' Order matters here. InitAllMenu fills arrM and menuX, and FillLvFunRole sets the focused
+    ''' Order matters here. InitAllMenu fills mainMenus and menuX, and FillLvFunRole sets the focused
     ''' role; InitSelectedFun needs both before the menu lists are built.
     ''' </summary>
     Private Sub frmRoleDef_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -105,8 +105,8 @@ Public Class FrmRoleDef
         InitAllMenu()
         InitSelectedFun()
         InitMainMenu()
-        ' Expects arrM to hold at least one main menu.
-        InitSubMenu(arrM(1, 1))
+        ' Expects mainMenus to hold at least one main menu.
+        InitSubMenu(mainMenus(1, 1))
         EnabledButton()
         Dim mAccessRepower() As PDMGlobal.AccessRepower
         g_RightClass.GetRepower(mAccessRepower, "all", g_PdmSystem.CurUser, "")
@@ -167,7 +167,7 @@ Public Class FrmRoleDef
     Private Sub InitAllMenu()
         ' menuX is replaced and given its sub-menus only when the main menu load returns True.
         ' Otherwise it stays as first created.
-        If (menuX.GetMainMenuItem(arrM) = True) Then
+        If (menuX.GetMainMenuItem(mainMenus) = True) Then
             menuX = New Menu
             menuX.GetSubMenuItem()
         End If
@@ -178,11 +178,11 @@ Public Class FrmRoleDef
     Private Sub InitSubMenu(ByVal mainMenuId As String)
         Dim anItem As MenuItem
         Dim menuIndex As Integer
-        Dim fg As Integer
+        Dim firstIndex As Integer
         lstSubMenu.Items.Clear()
 
-        fg = 1
-        For menuIndex = fg To menuX.Count
+        firstIndex = 1
+        For menuIndex = firstIndex To menuX.Count
             anItem = menuX.Item(menuIndex)
             If anItem.MenuParID = mainMenuId Then
                 ' Without security configured, mnuSecuritySet is neither shown nor selectable.
@@ -285,7 +285,7 @@ Public Class FrmRoleDef
 #End Region
 
     ''' <summary>
-    ''' Rebuilds all check flags from the relations stored for the focused role. arrM flags and
+    ''' Rebuilds all check flags from the relations stored for the focused role. mainMenus flags and
     ''' menuX checks are cleared first, so an empty role list or no stored relations leaves nothing
     ''' checked.
     ''' </summary>
@@ -296,13 +296,13 @@ Public Class FrmRoleDef
         Dim j As Integer
         Dim anItem As MenuItem
 
-        For i = 1 To UBound(arrM, 2)
-            arrM(3, i) = False
+        For i = 1 To UBound(mainMenus, 2)
+            mainMenus(3, i) = False
         Next i
 
         ' This list is built before the flags are reloaded, and every caller calls InitSubMenu
         ' again afterwards.
-        InitSubMenu(arrM(1, 1))
+        InitSubMenu(mainMenus(1, 1))
 
         For Each anItem In menuX
             anItem.Checked = False
@@ -320,12 +320,12 @@ Public Class FrmRoleDef
 
 
                             ' A matched sub-menu also marks its main menu as checked.
-                            For j = 1 To UBound(arrM, 2)
-                                If arrM(1, j) = anItem.MenuParID Then
-                                    If CBool(arrM(3, j)) Then
+                            For j = 1 To UBound(mainMenus, 2)
+                                If mainMenus(1, j) = anItem.MenuParID Then
+                                    If CBool(mainMenus(3, j)) Then
                                         Exit For
                                     Else
-                                        arrM(3, j) = True
+                                        mainMenus(3, j) = True
                                     End If
                                 End If
                             Next j
@@ -341,11 +341,11 @@ Public Class FrmRoleDef
     End Sub
     Private Sub InitMainMenu()
         lstMainMenu.Items.Clear()
-        For i As Integer = 1 To UBound(arrM, 2)
-            lstMainMenu.Items.Add(arrM(2, i))
-            If CBool(arrM(3, i)) Then
+        For i As Integer = 1 To UBound(mainMenus, 2)
+            lstMainMenu.Items.Add(mainMenus(2, i))
+            If CBool(mainMenus(3, i)) Then
                 ' Setting a check raises lstMainmenu_ItemCheck, which writes the same True back to
-                ' arrM.
+                ' mainMenus.
                 lstMainMenu.SetItemChecked(i - 1, True)
             End If
         Next
@@ -373,7 +373,7 @@ Public Class FrmRoleDef
     Private Sub lvFunRole_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvFunRole.Click
         InitSelectedFun()
         InitMainMenu()
-        InitSubMenu(arrM(1, 1))
+        InitSubMenu(mainMenus(1, 1))
     End Sub
 
     Private Sub ExitToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripButton.Click
@@ -431,7 +431,7 @@ Public Class FrmRoleDef
             lvFunRole.Items.RemoveAt(lvFunRole.FocusedItem.Index)
             InitSelectedFun()
             InitMainMenu()
-            InitSubMenu(arrM(1, 1))
+            InitSubMenu(mainMenus(1, 1))
             EnabledButton()
         End If
     End Sub
@@ -477,8 +477,8 @@ Public Class FrmRoleDef
         lstSubMenu.Items.Clear()
         lstSubMenu.Refresh()
         If (lstMainMenu.Items.Count > 0) Then
-            ' arrM columns start at 1, so list index 0 maps to column 1.
-            InitSubMenu(arrM(1, index + 1))
+            ' mainMenus columns start at 1, so list index 0 maps to column 1.
+            InitSubMenu(mainMenus(1, index + 1))
         End If
     End Sub
 
@@ -493,9 +493,9 @@ Public Class FrmRoleDef
         index = e.Index
 
         If e.CurrentValue = CheckState.Unchecked Then
-            arrM(3, index + 1) = True
+            mainMenus(3, index + 1) = True
         Else
-            arrM(3, index + 1) = False
+            mainMenus(3, index + 1) = False
             For i As Integer = 0 To lstSubMenu.Items.Count - 1
                 lstSubMenu.SetItemChecked(i, False)
             Next
@@ -510,10 +510,10 @@ Public Class FrmRoleDef
     Private Sub lstSubMenu_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstSubMenu.MouseUp
         If (lstSubMenu.CheckedItems.Count > 0) Then
             lstMainMenu.SetItemChecked(lstMainMenu.SelectedIndex, True)
-            arrM(3, lstMainMenu.SelectedIndex + 1) = True
+            mainMenus(3, lstMainMenu.SelectedIndex + 1) = True
         Else
             lstMainMenu.SetItemChecked(lstMainMenu.SelectedIndex, False)
-            arrM(3, lstMainMenu.SelectedIndex + 1) = False
+            mainMenus(3, lstMainMenu.SelectedIndex + 1) = False
         End If
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
