@@ -120,19 +120,19 @@ Friend Class FrmRelatedObject
             MsgBox(ResourceComm.GetResourceInfo("M_notChodtdoc") & "。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Dim mlv As ListView
+        Dim chosenList As ListView
         If relSelNum > 0 Then
-            mlv = LvRelObj
+            chosenList = LvRelObj
         ElseIf relSelNum0 > 0 Then
-            mlv = LvRelObj0
+            chosenList = LvRelObj0
         Else
             ' With nothing ticked, the loop below finds no checked row, so RelObjs comes back
             ' empty and Tag stays "cancle".
-            mlv = LvRelObj
+            chosenList = LvRelObj
         End If
 		'点击确定按钮时,记录相关对象
 
-        For Each item In mlv.Items
+        For Each item In chosenList.Items
             Dim isexist As Boolean = False
             If item.Checked Then
                 Me.Tag = "ok"
