@@ -517,7 +517,7 @@ Public Class FrmUsers
     End Sub
 
     Private Sub lvPerson_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvPerson.Click
-        Dim strParent As String(,), strDic As String(,)
+        Dim userOrgs As String(,), userRoles As String(,)
         Dim i As Integer
         Dim objPsn As DEL.User.Person = New DEL.User.Person
         Dim usrOpr As OrgPerRel = New OrgPerRel
@@ -527,16 +527,16 @@ Public Class FrmUsers
         strPsn = lvPerson.SelectedItems.Item(0).SubItems(0).Text
         objPsn.LoadOneObject(strPsn)
 
-        objPsn.GetPsnAllRoles(strPsn, strDic)
+        objPsn.GetPsnAllRoles(strPsn, userRoles)
 
         List1.Items.Clear()
         Label1.Text = ResourceComm.GetResourceInfo("C_user") & strPsn & ResourceComm.GetResourceInfo("C_SubordinateRole")
 
         ' Index 0 of the second dimension is never read. Entries whose first field is "PDM" are
         ' left out of the role list.
-        For i = 1 To UBound(strDic, 2)
-            If strDic(1, i) <> "PDM" Then
-                List1.Items.Add(strDic(2, i))
+        For i = 1 To UBound(userRoles, 2)
+            If userRoles(1, i) <> "PDM" Then
+                List1.Items.Add(userRoles(2, i))
             End If
         Next
 
@@ -548,11 +548,11 @@ Public Class FrmUsers
         Label2.Text = ResourceComm.GetResourceInfo("C_user") & strPsn & ResourceComm.GetResourceInfo("C_SubordinateOrg")
 
         usrOpr.ObjectTwo = strPsn
-        If usrOpr.GetOneObject(strParent) Then
-            For i = 1 To UBound(strParent, 2)
+        If usrOpr.GetOneObject(userOrgs) Then
+            For i = 1 To UBound(userOrgs, 2)
                 ' Organisations named "PDM" are not listed.
-                If strParent(2, i) <> "PDM" Then
-                    List2.Items.Add(strParent(2, i))
+                If userOrgs(2, i) <> "PDM" Then
+                    List2.Items.Add(userOrgs(2, i))
                 End If
             Next
         End If
