@@ -173,22 +173,22 @@ Public Class FrmOrg
     ''' <param name="NodeX"></param>
     ''' <remarks></remarks>
     Private Sub DelChildOrg(ByRef NodeX As Organization)
-        Dim OrgX, OrgY As Organization
+        Dim childOrg, siblingOrg As Organization
         Dim Org As New Organization
         Dim OrgOrgRel As New OrgOrgRel
         Dim OrgPerRel As New OrgPerRel
-        OrgX = New Organization
-        OrgY = New Organization
+        childOrg = New Organization
+        siblingOrg = New Organization
         ' Child orgs are deleted before their parent. For each org, its person links and child
         ' links are removed before the org record itself.
         If Not NodeX.FirstChild Is Nothing Then
-            OrgX = NodeX.FirstChild
-            OrgY = OrgX.FirstSilbing
-            Do Until OrgY Is Nothing
-                DelChildOrg(OrgY)
-                OrgY = OrgX.NextOrg
+            childOrg = NodeX.FirstChild
+            siblingOrg = childOrg.FirstSilbing
+            Do Until siblingOrg Is Nothing
+                DelChildOrg(siblingOrg)
+                siblingOrg = childOrg.NextOrg
             Loop
-            DelChildOrg(OrgX)
+            DelChildOrg(childOrg)
         End If
         Org.OrgId = NodeX.OrgId
         OrgPerRel.ObjectOne = NodeX.OrgId
@@ -207,8 +207,8 @@ Public Class FrmOrg
         Me.frmDialog.InObj.ClsId = "org"
         Me.frmDialog.InObj.ClassprosInitialize()
         ' The "A" prefix is dropped from the node name to get the org id to load.
-        Dim str As String = Mid(tvOrg.SelectedNode.Name, 2, Len(tvOrg.SelectedNode.Name) - 1)
-        Me.frmDialog.InObj.GetObj(str)
+        Dim orgId As String = Mid(tvOrg.SelectedNode.Name, 2, Len(tvOrg.SelectedNode.Name) - 1)
+        Me.frmDialog.InObj.GetObj(orgId)
         Dim manager As Object = Me.frmDialog.InObj.Item("manager").Value
         Dim vicemanager As Object = Me.frmDialog.InObj.Item("vicemanager").Value
         vicemanager = IIf(IsDBNull(vicemanager), "", vicemanager)
@@ -228,7 +228,7 @@ Public Class FrmOrg
         '组织中人员
         Dim TempType(,) As String
         Dim Org As New Organization
-        Dim No As TreeNode
+        Dim selNode As TreeNode
         Dim OrgCls As ColProperties
         Dim OrgSele, OrgSeleOld As OrgSele
         Dim frmGrp As FrmGroupOrgMember
@@ -238,14 +238,14 @@ Public Class FrmOrg
             ' colX cannot alter the snapshot.
             colX.Clear()
             colOld.Clear()
-            No = tvOrg.SelectedNode
-            Org.OrgId = Mid(No.Name, 2, Len(No.Name))
+            selNode = tvOrg.SelectedNode
+            Org.OrgId = Mid(selNode.Name, 2, Len(selNode.Name))
             Org.LoadOrgs(Org.OrgId)
             OrgPerRel.ObjectOne = Org.OrgId
             OrgCls = Org.Item(1)
             OrgPerRel.ObjectOne = Org.OrgId
             ' The root has no members, so no member dialog is shown for it.
-            If No.Name <> VROOT Then
+            If selNode.Name <> VROOT Then
                 TempType = VB6.CopyArray(Define.g_Person.ColPerson)
                 ' Row 0 holds the person id and row 1 the name. Column 0 is not read.
                 For i = 1 To UBound(TempType, 2)
@@ -290,11 +290,11 @@ Public Class FrmOrg
 
     End Sub
 
-    Private Sub AdjustPerson(ByVal orgId As Organization)
+    Private Sub AdjustPerson(ByVal org As Organization)
         Dim OrgSele, OrgSeleOld As OrgSele
         Dim OrgPerRel As New OrgPerRel
         Dim i As Short
-        OrgPerRel.ObjectOne = orgId.OrgId '父节点
+        OrgPerRel.ObjectOne = org.OrgId '父节点
         ' colX and colOld hold the same people in the same order, so items are matched by index.
         ' Only entries whose Tag changed touch the database: 1 to 0 removes the link and 0 to 1
         ' creates it.
@@ -376,7 +376,7 @@ Public Class FrmOrg
         Dim Org As New Organization
         Dim OrgOrgRel As New OrgOrgRel
         Dim OrgCls As ColProperties
-        Dim No As TreeNode
+        Dim newNode As TreeNode
         Dim orgId As String
 
         If Node.Name <> VROOT Then
@@ -402,23 +402,23 @@ Public Class FrmOrg
                     If Org.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Or CurrentOrg.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Then
                         ' Child nodes are named "A" plus the org id and get an "AA" dummy child so
                         ' they can be expanded. Find throws if no node has that name.
-                        No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                        newNode = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                         '创建虚节点
-                        No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                        newNode = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                     End If
                 Else
                     If Org.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Or CurrentOrg.OrgId = ResourceComm.GetResourceInfo("C_projectOrg") Then
                         ' 工程组，只有设置nHasProject，才能见到
                         If Define.g_FunctionConfig.HasProject Then
-                            No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                            newNode = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                             '创建虚节点
-                            No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
+                            newNode = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 1, 1)
                         End If
 
                     Else
-                        No = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
+                        newNode = tvOrg.Nodes.Find(IIf(orgId = VROOT, VROOT, "A" & orgId), True)(0).Nodes.Add("A" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
                         '创建虚节点
-                        No = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
+                        newNode = tvOrg.Nodes.Find("A" & Org.OrgId, True)(0).Nodes.Add("AA" & Org.OrgId, OrgCls.Item("name").Value, 2, 2)
                     End If
                 End If
 
@@ -477,17 +477,17 @@ Public Class FrmOrg
 
     End Sub
     Private Sub TvOrg_NodeClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvOrg.NodeMouseClick
-        Dim No As TreeNode
+        Dim selNode As TreeNode
         Dim orgId As String
-        No = eventArgs.Node
-        tvOrg.SelectedNode = No
+        selNode = eventArgs.Node
+        tvOrg.SelectedNode = selNode
         Call ShowPersons()
-        Call SetToolbar(No)
-        LastNode = No
-        If No.Name <> VROOT Then
-            orgId = Mid(No.Name, 2, Len(No.Name) - 1)
+        Call SetToolbar(selNode)
+        LastNode = selNode
+        If selNode.Name <> VROOT Then
+            orgId = Mid(selNode.Name, 2, Len(selNode.Name) - 1)
         Else
-            orgId = No.Name
+            orgId = selNode.Name
         End If
         CurrentOrg.OrgId = orgId
 
@@ -558,21 +558,21 @@ Public Class FrmOrg
         Me.Close()
     End Sub
     Private Sub DeleteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripButton.Click, DelOrgToolStripMenuItem.Click
-        Dim no As TreeNode
+        Dim selNode As TreeNode
         Dim project As New PDMProject
         Dim strLog As String
         Dim FlowModel As String
-        no = tvOrg.SelectedNode
-        If no.Name = VROOT Then
+        selNode = tvOrg.SelectedNode
+        If selNode.Name = VROOT Then
             MsgBox(ResourceComm.GetResourceInfo("M_notDel") & ResourceComm.GetResourceInfo("M_theorg") & "。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        CurrentOrg.OrgId = Mid(no.Name, 2, Len(no.Name) - 1)
+        CurrentOrg.OrgId = Mid(selNode.Name, 2, Len(selNode.Name) - 1)
 
         If Define.g_FunctionConfig.HasProject Then
             ' Mid with no length drops the "A" prefix, leaving the org id to compare with the
             ' project org id.
-            If Mid(no.Name, 2) = ResourceComm.GetResourceInfo("C_projectOrg") Then
+            If Mid(selNode.Name, 2) = ResourceComm.GetResourceInfo("C_projectOrg") Then
                 MsgBox(ResourceComm.GetResourceInfo("M_notDel") & ResourceComm.GetResourceInfo("M_ProjectOrg") & "。", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
@@ -612,7 +612,7 @@ Public Class FrmOrg
         If strLog = "" Then
             BrlCommFunc.SaveToLog(CurrentOrg.OrgId, "", ResourceComm.GetResourceInfo("M_org"), Define.g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("C_delete"), True, "")
             ' The tree node is removed only after the batch has succeeded.
-            tvOrg.Nodes.Remove(no)
+            tvOrg.Nodes.Remove(selNode)
         Else
 Bye:
             AccessDatabase.CancelTransTasks()
