@@ -97,7 +97,7 @@ Partial Public Class RightGet
 
 
     '获取所有可授权签署的用户列表
-    Public Function GetObjAllAccess(ByRef arr3x(,) As String, ByVal strClsId As String, ByVal objId As String) As Boolean
+    Public Function GetObjAllAccess(ByRef accessEntries(,) As String, ByVal strClsId As String, ByVal objId As String) As Boolean
         Dim rsTemp As Common.Data.BaseDataReader
         Dim strSql As String
         Dim I As Integer
@@ -113,24 +113,24 @@ Partial Public Class RightGet
 
             rsTemp = New Common.Data.BaseDataReader(strSql)
             ' Returns False both when nothing matches and on any error. An error in mid-read
-            ' can leave arr3x partly filled.
+            ' can leave accessEntries partly filled.
             If rsTemp.HasRows Then
                 Do While rsTemp.Read
-                    ' arr3x is filled from index 1 in both dimensions, so row 0 and column 0
+                    ' accessEntries is filled from index 1 in both dimensions, so row 0 and column 0
                     ' stay empty. ReDim Preserve can only grow the last dimension, which is
                     ' why rows are the second index.
                     I = I + 1
-                    ReDim Preserve arr3x(4, I)
-                    arr3x(1, I) = rsTemp.Item("actorobj").ToString()
-                    arr3x(2, I) = IIf(IsDBNull(rsTemp.Item("Name")), "", rsTemp.Item("Name"))
+                    ReDim Preserve accessEntries(4, I)
+                    accessEntries(1, I) = rsTemp.Item("actorobj").ToString()
+                    accessEntries(2, I) = IIf(IsDBNull(rsTemp.Item("Name")), "", rsTemp.Item("Name"))
                     ' The access value column is named access under "sql" and pdmaccess on
                     ' other database types.
                     If AccessDatabase.DatabaseType = "sql" Then
-                        arr3x(3, I) = rsTemp.Item("access").ToString()
+                        accessEntries(3, I) = rsTemp.Item("access").ToString()
                     Else
-                        arr3x(3, I) = rsTemp.Item("pdmaccess").ToString()
+                        accessEntries(3, I) = rsTemp.Item("pdmaccess").ToString()
                     End If
-                    arr3x(4, I) = IIf(IsDBNull(rsTemp.Item("pdmtime")), "", rsTemp.Item("pdmtime"))
+                    accessEntries(4, I) = IIf(IsDBNull(rsTemp.Item("pdmtime")), "", rsTemp.Item("pdmtime"))
 
                 Loop
                 rsTemp.Close()
