@@ -180,8 +180,8 @@ Partial Public Class RightGet
                 For count = 1 To ObjRightCol.Count
                     Dim objar As RightsObj = ObjRightCol.Item(count)
                     If LCase(objar.ObjClassId) = LCase(Trim(objClass)) Then
-                        Dim rsbar As RightsObj = ObjRightCol.Item(count)
-                        If ((rsbar.ObjRight) And right) = right Then
+                        Dim matchedEntry As RightsObj = ObjRightCol.Item(count)
+                        If ((matchedEntry.ObjRight) And right) = right Then
                             Return True
                         Else
                             IfHasObjRight = False
@@ -226,10 +226,10 @@ Partial Public Class RightGet
             For count = 1 To ObjRightCol.Count
                 Dim objar As RightsObj = ObjRightCol.Item(count)
                 If LCase(objar.ObjClassId) = LCase(Trim(objClass)) Then
-                    Dim objA As RightsObj = ObjRightCol.Item(count)
+                    Dim matchedEntry As RightsObj = ObjRightCol.Item(count)
                     ' Any matching entry that holds all the bits is enough. If none matches, the
                     ' result is False.
-                    If ((objA.ObjRight) And right) = right Then Return True
+                    If ((matchedEntry.ObjRight) And right) = right Then Return True
                     IfHasObjClassRight = False
                 End If
             Next
