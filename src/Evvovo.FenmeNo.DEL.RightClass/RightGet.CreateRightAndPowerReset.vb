@@ -122,9 +122,9 @@ Partial Public Class RightGet
         ' The first entry for the class wins, and the class name is compared without trimming. The
         ' result is 0 when no entry names the class.
         For i = 1 To ObjRightCol.Count
-            Dim m As RightsObj
-            m = ObjRightCol.Item(i)
-            If LCase(m.ObjClassId) = LCase(objClass) Then
+            Dim classEntry As RightsObj
+            classEntry = ObjRightCol.Item(i)
+            If LCase(classEntry.ObjClassId) = LCase(objClass) Then
                 Dim objR As RightsObj
                 objR = ObjRightCol.Item(i)
                 RetRight = objR.ObjRight
@@ -143,9 +143,9 @@ Partial Public Class RightGet
         ' Returns the right of the first entry matching both type and property. It returns -1 when
         ' the type is listed but the property is not, and 0 when the type is absent.
         For i = 1 To PropRightCol.Count
-            Dim m As RightsProp2
-            m = PropRightCol.Item(i)
-            If LCase(m.PropType) = LCase(strType) Then
+            Dim propEntry As RightsProp2
+            propEntry = PropRightCol.Item(i)
+            If LCase(propEntry.PropType) = LCase(strType) Then
                 Dim propR As RightsProp2
                 propR = PropRightCol.Item(i)
                 If LCase(propR.Prop) = LCase(prop) Then
