@@ -161,7 +161,7 @@ Partial Public Class RightGet
         j = 1
         k = 1
         i = 1
-        Dim cm As Integer
+        Dim lastIndex As Integer
         Dim isPropHas As Boolean
         ' The first role fills aPropRight2 from scratch; each later role only adds rows not
         ' already present.
@@ -221,19 +221,19 @@ Partial Public Class RightGet
 
                         Next
 
-                        cm = UBound(aPropRight2)
+                        lastIndex = UBound(aPropRight2)
                         If isPropHas = False Then
-                            ReDim Preserve aPropRight2(cm + 1)
-                            aPropRight2(cm + 1).Prop = Trim(tempDt.CurrentDataRow("partproid").ToString)
-                            aPropRight2(cm + 1).PropName = Trim(tempDt.CurrentDataRow("partproname").ToString)
-                            aPropRight2(cm + 1).PropRight = CInt(tempDt.CurrentDataRow("isalledit"))
-                            aPropRight2(cm + 1).PropType = Trim(tempDt.CurrentDataRow("pdmtype").ToString)
-                            aPropRight2(cm + 1).PropId = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropid")), "", tempDt.CurrentDataRow("pdmobjpropid")))
-                            aPropRight2(cm + 1).PropValue = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropvalue")), "", tempDt.CurrentDataRow("pdmobjpropvalue")))
+                            ReDim Preserve aPropRight2(lastIndex + 1)
+                            aPropRight2(lastIndex + 1).Prop = Trim(tempDt.CurrentDataRow("partproid").ToString)
+                            aPropRight2(lastIndex + 1).PropName = Trim(tempDt.CurrentDataRow("partproname").ToString)
+                            aPropRight2(lastIndex + 1).PropRight = CInt(tempDt.CurrentDataRow("isalledit"))
+                            aPropRight2(lastIndex + 1).PropType = Trim(tempDt.CurrentDataRow("pdmtype").ToString)
+                            aPropRight2(lastIndex + 1).PropId = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropid")), "", tempDt.CurrentDataRow("pdmobjpropid")))
+                            aPropRight2(lastIndex + 1).PropValue = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropvalue")), "", tempDt.CurrentDataRow("pdmobjpropvalue")))
 
-                            aPropRight2(cm + 1).PropOperate = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropoperate")), "", tempDt.CurrentDataRow("pdmobjpropoperate")))
+                            aPropRight2(lastIndex + 1).PropOperate = Trim(IIf(IsDBNull(tempDt.CurrentDataRow("pdmobjpropoperate")), "", tempDt.CurrentDataRow("pdmobjpropoperate")))
 
-                            PropRightCol.Add(aPropRight2(cm + 1))
+                            PropRightCol.Add(aPropRight2(lastIndex + 1))
 
                         End If
                         tempDt.MoveNext()
@@ -314,12 +314,12 @@ Partial Public Class RightGet
                     Loop
 
                 Else
-                    ' cm is taken before the loop, so rows appended from this role are not
+                    ' lastIndex is taken before the loop, so rows appended from this role are not
                     ' compared with one another.
-                    cm = UBound(anObjPropRight)
+                    lastIndex = UBound(anObjPropRight)
                     Do Until tempDt.EOF = True
                         isHas = False
-                        For i = LBound(anObjPropRight) To cm
+                        For i = LBound(anObjPropRight) To lastIndex
                             ' Matching here is case-sensitive after trimming.
                             If Trim(tempDt.CurrentDataRow("pdmobjpropid").ToString) = anObjPropRight(i).PropId And Trim(tempDt.CurrentDataRow("pdmobjpropvalue").ToString) = anObjPropRight(i).PropValue And anObjPropRight(i).PropOperate = Trim(tempDt.CurrentDataRow("pdmobjpropoperate").ToString) And anObjPropRight(i).PropType = "partprop" Then
                                 If CInt(tempDt.CurrentDataRow("pdmobjpower")) <> anObjPropRight(i).PropRight Then
