@@ -283,10 +283,10 @@ Partial Public Class RightGet
         Try
             objSet = New Common.Data.BaseDataSet("funrolepower")
             If AccessDatabase.DatabaseType = "sql" Then
-                objSet.DbSelect("where funroleid='" + EscapeSqlText(roleId) + "' and objtype='" + EscapeSqlText(objType) + "'", CType(0, Common.Data.BaseDataSet.SelectType))
+                objSet.DbSelect("where funroleid='" + EscapeSqlText(roleId) + "' and objtype='" + EscapeSqlText(objType) + "'", Common.Data.BaseDataSet.SelectType.Normal)
             Else
                 objSet.DbSelect("where upper(funroleid)='" + EscapeSqlText(UCase(roleId)) + _
-                    "' and upper(objtype)='" + EscapeSqlText(UCase(objType)) + "'", CType(0, Common.Data.BaseDataSet.SelectType))
+                    "' and upper(objtype)='" + EscapeSqlText(UCase(objType)) + "'", Common.Data.BaseDataSet.SelectType.Normal)
             End If
 
 
