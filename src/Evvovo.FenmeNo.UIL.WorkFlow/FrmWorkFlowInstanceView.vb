@@ -464,11 +464,11 @@ Public Class FrmWorkFlowInstanceView
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDownLoadPostilFile.Click
-        Dim fileX As String
+        Dim downPath As String
         ' An empty path means the folder dialog was cancelled. The folder is asked for before any
         ' row is chosen.
-        fileX = Uil.Common.UilCommFunc.GetFolderBrowserPath(ResourceComm.GetResourceInfo("C_dwanntatext"), True)
-        If fileX = "" Then
+        downPath = Uil.Common.UilCommFunc.GetFolderBrowserPath(ResourceComm.GetResourceInfo("C_dwanntatext"), True)
+        If downPath = "" Then
             Exit Sub
         End If
 
@@ -485,7 +485,7 @@ Public Class FrmWorkFlowInstanceView
 
         Dim keyID As String
         keyID = CStr(item.Tag) & Me.TreeViewObj.SelectedNode.Tag.ToString
-        If DocCommFunc.DownLoadDoc(keyID, "", "1", "", "", fileX, "") Then
+        If DocCommFunc.DownLoadDoc(keyID, "", "1", "", "", downPath, "") Then
             MsgBox(ResourceComm.GetResourceInfo("M_anntxtdwcom"), MsgBoxStyle.Information)
         Else
             MsgBox(ResourceComm.GetResourceInfo("M_anntxtdwfail"), MsgBoxStyle.Critical)
