@@ -30,7 +30,7 @@ Partial Public Class FrmWorkFlowInstance
         Dim objStepInsConn As StepInstanceConnection
         Dim objStep As Steps
         Dim objStepConns As StepConnection
-        Dim lvstione As ListViewItem
+        Dim stepItem As ListViewItem
         Dim untreadSelect As Integer
         Dim strWkfInsId As String
 
@@ -131,18 +131,18 @@ Partial Public Class FrmWorkFlowInstance
 
         '遍历所有的步骤实例，根据相应的步骤定义信息，填充步骤实例的执行者、重要性、版本升级方式、发布模式等
         '仅填充了前半部分内容，后半部分是否有流程分支需要进行判断（需要遍历寻找某步骤有流程分支需要判断条件时，才加载相关的描述信息）
-        For Each lvstione In lvStepIns.Items
+        For Each stepItem In lvStepIns.Items
 
             '不为选定步骤的流程办理步骤不向数据库添加，仅为选定步骤的流程也包含在内，但其步骤名称为空
-            If lvstione.SubItems(3).Text.Trim = "" Then
+            If stepItem.SubItems(3).Text.Trim = "" Then
             Else
                 objStepIns.AddNew()
                 objStep = New Steps
                 '如果来源为"工作流实例拟制"，则从相对应的步骤定义信息中获取步骤的信息
-                objStep.DbSelect("where id='" & Replace(lvstione.Text, "'", "''") & "'", BaseDataSet.SelectType.OnlyThisTable) '可能有循环
+                objStep.DbSelect("where id='" & Replace(stepItem.Text, "'", "''") & "'", BaseDataSet.SelectType.OnlyThisTable) '可能有循环
 
                 '2、根据相应模版步骤的信息，填充步骤实例信息（稍后设置步骤实例的执行者、重要性、版本升级策略、发布模式）
-                objStepIns.InstanceFrom(ObjWkfIns, objStep, lvstione.SubItems(1).Text, lvstione.SubItems(3).Text, lvstione.SubItems(5).Text, lvstione.Checked, intOrder, CType(lvstione.SubItems(7).Text, Integer))
+                objStepIns.InstanceFrom(ObjWkfIns, objStep, stepItem.SubItems(1).Text, stepItem.SubItems(3).Text, stepItem.SubItems(5).Text, stepItem.Checked, intOrder, CType(stepItem.SubItems(7).Text, Integer))
                 ' Order counts only rows actually saved, so listed steps get dense orders 0, 1, 2…
                 ' even when rows in between are skipped.
                 intOrder += 1
@@ -158,7 +158,7 @@ Partial Public Class FrmWorkFlowInstance
 
                 WorkFlowCommFunc.SaveStepInstance(objStepIns, ObjWkfIns.ObjProcessing)
 
-                With lvstione
+                With stepItem
                     ' Column 8 is the overtime message model and column 9 its recipients, saved
                     ' with type "0"; the finish message below uses columns 10 and 11 with type
                     ' "1".
