@@ -96,7 +96,7 @@ Label1:
     Private Sub frmGroupOrgMember_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim objOrg As User.OrgSele
         Dim ColX As Collection
-        Dim aryX(,) As String
+        Dim typeTable(,) As String
         Dim i As Short
         Dim j As Short
         InitText()
@@ -125,10 +125,10 @@ Label1:
                     ' Each name is read up to its next comma, so the list is expected as "A,B,"; j
                     ' keeps lstDes in that order, giving A then B.
                     Do While Namestr <> ""      '防止权限少
-                        Dim intX As Short
-                        intX = InStr(1, Namestr, ",", 1)
+                        Dim commaPos As Short
+                        commaPos = InStr(1, Namestr, ",", 1)
                         Dim strName As String
-                        strName = Microsoft.VisualBasic.Left(Namestr, intX - 1)
+                        strName = Microsoft.VisualBasic.Left(Namestr, commaPos - 1)
                         For i = 0 To lstSou.Items.Count - 1
                             If strName = VB6.GetItemString(lstSou, i) Then
                                 lstDes.Items.Insert(j, strName)
@@ -137,7 +137,7 @@ Label1:
                                 Exit For
                             End If
                         Next i
-                        Namestr = Microsoft.VisualBasic.Mid(Namestr, intX + 1)
+                        Namestr = Microsoft.VisualBasic.Mid(Namestr, commaPos + 1)
                     Loop
                 End If
                 Exit Sub
@@ -148,21 +148,21 @@ Label1:
                 Call Define.InitPartType()
             End If
             If OperObj = "right" Then
-                aryX = VB6.CopyArray(Define.g_PartTypeProcess.ColPartType)
-                For j = 0 To UBound(aryX, 2) - 1
+                typeTable = VB6.CopyArray(Define.g_PartTypeProcess.ColPartType)
+                For j = 0 To UBound(typeTable, 2) - 1
                     ' lstDes may already hold entries set before the form loads; these are not
                     ' offered again.
-                    If Me.bExist(aryX(0, j) + "(" + aryX(1, j) + ")", lstDes) = False Then
-                        lstSou.Items.Add(aryX(0, j) + "(" + aryX(1, j) + ")")
+                    If Me.bExist(typeTable(0, j) + "(" + typeTable(1, j) + ")", lstDes) = False Then
+                        lstSou.Items.Add(typeTable(0, j) + "(" + typeTable(1, j) + ")")
                     End If
                 Next j
-                aryX = VB6.CopyArray(Define.g_DocType.ColDocType)
-                For j = 1 To UBound(aryX, 2)
+                typeTable = VB6.CopyArray(Define.g_DocType.ColDocType)
+                For j = 1 To UBound(typeTable, 2)
                     ' Document types whose name starts with "change" or "putout", in any case, are
                     ' never offered.
-                    If LCase(Microsoft.VisualBasic.Left(aryX(0, j), 6)) <> "change" And LCase(Microsoft.VisualBasic.Left(aryX(0, j), 6)) <> "putout" Then
-                        If Me.bExist(aryX(1, j), lstDes) = False Then
-                            lstSou.Items.Add(aryX(1, j))
+                    If LCase(Microsoft.VisualBasic.Left(typeTable(0, j), 6)) <> "change" And LCase(Microsoft.VisualBasic.Left(typeTable(0, j), 6)) <> "putout" Then
+                        If Me.bExist(typeTable(1, j), lstDes) = False Then
+                            lstSou.Items.Add(typeTable(1, j))
                         End If
                     End If
                 Next
