@@ -396,7 +396,7 @@ Public Class WorkFlowEditor
                 '推动工作流处于未完成这个状态时
                 '更新Part的State为"submit_volatile"
                 Dim stepObj As String()
-                Dim rss As New DEL.Rule.PdmWorkSpace
+                Dim workSpace As New DEL.Rule.PdmWorkSpace
                 For Each stepObj In stepCorrelativeObjs
                     Dim objTypeId As String
                     Dim ClsNameId As String
@@ -413,7 +413,7 @@ Public Class WorkFlowEditor
                             ClsNameId = stepObj(2)
                         End If
 
-                        rss.UpdateStatus(stepObj(0), ClsNameId, 1, False, 3)
+                        workSpace.UpdateStatus(stepObj(0), ClsNameId, 1, False, 3)
 
                         '更新结构管理中的"状态"列。
                         If Not UilCommFunc.delegateUpdateStatus Is Nothing Then
@@ -439,7 +439,7 @@ Public Class WorkFlowEditor
                                     ClsNameId = stepObj(2)
                                 End If
 
-                                rss.UpdateStatus(stepObj(0), ClsNameId, 3, False, 3)
+                                workSpace.UpdateStatus(stepObj(0), ClsNameId, 3, False, 3)
 
                                 Exit For
                             End If
