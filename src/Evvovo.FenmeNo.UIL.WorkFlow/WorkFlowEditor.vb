@@ -413,7 +413,7 @@ Public Class WorkFlowEditor
                             ClsNameId = stepObj(2)
                         End If
 
-                        workSpace.UpdateStatus(stepObj(0), ClsNameId, 1, False, 3)
+                        workSpace.UpdateStatus(stepObj(0), ClsNameId, PDMGlobal.CheckStates.Unlocked, False, 3)
 
                         '更新结构管理中的"状态"列。
                         If Not UilCommFunc.delegateUpdateStatus Is Nothing Then
@@ -439,7 +439,7 @@ Public Class WorkFlowEditor
                                     ClsNameId = stepObj(2)
                                 End If
 
-                                workSpace.UpdateStatus(stepObj(0), ClsNameId, 3, False, 3)
+                                workSpace.UpdateStatus(stepObj(0), ClsNameId, PDMGlobal.CheckStates.ToBeCheckIn, False, 3)
 
                                 Exit For
                             End If
