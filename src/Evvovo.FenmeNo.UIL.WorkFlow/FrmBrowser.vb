@@ -134,12 +134,12 @@ Public Class FrmBrowser
         If (m_ClsID = "wkfIns" Or m_ClsID = "stpIns") And m_whereClause = "" Then
             m_whereClause = "order by createtime desc"
         End If
-        Dim Intlen As Integer
+        Dim wherePos As Integer
         ' Everything before the first "where" is cut off, e.g. "xx where a=1" becomes "where a=1".
         ' A clause without "where", such as the default order by, passes through whole.
-        Intlen = InStr(1, m_whereClause, "where")
-        If Intlen > 0 Then
-            m_whereClause = Mid(m_whereClause, Intlen)
+        wherePos = InStr(1, m_whereClause, "where")
+        If wherePos > 0 Then
+            m_whereClause = Mid(m_whereClause, wherePos)
         End If
         m_baseDataSet = WorkFlowCommFunc.ObjectFactory(m_ClsID, m_whereClause)
 
