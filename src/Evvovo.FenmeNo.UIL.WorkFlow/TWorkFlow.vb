@@ -801,7 +801,7 @@ Public Class TWorkFlow
     ''' </summary>
     Public Function ModifyStepID(ByVal vntIndexKey As String) As Boolean
         Dim frmModifyStepID As FrmModifyStepID
-        Dim worStep As TStep
+        Dim workStep As TStep
 
         Dim strOldStepId As String
         Dim colMsg As Collection
@@ -809,46 +809,46 @@ Public Class TWorkFlow
         Dim stepIdWorkFlow As String
 
         frmModifyStepID = New FrmModifyStepID()
-        worStep = Me.Steps.Item(vntIndexKey)
+        workStep = Me.Steps.Item(vntIndexKey)
 
-        If worStep.EditMode = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.ADDNEW Then   '新加的可以修改
+        If workStep.EditMode = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.ADDNEW Then   '新加的可以修改
             EditStep(vntIndexKey)
             Return False
         End If
 
         With frmModifyStepID
-            .lblOldStep.Text = worStep.ShortId.Trim
-            .lblOldStep.Tag = worStep.id.Trim
+            .lblOldStep.Text = workStep.ShortId.Trim
+            .lblOldStep.Tag = workStep.id.Trim
             .ShowDialog()
             If .Tag.ToString.Trim = "1" Then
-                If WorkFlowCommFunc.IsHasStepID(frmModifyStepID.TxtNewStepID.Text.Trim, worStep.Workflow) Then
+                If WorkFlowCommFunc.IsHasStepID(frmModifyStepID.TxtNewStepID.Text.Trim, workStep.Workflow) Then
                     MsgBox("步骤：" & frmModifyStepID.TxtNewStepID.Text.Trim & "已经存在。", MsgBoxStyle.Information)
                 Else
                     colMsg = New Collection()
-                    stepIdWorkFlow = WorkFlowEditor.MakeTStepId(worStep.Workflow, frmModifyStepID.TxtNewStepID.Text.Trim)
+                    stepIdWorkFlow = WorkFlowEditor.MakeTStepId(workStep.Workflow, frmModifyStepID.TxtNewStepID.Text.Trim)
                     WorkFlowCommFunc.ModifyStepID(stepIdWorkFlow, frmModifyStepID.lblOldStep.Tag.ToString().Trim, frmModifyStepID.TxtNewStepID.Text.Trim)
                     ' Collection and tree keys derive from the step id, so the old Oid is captured
                     ' and the step is removed under its old key, renamed, and added back. Its
                     ' message collection is carried across ChangeShortId.
-                    strOldStepId = worStep.Oid
-                    colMsg = worStep.WorkFlowStepMsg
+                    strOldStepId = workStep.Oid
+                    colMsg = workStep.WorkFlowStepMsg
                     Me.Steps.Remove(frmModifyStepID.lblOldStep.Tag.ToString())
-                    worStep.ChangeShortId(frmModifyStepID.TxtNewStepID.Text.Trim)
-                    worStep.WorkFlowStepMsg = colMsg
+                    workStep.ChangeShortId(frmModifyStepID.TxtNewStepID.Text.Trim)
+                    workStep.WorkFlowStepMsg = colMsg
                     ' Marked clean because the rename was already passed to
                     ' WorkFlowCommFunc.ModifyStepID.
-                    worStep.IsDirty = False
-                    Me.Steps.addItem(worStep)
-                    m_StepConn.OnStepIdChanged(frmModifyStepID.lblOldStep.Tag.ToString().Trim, worStep.id)
+                    workStep.IsDirty = False
+                    Me.Steps.addItem(workStep)
+                    m_StepConn.OnStepIdChanged(frmModifyStepID.lblOldStep.Tag.ToString().Trim, workStep.id)
                     If m_Form IsNot Nothing Then
                         Dim ii As Integer
                         For ii = 0 To m_Form.tvHierarchyView.Nodes.Count - 1
                             ' The workflow node is found by text equal to the step's workflow id,
                             ' then its child by the old Oid.
-                            If m_Form.tvHierarchyView.Nodes.Item(ii).Text = worStep.Workflow Then
+                            If m_Form.tvHierarchyView.Nodes.Item(ii).Text = workStep.Workflow Then
                                 With m_Form.tvHierarchyView.Nodes.Item(ii).Nodes.Item(strOldStepId)
-                                    .Name = worStep.Oid
-                                    .Text = worStep.ShortId
+                                    .Name = workStep.Oid
+                                    .Text = workStep.ShortId
                                 End With
                             End If
                         Next
@@ -860,20 +860,20 @@ Public Class TWorkFlow
 
     Public Function EditStep(ByVal vntIndexKey As String) As Boolean
         Dim dlg As FrmWorkFlowStepProp
-        Dim step_Renamed As TStep
+        Dim workStep As TStep
 
         Dim strOldStepId As String
 
         dlg = New FrmWorkFlowStepProp
-        step_Renamed = Me.Steps.Item(vntIndexKey)
-        strOldStepId = step_Renamed.id()
+        workStep = Me.Steps.Item(vntIndexKey)
+        strOldStepId = workStep.id()
         With dlg
             .InitForm()
-            .GetData(step_Renamed)
+            .GetData(workStep)
             .Tag = ""
             .ShowDialog()
-            If ChangeStepShortId(step_Renamed, Trim(.txtShortID.Text)) Then
-                .PutData(step_Renamed)
+            If ChangeStepShortId(workStep, Trim(.txtShortID.Text)) Then
+                .PutData(workStep)
                 EditStep = True
             End If
             .Tag = "2"
