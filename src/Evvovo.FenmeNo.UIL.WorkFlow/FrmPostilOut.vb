@@ -22,25 +22,25 @@ Friend Class FrmPostilOut
         Dim ClassName As String
         Dim ObjectId As String
         Dim ObjectRevision As String
-        Dim Object_Renamed As String
+        Dim restText As String
         Dim statename As String
         Dim Pos As Integer
         ' ObjPostil must be set and on its first record before Load; this loop moves it to EOF, so
         ' filling the list again shows nothing.
         While Not ObjPostil.EOF
-            Object_Renamed = Trim(ObjPostil.WkfStepIns)
-            Pos = Len(Object_Renamed)
+            restText = Trim(ObjPostil.WkfStepIns)
+            Pos = Len(restText)
             ' docID is WkfStepIns followed by "Class@Id#Rev". For example, step "W1.S2" and docID
             ' "W1.S2PartMaster@P100#3" give class PartMaster, id P100 and revision 3.
-            Object_Renamed = Mid(ObjPostil.docID, Pos + 1)
+            restText = Mid(ObjPostil.docID, Pos + 1)
             ' docID must contain "@" and "#". Otherwise Pos is 0 and Mid gets length -1, which
             ' throws.
-            Pos = InStr(Object_Renamed, "@")
-            classname = Mid(Object_Renamed, 1, Pos - 1)
-            Object_Renamed = Mid(Object_Renamed, Pos + 1)
-            Pos = InStr(Object_Renamed, "#")
-            ObjectId = Mid(Object_Renamed, 1, Pos - 1)
-            ObjectRevision = Mid(Object_Renamed, Pos + 1)
+            Pos = InStr(restText, "@")
+            classname = Mid(restText, 1, Pos - 1)
+            restText = Mid(restText, Pos + 1)
+            Pos = InStr(restText, "#")
+            ObjectId = Mid(restText, 1, Pos - 1)
+            ObjectRevision = Mid(restText, Pos + 1)
             Pos = Len(Trim(ObjPostil.WkfIns))
             ' The step name is WkfStepIns after the WkfIns prefix and one separator character, so
             ' "W1.Review" with "W1" gives "Review".
