@@ -427,12 +427,12 @@ Public Class FrmWorkFlowManager
 
     'no used
     Private Function GetWkfObjID(ByVal Source As String) As String
-        Dim nStrObj As Integer
+        Dim atPos As Integer
 
         ' With no "@" after the first character, the length passed to Mid is negative and the call
         ' throws. Example: "#abc@1" gives "abc".
-        nStrObj = InStr(2, Source, "@")
-        Return Mid(Source, 2, nStrObj - 2)
+        atPos = InStr(2, Source, "@")
+        Return Mid(Source, 2, atPos - 2)
     End Function
 
     ''' <summary>
