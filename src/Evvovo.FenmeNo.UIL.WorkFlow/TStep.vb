@@ -444,7 +444,7 @@ Public Class TStep
         End Set
     End Property
 
-    Private m_SelectedRouterLocation As RouterLocationEnum = -1
+    Private m_SelectedRouterLocation As RouterLocationEnum = RouterLocationEnum.none
     Public Property SelectedRouter() As RouterLocationEnum
         Get
             SelectedRouter = m_SelectedRouterLocation
@@ -455,11 +455,11 @@ Public Class TStep
             ' The old router is restored to its normal colour before the new one is marked. -1
             ' means no router is selected. Without a bound form the selection is not changed
             ' at all.
-            If m_SelectedRouterLocation <> -1 Then
+            If m_SelectedRouterLocation <> RouterLocationEnum.none Then
                 UnhighlightRouter(m_SelectedRouterLocation)
             End If
             m_SelectedRouterLocation = newRouter
-            If newRouter <> -1 Then
+            If newRouter <> RouterLocationEnum.none Then
                 HighlightRouter(newRouter)
             End If
         End Set

@@ -41,7 +41,7 @@ Public Class TWorkFlow
     Private m_steps As New TSteps
     Private m_StepConn As New TStepConnection
     Private m_SelectedStep As TStep
-    Private m_SelectedRouterLocation As RouterLocationEnum = -1
+    Private m_SelectedRouterLocation As RouterLocationEnum = RouterLocationEnum.none
     Private m_SelectedConn As TStepConnection
     Private m_editmode As Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum = Evvovo.FenmeNo.Common.Declare.PDMGlobal.EditModeEnum.ADDNEW
     Private m_Form As FrmWorkflow
@@ -240,7 +240,7 @@ Public Class TWorkFlow
             ' marked.
             If m_SelectedStep IsNot Nothing Then
                 m_SelectedStep.Selected = False
-                m_SelectedStep.SelectedRouter = -1
+                m_SelectedStep.SelectedRouter = RouterLocationEnum.none
             End If
             m_SelectedStep = Value
             If m_SelectedStep IsNot Nothing Then
@@ -267,7 +267,7 @@ Public Class TWorkFlow
     Public Property SelectedRouter() As RouterLocationEnum
         Get
             If SelectedStep Is Nothing Then
-                SelectedRouter = -1
+                SelectedRouter = RouterLocationEnum.none
             Else
                 SelectedRouter = SelectedStep.SelectedRouter
             End If
