@@ -373,8 +373,8 @@ Partial Public Class FrmSetRight
         ' that node's cells to match.
         Dim i As Integer
         Dim j As Integer
-        Dim lvItem As DevExpress.XtraTreeList.Nodes.TreeListNode
-        Dim listItem As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim categoryNode As DevExpress.XtraTreeList.Nodes.TreeListNode
+        Dim rootNode As DevExpress.XtraTreeList.Nodes.TreeListNode
         Dim objKey As String
         Dim curPower As Integer
 
@@ -387,22 +387,22 @@ Partial Public Class FrmSetRight
             ' Only second-level nodes are saved, so root nodes themselves and deeper levels are
             ' never written.
             For i = 0 To lvPChild.Nodes.Count - 1
-                listItem = lvPChild.Nodes(i)
-                For j = 0 To listItem.Nodes.Count - 1
-                    lvItem = listItem.Nodes(j)
+                rootNode = lvPChild.Nodes(i)
+                For j = 0 To rootNode.Nodes.Count - 1
+                    categoryNode = rootNode.Nodes(j)
                     ' A node counts as selected only when its "Check" cell converts to 1.
-                    If CInt(lvItem("Check")) = 1 Then
+                    If CInt(categoryNode("Check")) = 1 Then
                         For s As Integer = 0 To lvPChildRight.Items.Count - 1
                             If lvPChildRight.Items(s).Checked Then ' 被选中
                                 ' Right columns start at cell 2, so cell s + 2 mirrors right item
                                 ' s. This keeps the grid in step with the value being saved.
-                                lvItem(s + 2) = ResourceComm.GetResourceInfo("M_yes")
+                                categoryNode(s + 2) = ResourceComm.GetResourceInfo("M_yes")
                             Else
-                                lvItem(s + 2) = ResourceComm.GetResourceInfo("M_no")
+                                categoryNode(s + 2) = ResourceComm.GetResourceInfo("M_no")
                             End If
                         Next
                         ' Cell 1 holds the category id, and the key is "prdcat" plus that id.
-                        objKey = "prdcat" & lvItem(1).ToString
+                        objKey = "prdcat" & categoryNode(1).ToString
                         g_RightClass.UpdateRoleRight(m_roleId, objKey, curPower)
                         BrlCommFunc.SaveToLog(objKey, objKey, ResourceComm.GetResourceInfo("M_product") + ResourceComm.GetResourceInfo("M_subClass"), g_PdmSystem.CurUser, ResourceComm.GetResourceInfo("M_setProduSubper"), True, "")  '添加日志
                     End If
