@@ -30,12 +30,12 @@ Public Class PrjCommfunc
             Dim tmpTask As New PDMTask
             Dim tmpTaskChd As New PDMTask
             Dim tmpTaskBrk As PDMTaskBreakdown
-            Dim time As String
+            Dim notice As String
             tmpTask.DbSelect("WHERE (actor='" & Replace(g_PdmSystem.CurUser, "'", "''") & "'OR actor='@psn@" & _
                              Replace(g_PdmSystem.CurUser, "'", "''") & "') AND state='运行' AND project IN(SELECT id FROM projects WHERE state='运行')")
             While tmpTask.EOF = False
-                time = GetNotice(tmpTask.Id, tmpTask.Name, tmpTask.PreEndTime)
-                If time <> "" Then
+                notice = GetNotice(tmpTask.Id, tmpTask.Name, tmpTask.PreEndTime)
+                If notice <> "" Then
                     GetTaskNotice = GetTaskNotice & GetNotice(tmpTask.Id, tmpTask.Name, tmpTask.PreEndTime) & vbCrLf
                 End If
                 tmpTaskBrk = New PDMTaskBreakdown
@@ -43,8 +43,8 @@ Public Class PrjCommfunc
                 While tmpTaskBrk.EOF = False
                     tmpTaskChd.DbSelect(" where id='" & Replace(tmpTaskBrk.TaskChild, "'", "''") & "'")
                     If tmpTaskChd.State = "运行" Then
-                        time = GetNotice(tmpTaskChd.Id, tmpTaskChd.Name, tmpTaskChd.PreEndTime)
-                        If time <> "" Then
+                        notice = GetNotice(tmpTaskChd.Id, tmpTaskChd.Name, tmpTaskChd.PreEndTime)
+                        If notice <> "" Then
                             GetTaskNotice = GetTaskNotice & GetNotice(tmpTaskChd.Id, tmpTaskChd.Name, tmpTaskChd.PreEndTime) & vbCrLf
                         End If
                     End If
@@ -62,12 +62,12 @@ Public Class PrjCommfunc
     Private Shared Function GetPrjNotice() As String
         Try
             Dim tmpProject As New PDMProject
-            Dim time As String
+            Dim notice As String
             tmpProject.DbSelect("WHERE (manager='" & Replace(g_PdmSystem.CurUser, "'", "''") & "' AND (state='运行'))")
             GetDateLine()
             While tmpProject.EOF = False
-                time = GetNotice(tmpProject.Id, tmpProject.Name, tmpProject.PreEndTime)
-                If time <> "" Then
+                notice = GetNotice(tmpProject.Id, tmpProject.Name, tmpProject.PreEndTime)
+                If notice <> "" Then
                     GetPrjNotice = GetPrjNotice & GetNotice(tmpProject.Id, tmpProject.Name, tmpProject.PreEndTime) & vbCrLf
                 End If
                 tmpProject.MoveNext()
