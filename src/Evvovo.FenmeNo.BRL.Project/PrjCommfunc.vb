@@ -943,14 +943,14 @@ Public Class PrjCommfunc
                     strSql = "delete from classprops where class='tskviewprj'"
                     ExecuteNonQuery(strSql)
                     Dim I As Integer
-                    Dim pr() As String
+                    Dim nameAndAlias() As String
                     For I = 1 To viewSet.Count
-                        pr = Split(viewSet.Item(I).ToString, "####")
-                        Select Case LCase$(pr(0))
+                        nameAndAlias = Split(viewSet.Item(I).ToString, "####")
+                        Select Case LCase$(nameAndAlias(0))
                             Case "name", "status"
-                                strSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('tskviewprj','" & Replace(pr(0), "'", "''") & "','" & Replace(pr(1), "'", "''") & "','varchar','32','','256','','" & I & "','','','','','','',1) "
+                                strSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) values('tskviewprj','" & Replace(nameAndAlias(0), "'", "''") & "','" & Replace(nameAndAlias(1), "'", "''") & "','varchar','32','','256','','" & I & "','','','','','','',1) "
                             Case Else
-                                strSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) select 'tskviewprj',prop,'" & Replace(pr(1), "'", "''") & "',datatype,'32','',attr,'','" & I & "','','','','','','',isonly from classprops where class='prj' and prop='" & Replace(pr(0), "'", "''") & "'"
+                                strSql = "insert into classprops (Class,Prop,Name,dataType,Length,defaultValue,Attr,Remark,DispIndex,InputParam,pdmnull,width,height,gridname,attrgroup,IsOnly) select 'tskviewprj',prop,'" & Replace(nameAndAlias(1), "'", "''") & "',datatype,'32','',attr,'','" & I & "','','','','','','',isonly from classprops where class='prj' and prop='" & Replace(nameAndAlias(0), "'", "''") & "'"
                         End Select
                         ExecuteNonQuery(strSql)
                     Next I
