@@ -35,11 +35,11 @@ Public Class FrmProjectSet
     Private Function GetSet(ByVal lst As CheckedListBox) As Collection
         Dim coll As New Collection
         For Each s As String In lst.CheckedItems
-            Dim pr() As String = Split(s, "####")
+            Dim nameAndAlias() As String = Split(s, "####")
             If CBool(lst.Tag) Then
-                If Not coll.Contains(pr(0)) Then coll.Add(s, pr(0))
+                If Not coll.Contains(nameAndAlias(0)) Then coll.Add(s, nameAndAlias(0))
             Else
-                coll.Add(pr(0))
+                coll.Add(nameAndAlias(0))
             End If
         Next
         Return coll
