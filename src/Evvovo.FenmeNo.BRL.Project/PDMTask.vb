@@ -147,29 +147,29 @@ Public Class PDMTask
                 Dim prjId As String = Project
 
                 '获得当前任务的母任务或项目
-                Dim tkbklast As New PDMTaskBreakdown
-                tkbklast.DbSelect("where taskchild = '" & SqlText(Id) & "'")
-                Dim lastTform As DateTime
-                Dim lastTto As DateTime
-                Dim lasttskstate As String
+                Dim parentLink As New PDMTaskBreakdown
+                parentLink.DbSelect("where taskchild = '" & SqlText(Id) & "'")
+                Dim parentPreStart As DateTime
+                Dim parentPreEnd As DateTime
+                Dim parentState As String
                 ' The breakdown row for this task names its parent. When the parent equals the
                 ' task's own project, the dates and state come from PDMProject instead of
                 ' Tasks.
-                If tkbklast.Task = prjId Then '上层任务为工程
-                    Dim lastproj As New PDMProject
-                    lastproj.DbSelect("where id = '" & SqlText(prjId) & "'")
-                    lastTform = lastproj.PreStartTime
-                    lastTto = lastproj.PreEndTime
-                    lasttskstate = lastproj.State
+                If parentLink.Task = prjId Then '上层任务为工程
+                    Dim parentProject As New PDMProject
+                    parentProject.DbSelect("where id = '" & SqlText(prjId) & "'")
+                    parentPreStart = parentProject.PreStartTime
+                    parentPreEnd = parentProject.PreEndTime
+                    parentState = parentProject.State
                 Else
-                    Dim lasttsk As New PDMTask
-                    lasttsk.DbSelect("where id = '" & SqlText(tkbklast.Task) & "'")
-                    lastTform = lasttsk.PreStartTime
-                    lastTto = lasttsk.PreEndTime
-                    lasttskstate = lasttsk.State
+                    Dim parentTask As New PDMTask
+                    parentTask.DbSelect("where id = '" & SqlText(parentLink.Task) & "'")
+                    parentPreStart = parentTask.PreStartTime
+                    parentPreEnd = parentTask.PreEndTime
+                    parentState = parentTask.State
                 End If
 
-                If lasttskstate <> "运行" Then
+                If parentState <> "运行" Then
                     MsgBox(ResourceComm.GetResourceInfo("M_HigherLevelNotRunStatusStartFail"), MsgBoxStyle.Information)
                     Return False
                 End If
@@ -177,14 +177,14 @@ Public Class PDMTask
                 ' Compared by calendar day; a positive result means the parent starts later. A
                 ' task planned 3 days before its parent gives 3 and is refused; the same day
                 ' gives 0 and passes.
-                If (DateDiff(DateInterval.DayOfYear, CDate(pristarttime), lastTform)) > 0 Then
+                If (DateDiff(DateInterval.DayOfYear, CDate(pristarttime), parentPreStart)) > 0 Then
                     MsgBox(ResourceComm.GetResourceInfo("M_PlanStartTimeNotEarlierHigherLevelStartFail"), MsgBoxStyle.Information)
                     Return False
                 End If
 
                 ' Same day-level rule for the end: a task planned to end 2 days after its
                 ' parent gives 2 and is refused.
-                If (DateDiff(DateInterval.DayOfYear, lastTto, CDate(priEndTime))) > 0 Then
+                If (DateDiff(DateInterval.DayOfYear, parentPreEnd, CDate(priEndTime))) > 0 Then
                     MsgBox(ResourceComm.GetResourceInfo("M_PlanEndTimeNotLaterHigherLevelStartFail"), MsgBoxStyle.Information)
                     Return False
                 End If
