@@ -111,7 +111,7 @@ Public Class PDMProject
     Public Property State() As String Implements IStateable.State
         Get
             ' ToString turns a null state into "", which matches no transition row.
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("State").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("State").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("State") = Value
@@ -232,7 +232,7 @@ Public Class PDMProject
 
     Public Property [Creator]() As String Implements IPdmObject.Creator
         Get
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("creator").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("creator").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("creator") = Value
@@ -275,7 +275,7 @@ Public Class PDMProject
 
     Public Property [Name]() As String Implements IPdmObject.Name
         Get
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("name").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("name").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("name") = Value
@@ -291,7 +291,7 @@ Public Class PDMProject
 
     Public Property [Remark]() As String Implements IPdmObject.Remark
         Get
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("remark").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("remark").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("remark") = Value
@@ -299,7 +299,7 @@ Public Class PDMProject
     End Property
     Public Property MsgReceiver() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("msgreceiver")), "", Me.Tables(defDB).Rows(CurrentRow)("msgreceiver"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("msgreceiver")), "", Me.Tables(defDB).Rows(CurrentRow)("msgreceiver"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("msgreceiver") = Value
@@ -307,7 +307,7 @@ Public Class PDMProject
     End Property
     Public Property BeforeDays() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("beforedays")), "", Me.Tables(defDB).Rows(CurrentRow)("beforedays"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("beforedays")), "", Me.Tables(defDB).Rows(CurrentRow)("beforedays"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("beforedays") = Value
@@ -320,7 +320,7 @@ Public Class PDMProject
 
     Public Property [Status]() As String Implements IPdmObject.Status
         Get
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("status").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("status").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("status") = Value
@@ -347,7 +347,7 @@ Public Class PDMProject
                 Else
                     '处理taskroot字段
                     Me.Tables(defDB).Rows(CurrentRow)(props.Prop) = IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)(props.Prop)), " ", Me.Tables(defDB).Rows(CurrentRow)(props.Prop))
-                    tmp = CStr(Me.Tables(defDB).Rows(CurrentRow)(props.Prop).ToString()) & tmp
+                    tmp = Me.Tables(defDB).Rows(CurrentRow)(props.Prop).ToString() & tmp
                 End If
 
             End If
@@ -377,7 +377,7 @@ Public Class PDMProject
 #Region "自定义属性"
     Public Property Id() As String
         Get
-            Return CStr(Me.Tables(defDB).Rows(CurrentRow)("id").ToString())
+            Return Me.Tables(defDB).Rows(CurrentRow)("id").ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("id") = Value
@@ -386,7 +386,7 @@ Public Class PDMProject
 
     Public Property Product() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("product")), "", Me.Tables(defDB).Rows(CurrentRow)("product"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("product")), "", Me.Tables(defDB).Rows(CurrentRow)("product"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("product") = Value
@@ -396,7 +396,7 @@ Public Class PDMProject
     Public Property WBSDict() As String
         Get
             ' Trimmed, so the space placeholder written by Validate reads as "".
-            Return Trim(CStr(Me.Tables(defDB).Rows(CurrentRow)("wbsDict").ToString()))
+            Return Trim(Me.Tables(defDB).Rows(CurrentRow)("wbsDict").ToString())
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("wbsDict") = Value
@@ -407,7 +407,7 @@ Public Class PDMProject
         Get
             ' Not trimmed, so the space written by Validate reads back as " " here, unlike
             ' WBSDict.
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("taskRoot")), "", Me.Tables(defDB).Rows(CurrentRow)("taskRoot"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("taskRoot")), "", Me.Tables(defDB).Rows(CurrentRow)("taskRoot"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("taskRoot") = Value
@@ -417,7 +417,7 @@ Public Class PDMProject
         Get
             ' Trimmed on read and on write, so a manager made only of spaces counts as missing in
             ' the start check.
-            Return Trim(CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("manager")), "", Me.Tables(defDB).Rows(CurrentRow)("manager"))).ToString()))
+            Return Trim((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("manager")), "", Me.Tables(defDB).Rows(CurrentRow)("manager"))).ToString())
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("manager") = Trim(Value)
@@ -437,7 +437,7 @@ Public Class PDMProject
 
     Public Property ProOrg() As String
         Get
-            Return Trim(CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("proorg")), "", Me.Tables(defDB).Rows(CurrentRow)("proorg"))).ToString()))
+            Return Trim((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("proorg")), "", Me.Tables(defDB).Rows(CurrentRow)("proorg"))).ToString())
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("proorg") = Trim(Value)
@@ -454,7 +454,7 @@ Public Class PDMProject
     End Property
 
     Public Function GetPropValue(ByVal prop As String) As String
-        Dim value As String = CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow).Item(prop)), "", Me.Tables(defDB).Rows(CurrentRow).Item(prop))).ToString())
+        Dim value As String = (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow).Item(prop)), "", Me.Tables(defDB).Rows(CurrentRow).Item(prop))).ToString()
         ' Values containing a comma are returned unchanged, even if they would parse as a date.
         If InStr(value, ",") <= 0 Then
             If IsDate(value) Then
@@ -471,7 +471,7 @@ Public Class PDMProject
 
     Public Property PrjContractNo() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("contractno")), "", Me.Tables(defDB).Rows(CurrentRow)("contractno"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("contractno")), "", Me.Tables(defDB).Rows(CurrentRow)("contractno"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("contractno") = Value
@@ -480,7 +480,7 @@ Public Class PDMProject
 
     Public Property PrjCustomer() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("customer")), "", Me.Tables(defDB).Rows(CurrentRow)("customer"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("customer")), "", Me.Tables(defDB).Rows(CurrentRow)("customer"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("customer") = Value
@@ -489,7 +489,7 @@ Public Class PDMProject
 
     Public Property PrjBranch() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("branch")), "", Me.Tables(defDB).Rows(CurrentRow)("branch"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("branch")), "", Me.Tables(defDB).Rows(CurrentRow)("branch"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("branch") = Value
@@ -497,7 +497,7 @@ Public Class PDMProject
     End Property
     Public Property PrjSales() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("sales")), "", Me.Tables(defDB).Rows(CurrentRow)("sales"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("sales")), "", Me.Tables(defDB).Rows(CurrentRow)("sales"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("sales") = Value
@@ -506,7 +506,7 @@ Public Class PDMProject
 
     Public Property PrjContractPrice() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("contractprice")), "", Me.Tables(defDB).Rows(CurrentRow)("contractprice"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("contractprice")), "", Me.Tables(defDB).Rows(CurrentRow)("contractprice"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("contractprice") = Value
@@ -515,7 +515,7 @@ Public Class PDMProject
 
     Public Property PrjDeliveryTime() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("deliverytime")), "", Me.Tables(defDB).Rows(CurrentRow)("deliverytime"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("deliverytime")), "", Me.Tables(defDB).Rows(CurrentRow)("deliverytime"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("deliverytime") = Value
@@ -524,7 +524,7 @@ Public Class PDMProject
 
     Public Property PrjType() As String
         Get
-            Return CStr((IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("prjtype")), "", Me.Tables(defDB).Rows(CurrentRow)("prjtype"))).ToString())
+            Return (IIf(IsDBNull(Me.Tables(defDB).Rows(CurrentRow)("prjtype")), "", Me.Tables(defDB).Rows(CurrentRow)("prjtype"))).ToString()
         End Get
         Set(ByVal Value As String)
             Me.Tables(defDB).Rows(CurrentRow)("prjtype") = Value
