@@ -134,7 +134,6 @@ Public Class PDMWBS
 
 	Public Function GetWBSId(ByRef wbsIds() As String) As Boolean
 		Dim i As Integer
-		Dim flag As Boolean = False
 		' Lists only dictionaries that have hierarchy rows.
 		Dim sql As String = "SELECT distinct WBSID FROM WBSHIERARCHY"
 		Dim dr As BaseDataReader = New BaseDataReader(sql)
@@ -150,8 +149,7 @@ Public Class PDMWBS
 			ReDim wbsIds(0)
 		End If
 		dr.Close()
-		flag = True
-		Return flag
+		Return True
 	End Function
 
 	Public Function GetWBSPrj(ByVal wbsID As String) As String()
