@@ -278,17 +278,17 @@ Public Class FrmProjectEdit
             End If
             Dim strParentId As String = Evvovo.FenmeNo.BRL.User.UserCommFunc.GetBranchIDByOrgId(strOrg)
             tmpArrStr = Split(tmpStr, ".")
-            Dim tmpD As String
-            Dim tmpD1 As String
-            For Each tmpD1 In tmpArrStr
-                If tmpD1.StartsWith(strParentId & "=") Then
+            Dim branchChoices As String
+            Dim entry As String
+            For Each entry In tmpArrStr
+                If entry.StartsWith(strParentId & "=") Then
                     ' This keeps the text after the first "=". With no "=", InStr returns 0 and
                     ' the whole entry is kept.
-                    tmpD = Microsoft.VisualBasic.Right(tmpD1, Len(tmpD1) - InStr(tmpD1, "="))
+                    branchChoices = Microsoft.VisualBasic.Right(entry, Len(entry) - InStr(entry, "="))
                     Exit For
                 End If
             Next
-            If Not initMultiCombox(tmpD) Then Return False
+            If Not initMultiCombox(branchChoices) Then Return False
 
             Return True
         Catch ex As System.Exception
