@@ -400,19 +400,19 @@ Public Class FrmTaskEdit
     ''' Only the date part is kept, as yyyy-MM-dd. An empty picker clears the cell.
     ''' </summary>
     Private Sub DateTimePickerCtrl_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePickerCtrl.Leave
-        Dim msg As String
+        Dim dateText As String
         DateTimePickerCtrl.Visible = False
-        msg = DateTimePickerCtrl.Text
-        If msg <> "" Then
-            msg = Format(CDate(msg), "yyyy-MM-dd")
+        dateText = DateTimePickerCtrl.Text
+        If dateText <> "" Then
+            dateText = Format(CDate(dateText), "yyyy-MM-dd")
         End If
-        DataGridViewAttr.CurrentCell.Value() = msg
+        DataGridViewAttr.CurrentCell.Value() = dateText
     End Sub
 
     Private Sub ButtonSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSelect.Click
         Dim frmSel As FrmSelRole = New FrmSelRole()
         Dim DR As DialogResult
-        Dim msg As String
+        Dim personId As String
         Select Case CStr(ButtonSelect.Tag)
             Case "psn"
                 frmSel.IsMessage = False
@@ -425,8 +425,8 @@ Public Class FrmTaskEdit
                 Else
                     ' The first five characters of SelSend are dropped before the person id is
                     ' used.
-                    msg = Mid(frmSel.SelSend, 6)
-                    DataGridViewAttr.CurrentCell.Value() = msg & "(" & Define.g_Person.GetPsnName(msg) & ")"
+                    personId = Mid(frmSel.SelSend, 6)
+                    DataGridViewAttr.CurrentCell.Value() = personId & "(" & Define.g_Person.GetPsnName(personId) & ")"
                 End If
 
         End Select
