@@ -295,11 +295,11 @@ Partial Public Class FrmProjectManager
                     ' Under the project management root only a copied project may be pasted.
                     ' Anywhere else only a copied task may be pasted.
                     If InStr(seltvn.Name, ConstProjectManageRootNodeName) > 0 Then
-                        If CType(copyType, String) = ConstTaskPreStr Then
+                        If copyType = ConstTaskPreStr Then
                             ToolStripMenuItemPaste.Visible = False
                         End If
                     Else
-                        If CType(copyType, String) = ConstProjectPreStr Then
+                        If copyType = ConstProjectPreStr Then
                             ToolStripMenuItemPaste.Visible = False
                         End If
                     End If
@@ -587,7 +587,7 @@ Partial Public Class FrmProjectManager
                 holdClearPreStartTime = frmCopyConditionSelect.ClearTaskPreStartTime
                 holdClearRemark = frmCopyConditionSelect.ClearTaskRemark
                 ' 复制任务
-                If CType(copyType, String) = ConstTaskPreStr Then
+                If copyType = ConstTaskPreStr Then
                     Dim holdProjectId As String
                     Dim holdSuperId As String
                     Dim nodeType As String = GetNodeType(holdCurSelectNode)    ' 获取节点类型  P/T/O
@@ -629,7 +629,7 @@ Partial Public Class FrmProjectManager
                     End Try
 
                     ' 复制项目
-                ElseIf CType(copyType, String) = ConstProjectPreStr Then
+                ElseIf copyType = ConstProjectPreStr Then
                     ' 复制项目
                     Dim newProjectId As String = "PRJ" + Format$(DelCommFunc.GetServerTime(), "yyyyMMddHHmmssfff")
                     AccessDatabase.StartGlobalTransaction()
