@@ -166,11 +166,11 @@ Partial Public Class FrmProjectManager
         Dim tmpNode As TreeNode
         Dim tmpListViewItem As System.Windows.Forms.ListViewItem
         Dim tmpTextVal As String
-        Dim binfo As String
+        Dim treeViewInfo As String
 
         While Not prj.EOF
-            binfo = GetPrjTreeView(prj)
-            tmpNode = rootNode.Nodes.Add(ConstProjectPreStr & prj.Id, ResourceComm.GetResourceInfo("C_Project") & ":" & binfo)
+            treeViewInfo = GetPrjTreeView(prj)
+            tmpNode = rootNode.Nodes.Add(ConstProjectPreStr & prj.Id, ResourceComm.GetResourceInfo("C_Project") & ":" & treeViewInfo)
             tmpNode.Nodes.Add("tmp")
             SetStateImage(prj.State, tmpNode)
             If Not isExpandAll Then
@@ -403,8 +403,8 @@ Partial Public Class FrmProjectManager
         tsk.DbSelect("where id = '" & Replace(taskId, "'", "''") & "'")
         Dim tname As String
         tname = tsk.Name
-        Dim tmps As String
-        tmps = tsk.State
+        Dim taskState As String
+        taskState = tsk.State
         Dim jobdetail As String
         jobdetail = tsk.JobDetail
         If node.Name = ConstMyTaskRootNodeName Then
@@ -418,7 +418,7 @@ Partial Public Class FrmProjectManager
         End If
         tmpNode = node.Nodes.Add(ConstTaskPreStr & tsk.Id, tmpTaskViewVal)
         tmpNode.Nodes.Add("tmp")
-        SetStateImage(tmps, tmpNode)
+        SetStateImage(taskState, tmpNode)
         If Not isExpandAll Then
             Dim tmpListViewItem As System.Windows.Forms.ListViewItem
             tmpListViewItem = Me.ListViewProject.Items.Add(tsk.Id, tmpNode.ImageKey)
