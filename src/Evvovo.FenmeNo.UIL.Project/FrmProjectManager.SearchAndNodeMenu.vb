@@ -194,13 +194,13 @@ Partial Public Class FrmProjectManager
 
     '打开任务报表
     Private Sub ToolStripMenuItemTaskReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemTaskReport.Click
-        Dim tskid As String = Me.ListViewProject.FocusedItem.Text
-        Call ShowReport(tskid)
+        Dim prjId As String = Me.ListViewProject.FocusedItem.Text
+        Call ShowReport(prjId)
     End Sub
 
     '项目节点 任务节点修改
     Private Sub ToolStripMenuItemTreeNodeModify_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemTreeNodeModify.Click
-        Dim selectPrj As String = ""
+        Dim superId As String = ""
         Dim tmpNode As TreeNode = rightClickTreeNode
         Dim nodeType As String = GetNodeType(tmpNode)
         If nodeType = ConstTaskPreStr Then
@@ -215,27 +215,27 @@ Partial Public Class FrmProjectManager
             ' and its id sits after the 6-character task prefix.
             If tmpNode.Parent.Name.Substring(0, 5) = ConstProjectPreStr Then
                 isProj = True
-                selectPrj = tmpNode.Parent.Name.Substring(5)
-                prjId = selectPrj
+                superId = tmpNode.Parent.Name.Substring(5)
+                prjId = superId
             Else
                 isProj = False
-                selectPrj = tmpNode.Parent.Name.Substring(6)
+                superId = tmpNode.Parent.Name.Substring(6)
                 Dim tsk As New PDMTask
-                tsk.DbSelect("where id ='" & Replace(selectPrj, "'", "''") & "'")
+                tsk.DbSelect("where id ='" & Replace(superId, "'", "''") & "'")
                 prjId = PrjCommfunc.GetProjectId(modtask)
             End If
             frmTask = New FrmTaskEdit
             frmTask.Operate = Evvovo.FenmeNo.Common.Declare.PDMGlobal.OpType.OpModify
-            frmTask.SuperId = selectPrj
+            frmTask.SuperId = superId
             frmTask.SuperIsProject = isProj
             frmTask.ProjectId = prjId
             frmTask.ModifyTaskId = modtask
             If frmTask.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim tmpPrjObj As New PDMTask
-                tmpPrjObj.DbSelect("where id ='" & Replace(modtask, "'", "''") & "'")
+                Dim tmpTask As New PDMTask
+                tmpTask.DbSelect("where id ='" & Replace(modtask, "'", "''") & "'")
                 ' The node text is rebuilt from the reloaded task, so edits show without
                 ' re-expanding the tree.
-                tmpNode.Text = GetTskTreeView(tmpPrjObj)
+                tmpNode.Text = GetTskTreeView(tmpTask)
             End If
         Else
             Dim frm As FrmProjectEdit = New FrmProjectEdit
@@ -255,14 +255,14 @@ Partial Public Class FrmProjectManager
     '项目节点 任务节点删除
     Private Sub ToolStripMenuItemTreeNodeDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemTreeNodeDelete.Click
         Dim tmpNode As TreeNode = rightClickTreeNode
-        Dim modifityNodeName As String
+        Dim nodeId As String
         Dim nodeType As String = GetNodeType(tmpNode)
         If nodeType = ConstProjectPreStr Then
-            modifityNodeName = tmpNode.Name.Substring(5)
+            nodeId = tmpNode.Name.Substring(5)
         Else
-            modifityNodeName = tmpNode.Name.Substring(6)
+            nodeId = tmpNode.Name.Substring(6)
         End If
-        If CommonDelete(nodeType, modifityNodeName) Then
+        If CommonDelete(nodeType, nodeId) Then
             ' The parent is read before Remove, because a removed node's Parent is Nothing.
             Me.TreeViewProject_AfterExpand(Nothing, New System.Windows.Forms.TreeViewEventArgs(tmpNode.Parent))
             tmpNode.Remove()
