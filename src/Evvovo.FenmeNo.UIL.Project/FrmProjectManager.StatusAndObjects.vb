@@ -364,7 +364,7 @@ Partial Public Class FrmProjectManager
             UilDataObjectCommFunc.OpenDataObject(ListViewProject.FocusedItem.SubItems(2).Text, id, CInt(objectVer), OpType.View, Me, True)
         Else
             Me.Cursor = Cursors.WaitCursor
-            If g_RightClass.IfHasObjRight(classId, id, 2, objectVer) Then
+            If g_RightClass.IfHasObjRight(classId, id, objAccessEnum.objview, objectVer) Then
                 PDMView.DocViewWithPDMBrowser(classId, id, objectVer, True, "", "")
             Else
                 MsgBox(ResourceComm.GetResourceInfo("M_noviewpermis"), MsgBoxStyle.Information)
