@@ -55,9 +55,9 @@ Partial Public Class FrmProjectManager
                 tPrj.DbSelect("where id = '" & Replace(tDeleteNode.Parent.Name.Substring(5), "'", "''") & "'")
                 tActor = tPrj.Manager
             Else
-                Dim tPftTask As PDMTask = New PDMTask
-                tPftTask.DbSelect(" where id='" & Replace(tDeleteNode.Parent.Name.Substring(6), "'", "''") & "'")
-                tActor = tPftTask.Actor
+                Dim tParentTask As PDMTask = New PDMTask
+                tParentTask.DbSelect(" where id='" & Replace(tDeleteNode.Parent.Name.Substring(6), "'", "''") & "'")
+                tActor = tParentTask.Actor
             End If
             If LCase(tActor) <> LCase(g_PdmSystem.CurUser) And LCase(g_PdmSystem.CurUser) <> "sa" Then
                 MsgBox(ResourceComm.GetResourceInfo("M_highleaderorsadelop"), MsgBoxStyle.Information)
