@@ -132,25 +132,25 @@ Public Class Gunter
             ' This runs after all tasks are drawn, so Cols already includes any widening done by
             ' DrawCell and DrawRootCell.
             Dim intColCount As Integer = GridGunter.Cols
-            Dim m As DateTime = Nothing
+            Dim weekStart As DateTime = Nothing
             GridGunter.set_ColWidth(0, 1600)
-            Dim s As String
+            Dim dayText As String
             For i As Integer = 1 To intColCount - 1
                 GridGunter.GridLines = GridLineSettings.flexGridNone
                 GridGunter.Row = 1
                 GridGunter.Col = i
                 GridGunter.set_ColWidth(i, 250)
                 Dim currentDate As DateTime = DateAdd("d", i - 1, RootTaskCreateTime)
-                ' m changes only every seventh column, so row 0 repeats the same week-start date
+                ' weekStart changes only every seventh column, so row 0 repeats the same week-start date
                 ' across seven cells. MergeRow(0) then joins them into one label; for example,
                 ' columns 1–7 show the date of column 1 and columns 8–14 the date of column 8.
                 If (i - 1) Mod 7 = 0 Then
-                    m = currentDate
+                    weekStart = currentDate
                     GridGunter.set_ColAlignment(i, 1)
                 End If
-                s = DayName(Weekday(currentDate, FirstDayOfWeek.Sunday))
-                GridGunter.set_TextMatrix(1, i, s)
-                GridGunter.set_TextMatrix(0, i, Format(m, ResourceComm.GetResourceInfo("C_YearMonthDay"))) '不跨边现实完整日期
+                dayText = DayName(Weekday(currentDate, FirstDayOfWeek.Sunday))
+                GridGunter.set_TextMatrix(1, i, dayText)
+                GridGunter.set_TextMatrix(0, i, Format(weekStart, ResourceComm.GetResourceInfo("C_YearMonthDay"))) '不跨边现实完整日期
             Next
         Catch ex As Exception
         End Try
@@ -393,23 +393,23 @@ Public Class Gunter
 
     Private Sub PaintTask(ByVal rootTaskCreateTime As DateTime, ByVal taskOid As String)
         Try
-            Dim v As New PDMTask
-            v.DbSelect(" where id='" & Replace(taskOid, "'", "''") & "'", Evvovo.FenmeNo.DEL.Common.Data.BaseDataSet.SelectType.Normal)
-            If Not v.EOF Then
+            Dim task As New PDMTask
+            task.DbSelect(" where id='" & Replace(taskOid, "'", "''") & "'", Evvovo.FenmeNo.DEL.Common.Data.BaseDataSet.SelectType.Normal)
+            If Not task.EOF Then
                 '写入任务的基本信息
                 ReDim Preserve strTaskInfo(GridGunter.Rows)
-                strTaskInfo(taskNum + 2) = ResourceComm.GetResourceInfo("C_TaskId") & "：" & v.Id & vbCrLf & ResourceComm.GetResourceInfo("C_TaskName") & "：" & v.Name & vbCrLf & ResourceComm.GetResourceInfo("C_CurrStatus") & "：" & v.State.ToString.Trim & vbCrLf & ResourceComm.GetResourceInfo("C_Executor") & "：" & v.Actor & vbCrLf & ResourceComm.GetResourceInfo("C_planstarttime") & "：" & Format(v.PreStartTime, ResourceComm.GetResourceInfo("C_YearMonthDay")) & vbCrLf & ResourceComm.GetResourceInfo("C_planendtime") & "：" & Format(v.PreEndTime, ResourceComm.GetResourceInfo("C_YearMonthDay"))
+                strTaskInfo(taskNum + 2) = ResourceComm.GetResourceInfo("C_TaskId") & "：" & task.Id & vbCrLf & ResourceComm.GetResourceInfo("C_TaskName") & "：" & task.Name & vbCrLf & ResourceComm.GetResourceInfo("C_CurrStatus") & "：" & task.State.ToString.Trim & vbCrLf & ResourceComm.GetResourceInfo("C_Executor") & "：" & task.Actor & vbCrLf & ResourceComm.GetResourceInfo("C_planstarttime") & "：" & Format(task.PreStartTime, ResourceComm.GetResourceInfo("C_YearMonthDay")) & vbCrLf & ResourceComm.GetResourceInfo("C_planendtime") & "：" & Format(task.PreEndTime, ResourceComm.GetResourceInfo("C_YearMonthDay"))
 
-                If v.State.ToString.Trim <> ResourceComm.GetResourceInfo("C_inorder") Then
-                    strTaskInfo(taskNum + 2) = strTaskInfo(taskNum + 2) & vbCrLf & ResourceComm.GetResourceInfo("C_actualstarttime") & "：" & IIf(v.StartTime.ToString = "", ResourceComm.GetResourceInfo("C_NotStart"), Format(v.StartTime, ResourceComm.GetResourceInfo("C_YearMonthDay"))).ToString
+                If task.State.ToString.Trim <> ResourceComm.GetResourceInfo("C_inorder") Then
+                    strTaskInfo(taskNum + 2) = strTaskInfo(taskNum + 2) & vbCrLf & ResourceComm.GetResourceInfo("C_actualstarttime") & "：" & IIf(task.StartTime.ToString = "", ResourceComm.GetResourceInfo("C_NotStart"), Format(task.StartTime, ResourceComm.GetResourceInfo("C_YearMonthDay"))).ToString
                 End If
 
-                If v.State.ToString.Trim = ResourceComm.GetResourceInfo("C_complete") Then
-                    strTaskInfo(taskNum + 2) = strTaskInfo(taskNum + 2) & vbCrLf & ResourceComm.GetResourceInfo("C_actualendtime") & "：" & IIf(v.EndTime.ToString = "", ResourceComm.GetResourceInfo("C_NotComplete"), Format(CDate(v.EndTime), ResourceComm.GetResourceInfo("C_YearMonthDay"))).ToString
+                If task.State.ToString.Trim = ResourceComm.GetResourceInfo("C_complete") Then
+                    strTaskInfo(taskNum + 2) = strTaskInfo(taskNum + 2) & vbCrLf & ResourceComm.GetResourceInfo("C_actualendtime") & "：" & IIf(task.EndTime.ToString = "", ResourceComm.GetResourceInfo("C_NotComplete"), Format(CDate(task.EndTime), ResourceComm.GetResourceInfo("C_YearMonthDay"))).ToString
                 End If
 
                 '先画每个任务
-                DrawCell(rootTaskCreateTime, v, taskNum, taskLevel)
+                DrawCell(rootTaskCreateTime, task, taskNum, taskLevel)
             Else
                 '任务不存在时未添加行，收回调用方的步进
                 taskNum = taskNum - 2
