@@ -146,7 +146,7 @@ Public Class Gunter
                 ' columns 1–7 show the date of column 1 and columns 8–14 the date of column 8.
                 If (i - 1) Mod 7 = 0 Then
                     weekStart = currentDate
-                    GridGunter.set_ColAlignment(i, 1)
+                    GridGunter.set_ColAlignment(i, AlignmentSettings.flexAlignLeftCenter)
                 End If
                 dayText = DayName(Weekday(currentDate, FirstDayOfWeek.Sunday))
                 GridGunter.set_TextMatrix(1, i, dayText)
