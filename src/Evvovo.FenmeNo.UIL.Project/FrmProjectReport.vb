@@ -77,11 +77,11 @@ Public Class FrmProjectReport
     End Sub
 
     Private Function GetRecursivePos(ByVal level As Integer) As String
-        Dim relation as String = ""
+        Dim indent as String = ""
         For i As Integer = 0 To level - 1
-            relation += "·"
+            indent += "·"
         Next
-        Return relation
+        Return indent
     End Function
 
     Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
