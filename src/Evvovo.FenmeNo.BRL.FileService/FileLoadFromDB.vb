@@ -111,7 +111,7 @@ Public Class FileLoadFromDB
                 ' A row counts as a duplicate when the name matches regardless of case and the
                 ' revision matches. It is replaced only when callByInput is set; otherwise the
                 ' upload is refused.
-                dsBinary.DbSelect("WHERE lower(filename)= '" & Replace(LCase(Trim(oid)), "'", "''") & "' AND docrevision = '" & Replace(tmpVer, "'", "''") & "'", CType(transaction, System.Data.Common.DbTransaction), DEL.Common.Data.BaseDataSet.SelectType.Normal)
+                dsBinary.DbSelect("WHERE lower(filename)= '" & Replace(LCase(Trim(oid)), "'", "''") & "' AND docrevision = '" & Replace(tmpVer, "'", "''") & "'", transaction, DEL.Common.Data.BaseDataSet.SelectType.Normal)
                 If dsBinary.RecordCount > 0 Then
                     If callByInput Then
                         dsBinary.DeleteCurrentDataRow()
