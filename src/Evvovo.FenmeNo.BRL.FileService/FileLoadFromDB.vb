@@ -224,16 +224,16 @@ Public Class FileLoadFromDB
 
     '读取文件的全部内容
     Private Shared Function GetFile(ByVal filePath As String) As Byte()
-        Dim cont As FileStream
-        cont = _
+        Dim stream As FileStream
+        stream = _
             New FileStream(filePath, _
             FileMode.Open, FileAccess.Read)
         Dim reader As _
-            New BinaryReader(cont)
+            New BinaryReader(stream)
 
-        GetFile = reader.ReadBytes(cont.Length)
+        GetFile = reader.ReadBytes(stream.Length)
         reader.Close()
-        cont.Close()
+        stream.Close()
 
     End Function
 
