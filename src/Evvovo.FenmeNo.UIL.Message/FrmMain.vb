@@ -65,7 +65,7 @@ Public Class FrmMain
     Private Sub DoListen()
         Dim connection As UserConnection
         Try
-            listener = New Net.Sockets.TcpListener(Net.IPAddress.Any, 11011)
+            listener = New Net.Sockets.TcpListener(Net.IPAddress.Any, LoginType.TiMessage)
             listener.Start()
             Do While True
                 connection = New UserConnection(listener.AcceptTcpClient())
