@@ -88,10 +88,10 @@ Public Class FrmMain
             Dim type As String = data
             sender.SendData("ok")    '发送回复消息
             If Mid(type, 1, 5) = "#####" Then
-                Dim typearry() As String = Split(type, "#####")
-                Dim msgSendor As String = typearry(1)
-                Dim msgTopic As String = typearry(2)
-                Dim msgSendTime As String = typearry(3)
+                Dim msgFields() As String = Split(type, "#####")
+                Dim msgSendor As String = msgFields(1)
+                Dim msgTopic As String = msgFields(2)
+                Dim msgSendTime As String = msgFields(3)
                 If MessageCommFunc.MsgVoice = 1 Then
                     MusicPlay()  '打开语音提示
                 Else
@@ -334,10 +334,10 @@ Public Class FrmMain
                             If .LstSend.Nodes.Item(i).Selected Then
                                 Dim topic As String = .LstSend.Nodes.Item(i).Item(0)
                                 Dim receiver As String = Define.g_Person.GetPsnId(.LstSend.Nodes.Item(i).Item(1)) '接收者
-                                Dim date1 As String = .LstSend.Nodes.Item(i).Item(4)
+                                Dim sendtime As String = .LstSend.Nodes.Item(i).Item(4)
                                 Dim sender As String = Define.g_PdmSystem.CurUser
 
-                                Call MessageCommFunc.DeleteSendMsg(sender, date1, topic, receiver)
+                                Call MessageCommFunc.DeleteSendMsg(sender, sendtime, topic, receiver)
                             End If
                         Next
                     End If
@@ -351,10 +351,10 @@ Public Class FrmMain
                             If oNode.Nodes.Item(i).Selected Then
                                 Dim topic As String = oNode.Nodes.Item(i).Item(0)
                                 Dim receiver As String = Define.g_PdmSystem.CurUser '接收者
-                                Dim date1 As String = oNode.Nodes.Item(i).Item(4)
+                                Dim sendtime As String = oNode.Nodes.Item(i).Item(4)
                                 Dim sender As String = Define.g_Person.GetPsnId(oNode.Nodes.Item(i).Item(1))
 
-                                Call MessageCommFunc.DeleteReceiveMsg(sender, date1, topic, receiver)
+                                Call MessageCommFunc.DeleteReceiveMsg(sender, sendtime, topic, receiver)
                             End If
                         Next
                     End If
@@ -365,10 +365,10 @@ Public Class FrmMain
                             If oNode.Nodes.Item(i).Selected Then
                                 Dim topic As String = oNode.Nodes.Item(i).Item(0)
                                 Dim receiver As String = Define.g_PdmSystem.CurUser '接收者
-                                Dim date1 As String = oNode.Nodes.Item(i).Item(4)
+                                Dim sendtime As String = oNode.Nodes.Item(i).Item(4)
                                 Dim sender As String = Define.g_Person.GetPsnId(oNode.Nodes.Item(i).Item(1))
 
-                                Call MessageCommFunc.DeleteReceiveMsg(sender, date1, topic, receiver)
+                                Call MessageCommFunc.DeleteReceiveMsg(sender, sendtime, topic, receiver)
                             End If
                         Next
                     End If
@@ -387,7 +387,7 @@ Public Class FrmMain
 #Region "消息保存"
     Public Sub mnupopsave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ToolStripMenuItemSave.Click
         Dim sFilePath As String
-        Dim atterr As Collection
+        Dim msgInfo As Collection
         Dim sender As String
         Dim sendtime As String
         Dim topic As String
@@ -407,25 +407,25 @@ Public Class FrmMain
         sFilePath = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("M_saveMes"), "", ResourceComm.GetResourceInfo("M_sendCdlTxt"), Me.SaveFileDialogMsg, True)
         If Trim(sFilePath) = "" Then Exit Sub
 
-        atterr = MessageCommFunc.GetMsgInfo(sender, topic, sendtime) '得到附件名。
+        msgInfo = MessageCommFunc.GetMsgInfo(sender, topic, sendtime) '得到附件名。
 
-        If atterr.Count > 0 Then
+        If msgInfo.Count > 0 Then
 
             FileOpen(1, sFilePath, OpenMode.Output)
 
-            Dim s1 As String
+            Dim lines As String
             Dim str As String = ResourceComm.GetResourceInfo("M_mesInfor") & vbCrLf
             str = str & ResourceComm.GetResourceInfo("M_expDate") & DelCommFunc.DatNow & vbCrLf
             PrintLine(1, str)
-            s1 = ResourceComm.GetResourceInfo("C_send") & ":" & sender & vbCrLf
-            s1 = s1 & ResourceComm.GetResourceInfo("C_sendtime") & ":" & sendtime & vbCrLf
-            s1 = s1 & ResourceComm.GetResourceInfo("C_mesTopic") & ":" & topic & vbCrLf
-            s1 = s1 & ResourceComm.GetResourceInfo("C_AnnexName") & ":" & atterr("msgAttch") & vbCrLf
-            PrintLine(1, s1)
+            lines = ResourceComm.GetResourceInfo("C_send") & ":" & sender & vbCrLf
+            lines = lines & ResourceComm.GetResourceInfo("C_sendtime") & ":" & sendtime & vbCrLf
+            lines = lines & ResourceComm.GetResourceInfo("C_mesTopic") & ":" & topic & vbCrLf
+            lines = lines & ResourceComm.GetResourceInfo("C_AnnexName") & ":" & msgInfo("msgAttch") & vbCrLf
+            PrintLine(1, lines)
             PrintLine(1, "*********************************")
-            s1 = ResourceComm.GetResourceInfo("C_mesCont") & atterr("msgInfo") & vbCrLf
-            PrintLine(1, s1)
-            s1 = vbCrLf & vbCrLf
+            lines = ResourceComm.GetResourceInfo("C_mesCont") & msgInfo("msgInfo") & vbCrLf
+            PrintLine(1, lines)
+            lines = vbCrLf & vbCrLf
             FileClose(1)
         End If
     End Sub
@@ -448,20 +448,20 @@ Public Class FrmMain
         Dim sendmsg As New FrmSend
         Dim stopic As String
         Dim sinceptor As String
-        Dim isendtime As String
+        Dim sendtime As String
         sendmsg.ShowDialog(Me)
         If sendmsg.Tag = "ok" Then
             stopic = sendmsg.SendMsgTopic
             sinceptor = sendmsg.SendMsgInceptor
-            isendtime = sendmsg.SendMsgSendTime
+            sendtime = sendmsg.SendMsgSendTime
             Dim inceptor() As String = Split(sinceptor, ",")
             For i As Integer = 0 To UBound(inceptor)
-                Call AddSendMsgItem(New String() {stopic, Define.g_Person.GetPsnName(inceptor(i)), ResourceComm.GetResourceInfo("M_unRead"), "", isendtime})
+                Call AddSendMsgItem(New String() {stopic, Define.g_Person.GetPsnName(inceptor(i)), ResourceComm.GetResourceInfo("M_unRead"), "", sendtime})
             Next
             RefreshStatus()
             For i As Integer = 0 To UBound(inceptor)
                 If Trim(inceptor(i)) <> "" Then
-                    Dim message As String = Define.g_PdmSystem.CurUser & "@@" & inceptor(i) & "@@" & stopic & "@@" & isendtime
+                    Dim message As String = Define.g_PdmSystem.CurUser & "@@" & inceptor(i) & "@@" & stopic & "@@" & sendtime
                     Call SocketCommFunc.SendMessage(Define.g_PdmSystem.AppServer, LoginType.Message, message)
                 End If
             Next
@@ -570,8 +570,8 @@ Public Class FrmMain
 #End Region
 #Region "做消息闪烁"
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim num As Integer = MessageCommFunc.GetDisReadReceiveMsgNumber()
-        If num <= 0 Then
+        Dim unreadCount As Integer = MessageCommFunc.GetDisReadReceiveMsgNumber()
+        If unreadCount <= 0 Then
             Return
         End If
         SetFormIcon()
@@ -609,11 +609,11 @@ Public Class FrmMain
 
         Dim stopic As String = node.Item(0) '主题
         Dim sinceptor As String = node.Item(1)
-        Dim isendtime As String = node.Item(4)
+        Dim sendtime As String = node.Item(4)
 
         Dim oFrmincept As New FrmIncept
         oFrmincept.MsgSendor = Define.g_Person.GetPsnId(sinceptor)
-        oFrmincept.MsgSendtime = isendtime
+        oFrmincept.MsgSendtime = sendtime
         oFrmincept.MsgTopic = stopic
         oFrmincept.IsSend = True
         oFrmincept.Label7.Text = ResourceComm.GetResourceInfo("C_receiver") & ":" '"收件人"
@@ -623,23 +623,23 @@ Public Class FrmMain
     Private Sub ReceiveMsgOpen(ByRef node As DevExpress.XtraTreeList.Nodes.TreeListNode)
         Dim stopic As String = node.Item(0)
         Dim sinceptor As String = node.Item(1)
-        Dim isendtime As String = node.Item(4)
+        Dim sendtime As String = node.Item(4)
         Dim sender As String = Define.g_Person.GetPsnId(sinceptor)
 
 
         Dim oFrmincept As New FrmIncept
         oFrmincept.MsgSendor = sender
-        oFrmincept.MsgSendtime = isendtime
+        oFrmincept.MsgSendtime = sendtime
         oFrmincept.MsgTopic = stopic
         oFrmincept.IsSend = False
         oFrmincept.ShowDialog(Me)
         oFrmincept = Nothing
         If node.Item(2) = ResourceComm.GetResourceInfo("M_unRead") Then
-            Dim date1 As String
-            date1 = DelCommFunc.DatNow()
-            MessageCommFunc.UpdateMsgServerStatus(Define.g_PdmSystem.CurUser, stopic, sender, isendtime, date1)
+            Dim readtime As String
+            readtime = DelCommFunc.DatNow()
+            MessageCommFunc.UpdateMsgServerStatus(Define.g_PdmSystem.CurUser, stopic, sender, sendtime, readtime)
             node.Item(2) = ResourceComm.GetResourceInfo("M_read")
-            node.Item(3) = date1
+            node.Item(3) = readtime
             node.ImageIndex = 2
             node.SelectImageIndex = node.ImageIndex
             Call RefreshStatus()
