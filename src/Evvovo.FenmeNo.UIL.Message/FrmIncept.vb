@@ -78,9 +78,9 @@ Friend Class FrmIncept
 		'Purpose of this procedure is to download file to local disk
 		'============================================================
 		If IsSend Then
-			MsgUilCommFunc.DownloadFile(Define.g_PdmSystem.CurUser, MsgTopic, MsgSendtime, CStr(Lbfilename.Text), CdlsrcSave)
+			MsgUilCommFunc.DownloadFile(Define.g_PdmSystem.CurUser, MsgTopic, MsgSendtime, Lbfilename.Text, CdlsrcSave)
 		Else
-			MsgUilCommFunc.DownloadFile(MsgSendor, MsgTopic, MsgSendtime, CStr(Lbfilename.Text), CdlsrcSave)
+			MsgUilCommFunc.DownloadFile(MsgSendor, MsgTopic, MsgSendtime, Lbfilename.Text, CdlsrcSave)
 		End If
 	End Sub
 
