@@ -148,7 +148,7 @@ Friend Class FrmIncept
 	Private Sub FrmIncept_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		'when user load this form, this function will be excuted and make message values show Label
 		'===============================================================
-		Dim helpMsg As Collection
+		Dim msgInfo As Collection
 
 		InitText()
 
@@ -162,20 +162,20 @@ Friend Class FrmIncept
 		LbTopic.Text = Me.MsgTopic
 
 		If IsSend Then
-			helpMsg = MSG.MessageCommFunc.GetMsgInfo(Define.g_PdmSystem.CurUser, Me.MsgTopic, Me.MsgSendtime)
+			msgInfo = MSG.MessageCommFunc.GetMsgInfo(Define.g_PdmSystem.CurUser, Me.MsgTopic, Me.MsgSendtime)
 		Else
-			helpMsg = MSG.MessageCommFunc.GetMsgInfo(Me.MsgSendor, Me.MsgTopic, Me.MsgSendtime)
+			msgInfo = MSG.MessageCommFunc.GetMsgInfo(Me.MsgSendor, Me.MsgTopic, Me.MsgSendtime)
 		End If
 
 
 		' With no record found, the labels keep their designer text, such as "msgtype".
-		If helpMsg.Count > 0 Then
+		If msgInfo.Count > 0 Then
 			'set msgInfo
-			TxtMsg.Text = CStr(helpMsg.Item("msgInfo"))
-			AttInfo = CStr(helpMsg.Item("msgAttch"))
+			TxtMsg.Text = CStr(msgInfo.Item("msgInfo"))
+			AttInfo = CStr(msgInfo.Item("msgAttch"))
 
 			'set msgtype
-			If helpMsg.Item("msgType") = "0" Then
+			If msgInfo.Item("msgType") = "0" Then
 				Lbtype.Text = ResourceComm.GetResourceInfo("C_generMessage")
 				If AttInfo <> "" Then
 					Lbfilename.Text = AttInfo
@@ -184,7 +184,7 @@ Friend Class FrmIncept
 					Lbfilename.Text = ""
 					CmdDownLoad.Enabled = False
 				End If
-			ElseIf helpMsg.Item("msgType") = "2" Then
+			ElseIf msgInfo.Item("msgType") = "2" Then
 				Lbtype.Text = ResourceComm.GetResourceInfo("C_sysMessage")
 				' System messages never offer a download, even when an attachment is recorded.
 				CmdDownLoad.Enabled = False
