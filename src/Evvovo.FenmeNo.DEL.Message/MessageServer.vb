@@ -39,15 +39,13 @@ Public Class MessageServer
     End Property
     Public Property ReadTime() As String
         Get
-            Dim sTmp As String
             ' DBNull becomes an empty string before the comparison, so a missing read time never
             ' reaches the date check.
             Dim dtTmp As String = IIf(IsDBNull(Tables(DefDB).Rows(Me.CurrentRow).Item("ReadTime")), "", Tables(DefDB).Rows(Me.CurrentRow).Item("ReadTime"))
             ' A read time of 1900-1-1 (the "unread" value, in any text form) is returned as empty,
             ' the same as null.
-            sTmp = IIf(dtTmp = "1900-1-1" Or _
+            Return IIf(dtTmp = "1900-1-1" Or _
                        dtTmp = "1900-01-01" OrElse (IsDate(dtTmp) AndAlso CDate(dtTmp) = #1/1/1900#), "", dtTmp)
-            Return sTmp
         End Get
         Set(ByVal Value As String)
             Tables(DefDB).Rows(Me.CurrentRow).Item("ReadTime") = Value
