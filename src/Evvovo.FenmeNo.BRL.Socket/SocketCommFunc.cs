@@ -74,9 +74,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
 				byte[] tempByte_Buffer = new byte[1024 + 1];
 				// This returns 0 on any failure, which decodes to an empty string here.
 				int iReceive = GetBytesForSendMessage(host,hostPort , msgContent, tempByte_Buffer);
-				string tempString_ReceivedData = temp_Encoding.GetString(tempByte_Buffer, 0, iReceive);
-
-				return tempString_ReceivedData;
+				return temp_Encoding.GetString(tempByte_Buffer, 0, iReceive);
 			}
 			catch(Exception obj)
 			{
