@@ -85,9 +85,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
 		{
 			get
 			{
-				string remoteIP;
-				remoteIP = m_remoteIP;
-				return remoteIP;
+				return m_remoteIP;
 			}
 			set
 			{
@@ -102,9 +100,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
 		{
 			get
 			{
-				int remotePort;
-				remotePort = m_remotePort;
-				return remotePort;
+				return m_remotePort;
 			}
 			set
 			{

@@ -70,9 +70,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
         {
             get
             {
-                string remoteIP;
-                remoteIP = m_remoteIP;
-                return remoteIP;
+                return m_remoteIP;
             }
             set
             {
@@ -87,9 +85,7 @@ namespace Evvovo.FenmeNo.BRL.Socket
         {
             get
             {
-                int remotePort;
-                remotePort = m_remotePort;
-                return remotePort;
+                return m_remotePort;
             }
             set
             {
