@@ -195,7 +195,7 @@ Public Class CounterCommFunc
 			Dim sql As String
 			Dim prefixLength As Integer = counterPrefix.Length
 			Dim maxLength As Integer = counterMax.Length
-			Dim odidlength As Integer = prefixLength + maxLength
+			Dim idLength As Integer = prefixLength + maxLength
 			' Bracket the LIKE wildcards so the prefix matches literally, then double the
 			' quotes for the string literal.
 			counterPrefix = Replace(counterPrefix, "%", "[%]")
@@ -204,7 +204,7 @@ Public Class CounterCommFunc
 
 			' Only ids of exactly prefix + counterMax length that end in a number count. With
 			' "DC" and "0005" that is six characters and the last four are read as the number.
-			sql = "select max(aa) from ( select val(right(EvvovoObjectId," & maxLength & ")) as aa from pdmDocmaster where EvvovoObjectId like '" & counterPrefix & "%' and isnumeric(right(EvvovoObjectId," & maxLength & "))=true and len(EvvovoObjectId) =  " & odidlength & " )"
+			sql = "select max(aa) from ( select val(right(EvvovoObjectId," & maxLength & ")) as aa from pdmDocmaster where EvvovoObjectId like '" & counterPrefix & "%' and isnumeric(right(EvvovoObjectId," & maxLength & "))=true and len(EvvovoObjectId) =  " & idLength & " )"
 			Dim reader As New FenmeNo.DEL.Common.Data.BaseDataReader(sql)
 			If reader.Read() Then
 				If IsDBNull(reader.Item(0)) Then
