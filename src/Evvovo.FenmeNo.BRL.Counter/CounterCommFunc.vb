@@ -140,7 +140,7 @@ Public Class CounterCommFunc
 				Dim isContinue As Integer = counterCommFunc.GetCounterType(counterId).Item("IsContinue")
 				Dim iLoop As Integer
 				Dim docMax As Long  '设计变更号的最大值
-				Dim intMax As Integer
+				Dim intDigit As Integer
 				Dim docCode As String
 				'if 是否连续编号=1 then编号最大值加1
 				If isContinue = 1 Then
@@ -153,8 +153,8 @@ Public Class CounterCommFunc
 					' 0.
 					Dim countOfNum As Integer = 0
 					For iLoop = 1 To counterMax.Length
-						intMax = CType(Mid(counterMax, iLoop, 1), Integer)
-						If intMax <> 0 Then
+						intDigit = CType(Mid(counterMax, iLoop, 1), Integer)
+						If intDigit <> 0 Then
 							countOfNum += 1
 						End If
 					Next
