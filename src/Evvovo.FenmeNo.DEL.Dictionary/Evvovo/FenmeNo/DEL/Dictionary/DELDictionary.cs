@@ -238,14 +238,10 @@ namespace Evvovo.FenmeNo.DEL.Dictionary
         //输出:无
         public bool UpdateSystemRelationOption()
         {
-            bool bOk;
-
             UserOption objUserOption = new UserOption("system", "system");
             // Returns whatever SetSingleValue reports; unlike the other writers, it does not catch
             // exceptions.
-            bOk = objUserOption.SetSingleValue("Userinput", UserInputSetting);
-
-            return bOk;
+            return objUserOption.SetSingleValue("Userinput", UserInputSetting);
         }
 
         //****************************************************************************************
