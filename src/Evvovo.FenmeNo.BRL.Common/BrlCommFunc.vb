@@ -80,7 +80,7 @@ Public Class BrlCommFunc
         If Not MyDaRs.Read Then
             GetClassName = ""
         Else
-            GetClassName = CStr(MyDaRs("Name").ToString())
+            GetClassName = MyDaRs("Name").ToString()
         End If
         MyDaRs.Close()
     End Function
