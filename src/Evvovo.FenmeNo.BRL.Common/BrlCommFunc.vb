@@ -554,7 +554,7 @@ Err000:
             MessageCommFunc.SaveMsgServer(g_PdmSystem.CurUser, sCSendDate, inceptor, "1900-1-1", "0", msgTitle, "2", g_PdmSystem.Host, "0", "0")
 
             sMsgText = g_PdmSystem.CurUser & "@@" & inceptor & "@@" & msgTitle & "@@" & sCSendDate
-            Evvovo.FenmeNo.BRL.Socket.SocketCommFunc.SendMessage(g_PdmSystem.AppServer, 11002, sMsgText)
+            Evvovo.FenmeNo.BRL.Socket.SocketCommFunc.SendMessage(g_PdmSystem.AppServer, PDMGlobal.LoginType.Message, sMsgText)
             Return True
         Catch ex As Exception
             Return False
