@@ -30,7 +30,7 @@ Public Class PDMObjects
     Public ReadOnly Property PageCount() As Integer
         Get
             ' Integer division of (rows - 1) plus one; for example, 65 rows at 30 per page gives 2 + 1 = 3.
-            Return CInt((m_Rst.RecordCount - 1) \ m_PageSize) + 1
+            Return ((m_Rst.RecordCount - 1) \ m_PageSize) + 1
         End Get
     End Property
 
