@@ -71,7 +71,7 @@ Public Class ClassAssociate
     ''' Collection when there are none.
     ''' </summary>
     Public Function GetAssClass() As Collection
-        Dim stockClass(1) As String
+        Dim row(1) As String
         Dim assClasss As New Collection
         Dim strSql As String
 
@@ -81,10 +81,10 @@ Public Class ClassAssociate
         While rdr.Read()
             ' A fresh array is needed for every row, because the Collection keeps a reference to
             ' it; without the ReDim every entry would show the last row's values.
-            ReDim stockClass(1)
-            stockClass(0) = rdr("id").ToString()
-            stockClass(1) = rdr("Name").ToString()
-            assClasss.Add(stockClass)
+            ReDim row(1)
+            row(0) = rdr("id").ToString()
+            row(1) = rdr("Name").ToString()
+            assClasss.Add(row)
         End While
         rdr.Close()
         Return assClasss
@@ -96,7 +96,7 @@ Public Class ClassAssociate
     ''' </summary>
     Public Function GetAssAttr() As Collection
         Dim assAttrs As New Collection
-        Dim stockClass(1) As String
+        Dim row(1) As String
         Dim strSql As String
         Dim rdr As BaseDataReader
 
@@ -104,10 +104,10 @@ Public Class ClassAssociate
         strSql = "select p.pdmlclassprop,p.pdmrclassprop from FenmeNoAssociate a,FenmeNoAssociateProp p where a.pdmlclass='" & SqlText(m_leftClass) & "' and a.pdmrclass='" & SqlText(m_rightClass) & "' and a.pdmassid=p.pdmassid"
         rdr = New BaseDataReader(strSql)
         While rdr.Read()
-            ReDim stockClass(1)
-            stockClass(0) = rdr("pdmlclassprop").ToString()
-            stockClass(1) = rdr("pdmrclassprop").ToString()
-            assAttrs.Add(stockClass)
+            ReDim row(1)
+            row(0) = rdr("pdmlclassprop").ToString()
+            row(1) = rdr("pdmrclassprop").ToString()
+            assAttrs.Add(row)
         End While
         rdr.Close()
         Return assAttrs
@@ -116,7 +116,7 @@ Public Class ClassAssociate
     Public Function GetAssAttrValue() As Collection
         Dim assAttrs As New Collection
         Dim assAttrValue As New ColProperties
-        Dim stockClass(2) As String
+        Dim row(2) As String
         Dim strSql As String
         Dim rdr As BaseDataReader
 
@@ -137,13 +137,13 @@ Public Class ClassAssociate
         rdr = New BaseDataReader(strSql)
         Try
             While rdr.Read()
-                ReDim stockClass(2)
-                stockClass(0) = rdr("pdmlclassprop").ToString()
-                stockClass(1) = rdr("pdmrclassprop").ToString()
+                ReDim row(2)
+                row(0) = rdr("pdmlclassprop").ToString()
+                row(1) = rdr("pdmrclassprop").ToString()
                 ' DBNull becomes an empty string. IIf evaluates both arguments, so the attribute is
                 ' looked up twice for each row.
-                stockClass(2) = IIf(IsDBNull(assAttrValue(stockClass(0)).Value), "", assAttrValue(stockClass(0)).Value).ToString
-                assAttrs.Add(stockClass)
+                row(2) = IIf(IsDBNull(assAttrValue(row(0)).Value), "", assAttrValue(row(0)).Value).ToString
+                assAttrs.Add(row)
             End While
         Finally
             rdr.Close()
@@ -156,7 +156,7 @@ Public Class ClassAssociate
     ''' </summary>
     Public Function GetAssociates() As Collection
         Dim assAttrs As New Collection
-        Dim stockClass(3) As String
+        Dim row(3) As String
         Dim strSql As String
         Dim rdr As BaseDataReader
 
@@ -164,12 +164,12 @@ Public Class ClassAssociate
         strSql = "select * from FenmeNoAssociate  order by pdmassname"
         rdr = New BaseDataReader(strSql)
         While rdr.Read()
-            ReDim stockClass(3)
-            stockClass(0) = rdr("pdmassid").ToString().Trim()
-            stockClass(1) = rdr("pdmassname").ToString().Trim()
-            stockClass(2) = rdr("pdmlclass").ToString().Trim()
-            stockClass(3) = rdr("pdmrclass").ToString().Trim()
-            assAttrs.Add(stockClass)
+            ReDim row(3)
+            row(0) = rdr("pdmassid").ToString().Trim()
+            row(1) = rdr("pdmassname").ToString().Trim()
+            row(2) = rdr("pdmlclass").ToString().Trim()
+            row(3) = rdr("pdmrclass").ToString().Trim()
+            assAttrs.Add(row)
         End While
         rdr.Close()
         Return assAttrs
