@@ -139,12 +139,12 @@ Public Class SignProcess
                     Return False
                 End If
                 wordApp = New Word.Application
-                Dim first As Object
-                Dim second As Boolean = False, third As Boolean = True
-                first = System.Reflection.Missing.Value
+                Dim missingValue As Object
+                Dim isReadOnly As Boolean = False, visible As Boolean = True
+                missingValue = System.Reflection.Missing.Value
                 ' The second argument is ConfirmConversions (False, so there is no conversion
                 ' prompt), and the twelfth is Visible (True).
-                wordDoc = wordApp.Documents.Open(signFile, first, second, first, first, first, first, first, first, first, first, third)
+                wordDoc = wordApp.Documents.Open(signFile, missingValue, isReadOnly, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, visible)
                 wordDoc.Activate()  '文件置前
                 wordApp.Visible = True
                 msWord = wordApp.Name
@@ -250,10 +250,10 @@ Public Class SignProcess
 
                 If i = 0 Then
                     wordApp = New Word.Application
-                    Dim first As Object
-                    Dim second As Boolean = False, third As Boolean = True
-                    first = System.Reflection.Missing.Value
-                    wordDoc = wordApp.Documents.Open(signFile, first, second, first, first, first, first, first, first, first, first, third)
+                    Dim missingValue As Object
+                    Dim isReadOnly As Boolean = False, visible As Boolean = True
+                    missingValue = System.Reflection.Missing.Value
+                    wordDoc = wordApp.Documents.Open(signFile, missingValue, isReadOnly, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, visible)
                     wordDoc.Activate()  '文件置前
                     wordApp.Visible = True
                     msWord = wordApp.Name
@@ -400,10 +400,10 @@ Public Class SignProcess
             fType = IsFileType(temFileString)
             If fType = "word" Then
                 wordApp = New Word.Application
-                Dim first As Object
-                Dim second As Boolean = False, third As Boolean = True
-                first = System.Reflection.Missing.Value
-                wordDoc = wordApp.Documents.Open(temFileString, first, second, first, first, first, first, first, first, first, first, third)
+                Dim missingValue As Object
+                Dim isReadOnly As Boolean = False, visible As Boolean = True
+                missingValue = System.Reflection.Missing.Value
+                wordDoc = wordApp.Documents.Open(temFileString, missingValue, isReadOnly, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, visible)
                 wordDoc.Activate()  '文件置前
                 Dim msWord As Object
                 msWord = wordApp.Name
@@ -448,10 +448,10 @@ Public Class SignProcess
             fType = IsFileType(sFile)
             If fType = "word" Then
                 wordApp = New Word.Application
-                Dim first As Object
-                Dim second As Boolean = False, third As Boolean = True
-                first = System.Reflection.Missing.Value
-                wordDoc = wordApp.Documents.Open(sFile, first, second, first, first, first, first, first, first, first, first, third)
+                Dim missingValue As Object
+                Dim isReadOnly As Boolean = False, visible As Boolean = True
+                missingValue = System.Reflection.Missing.Value
+                wordDoc = wordApp.Documents.Open(sFile, missingValue, isReadOnly, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, visible)
                 wordDoc.Activate()  '文件置前
                 Dim msWord As Object
                 msWord = wordApp.Name
@@ -497,10 +497,10 @@ Public Class SignProcess
             fType = IsFileType(sFile)
             If fType = "word" Then
                 wordApp = New Word.Application
-                Dim first As Object
-                Dim second As Boolean = False, third As Boolean = True
-                first = System.Reflection.Missing.Value
-                wordDoc = wordApp.Documents.Open(sFile, first, second, first, first, first, first, first, first, first, first, third)
+                Dim missingValue As Object
+                Dim isReadOnly As Boolean = False, visible As Boolean = True
+                missingValue = System.Reflection.Missing.Value
+                wordDoc = wordApp.Documents.Open(sFile, missingValue, isReadOnly, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, missingValue, visible)
                 wordDoc.Activate()  '文件置前
                 Dim msWord As Object
                 msWord = wordApp.Name
