@@ -338,7 +338,7 @@ Public Class OfficeCommFunc
     Public Shared Sub ExcelFormFixRow(ByRef winExcel As Object, ByVal signFile As String, ByVal bFirst As Boolean, _
             ByVal signPIC As Collection, ByVal signString As String, ByVal signType As Boolean)
 
-        Dim pageNo As Integer
+        Dim entryIndex As Integer
         Dim colNo, rowNo As Integer
         Dim CurrSheet As Excel.Worksheet
         CurrSheet = excelWorkbook.ActiveSheet
@@ -356,8 +356,8 @@ Public Class OfficeCommFunc
             If signType = True Then
             Else
                 ' 插入文字
-                For pageNo = 1 To (signPIC.Count)
-                    excelApp.Cells(rowNo, colNo) = signPIC(pageNo)
+                For entryIndex = 1 To (signPIC.Count)
+                    excelApp.Cells(rowNo, colNo) = signPIC(entryIndex)
                     excelApp.ActiveCell.Cells.Select()
                     With CType(excelApp.Cells(rowNo, colNo), Excel.Range).Font
                         .Name = "宋体"
