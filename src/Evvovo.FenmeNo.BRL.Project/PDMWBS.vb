@@ -230,8 +230,8 @@ Public Class PDMWBS
 			m_prj.Update()
 
 			With m_pdmTask
-				''对于事例V1 中的TaskBreakdown的问题。实际的Project结构为：“项目卡片--->Project2--->ACE_PrjCAID”。画面中仅显示了“项目卡片--->Project2”的两层结构。也就是根节点下面假如没有叶子节点时，根据现有的逻辑，会将根节点看作叶子节点，出现循环的结构。
-				''由于画画面时，Project2--ACE_PrjCAID非Project2的root。所以进入DBAddNew的话，就会制作一个Project2--ACE_PrjCAID的叶子节点。这也是要在此次更新中解决的问题。因为实际上不需要去制作叶子节点。
+				''实际的Project结构为：“项目卡片--->Project2--->ACE_PrjCAID”。画面中仅显示了“项目卡片--->Project2”的两层结构。也就是根节点下面假如没有叶子节点时，根据现有的逻辑，会将根节点看作叶子节点，出现循环的结构。
+				''由于画画面时，Project2--ACE_PrjCAID非Project2的root。所以进入DBAddNew的话，就会制作一个Project2--ACE_PrjCAID的叶子节点。因为实际上不需要去制作叶子节点。
 
 				''所以需要生成一个项目的Root节点。和生成正常项目树的时候一样。rootid/rootid------>这样才能满足根节点下面没有叶子节点，根节点能保存进去。
 				.AddNew()
