@@ -609,7 +609,7 @@ Public Class FtpCommfunc
             If Not GetFTPInfo(ftpServerName) Then
                 Return False
             End If
-            Dim bHasDir As Boolean = False
+            Dim bDirCreated As Boolean = False
             Dim pathftp As String = "/" & g_PdmSystem.AppServer & "-" & g_PdmSystem.DbName & "/"
             If Not ftpClient.DirIsExist(pathftp) Then
                 ftpClient.CreateDirectory(pathftp)
@@ -623,12 +623,12 @@ Public Class FtpCommfunc
             pathftp = "/" & g_PdmSystem.AppServer & "-" & g_PdmSystem.DbName & "/" & "FTPBackup/" & g_PdmSystem.CurUser & "/"
             If Not ftpClient.DirIsExist(pathftp) Then
                 ftpClient.CreateDirectory(pathftp)
-                bHasDir = True
+                bDirCreated = True
             End If
             ftpClient.ChangeDirectory(pathftp)
 
             ' A folder created just now has nothing to prune.
-            If Not bHasDir Then '该目录存在
+            If Not bDirCreated Then '该目录存在
                 Dim fileListSrv() As String = ftpClient.GetFileList("*.rar")
                 ' With 7 archives listed and backupTotal 5, 7 - 1 >= 5 holds and nStart = 2,
                 ' so the first two names in list order are deleted. A non-numeric backupTotal
