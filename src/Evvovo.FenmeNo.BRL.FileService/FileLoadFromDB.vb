@@ -41,8 +41,8 @@ Public Class FileLoadFromDB
         Dim blnReturn As Boolean = False
 
         Dim fs As FileStream = Nothing
-        Dim tmpFile As String = lpDir & IIf(Right(lpDir, 1) = "\", "", "\")
-        Dim bgFile As String = tmpFile & "~bgFile0.tmp"
+        Dim tmpDir As String = lpDir & IIf(Right(lpDir, 1) = "\", "", "\")
+        Dim bgFile As String = tmpDir & "~bgFile0.tmp"
 
         ' FileMode.OpenOrCreate does not truncate. A leftover longer file would keep its trailing
         ' bytes after the write below.
