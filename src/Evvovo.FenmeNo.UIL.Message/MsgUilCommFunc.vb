@@ -11,7 +11,7 @@ Public Class MsgUilCommFunc
         Dim msgBasicInfo As String
         Dim sourcePath As String
         Dim targetPath As String
-        Dim sourceFileName As String
+        Dim targetFileName As String
         Dim retPath As String = UilCommFunc.GetFilePath(ResourceComm.GetResourceInfo("C_DownLoadAnnex"), attchFileName, ResourceComm.GetResourceInfo("M_allfile"), saveDialog, True)
         retPath = Replace(retPath, "/", "\") '下面按 Windows 路径分目录与文件名（Mono 的对话框给出 "/" 路径，MONO_IOMAP 认 "\"）
 
@@ -26,9 +26,9 @@ Public Class MsgUilCommFunc
             ' The folder keeps its trailing backslash, so "C:\Docs\a.txt" gives "C:\Docs\" and
             ' "a.txt". With no backslash, the folder is empty and the whole path is the file name.
             targetPath = Mid(retPath, 1, InStrRev(retPath, "\"))
-            sourceFileName = Mid(retPath, InStrRev(retPath, "\") + 1)
+            targetFileName = Mid(retPath, InStrRev(retPath, "\") + 1)
 
-            If Evvovo.FenmeNo.BRL.FileService.FileLoadFromDB.File_DownLoadFromDB(msgBasicInfo, sourceFileName, targetPath, "8888") Then
+            If Evvovo.FenmeNo.BRL.FileService.FileLoadFromDB.File_DownLoadFromDB(msgBasicInfo, targetFileName, targetPath, "8888") Then
                 MsgBox(ResourceComm.GetResourceInfo("M_AnnexDownLoadSucc"), MsgBoxStyle.Information)
             Else
                 MsgBox(ResourceComm.GetResourceInfo("M_AnnexDownLoadFail"), MsgBoxStyle.Information)
