@@ -134,14 +134,14 @@ Public Class LiveUpDateCommFunc
                         Catch
                         End Try
 
+                        ' 每个参数加引号，含空格的密码或路径仍是一个参数
+                        Dim upgradeArgs As String = """" & String.Join(""" """, New String() {Define.g_AutoUpdateFTP.ftpAddress, Define.g_AutoUpdateFTP.ftpPort, _
+                                               Define.g_AutoUpdateFTP.ftpUser, Define.g_AutoUpdateFTP.ftpUserPassword, cmdFileName}) & """"
                         If (needCallBack) Then
                             System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath + "\TiAutoUpgrade.exe", _
-                                               Define.g_AutoUpdateFTP.ftpAddress & " " & Define.g_AutoUpdateFTP.ftpPort & " " & Define.g_AutoUpdateFTP.ftpUser & " " & _
-                                               Define.g_AutoUpdateFTP.ftpUserPassword & " " & cmdFileName & " " & IO.Path.GetFileName(System.Windows.Forms.Application.ExecutablePath))
+                                               upgradeArgs & " """ & IO.Path.GetFileName(System.Windows.Forms.Application.ExecutablePath) & """")
                         Else
-                            System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath + "\TiAutoUpgrade.exe", _
-                                             Define.g_AutoUpdateFTP.ftpAddress & " " & Define.g_AutoUpdateFTP.ftpPort & " " & Define.g_AutoUpdateFTP.ftpUser & " " & _
-                                             Define.g_AutoUpdateFTP.ftpUserPassword & " " & cmdFileName)
+                            System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath + "\TiAutoUpgrade.exe", upgradeArgs)
                         End If
                         Return False
                     End If
