@@ -337,7 +337,7 @@ Public Class PDMProject
 
             If (props.Attr And &H110) = 0 Then
 
-                If props.Prop <> "taskRoot" And props.Prop <> "wbsDict" Then
+                If LCase(props.Prop) <> "taskroot" And LCase(props.Prop) <> "wbsdict" Then
                     Dim temp As Object = Me.Tables(defDB).Rows(CurrentRow)(props.Prop)
                     If (IsNothing(temp) Or IsDBNull(temp) Or (Trim(temp.ToString) = "")) And Trim(props.defaultValue) = "" Then
                         Validate = False
