@@ -328,7 +328,7 @@ Public Class PDMProject
     End Property
 
     Public Function Validate() As Boolean Implements IPdmObject.Validate
-        Dim props As ClassProps
+        Dim props As ClassProps = ClassDesign.ClassAllProps(Me.ClsId)
         Dim tmp As String
 
         ' Only properties with neither bit of &H110 set are checked; a blank value fails only when

@@ -117,6 +117,17 @@ Public Class ProjectReportJobTests
     End Sub
 
     <Fact>
+    Public Sub AFilledInProjectWithARootTaskPassesValidation()
+        NewProject("PJ16", "TK16")
+        AccessDatabase.ExecuteNonQuery("update Projects set prjtype='T',customer='C',contractno='N',contractprice='1',deliverytime='2026-02-01',sales='sa',estendtime='2026-01-20',beforedays=1,msgreceiver='sa',product='P',remark='R',actor='sa',branch='B',complete=0,nocomplete=1,taskroot='TK16' where id='PJ16'")
+        Dim prj As New PDMProject
+        prj.DbSelect("where id='PJ16'")
+        Dim valid As Boolean
+        Answering("", Nothing, Sub() valid = prj.Validate())
+        Assert.True(valid)
+    End Sub
+
+    <Fact>
     Public Sub NewSubtaskFromMyTasksOpensForTheTasksProject()
         NewProject("PJ7", "TK7")
         AccessDatabase.ExecuteNonQuery("update Projects set state='运行' where id='PJ7'")
