@@ -75,9 +75,9 @@ Public Class WorkFlowCommFunc
                 sql &= ",' '"
             End If
             sql &= ",'" & .StartTime & "'"
-            sql &= ",'" & .Name & "'"
+            sql &= ",@name"
             sql &= "," & .Status
-            sql &= ",'" & .Remark & "'"
+            sql &= ",@remark"
             sql &= ",'" & .Creator & "'"
             sql &= ",'" & .StartTime & "'"
             sql &= "," & .SecurityLevel
@@ -87,7 +87,10 @@ Public Class WorkFlowCommFunc
             sql &= ",'" & .EstEndTime & "'"
             sql &= "," & .EstCostTime & ")"
         End With
-        AccessDatabase.ExecuteNonQuery(sql)
+        Dim cmd As System.Data.Common.DbCommand = AccessDatabase.GetSqlStringCommand(sql)
+        AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(wkfIns.Name))
+        AccessDatabase.AddInParameter(cmd, "@remark", DbType.String, CObj(wkfIns.Remark))
+        AccessDatabase.ExecuteNonQuery(cmd)
     End Sub
 
     Public Shared Sub SaveWorkFlowMsgCustom(ByVal msgSource As String, ByVal msgId As String, ByVal msgType As String, ByVal msgProcess As String, ByVal msgInceptor As String, ByVal msgContent As String)

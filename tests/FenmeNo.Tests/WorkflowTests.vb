@@ -102,4 +102,17 @@ Public Class WorkflowTests
         Assert.ThrowsAny(Of Exception)(Sub() wkfIns.StepInsStateTransform(wkfIns.Id & "/S2", "完成"))
         Assert.Equal("已初始化", State(wkfIns.Id & "/S2"))
     End Sub
+
+    <Fact>
+    Public Sub AnInstanceNameAndRemarkWithAnApostropheAreSaved()
+        Dim ins As New WorkFlowInstance
+        ins.DbSelect("WHERE 1=2")
+        ins.AddNew()
+        ins.Id = "T" & Guid.NewGuid().ToString("N").Substring(0, 8) & "/1"
+        ins.Workflow = "T" : ins.ObjProcessing = "@drawing@" : ins.Status = "0" : ins.State = "已初始化"
+        ins.StartTime = Now : ins.EstEndTime = Now : ins.EstCostTime = 0 : ins.SecurityLevel = 0
+        ins.Name = "O'Neil" : ins.Remark = "O'Neil's"
+        WorkFlowCommFunc.SaveWorkFlowInstance(ins, 0)
+        Assert.Equal("O'Neil|O'Neil's", AccessDatabase.ExecuteScalar($"SELECT name || '|' || remark FROM WorkflowInstances WHERE id='{ins.Id}'"))
+    End Sub
 End Class
