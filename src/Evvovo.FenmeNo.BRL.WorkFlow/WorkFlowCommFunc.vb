@@ -101,8 +101,10 @@ Public Class WorkFlowCommFunc
         str = str & ",'" & msgType & "'"
         str = str & ",'" & msgProcess & "'"
         str = str & ",'" & msgInceptor & "'"
-        str = str & ",'" & msgContent & "')"
-        Evvovo.FenmeNo.DEL.Common.AccessDatabase.ExecuteNonQuery(str)
+        str = str & ",@msgContent)"
+        Dim cmd As System.Data.Common.DbCommand = Evvovo.FenmeNo.DEL.Common.AccessDatabase.GetSqlStringCommand(str)
+        Evvovo.FenmeNo.DEL.Common.AccessDatabase.AddInParameter(cmd, "@msgContent", DbType.String, CObj(msgContent))
+        Evvovo.FenmeNo.DEL.Common.AccessDatabase.ExecuteNonQuery(cmd)
     End Sub
 
     Public Shared Sub SaveStepInstance(ByVal stepIns As StepInstance, ByVal objProcess As String)

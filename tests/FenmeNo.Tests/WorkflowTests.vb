@@ -115,4 +115,11 @@ Public Class WorkflowTests
         WorkFlowCommFunc.SaveWorkFlowInstance(ins, 0)
         Assert.Equal("O'Neil|O'Neil's", AccessDatabase.ExecuteScalar($"SELECT name || '|' || remark FROM WorkflowInstances WHERE id='{ins.Id}'"))
     End Sub
+
+    <Fact>
+    Public Sub AMessageContentWithAnApostropheIsSaved()
+        Dim id As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        WorkFlowCommFunc.SaveWorkFlowMsgCustom("1", id, "0", "1", "@psn@sa", "O'Neil")
+        Assert.Equal("O'Neil", AccessDatabase.ExecuteScalar($"SELECT msgContent FROM FenmeNoMsgCustom WHERE msgId='{id}'"))
+    End Sub
 End Class
