@@ -385,7 +385,7 @@ Public Class WfMgr
         End If
 
 
-        If AccessDatabase.ExecuteNonQuery(CommandType.Text, sql) > 0 Then
+        If AccessDatabase.ExecuteScalar(CommandType.Text, sql) IsNot Nothing Then
 
             ' already found
             s = sourceobj

@@ -122,4 +122,11 @@ Public Class WorkflowTests
         WorkFlowCommFunc.SaveWorkFlowMsgCustom("1", id, "0", "1", "@psn@sa", "O'Neil")
         Assert.Equal("O'Neil", AccessDatabase.ExecuteScalar($"SELECT msgContent FROM FenmeNoMsgCustom WHERE msgId='{id}'"))
     End Sub
+
+    <Fact>
+    Public Sub AnObjectsOwnInstanceIsFoundByItsIdAndVersion()
+        Dim oid As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"INSERT INTO WorkflowInstances (id,workflow,objProcessing,requester,actor,startTime,name,status,securityLevel,state) VALUES ('{oid}<ver>1','T','@drawing@{oid}',' ','@psn@sa','2024-01-01','x',0,0,'运行')")
+        Assert.Equal(oid & "<ver>1", WfMgr.GetWkfIns("drawing", oid, 1))
+    End Sub
 End Class
