@@ -123,7 +123,7 @@ Public Class WorkFlowCommFunc
                 sql &= ",' '"
             End If
             If .Description <> "" Then
-                sql &= ",'" & .Description & "'"
+                sql &= ",@description"
             Else
                 sql &= ",' '"
             End If
@@ -136,9 +136,9 @@ Public Class WorkFlowCommFunc
             sql &= "," & .RouterOnFailure
             sql &= "," & .Attr
             sql &= "," & .LoopFlag
-            sql &= ",'" & .Name & "'"
+            sql &= ",@name"
             sql &= "," & .Status
-            sql &= ",'" & .Remark & "'"
+            sql &= ",@remark"
             sql &= ",'" & .Creator & "'"
             sql &= ",'" & CommFunc.FormatDate(.CreateTime) & "'"
             sql &= "," & .SecurityLevel
@@ -151,7 +151,11 @@ Public Class WorkFlowCommFunc
             sql &= "," & .MaxBranch
             sql &= ",null,'" & .EstEndTime & "','" & .EndTime & "')"
         End With
-        AccessDatabase.ExecuteNonQuery(sql)
+        Dim cmd As System.Data.Common.DbCommand = AccessDatabase.GetSqlStringCommand(sql)
+        If stepIns.Description <> "" Then AccessDatabase.AddInParameter(cmd, "@description", DbType.String, CObj(stepIns.Description))
+        AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(stepIns.Name))
+        AccessDatabase.AddInParameter(cmd, "@remark", DbType.String, CObj(stepIns.Remark))
+        AccessDatabase.ExecuteNonQuery(cmd)
     End Sub
 
     Public Shared Sub UpdateStepInstance(ByVal id As String, ByVal state As String)

@@ -129,4 +129,19 @@ Public Class WorkflowTests
         AccessDatabase.ExecuteNonQuery($"INSERT INTO WorkflowInstances (id,workflow,objProcessing,requester,actor,startTime,name,status,securityLevel,state) VALUES ('{oid}<ver>1','T','@drawing@{oid}',' ','@psn@sa','2024-01-01','x',0,0,'运行')")
         Assert.Equal(oid & "<ver>1", WfMgr.GetWkfIns("drawing", oid, 1))
     End Sub
+
+    <Fact>
+    Public Sub AStepNameDescriptionAndRemarkWithAnApostropheAreSaved()
+        Dim wkfIns As WorkFlowInstance = NewInstance()
+        Dim steps As New Steps
+        steps.DbSelect($"WHERE id='{wkfIns.Workflow}.S1'")
+        Dim stepIns As New StepInstance
+        stepIns.DbSelect("WHERE 1=2")
+        stepIns.AddNew()
+        stepIns.InstanceFrom(wkfIns, steps, "O'Neil", "", "O'Neil's", True, 0, 0)
+        stepIns.Id &= "b" : stepIns.Remark = "O'Neil's"
+        stepIns.SetDefaultValue()
+        WorkFlowCommFunc.SaveStepInstance(stepIns, wkfIns.ObjProcessing)
+        Assert.Equal("O'Neil|O'Neil's|O'Neil's", AccessDatabase.ExecuteScalar($"SELECT name || '|' || description || '|' || remark FROM StepInstances WHERE id='{stepIns.Id}'"))
+    End Sub
 End Class
