@@ -355,7 +355,7 @@ Public Class FrmRoleAssign
             blnSaved = True
             MsgBox(Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("C_user") + " 【" + UserID + "】 " + Evvovo.FenmeNo.Common.Resource.ResourceComm.GetResourceInfo("M_adjsucess") + "。", MsgBoxStyle.Information)
         Catch ex As Exception
-            Evvovo.FenmeNo.DEL.Common.AccessDatabase.CommitGlobalTransaction()
+            Evvovo.FenmeNo.DEL.Common.AccessDatabase.RollbackGlobalTransaction()
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
