@@ -575,11 +575,11 @@ Partial Public Class FrmSetRight
         Dim iLoop4 As Integer
         Dim iLoop5 As Integer
 
-        ' When no form properties come back, both lists keep the items and ticks of the previous
-        ' form.
+        ' Both lists are emptied first, so a form without properties shows none of the previous
+        ' form's items and ticks.
+        Me.lvFormAttr.Items.Clear()
+        Me.lvFormFlow.Items.Clear()
         If colDocFormProp.Count > 0 Then
-            Me.lvFormAttr.Items.Clear()
-            Me.lvFormFlow.Items.Clear()
 
             For iLoop = 1 To colDocFormProp.Count
                 objValue = colDocFormProp(iLoop)

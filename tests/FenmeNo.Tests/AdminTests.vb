@@ -211,6 +211,22 @@ Public Class AdminTests
         End Try
     End Sub
 
+    ' Picking a form without properties after one with some leaves neither property list holding the first form's items.
+    <Fact>
+    Public Sub TheFormPropertyListsEmptyForAFormWithoutProperties()
+        Define.InitPdmSystem()
+        Define.g_PdmSystem.CurUser = "sa"
+        Define.InitRightClass()
+        Using screen As New UIL.UserRight.FrmSetRight With {.m_roleId = "sa", .m_roleName = "sa"}
+            Dim fill As MethodInfo = screen.GetType.GetMethod("FillDocFormPropRightlv", BindingFlags.NonPublic Or BindingFlags.Instance)
+            fill.Invoke(screen, New Object() {"document"})
+            Assert.NotEmpty(screen.lvFormAttr.Items)
+            fill.Invoke(screen, New Object() {"noform019"})
+            Assert.Empty(screen.lvFormAttr.Items)
+            Assert.Empty(screen.lvFormFlow.Items)
+        End Using
+    End Sub
+
     ' OK with an empty day count: the settings are not saved, so the window stays open for the user to correct it.
     <Fact>
     Public Sub EnvironmentSettingsStayOpenWhenOKFindsAnEmptyDayCount()
