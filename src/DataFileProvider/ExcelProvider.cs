@@ -254,9 +254,9 @@ namespace DataFileProvider
 				System.IO.File.Delete(filePath);
 			XlsDocument xls = new XlsDocument();
 			org.in2bits.MyXls.Workbook wb = xls.Workbook;
-			// Drops the last two characters of the table name for the sheet name, so a name
-			// shorter than two characters throws here.
-			string name = tab.TableName.Remove(tab.TableName.Length - 2);
+			// The sheet takes the table's name, as in the DataSet overload; a table without a
+			// name (a new DataTable's default) gets Excel's first sheet name.
+			string name = tab.TableName.Length > 0 ? tab.TableName : "Sheet1";
 			org.in2bits.MyXls.Worksheet ws = wb.Worksheets.Add(name);
 			for (int m = 0; m <= tab.Rows.Count; m++)
 			{

@@ -97,6 +97,19 @@ Public Class CaptureJobTests
         Assert.Equal("电源板", items(0).AttrValues("名称"))
     End Sub
 
+    ' A single table is written to a sheet of its own name; one without a name still gets its file.
+    <Fact>
+    Public Sub ASingleTableIsWrittenToASheetOfItsName()
+        Dim xls As String = Path.Combine(IntegrationJobTests.Work(), "EX-TAB.xls")
+        Dim sheet As New DataTable("附表")
+        sheet.Columns.Add("图号")
+        DataFileProvider.ExcelProvider.SetExcelData(xls, sheet)
+        Assert.Equal("附表$", CType(DataFileProvider.ExcelProvider.GetExcelSchema(xls)(0), Object())(0))
+        sheet.TableName = ""
+        DataFileProvider.ExcelProvider.SetExcelData(xls, sheet)
+        Assert.Single(DataFileProvider.ExcelProvider.GetExcelSchema(xls))
+    End Sub
+
     ' Part-id matching (FrmImport for a schematic): each BOM row after the title part's is looked up with the SQL of the
     ' client's AddinConfig.xml, 【column】 standing for the row's value; a match is "code$$$$type".
     <Fact>
