@@ -17,67 +17,87 @@ Public Class ConfigCommFunc
 
     Public Shared Function UpdateDocType(ByVal classId As String, ByVal newName As String, ByVal oldName As String, Optional ByVal counterId As String = "", Optional ByVal createSoft As String = "") As String
         Dim strResult As String
-        Dim sm As BaseDataReader
+        Dim cmd As System.Data.Common.DbCommand
         Try
             Dim sSql As String
 
 
-            sSql = "select * from pdmdoctype where  upper(name) ='" & UCase(newName) & _
-                                                    "' and upper(oid)<>'" & UCase(classId) & "'"
-            sm = New BaseDataReader(sSql)
-            If sm.HasRows Then
+            sSql = "select * from pdmdoctype where  upper(name) =@name" & _
+                                                    " and upper(oid)<>@oid"
+            cmd = AccessDatabase.GetSqlStringCommand(sSql)
+            AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(UCase(newName)))
+            AccessDatabase.AddInParameter(cmd, "@oid", DbType.String, CObj(UCase(classId)))
+            If AccessDatabase.ExecuteDataSet(cmd).Tables(0).Rows.Count > 0 Then
 
-                sm.Close()
                 strResult = ResourceComm.GetResourceInfo("M_TTypeNameHadExistInputOtheNameThenSave")
                 Return strResult
-            Else
-                sm.Close()
-
             End If
-            AccessDatabase.StartTransTasks()
+            AccessDatabase.StartGlobalTransaction()
 
-            sSql = "update classes set name='" & newName & "' where upper(id)='" & UCase(classId) & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update classes set name=@name where upper(id)=@id")
+            AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@id", DbType.String, CObj(UCase(classId)))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmdoctype set name='" & newName & "',counterID='" & counterId & "',createsoft='" & createSoft & "' where upper(oid)='" & UCase(classId) & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmdoctype set name=@name,counterID=@counterID,createsoft=@createsoft where upper(oid)=@oid")
+            AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@counterID", DbType.String, CObj(counterId))
+            AccessDatabase.AddInParameter(cmd, "@createsoft", DbType.String, CObj(createSoft))
+            AccessDatabase.AddInParameter(cmd, "@oid", DbType.String, CObj(UCase(classId)))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmworkspace set type='" & newName & "' where upper(type)='" & UCase(oldName) & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmworkspace set type=@newname where upper(type)=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(UCase(oldName)))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmdocmaster set doctype='" & newName & "' where upper(doctype)='" & UCase(oldName) & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmdocmaster set doctype=@newname where upper(doctype)=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(UCase(oldName)))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update manageobj set name='" & newName & "' where upper(clsid)='" & UCase(classId) & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update manageobj set name=@newname where upper(clsid)=@clsid")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@clsid", DbType.String, CObj(UCase(classId)))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmrelationship set tartypename='" & newName & "' where tartypename='" & oldName & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmrelationship set tartypename=@newname where tartypename=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(oldName))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmprivatefolder set typename='" & newName & "' where typename='" & oldName & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmprivatefolder set typename=@newname where typename=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(oldName))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-            sSql = "update pdmfolder set goodsclsname='" & newName & "' where goodsclsid='" & classId & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
-
-
-            sSql = "update pdmbroadcast set typename='" & newName & "' where typename='" & oldName & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
-
-
-            sSql = "update parttodoc set typename='" & newName & "' where typename='" & oldName & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
-
-            sSql = "update prdphotodocfolder set doctype='" & newName & "' where doctype='" & oldName & "'"
-            AccessDatabase.ExecuteNonQuery(sSql)
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmfolder set goodsclsname=@newname where goodsclsid=@goodsclsid")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@goodsclsid", DbType.String, CObj(classId))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
 
-            strResult = AccessDatabase.ExecuteTransTasks
-            If strResult <> "" Then
-                strResult = ResourceComm.GetResourceInfo("M_UpdataTTypeErrorReason") & strResult
-            End If
+            cmd = AccessDatabase.GetSqlStringCommand("update pdmbroadcast set typename=@newname where typename=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(oldName))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
+
+
+            cmd = AccessDatabase.GetSqlStringCommand("update parttodoc set typename=@newname where typename=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(oldName))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
+
+            cmd = AccessDatabase.GetSqlStringCommand("update prdphotodocfolder set doctype=@newname where doctype=@oldname")
+            AccessDatabase.AddInParameter(cmd, "@newname", DbType.String, CObj(newName))
+            AccessDatabase.AddInParameter(cmd, "@oldname", DbType.String, CObj(oldName))
+            AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
+
+
+            AccessDatabase.CommitGlobalTransaction()
+            strResult = ""
         Catch ex As Exception
-            AccessDatabase.CancelTransTasks()
+            If AccessDatabase.IsExistGlobalTransaction() Then AccessDatabase.RollbackGlobalTransaction()
             strResult = ResourceComm.GetResourceInfo("M_UpdataTTypeErrorReason") & ex.Message
         End Try
         Return strResult
@@ -86,21 +106,20 @@ Public Class ConfigCommFunc
 
     Public Shared Function CreateDocType(ByVal classId As String, ByVal className As String, ByVal datatype As Integer, ByVal superId As String, ByVal bCopy As Boolean, Optional ByVal copyId As String = "", Optional ByVal dataVault As String = "pdmBinVault", Optional ByVal counterId As String = "", Optional ByVal createSoft As String = "") As String
         Dim strResult As String
-        Dim sm As BaseDataReader
+        Dim cmd As System.Data.Common.DbCommand
         Dim ColPartType(,) As String
 
         Dim sSql As String, sSubSql As String
         Dim nIndex As Integer
 
         Dim m_RdCopy As BaseDataReader, sFieldType As String
-        sSql = "select * from pdmdoctype where upper(oid)='" & UCase(classId) & "' or upper(name) ='" & UCase(className) & "'"
-        sm = New BaseDataReader(sSql)
-        If sm.HasRows Then
-            sm.Close()
+        cmd = AccessDatabase.GetSqlStringCommand("select * from pdmdoctype where upper(oid)=@oid or upper(name) =@name")
+        AccessDatabase.AddInParameter(cmd, "@oid", DbType.String, CObj(UCase(classId)))
+        AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(UCase(className)))
+        If AccessDatabase.ExecuteDataSet(cmd).Tables(0).Rows.Count > 0 Then
             strResult = ResourceComm.GetResourceInfo("M_TTypeHadExistTheIdAndNameCannotSame")
 
         Else
-            sm.Close()
             '20170810查看普通类名称是否与零件类型名称一致，告诉用户重新输入
             ColPartType = Define.g_PartTypeProcess.ColPartType
             If UBound(ColPartType, 2) > 0 Then
@@ -117,20 +136,30 @@ Public Class ConfigCommFunc
             End If
 
             Try
-                AccessDatabase.StartTransTasks()
+                AccessDatabase.StartGlobalTransaction()
 
                 ''d生成新类属性
-                sSql = "insert into pdmdoctype(oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft)  values('" & classId & _
-                    "','" & className & "','" & datatype & " ','1','none','none','none','none','" & dataVault & "','" & counterId & "','" & createSoft & "')"
-                AccessDatabase.ExecuteNonQuery(sSql)
+                cmd = AccessDatabase.GetSqlStringCommand("insert into pdmdoctype(oid,name,datatype,viewer,template,appname,appid,apprevision,datavault,CounterID,CreateSoft)  values(@oid" & _
+                    ",@name,'" & datatype & " ','1','none','none','none','none',@datavault,@CounterID,@CreateSoft)")
+                AccessDatabase.AddInParameter(cmd, "@oid", DbType.String, CObj(classId))
+                AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(className))
+                AccessDatabase.AddInParameter(cmd, "@datavault", DbType.String, CObj(dataVault))
+                AccessDatabase.AddInParameter(cmd, "@CounterID", DbType.String, CObj(counterId))
+                AccessDatabase.AddInParameter(cmd, "@CreateSoft", DbType.String, CObj(createSoft))
+                AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
-                sSql = "insert into classes (id,name,attr,propTable,propDB) values('" & classId & "','" & className & _
-                                    "','" & datatype & "','" & classId & " ','" & conClassDB & "')"
-                AccessDatabase.ExecuteNonQuery(sSql)
+                cmd = AccessDatabase.GetSqlStringCommand("insert into classes (id,name,attr,propTable,propDB) values(@id,@name" & _
+                                    ",'" & datatype & "',@propTable,'" & conClassDB & "')")
+                AccessDatabase.AddInParameter(cmd, "@id", DbType.String, CObj(classId))
+                AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(className))
+                AccessDatabase.AddInParameter(cmd, "@propTable", DbType.String, CObj(classId & " "))
+                AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
 
-                sSql = "insert into manageobj (clsid,name) values('" & classId & "','" & className & "')"
-                AccessDatabase.ExecuteNonQuery(sSql)
+                cmd = AccessDatabase.GetSqlStringCommand("insert into manageobj (clsid,name) values(@clsid,@name)")
+                AccessDatabase.AddInParameter(cmd, "@clsid", DbType.String, CObj(classId))
+                AccessDatabase.AddInParameter(cmd, "@name", DbType.String, CObj(className))
+                AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction)
 
                 If bCopy = False Then
                     ''d生成默认类属性
@@ -301,12 +330,10 @@ Public Class ConfigCommFunc
                 End If
 
 
-                strResult = AccessDatabase.ExecuteTransTasks
-                If strResult <> "" Then
-                    strResult = ResourceComm.GetResourceInfo("M_NewTTypeFileErrorReason") & strResult
-                End If
+                AccessDatabase.CommitGlobalTransaction()
+                strResult = ""
             Catch ex As Exception
-                AccessDatabase.CancelTransTasks()
+                If AccessDatabase.IsExistGlobalTransaction() Then AccessDatabase.RollbackGlobalTransaction()
                 strResult = ResourceComm.GetResourceInfo("M_NewTTypeFileErrorReason") & ex.Message
 
             End Try

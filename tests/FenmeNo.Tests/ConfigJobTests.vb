@@ -190,6 +190,19 @@ Public Class ConfigJobTests
         End Try
     End Sub
 
+    ' A document type's name with an apostrophe is stored as typed, when made and when renamed.
+    <Fact>
+    Public Sub ADocumentTypeNameWithAnApostropheIsMadeAndRenamed()
+        Try
+            Assert.Equal("", BRL.Config.ConfigCommFunc.CreateDocType("t081", "O'Neil", 2, "", False))
+            Assert.Equal("", BRL.Config.ConfigCommFunc.UpdateDocType("t081", "O'Brien", "O'Neil"))
+            Assert.Equal("O'Brien", AccessDatabase.ExecuteScalar("select name from pdmdoctype where oid='t081'"))
+            Assert.Equal("O'Brien", AccessDatabase.ExecuteScalar("select name from classes where id='t081'"))
+        Finally
+            BRL.Config.ConfigCommFunc.DeleteDocType("t081", "O'Brien")
+        End Try
+    End Sub
+
     ' The view page of class definition saves an edited remark through UpdateViewInfo with the view's name as shown.
     <Fact>
     Public Sub AViewsEditedRemarkIsSaved()
