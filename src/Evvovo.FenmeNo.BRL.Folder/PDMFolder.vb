@@ -315,6 +315,7 @@ Public Class PDMFolder
         Dim usableEdit As Boolean = False
         Dim folderName As String
         Dim pro As PdmDocFactory
+        Dim cmd As System.Data.Common.DbCommand = DEL.Common.AccessDatabase.GetSqlStringCommand("")
         Try
             folderName = CType(propertyObj("folder_name").Value, String)
 
@@ -333,7 +334,8 @@ Public Class PDMFolder
                             strSQL = strSQL & "'" & CType(strValue, Date) & "',"
                         End If
                     Else
-                        strSQL = strSQL & IIf(strValue = "", "null", strValue).ToString & ","
+                        strSQL = strSQL & IIf(strValue = "", "null", "@" & pro.Name).ToString & ","
+                        If strValue <> "" Then DEL.Common.AccessDatabase.AddInParameter(cmd, "@" & pro.Name, DbType.String, CObj(strValue))
                     End If
                     allcustomprop = allcustomprop & pro.PdmAlias & ":" & CType(pro.Value, String) & ";"
                 End If
@@ -344,7 +346,8 @@ Public Class PDMFolder
             End If
             strSQL = strSQL & "allcustomprop = '" & SqlText(allcustomprop) _
                   & "' where folder_id = " & folderId
-            DEL.Common.AccessDatabase.ExecuteNonQuery(strSQL)
+            cmd.CommandText = strSQL
+            DEL.Common.AccessDatabase.ExecuteNonQuery(cmd)
         Catch ex As Exception
             Throw ex
         End Try
