@@ -143,6 +143,7 @@ Public Class DocCommFunc
   Public Shared Function PartRelatedDoc(ByVal partID As String, ByVal partVer As String, ByVal oid As String, ByVal version As String, ByVal docTypeName As String, ByVal creater As String, ByVal strDocName As String, Optional ByVal viewtype As Integer = 1) As Boolean
     Dim strSql As String
     Dim dbrConn As BaseDataReader
+    Dim cmd As System.Data.Common.DbCommand
     Dim oVw As Collection
     Dim i As Integer
     Try
@@ -152,8 +153,14 @@ Public Class DocCommFunc
 
       If Not dbrConn.HasRows Then
         dbrConn.Close()
-        strSql = "insert into parttodoc(PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) " & " values('" & partID & "'," & partVer & ",'" & oid & "'," & version & ",'" & docTypeName & "','" & creater & "','" & strDocName & "'," & viewtype & ")"
-        AccessDatabase.ExecuteNonQuery(strSql)
+        strSql = "insert into parttodoc(PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) " & " values(@PartID," & partVer & ",@docID," & version & ",@typename,@doccreater,@docName," & viewtype & ")"
+        cmd = AccessDatabase.GetSqlStringCommand(strSql)
+        AccessDatabase.AddInParameter(cmd, "@PartID", DbType.String, CObj(partID))
+        AccessDatabase.AddInParameter(cmd, "@docID", DbType.String, CObj(oid))
+        AccessDatabase.AddInParameter(cmd, "@typename", DbType.String, CObj(docTypeName))
+        AccessDatabase.AddInParameter(cmd, "@doccreater", DbType.String, CObj(creater))
+        AccessDatabase.AddInParameter(cmd, "@docName", DbType.String, CObj(strDocName))
+        If AccessDatabase.IsExistGlobalTransaction() Then AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction) Else AccessDatabase.ExecuteNonQuery(cmd)
       Else
         dbrConn.Close()
       End If
@@ -165,8 +172,14 @@ Public Class DocCommFunc
 
           If Not dbrConn.HasRows Then
             dbrConn.Close()
-            strSql = "insert into parttodoc(PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) " & " values('" & partID & "'," & partVer & ",'" & oid & "'," & version & ",'" & docTypeName & "','" & creater & "','" & strDocName & "'," & CInt(oVw(i)) & ")"
-            AccessDatabase.ExecuteNonQuery(strSql)
+            strSql = "insert into parttodoc(PartID,partVersion,docID,DocVersion,typename,doccreater,docName,Viewtype) " & " values(@PartID," & partVer & ",@docID," & version & ",@typename,@doccreater,@docName," & CInt(oVw(i)) & ")"
+            cmd = AccessDatabase.GetSqlStringCommand(strSql)
+            AccessDatabase.AddInParameter(cmd, "@PartID", DbType.String, CObj(partID))
+            AccessDatabase.AddInParameter(cmd, "@docID", DbType.String, CObj(oid))
+            AccessDatabase.AddInParameter(cmd, "@typename", DbType.String, CObj(docTypeName))
+            AccessDatabase.AddInParameter(cmd, "@doccreater", DbType.String, CObj(creater))
+            AccessDatabase.AddInParameter(cmd, "@docName", DbType.String, CObj(strDocName))
+            If AccessDatabase.IsExistGlobalTransaction() Then AccessDatabase.ExecuteNonQuery(cmd, AccessDatabase.g_transaction) Else AccessDatabase.ExecuteNonQuery(cmd)
           Else
             dbrConn.Close()
           End If

@@ -289,4 +289,15 @@ Public Class DocumentJobTests
             Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) f.Name = "FrmSignImg")
         End Using
     End Sub
+
+    ' A document whose name has an apostrophe is linked to its part under that name.
+    <Fact>
+    Public Sub APartIsLinkedToADocumentWhoseNameHasAnApostrophe()
+        Try
+            Assert.True(DocCommFunc.PartRelatedDoc("P081", "1", "D081", "1", "图纸", "sa", "O'Neil plan", 1))
+            Assert.Equal("O'Neil plan", AccessDatabase.ExecuteScalar("select docName from parttodoc where partid='P081' and docid='D081'"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from parttodoc where partid='P081'")
+        End Try
+    End Sub
 End Class
