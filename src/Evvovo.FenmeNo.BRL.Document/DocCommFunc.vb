@@ -1023,6 +1023,7 @@ Public Class DocCommFunc
                 If objPdmDocs(IloopRepeat).Name = oAttr(IloopCol).systemName Then
                   gridname = Trim(objPdmDocs(oAttr(IloopCol).systemName).GridName)
                   If gridname <> "" Then
+                    isRepeat = True
                     For iLoopOld = 0 To strOld.Length - 1
                       If strOld(iLoopOld) = gridname Then
                         isRepeat = False
