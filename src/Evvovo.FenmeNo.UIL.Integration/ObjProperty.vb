@@ -51,9 +51,9 @@ Public Class ObjProperty
     '返回适合插入数据库的属性值字符串，该函数与ValueStr不同
     Public Function ValueStrInQuote() As String
         If IsDBNull(m_varValue) Then
-            ValueStrInQuote = "''"
-        Else
             ValueStrInQuote = "Null"
+        Else
+            ValueStrInQuote = "'" & Replace(ValueStr, "'", "''") & "'"
         End If
     End Function
 

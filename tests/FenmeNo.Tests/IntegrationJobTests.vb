@@ -257,4 +257,14 @@ Public Class IntegrationJobTests
         Assert.Equal("100,1", root.Text)
         Assert.Equal("200,3", root.Nodes(0).Text)
     End Sub
+
+    ' The BOM rows that FrmPutIn reads are ObjProperties; their insert text holds each value quoted.
+    <Fact>
+    Public Sub BomPropertyValueGoesIntoTheInsertTextQuoted()
+        Dim props As New ObjProperties
+        props.Add(New ObjProperty With {.name = "code", .value = "M6"})
+        Dim fields As String = Nothing, values As String = Nothing
+        props.InsertString(fields, values)
+        Assert.Equal(",'M6'", values)
+    End Sub
 End Class
