@@ -689,10 +689,10 @@ listening:
                 End If
             Next
 
-            ' The index starts at partSets.Count and is advanced inside the Do loop. Each pass
-            ' therefore handles one run of consecutive rows sharing the same parent in column
-            ' 1.
-            For i = partSets.Count To partArrayNum - 1
+            ' The index starts at 1, the first row under the root, and is advanced inside the Do
+            ' loop. Each pass therefore handles one run of consecutive rows sharing the same
+            ' parent in column 1.
+            For i = 1 To partArrayNum - 1
 
                 partname = partArray(i, 0)
                 temp2 = partArray(i, 1)

@@ -258,6 +258,28 @@ Public Class IntegrationJobTests
         Assert.Equal("200,3", root.Nodes(0).Text)
     End Sub
 
+    ' What a UG host hands over on saving: "<$@$>child@->parent@->quantity" rows, "<@ug@>", then "name@->file" parts joined by <&&>;
+    ' the folder dialog is given the personal root.
+    Private Shared Sub SaveUg(ByVal api As FenmeNoIface, ByVal top As String, ByVal children As String())
+        Dim parts As String() = {top}.Concat(children).ToArray()
+        For Each p As String In parts : File.WriteAllText(Path.Combine(Work(), p & ".prt"), p) : Next
+        Dim bom As String = String.Concat(children.Select(Function(c) "<$@$>" & c & "@->" & top & "@->1"))
+        ProjectReportJobTests.Answering("FrmSelFolder", Sub(f)
+                                                             Dim tree As TreeView = Ctl(Of TreeView)(f, "tvPsn")
+                                                             tree.SelectedNode = tree.Nodes(0)
+                                                             Ctl(Of Button)(f, "cmdOk").PerformClick()
+                                                         End Sub,
+                                        Sub() api.UploadFileToWkInterface(bom & "<@ug@>" & String.Join("<&&>", parts.Select(Function(p) p & "@->" & Work() & "\" & p & ".prt"))))
+    End Sub
+
+    <Fact>
+    Public Sub UgAssemblySavedToThePersonalFolderGetsItsStructure()
+        Dim api As FenmeNoIface = LogIn()
+        api.UsedSoftName = SoftName.UNIGRAPHICS
+        SaveUg(api, "UG-A", {"UG-B", "UG-C"})
+        Assert.Equal("2", Scalar("select count(*) from FenmeNoPsnDocAssembly where pdmsuperdoc='UG-A.prt' and pdmsubdoc in ('UG-B.prt','UG-C.prt')"))
+    End Sub
+
     ' The BOM rows that FrmPutIn reads are ObjProperties; their insert text holds each value quoted.
     <Fact>
     Public Sub BomPropertyValueGoesIntoTheInsertTextQuoted()
