@@ -711,7 +711,7 @@ listening:
                         MsgBox(ResourceComm.GetResourceInfo("M_InsertPersonalFolderDocStructureErrReason") + Err.Description)
                         Exit Sub
                     End If
-                    If partArray(i + 1, 1) = temp2 Then
+                    If i + 1 < partArrayNum AndAlso partArray(i + 1, 1) = temp2 Then
                         i = i + 1
                         partname = partArray(i, 0)
                         filename = GetFilePath(partname, partSets)

@@ -280,6 +280,16 @@ Public Class IntegrationJobTests
         Assert.Equal("2", Scalar("select count(*) from FenmeNoPsnDocAssembly where pdmsuperdoc='UG-A.prt' and pdmsubdoc in ('UG-B.prt','UG-C.prt')"))
     End Sub
 
+    ' Saved again in the same session without its last part, the assembly keeps only the part it still has.
+    <Fact>
+    Public Sub UgAssemblySavedAgainWithoutItsLastPartLosesThatLink()
+        Dim api As FenmeNoIface = LogIn()
+        api.UsedSoftName = SoftName.UNIGRAPHICS
+        SaveUg(api, "UG-S", {"UG-S1", "UG-S2"})
+        SaveUg(api, "UG-S", {"UG-S1"})
+        Assert.Equal("1", Scalar("select count(*) from FenmeNoPsnDocAssembly where pdmsuperdoc='UG-S.prt'"))
+    End Sub
+
     ' The BOM rows that FrmPutIn reads are ObjProperties; their insert text holds each value quoted.
     <Fact>
     Public Sub BomPropertyValueGoesIntoTheInsertTextQuoted()
