@@ -247,7 +247,7 @@ Public Class PDMWBS
 					.Description = Resource.ResourceComm.GetResourceInfo("C_null")
 				Else
 					.Description = vstrTaskDescription
-					.Description = m_prj.Remark
+					.Remark = m_prj.Remark
 
 				End If
 

@@ -128,6 +128,15 @@ Public Class ProjectReportJobTests
     End Sub
 
     <Fact>
+    Public Sub ARootTaskMadeWithoutAWBSDictionaryKeepsTheGivenDescription()
+        NewProject("PJ17", "TK17")
+        AccessDatabase.ExecuteNonQuery("update Projects set remark='R',taskroot='RT' where id='PJ17'")
+        ' 项目无 WBS 词典：提示后只建根任务 PJ17/RT
+        Answering("", Nothing, Sub() Call New PDMWBS().WBStransformTASK("PJ17", "D"))
+        Assert.Equal("D", AccessDatabase.ExecuteScalar("select pdm_description from Tasks where id='PJ17/RT'").ToString)
+    End Sub
+
+    <Fact>
     Public Sub NewSubtaskFromMyTasksOpensForTheTasksProject()
         NewProject("PJ7", "TK7")
         AccessDatabase.ExecuteNonQuery("update Projects set state='运行' where id='PJ7'")
