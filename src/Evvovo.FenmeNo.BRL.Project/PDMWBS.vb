@@ -63,7 +63,7 @@ Public Class PDMWBS
 		Try
 			' m_level is written inside quotes as text. A failed insert shows a message and is
 			' not rethrown, so callers cannot tell it failed.
-			Dim sql As String = "INSERT WBS(ID,RootItemID,CompanyName,WBSLevel,WBSCreator) " _
+			Dim sql As String = "INSERT INTO WBS(ID,RootItemID,CompanyName,WBSLevel,WBSCreator) " _
 			& "VALUES ('" & Replace(m_wbsID, "'", "''") & "','" & Replace(m_rootId, "'", "''") _
 			& "','" & Replace(m_CompanyName, "'", "''") & "','" & m_level & "','" & Replace(m_wbsCreator, "'", "''") & "')"
 			AccessDatabase.ExecuteNonQuery(sql)

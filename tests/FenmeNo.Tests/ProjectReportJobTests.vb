@@ -137,6 +137,13 @@ Public Class ProjectReportJobTests
     End Sub
 
     <Fact>
+    Public Sub ANewWBSDictionaryIsStored()
+        Dim wbs As New PDMWBS With {.WBSId = "WB1", .RootID = "A01", .CompanyName = "C", .Level = 2, .Creator = "sa"}
+        Answering("", Nothing, Sub() wbs.DbAddNew())
+        Assert.Equal("A01", AccessDatabase.ExecuteScalar("select rootitemid from WBS where id='WB1'")?.ToString)
+    End Sub
+
+    <Fact>
     Public Sub NewSubtaskFromMyTasksOpensForTheTasksProject()
         NewProject("PJ7", "TK7")
         AccessDatabase.ExecuteNonQuery("update Projects set state='运行' where id='PJ7'")
