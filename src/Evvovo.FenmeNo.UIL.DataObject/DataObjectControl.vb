@@ -56,16 +56,17 @@ Public Class DataObjectControl
         Linenum = 12
         curHeight = 5
         Eno = 0
+        ControlLbWidth = 0
         Dim idx As Integer = 0
         DtpX.Value = Now
-        ' Pixels per character, taken from the designer label's sample text before the loop below
-        ' overwrites it. A 17 px label holding one character gives 17.
-        weightperchar = lbX0.Width / Len(Trim$(lbX0.Text))
+        ' Pixels per character, taken on the first call from the designer label's sample text
+        ' before the loop below overwrites it. A 17 px label holding one character gives 17.
+        If weightperchar = 0 Then weightperchar = lbX0.Width / Len(Trim$(lbX0.Text))
         For Each Pro In curOBJ
             If Pro.Name <> "oid" And Pro.Name <> "id" Then
                 lbX0.Text = Trim$(Pro.PdmAlias) + "："
                 ' In this loop ControlLbWidth counts characters of the longest alias plus its
-                ' colon. It is not reset here, so it never shrinks across calls.
+                ' colon.
                 If ControlLbWidth < Len(Trim$(Pro.PdmAlias) + "：") Then
                     ControlLbWidth = Len(Trim$(Pro.PdmAlias) + "：")
                 End If

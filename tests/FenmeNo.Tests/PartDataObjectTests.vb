@@ -100,4 +100,16 @@ Public Class PartDataObjectTests
         ClickOk(edit)
         Assert.Equal("新名|新名", AccessDatabase.ExecuteScalar($"select r.name||'|'||m.name from partrevision r join pmaster m on m.id=r.id where r.id='{id}'"))
     End Sub
+
+    <Fact>
+    Public Sub LaidOutAgainTheControlKeepsItsBoxesInPlace()
+        Define.InitDocType()
+        Dim frm As FrmCreateData = CType(UilDataObjectCommFunc.CreateDataObject("通用零件", 2, Nothing, True), FrmCreateData)
+        Dim ctl As DataObjectControl = CType(frm.Controls.Find("DataObjectControl1", True)(0), DataObjectControl)
+        Dim left As Integer = Box(frm, "name").Left
+        ctl.InitInputControls()
+        ' 第二次建出的名称框与第一次的在同一处
+        Assert.Equal(left, ctl.picPanel.Controls.OfType(Of TextBox)().Last(Function(t) "name".Equals(t.Tag)).Left)
+        frm.Close()
+    End Sub
 End Class
