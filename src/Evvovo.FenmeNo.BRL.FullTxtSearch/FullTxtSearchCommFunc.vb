@@ -124,7 +124,7 @@ Public Class FullTxtSearchCommFunc
         Dim anlyzer As Analysis.Analyzer = New Analysis.Standard.StandardAnalyzer()
         ' Passing False opens the existing index and fails if none exists.
         Dim writer As New Index.IndexWriter("IndexDirectory", anlyzer, False)
-        writer.DeleteDocuments(New Index.Term("partid", id))
+        writer.DeleteDocuments(New Index.Term("key", id))
         writer.Optimize()
         writer.Close()
     End Sub
@@ -186,8 +186,11 @@ Public Class FullTxtSearchCommFunc
     Public Shared Sub AddDocument(ByVal writer As Index.IndexWriter, ByVal partID As String, ByVal title As String, ByVal content As String, ByVal isPart As String)
         Try
             Dim doc As Evvovo.FenmeNo.BRL.Lucene.Net.Documents.Document = New Evvovo.FenmeNo.BRL.Lucene.Net.Documents.Document()
-            writer.DeleteDocuments(New Index.Term("partid", partID))
+            writer.DeleteDocuments(New Index.Term("key", partID))
 
+            ' partid is split into words for search, so the whole key is kept in key as well to
+            ' find the entry again by it.
+            doc.Add(New Documents.Field("key", partID, Documents.Field.Store.YES, Documents.Field.Index.NOT_ANALYZED))
             doc.Add(New Documents.Field("partid", partID, Documents.Field.Store.YES, Documents.Field.Index.ANALYZED))
             doc.Add(New Documents.Field("title", title, Documents.Field.Store.YES, Documents.Field.Index.ANALYZED))
             doc.Add(New Documents.Field("content", content, Documents.Field.Store.YES, Documents.Field.Index.ANALYZED))

@@ -46,15 +46,19 @@ namespace Evvovo.FenmeNo.BRL.Lucene.Net.Documents
 {
     public class Field
     {
-        // The one kind of field that BRL.FullTxtSearch makes: kept whole and split into words for search.
+        // The kinds of field that BRL.FullTxtSearch makes: kept whole, and split into words for search
+        // (ANALYZED) or found only by the whole value (NOT_ANALYZED).
         public enum Store { YES }
-        public enum Index { ANALYZED }
+        public enum Index { ANALYZED, NOT_ANALYZED }
 
         internal readonly LDocuments.Field Inner;
 
         public Field(string name, string value, Store store, Index index)
         {
-            Inner = new LDocuments.TextField(name, value, LDocuments.Field.Store.YES);
+            if (index == Index.NOT_ANALYZED)
+                Inner = new LDocuments.StringField(name, value, LDocuments.Field.Store.YES);
+            else
+                Inner = new LDocuments.TextField(name, value, LDocuments.Field.Store.YES);
         }
     }
 

@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Evvovo.FenmeNo.BRL.Folder
+Imports Evvovo.FenmeNo.BRL.FullTxtSearch
 Imports Evvovo.FenmeNo.BRL.GlobalDefine
 Imports Evvovo.FenmeNo.Common.Declare.PDMGlobal
 Imports Evvovo.FenmeNo.DEL.Common
@@ -289,4 +290,16 @@ Public Class FolderJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ReindexingADocumentReplacesItsEntryAndClearingByItsKeyRemovesIt()
+        FullTxtSearchCommFunc.ClearAllIndex()
+        For Each text As String In {"旧", "新"}
+            Dim file As String = IO.Path.GetTempFileName()
+            IO.File.WriteAllText(file, text)
+            FullTxtSearchCommFunc.CreatedIndex("d1%%%%QX7", file, "0")
+        Next
+        Assert.Equal(1, FullTxtSearchCommFunc.Search("QX7").Count)
+        FullTxtSearchCommFunc.ClearIndexByID("d1%%%%QX7")
+        Assert.Equal(0, FullTxtSearchCommFunc.Search("QX7").Count)
+    End Sub
 End Class
