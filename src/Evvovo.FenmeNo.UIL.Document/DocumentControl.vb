@@ -74,13 +74,13 @@ Public Class DocumentControl
         Linenum = 12
         curHeight = 5
         Eno = 0
+        ControlLbWidth = 0
         i = 0
 
         Me.DtpX.Value = Now
-        ' Assumes lbX0 still holds its one-character designer text, so the result is pixels per
-        ' character. The loop below overwrites lbX0.Text, so a second call measures the last alias
-        ' instead.
-        weightperchar = Me.lbX0.Width / Len(Trim(Me.lbX0.Text))
+        ' Taken on the first call, while lbX0 still holds its one-character designer text, so the
+        ' result is pixels per character. The loop below overwrites lbX0.Text.
+        If weightperchar = 0 Then weightperchar = Me.lbX0.Width / Len(Trim(Me.lbX0.Text))
         For Each PdmProp In curOBJ
             Me.lbX0.Text = Trim(PdmProp.PdmAlias) & "："
             If (ControlLbWidth < Len(Trim(PdmProp.PdmAlias) & "：")) Then
