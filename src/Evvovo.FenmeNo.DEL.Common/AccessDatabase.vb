@@ -59,7 +59,9 @@ Public Class AccessDatabase
     Public Shared Sub CommitGlobalTransaction()
         ' A transaction must be open. With g_transaction Nothing this call throws. Clearing the
         ' field afterwards sends the one-argument helpers back to running outside any transaction.
+        Dim con As DbConnection = g_transaction.Connection
         g_transaction.Commit()
+        con.Close()
         g_transaction = Nothing
     End Sub
 
@@ -69,7 +71,9 @@ Public Class AccessDatabase
     ''' <remarks></remarks>
     Public Shared Sub RollbackGlobalTransaction()
         ' Same precondition as the commit: a transaction must have been started.
+        Dim con As DbConnection = g_transaction.Connection
         g_transaction.Rollback()
+        con.Close()
         g_transaction = Nothing
     End Sub
 

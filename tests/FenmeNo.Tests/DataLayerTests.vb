@@ -83,6 +83,18 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
+    Public Sub GlobalTransactionClosesItsConnectionWhenItEnds()
+        AccessDatabase.StartGlobalTransaction()
+        Dim con As System.Data.Common.DbConnection = AccessDatabase.g_transaction.Connection
+        AccessDatabase.CommitGlobalTransaction()
+        Assert.Equal(ConnectionState.Closed, con.State)
+        AccessDatabase.StartGlobalTransaction()
+        con = AccessDatabase.g_transaction.Connection
+        AccessDatabase.RollbackGlobalTransaction()
+        Assert.Equal(ConnectionState.Closed, con.State)
+    End Sub
+
+    <Fact>
     Public Sub TransTasksRunQueuedStatementsTogether()
         AccessDatabase.ExecuteNonQuery("create table task (name varchar(50))")
         AccessDatabase.StartTransTasks()
