@@ -429,10 +429,10 @@ Public Class PDMPartType
         Try
             ' Non-numeric orders throw in CInt, and the message is returned.
             If CInt(oldOrder) > CInt(newOrder) Then
-                strSql = "update parttype set verdictpriority = verdictpriority + 1 where verdictpriority >='" & newOrder & "' and verdictpriority<'" & oldOrder & "'"
+                strSql = "update parttype set verdictpriority = verdictpriority + 1 where verdictpriority >=" & CInt(newOrder) & " and verdictpriority<" & CInt(oldOrder)
             Else
                 ' If both orders are equal, the range is empty and nothing changes.
-                strSql = "update parttype set verdictpriority = verdictpriority - 1 where verdictpriority >'" & oldOrder & "' and verdictpriority<='" & newOrder & "'"
+                strSql = "update parttype set verdictpriority = verdictpriority - 1 where verdictpriority >" & CInt(oldOrder) & " and verdictpriority<=" & CInt(newOrder)
             End If
 
             AccessDatabase.ExecuteNonQuery(strSql)
