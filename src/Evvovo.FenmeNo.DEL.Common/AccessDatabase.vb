@@ -437,13 +437,14 @@ Public Class AccessDatabase
     ''' <remarks></remarks>
     Public Shared Function ReplaceSpecialSymbol(ByVal commandText As String) As String
         ' Renames SQL Server functions to their Access forms: ucase, lcase, now and
-        ' iif(isnull(...)). Replace is case-sensitive, so only the lowercase spellings "upper" and
-        ' "lower" are renamed. Getdate is handled in exactly the three spellings listed.
+        ' iif(isnull(...)). Only the lowercase calls "upper(" and "lower(" are renamed, so a name
+        ' or value that holds the word (Flower) stays as it is. Getdate is handled in exactly the
+        ' three spellings listed.
         If commandText.IndexOf("upper") > 0 Then
-            commandText = commandText.Replace("upper", "ucase")
+            commandText = System.Text.RegularExpressions.Regex.Replace(commandText, "\bupper\(", "ucase(")
         End If
         If commandText.IndexOf("lower") > 0 Then
-            commandText = commandText.Replace("lower", "lcase")
+            commandText = System.Text.RegularExpressions.Regex.Replace(commandText, "\blower\(", "lcase(")
         End If
         If commandText.IndexOf("getdate") > 0 Or commandText.IndexOf("GetDate") > 0 Or commandText.IndexOf("GETDATE") > 0 Then
             commandText = commandText.Replace("getdate", "now")

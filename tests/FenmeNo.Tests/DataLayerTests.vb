@@ -95,6 +95,13 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
+    Public Sub AValueHoldingLowerIsStoredAsTyped()
+        AccessDatabase.ExecuteNonQuery("create table plant (name varchar(50))")
+        AccessDatabase.ExecuteNonQuery("insert into plant (name) values ('Flower')")
+        Assert.Equal("FLOWER", AccessDatabase.ExecuteScalar("select upper(name) from plant"))
+    End Sub
+
+    <Fact>
     Public Sub TransTasksRunQueuedStatementsTogether()
         AccessDatabase.ExecuteNonQuery("create table task (name varchar(50))")
         AccessDatabase.StartTransTasks()
