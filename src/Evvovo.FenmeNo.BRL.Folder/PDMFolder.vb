@@ -1291,6 +1291,7 @@ L0:
         Do While folderId <> 0
             sql = "select super_id from prdfolder where folder_id=" & folderId
             dr = New Evvovo.FenmeNo.DEL.Common.Data.BaseDataReader(sql)
+            folderId = 0
             While dr.Read
                 col.Add(CStr(dr(0)))
                 folderId = CInt(CStr(dr(0)))
@@ -1477,7 +1478,7 @@ L0:
         Dim superFolderName As String = ""
         Do
             superId = GetSuperFolder(CStr(folderId))
-            If superId = "0" Then
+            If superId = "0" Or superId = "" Then
                 Exit Do
             Else
                 superFolderName = GetFolderName(CInt(superId))

@@ -274,6 +274,24 @@ Public Class FolderJobTests
         Assert.Equal(1, Count($"partrevision where id='{partId}'"))
     End Sub
 
+    ' 上级目录的行已删：上级链与绝对路径到缺的那一级为止
+    <Fact>
+    Public Sub TheParentsOfAFolderWhoseParentWasDeletedEndAtTheMissingOne()
+        Dim folder As New PDMFolder With {.FolderType = PDMFolderType.PersonFolder}
+        Dim parent As Integer = folder.CreateFolder("D" & Guid.NewGuid().ToString("N").Substring(0, 8), 1, 0, "")
+        Dim id As Integer = folder.CreateFolder("Sub", parent, 0, "")
+        AccessDatabase.ExecuteNonQuery($"delete from prdfolder where folder_id={parent}")
+        Try
+            Dim climb = Threading.Tasks.Task.Run(Function() folder.GetAllSuperID(id)(1) & "|" & folder.GetAbsolutePath(id))
+            Assert.True(climb.Wait(10000))
+            Assert.Equal(parent & "|\Sub", climb.Result)
+        Finally
+            AccessDatabase.ExecuteNonQuery($"delete from prdfolder where folder_id={id}")
+            AccessDatabase.ExecuteNonQuery($"delete from FenmeNoFolderPower where pdmfolderid in ({parent},{id})")
+            AccessDatabase.ExecuteNonQuery($"delete from FenmeNoFolderDocType where folderid in ({parent},{id})")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub WorkspaceWindowListsTheUsersCheckedOutObjects()
         Dim id As String = "W" & Guid.NewGuid().ToString("N").Substring(0, 8)
