@@ -130,9 +130,8 @@ Public Class PDMProductCategory
                 '***************2006-3-17************
                 strsql = "delete from cfgstatus where upper(productid)='" & SqlText(UCase(arrItem(2))) & "'"
                 AccessDatabase.ExecuteNonQuery(AccessDatabase.GetSqlStringCommand(strsql))
-                ' Removes every row whose objtype starts with "prd" followed by the lowercased
-                ' product ID.
-                strsql = "delete from funrolepower where lower(objtype) like 'prd" & SqlText(LCase(arrItem(0))) & "%'"
+                ' Removes the rows whose objtype is "prd" followed by the product ID, in any case.
+                strsql = "delete from funrolepower where lower(objtype) = 'prd" & SqlText(LCase(arrItem(0))) & "'"
                 AccessDatabase.ExecuteNonQuery(AccessDatabase.GetSqlStringCommand(strsql))
                 strsql = "delete from cfgprdcondition where upper(prdid)='" & SqlText(UCase(arrItem(0))) & "'"
                 AccessDatabase.ExecuteNonQuery(AccessDatabase.GetSqlStringCommand(strsql))

@@ -199,6 +199,18 @@ Public Class ConfigAdminTests
         End Using
     End Sub
 
+    ' Taking a product out of its subcategory takes its rights away, but not those of a product whose ID begins with its ID.
+    <Fact>
+    Public Sub RemovingAProductFromItsSubcategoryKeepsTheRightsOfALongerId()
+        AccessDatabase.ExecuteNonQuery("insert into funrolepower (funroleid,objtype,power) values ('sa','prdP34',1),('sa','prdP345',1)")
+        Try
+            Assert.True(New BRL.Product.PDMProductCategory().RemovePrdFromCat("c34", {"P34@@i34"}))
+            Assert.Equal("prdP345", AccessDatabase.ExecuteScalar("select group_concat(objtype) from funrolepower where objtype like 'prdP34%'"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from funrolepower where objtype like 'prdP34%'")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub APolicyTemplateDeletedFromTheListIsGoneOnceSaved()
         AccessDatabase.ExecuteNonQuery("insert into TiFP_Template (name,contents) values ('p15','<policy/>')")
