@@ -93,8 +93,8 @@ Public Class PdmDocFactories
                    docFactory.ObjID = ""
                    docFactory.Name = CType(IIf(IsDBNull(drClass.Item("prop")), "", drClass.Item("prop")), String).Trim
                    docFactory.PdmAlias = CType(IIf(IsDBNull(drClass.Item("name")), "", drClass.Item("name")), String).Trim
-                   ' attr, length and DispIndex have no null fallback. A null there throws, the
-                   ' catch ends the load, and only the rows already added remain.
+                   ' attr, length and DispIndex have no null fallback. A null there throws, and
+                   ' the error is passed on to the caller.
                    docFactory.Attrib = CType(drClass.Item("attr"), Integer)
                    docFactory.DataType = CType(IIf(IsDBNull(drClass.Item("datatype")), "", drClass.Item("datatype")), String).Trim
                    docFactory.DefaultValue = CType(IIf(IsDBNull(drClass.Item("defaultvalue")), "", drClass.Item("defaultvalue")), String).Trim
@@ -113,6 +113,7 @@ Public Class PdmDocFactories
                drClass.Close()
 
            Catch ex As Exception
+               Throw
            Finally
                If drClass IsNot Nothing Then drClass.Close()
            End Try

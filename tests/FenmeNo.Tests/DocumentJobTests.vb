@@ -300,4 +300,15 @@ Public Class DocumentJobTests
             AccessDatabase.ExecuteNonQuery("delete from parttodoc where partid='P081'")
         End Try
     End Sub
+
+    ' 属性行缺 attr：载入类属性报错，不交出读到一半的属性
+    <Fact>
+    Public Sub APropertyRowWithoutAttrFailsTheLoadOfItsClass()
+        AccessDatabase.ExecuteNonQuery("insert into classprops (class,prop,name,datatype,length,attr,dispindex) values ('t42','oid','o','varchar',64,1,1),('t42','name','n','varchar',64,null,2)")
+        Try
+            Assert.ThrowsAny(Of Exception)(Sub() Call New PdmDocFactories().ClassprosInitialize("t42"))
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from classprops where class='t42'")
+        End Try
+    End Sub
 End Class
