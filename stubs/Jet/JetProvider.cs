@@ -176,7 +176,18 @@ namespace Jet
         protected override DbParameter CreateDbParameter() { return _inner.CreateParameter(); }
         public override void Cancel() { _inner.Cancel(); }
         public override void Prepare() { _inner.Prepare(); }
-        public override int ExecuteNonQuery() { return Bound().ExecuteNonQuery(); }
+        public override int ExecuteNonQuery()
+        {
+            try { return Bound().ExecuteNonQuery(); }
+            catch (SqliteException e) when (e.ErrorCode == SQLiteErrorCode.Locked)
+            {
+                // A reader that the code left unclosed holds its statement open on the shared connection until it is
+                // collected, and SQLite drops no table while one is open; Jet's connections held no such lock on each other.
+                GC.Collect();
+                GC.WaitForPendingFinalizers();
+                return Bound().ExecuteNonQuery();
+            }
+        }
         public override object ExecuteScalar() { return Bound().ExecuteScalar(); }
 
         protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
