@@ -10,21 +10,21 @@ Partial Public Class PartCommFunc
     Public Shared Sub SavePartPropDisplayOrder(ByVal userId As String, ByVal propId As String, ByVal propOrder As Integer, ByVal isDisplay As Integer)
 
         Dim sSql As String = "select pdmuserid from FenmeNoPropOrder " & _
-                             "where lower(pdmuserid)='" & Replace(LCase(Define.g_PdmSystem.CurUser), "'", "''") & "' " & _
+                             "where lower(pdmuserid)='" & Replace(LCase(userId), "'", "''") & "' " & _
                              " and lower(pdmpropid)='" & Replace(LCase(propId), "'", "''") & "'"
         Dim reader As BaseDataReader
         reader = New BaseDataReader(sSql)
         If reader.HasRows = True Then
-            sSql = "update FenmeNoPropOrder set pdmserial=" & propOrder & " , pdmisshow=" & isDisplay & " where lower(pdmuserid)='" & Replace(LCase(Define.g_PdmSystem.CurUser), "'", "''") & "' " & _
+            sSql = "update FenmeNoPropOrder set pdmserial=" & propOrder & " , pdmisshow=" & isDisplay & " where lower(pdmuserid)='" & Replace(LCase(userId), "'", "''") & "' " & _
                              " and lower(pdmpropid)='" & Replace(LCase(propId), "'", "''") & "'"
             AccessDatabase.ExecuteNonQuery(sSql)
 
-            If Define.g_PdmSystem.CurUser = "sa" Then
+            If userId = "sa" Then
                 sSql = "update classprops set dispindex=" & propOrder & " where class='partrevision' and prop='" & Replace(propId, "'", "''") & "'"
                 AccessDatabase.ExecuteNonQuery(sSql)
             End If
         Else
-            sSql = "insert into FenmeNoPropOrder (pdmuserid,pdmtypeid,pdmpropid,pdmpropname,pdmserial,pdmisshow,pdmremark) select '" & Replace(Define.g_PdmSystem.CurUser, "'", "''") & "', pdmtypeid, pdmpropid, pdmpropname," & propOrder & "," & isDisplay & ",' ' " & _
+            sSql = "insert into FenmeNoPropOrder (pdmuserid,pdmtypeid,pdmpropid,pdmpropname,pdmserial,pdmisshow,pdmremark) select '" & Replace(userId, "'", "''") & "', pdmtypeid, pdmpropid, pdmpropname," & propOrder & "," & isDisplay & ",' ' " & _
                     "from FenmeNoPropOrder where pdmuserid='sa' and pdmpropid='" & Replace(propId, "'", "''") & "'"
             AccessDatabase.ExecuteNonQuery(sSql)
         End If

@@ -473,4 +473,13 @@ Public Class PartJobTests
         frm.Dispose()
         list.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub SavingThePropertyOrderOfAnotherUserKeepsTheOrderOfTheLoggedInOne()
+        Dim prop As String = "P" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AccessDatabase.ExecuteNonQuery($"insert into FenmeNoPropOrder (pdmuserid,pdmtypeid,pdmpropid,pdmpropname,pdmserial,pdmisshow,pdmremark) values ('sa','t','{prop}','n',1,1,' ')")
+        PartCommFunc.SavePartPropDisplayOrder("u" & prop, prop, 7, 0)
+        Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar($"select pdmserial from FenmeNoPropOrder where pdmuserid='sa' and pdmpropid='{prop}'")))
+        Assert.Equal(7, CInt(AccessDatabase.ExecuteScalar($"select pdmserial from FenmeNoPropOrder where pdmuserid='u{prop}' and pdmpropid='{prop}'")))
+    End Sub
 End Class
