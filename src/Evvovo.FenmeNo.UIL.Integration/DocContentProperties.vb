@@ -1,17 +1,13 @@
 Imports VB = Microsoft.VisualBasic
 Public Class DocContentProperties
-    ''' <summary>
-    ''' Both fields are Shared, so every DocContentProperties instance reads and writes this one
-    ''' collection and key counter.
-    ''' </summary>
-    Private Shared m_colContentProperties As New Collection
-    Private Shared i As String
+    Private m_colContentProperties As New Collection
+    Private i As String
 
     Public Sub New()
         If m_colContentProperties Is Nothing Then m_colContentProperties = New Collection
     End Sub
 
-    Public Shared Function Add(ByVal newContentProperties As ObjProperties) As ObjProperties
+    Public Function Add(ByVal newContentProperties As ObjProperties) As ObjProperties
         ' The key is the running counter as text, so a key freed by Delete is never handed out
         ' again.
         i += 1

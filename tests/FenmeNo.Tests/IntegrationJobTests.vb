@@ -299,4 +299,18 @@ Public Class IntegrationJobTests
         props.InsertString(fields, values)
         Assert.Equal(",'M6'", values)
     End Sub
+
+    ' Two drawings' parts lists read one after the other: each keeps its own parts.
+    <Fact>
+    Public Sub EachDrawingKeepsThePartsOfItsOwnPartsList()
+        Dim first As String = Work() & "\B-1.bom", second As String = Work() & "\B-2.bom"
+        File.WriteAllLines(first, {"1", "图号", "", "1", "---->1", "B-1-1"})
+        File.WriteAllLines(second, {"1", "图号", "", "2", "---->1", "B-2-1", "---->2", "B-2-2"})
+        Dim form As New FrmPutIn, one As DocContent = Nothing, two As DocContent = Nothing
+        form.BomGet(first, one)
+        form.BomGet(second, two)
+        Assert.Equal(1L, one.DocContentProperties.count)
+        Assert.Equal("B-1-1", one.DocContentProperties.item(1).item(1).value)
+    End Sub
+
 End Class
