@@ -75,7 +75,7 @@ Partial Public Class FrmPutIn
 
         ' 获取需登入的文档文件的属性值
         CatchDocInfos()
-        If Me.IsDisposed Then Exit Sub
+        If Me.IsDisposed OrElse Me.DialogResult = DialogResult.Cancel Then Exit Sub
 
         If g_FunctionConfig.HasPart Then
             '获取所有部件属性，用于部分模式生成
@@ -312,12 +312,13 @@ L0:
     End Sub
     Private Sub CatchDocInfos()
 
-        ' Without a document type, the user is asked for one. Cancelling disposes the form.
+        ' Without a document type, the user is asked for one. Cancelling closes the form.
         If Trim(docTypeSelName) = "" Then
             With New FrmDownLoadParas
                 .ShowDialog()
                 If Not .IsLoad Then
-                    Me.Dispose()
+                    Me.DialogResult = DialogResult.Cancel
+                    Me.Close()
                     Exit Sub
                 Else
                     Evvovo.FenmeNo.BRL.Integration.IntegrationCommFunc.DocTypeFileName = .DocTypeName
@@ -357,7 +358,8 @@ L0:
                             docTypeSelName = .DocTypeName '用于修改提交
                         End If
                     End With
-                    Me.Dispose()
+                    Me.DialogResult = DialogResult.Cancel
+                    Me.Close()
                     Exit Sub
                 Else
                     '如果文件名以.dwg结尾，则自动切换为autocad

@@ -313,4 +313,24 @@ Public Class IntegrationJobTests
         Assert.Equal("B-1-1", one.DocContentProperties.item(1).item(1).value)
     End Sub
 
+    ' The user cancels the type dialog that the check-in window asks when no type is given: the window closes without an error and loads nothing more.
+    <Fact>
+    Public Sub CancellingTheTypeDialogClosesTheCheckInWindow()
+        LogIn()
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As FrmDownLoadParas = Application.OpenForms.OfType(Of FrmDownLoadParas).FirstOrDefault
+                                   If dialog IsNot Nothing AndAlso dialog.Visible Then Ctl(Of Button)(dialog, "bnQuit").PerformClick()
+                               End Sub
+        timer.Start()
+        Using form As New FrmPutIn With {.docTypeSelName = "", .strDocfilename = Work() & "\C-1.dwg"}
+            Try
+                Assert.Equal(DialogResult.Cancel, form.ShowDialog())
+            Finally
+                timer.Dispose()
+            End Try
+            ' The load went no further: the window's texts were never set.
+            Assert.Equal("", form.Text)
+        End Using
+    End Sub
 End Class
