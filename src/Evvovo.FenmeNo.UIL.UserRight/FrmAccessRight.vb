@@ -21,6 +21,10 @@ Public Class FrmAccessRight
     Dim pageSize As Integer
     Dim curPage As Integer
     Dim totPage As Integer
+    ''' <summary>
+    ''' The tree node whose objects the list holds, kept when the user selects another node.
+    ''' </summary>
+    Dim lvNode As TreeNode
 
     Private Sub FrmAccessRight_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -176,6 +180,7 @@ Public Class FrmAccessRight
 
         ' Columns must exist before FillLv, which reads each value by column name, and column 0
         ' becomes the item text used as the object id.
+        lvNode = TvClass.SelectedNode
         Call InitLv()
 
         ' Each query replaces the previous result. Paging and the rights menus read from this
@@ -349,14 +354,14 @@ Public Class FrmAccessRight
             LvObject.ContextMenuStrip = Nothing
         Else
             ' Component rights only apply to parts, whose Tag is the "l" resource text.
-            If TvClass.SelectedNode.Tag.ToString = ResourceComm.GetResourceInfo("l") Then
+            If lvNode.Tag.ToString = ResourceComm.GetResourceInfo("l") Then
                 ToolStripMenuItemComponentAccessRight.Visible = True
             Else
                 ToolStripMenuItemComponentAccessRight.Visible = False
             End If
 
 
-            If TvClass.SelectedNode.Tag.ToString = ResourceComm.GetResourceInfo("M_product") Then
+            If lvNode.Tag.ToString = ResourceComm.GetResourceInfo("M_product") Then
                 ToolStripMenuItemRelatedObject.Visible = False
             Else
                 If g_FunctionConfig.HasPart Then
@@ -431,10 +436,10 @@ Public Class FrmAccessRight
         Dim frmObjAR As FrmObjectAccessRight    '对象的权限设置
         Dim docTypeAttr As Integer
 
-        If TvClass.SelectedNode.Name = "partrevision" Then
+        If lvNode.Name = "partrevision" Then
             strId = "partmaster"
         Else
-            strId = TvClass.SelectedNode.Name
+            strId = lvNode.Name
         End If
 
         For Each item In LvObject.SelectedItems
@@ -472,7 +477,7 @@ Public Class FrmAccessRight
             frmObjAR = New FrmObjectAccessRight
             frmObjAR.accessRightObjects = objSets
 
-            If TvClass.SelectedNode.Tag.ToString = ResourceComm.GetResourceInfo("t") Then           '文档类型
+            If lvNode.Tag.ToString = ResourceComm.GetResourceInfo("t") Then           '文档类型
                 docTypeAttr = g_DocType.GetTypeAttr(strId)
                 ' A type attribute with bit 4, 32 or 64 set is sent as M_sysDoucument. Every other
                 ' document type is sent as "t".
@@ -481,13 +486,13 @@ Public Class FrmAccessRight
                 Else
                     frmObjAR.classType = ResourceComm.GetResourceInfo("t")
                 End If
-            ElseIf TvClass.SelectedNode.Tag.ToString = ResourceComm.GetResourceInfo("l") Then
-                frmObjAR.classType = TvClass.SelectedNode.Tag.ToString                                  '部件
+            ElseIf lvNode.Tag.ToString = ResourceComm.GetResourceInfo("l") Then
+                frmObjAR.classType = lvNode.Tag.ToString                                  '部件
             Else                                                                                        '产品类型或产品
                 ' Product objects get a rights dialog only when HasConfigure or HasPhoto is on.
                 ' Otherwise the user gets a message and no dialog opens.
                 If g_FunctionConfig.HasConfigure Or g_FunctionConfig.HasPhoto Then
-                    frmObjAR.classType = TvClass.SelectedNode.Tag.ToString
+                    frmObjAR.classType = lvNode.Tag.ToString
                 Else
                     MsgBox(ResourceComm.GetResourceInfo("M_Invalid"), MsgBoxStyle.Information)
                     Exit Sub
@@ -517,7 +522,7 @@ Public Class FrmAccessRight
         Dim frmObjAR As FrmObjectAccessRight    '对象的权限设置
         Dim frmRelObj As FrmRelatedObject       '相关节点
 
-        strId = TvClass.SelectedNode.Name
+        strId = lvNode.Name
 
         Dim SouObjS As New Collection
         For Each item In LvObject.SelectedItems

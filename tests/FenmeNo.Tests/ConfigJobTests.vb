@@ -163,6 +163,32 @@ Public Class ConfigJobTests
         Assert.Equal(0L, AccessDatabase.ExecuteScalar("select count(*) from manageableaccess where manageableobj='CAR039'"))
     End Sub
 
+    ' Object rights of the listed parts, asked for after another tree node was selected, go to the parts' class.
+    <Fact>
+    Public Sub ObjectRightsOfListedPartsKeepThePartClassAfterAnotherNodeIsSelected()
+        Define.InitFunctionConfig(265)
+        Define.InitClientConfig(0)
+        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('OAR064','轴',0,0,0,'','OAR064')")
+        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('OAR064',1,'OAR064','轴',1,'通用零件','sa','2026-01-01 08:00:00')")
+        Dim clsid As String = Nothing
+        Using main As New TiConfig.FrmMain, screen As Form = main.CreateScreen("mnuSecurityAccess")
+            screen.Show()
+            Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
+            tree.SelectedNode = tree.Nodes(0).Nodes("partrevision")
+            Assert.Empty(DocumentJobTests.Answer(Sub() Handler(screen, "ToolStripButtonQuery_Click")))
+            ' The list shows one page; the part is read from whichever row it shows first.
+            Dim listed As ListViewItem = Member(Of ListView)(screen, "LvObject").Items(0)
+            listed.Selected = True
+            tree.SelectedNode = tree.Nodes(0).Nodes("pdmdocmaster").Nodes("drawing")
+            Answering("FrmObjectAccessRight", Sub(f)
+                                                  clsid = CStr(CType(Member(Of Collection)(f, "accessRightObjects")(listed.Text), Collection)("clsid"))
+                                                  f.DialogResult = DialogResult.Cancel
+                                              End Sub,
+                      Sub() Handler(screen, "ToolStripMenuItemObjectAccessRight_Click"))
+        End Using
+        Assert.Equal("partmaster", clsid)
+    End Sub
+
     <Fact>
     Public Sub ADocumentTypeMadeInClassDefinitionIsListedByTheClientsDocumentManager()
         Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
