@@ -101,7 +101,7 @@ Partial Public Class FrmSetRight
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.nowkf) = PDMGlobal.objPower.nowkf Then
-                    If Me.IfColObjExist(Me.lvDocForm, "objnowkf ") = False Then
+                    If Me.IfColObjExist(Me.lvDocForm, "objnowkf") = False Then
                         Me.lvDocForm.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If
@@ -302,7 +302,7 @@ Partial Public Class FrmSetRight
                 End If
 
                 If (objRight(i).objrights And PDMGlobal.objPower.nowkf) = PDMGlobal.objPower.nowkf Then
-                    If Me.IfColObjExist(Me.lvChangeDoc, "objnowkf ") = False Then
+                    If Me.IfColObjExist(Me.lvChangeDoc, "objnowkf") = False Then
                         Me.lvChangeDoc.Columns.Add(PDMGlobal.objPower.nowkf & ",objnowkf", ResourceComm.GetResourceInfo("C_derictcheckin"), CInt(TwipsToPixelsX(1000)))
                     End If
                 End If

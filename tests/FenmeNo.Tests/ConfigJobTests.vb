@@ -189,6 +189,30 @@ Public Class ConfigJobTests
         Assert.Equal("partmaster", clsid)
     End Sub
 
+    ' A repowered administrator whose two delegations both hold direct check-in: download saved alone on a form class shows under download.
+    <Fact>
+    Public Sub AFormClassRightSavedByARepoweredUserShowsUnderItsOwnColumn()
+        AccessDatabase.ExecuteNonQuery("insert into tipdmrepower (pdmuserid,pdmroleid,pdmclsid,pdmrights) values ('sa','sa','formdoc',0),('','sa','formdoc',2048),('','sa','formdoc',2304)")
+        Assert.Equal("", BRL.Config.ConfigCommFunc.CreateDocType("f066", "F066", 64, "", False))
+        Try
+            Define.InitDocType()
+            Using screen As New UIL.UserRight.FrmSetRight With {.m_roleId = "sa", .m_roleName = "sa"}
+                screen.Show()
+                screen.lvDocForm.Items(0).Focused = True
+                For Each right As ListViewItem In screen.lvDocFormRight.Items
+                    right.Checked = CStr(right.Tag) = "256"
+                Next
+                AdminTests.Answering(Sub() screen.GetType.GetMethod("SaveDocFormPower", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(screen, Nothing))
+                Dim download As Integer = screen.lvDocForm.Columns.Cast(Of ColumnHeader).First(Function(c) c.Name.StartsWith("256,")).Index
+                Assert.Equal(Common.Resource.ResourceComm.GetResourceInfo("M_yes"), screen.lvDocForm.Items(0).SubItems(download).Text)
+            End Using
+        Finally
+            AccessDatabase.ExecuteNonQuery("delete from tipdmrepower where pdmclsid='formdoc'")
+            BRL.Config.ConfigCommFunc.DeleteDocType("f066", "F066")
+            Define.InitDocType()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ADocumentTypeMadeInClassDefinitionIsListedByTheClientsDocumentManager()
         Using screen As New UIL.Config.FrmClassDefine("doc", PDMGlobal.OpType.Modify)
