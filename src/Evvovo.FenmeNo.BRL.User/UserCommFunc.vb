@@ -634,13 +634,14 @@ Public Class UserCommFunc
                 If brDataReader.HasRows = True Then
                     While brDataReader.Read
                         e = CType(brDataReader("orgchild"), String)
-                        GetBranchOrgByBranchID(e)
+                        ' The child's own call lists the child and everything below it.
                         If str = "" Then
-                            str = "'" + CType(brDataReader("orgchild"), String) + "'"
+                            str = GetBranchOrgByBranchID(e)
                         Else
-                            str = str + ",'" + CType(brDataReader("orgchild"), String) + "'"
+                            str = str + "," + GetBranchOrgByBranchID(e)
                         End If
                     End While
+                    e = ""
                 Else
                     e = ""
                 End If
@@ -673,14 +674,15 @@ Public Class UserCommFunc
             If brDataReader.HasRows = True Then
                 While brDataReader.Read
                     branchId = CType(brDataReader("orgchild"), String)
-                    GetBranchOrgByBranchID(branchId)
+                    ' The child's own call lists the child and everything below it.
                     If str = "" Then
-                        str = "'" + CType(brDataReader("orgchild"), String) + "'"
+                        str = GetBranchOrgByBranchID(branchId)
                     Else
-                        str = str + ",'" + CType(brDataReader("orgchild"), String) + "'"
+                        str = str + "," + GetBranchOrgByBranchID(branchId)
                     End If
 
                 End While
+                branchId = ""
             Else
                 branchId = ""
             End If

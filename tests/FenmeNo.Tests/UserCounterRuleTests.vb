@@ -90,4 +90,14 @@ Public Class UserCounterRuleTests
         Assert.Equal("drawing@document@", AccessDatabase.ExecuteScalar("select classapplicable from workflows where id='wf071'"))
         Assert.Equal("drawing@", AccessDatabase.ExecuteScalar("select classapplicable from workflows where id='wf072'"))
     End Sub
+
+    <Fact>
+    Public Sub TheOrgsOfABranchTakeInWhatLiesBelowEachOfItsChildren()
+        AccessDatabase.ExecuteNonQuery("insert into orghierarchy (org,orgchild) values ('b069','c069a'),('b069','c069b'),('c069a','g069a'),('c069b','g069b')")
+        Dim all As String = "'b069','c069a','c069b','g069a','g069b'"
+        Assert.Equal(all, String.Join(",", UserCommFunc.GetBranchOrgByBranchID("b069").Split(","c).OrderBy(Function(o) o)))
+        Dim branches As New Collection
+        branches.Add("b069")
+        Assert.Equal(all, String.Join(",", UserCommFunc.GetBranchOrgByBranchID(branches).Split(","c).OrderBy(Function(o) o)))
+    End Sub
 End Class
