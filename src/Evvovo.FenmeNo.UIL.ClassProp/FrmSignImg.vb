@@ -144,6 +144,10 @@ Partial Friend Class FrmSignImg
                         Me.Tag = "false"   '向调用窗体返回值
                     Else
                         bDirty = True   '给出标示
+                        ' The item is now the stored seal, named by its record as Load lists it,
+                        ' so it is not uploaded again and Delete removes the record.
+                        lvSign.Items(i).Name = resid
+                        lvSign.Items(i).Tag = Nothing
                         cmdUpdate.Enabled = False
                         Me.Tag = "ok"
                         HasSign = True  '一定要

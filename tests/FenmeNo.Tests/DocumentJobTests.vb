@@ -290,6 +290,33 @@ Public Class DocumentJobTests
         End Using
     End Sub
 
+    ' 印章窗口“新增”一张印章并“应用”，再删除它：库里存的印章也删掉
+    <Fact>
+    Public Sub ASealAppliedAndThenDeletedIsGoneFromTheStore()
+        Dim bmp As String = IO.Path.Combine(IO.Directory.CreateDirectory(Define.g_PdmSystem.TempFolder & "/seal").FullName, "seal063.bmp")
+        Using img As New Drawing.Bitmap(4, 4)
+            img.Save(bmp)
+        End Using
+        Dim stored As String = "select count(*) from binaryfiles where filename='p^d^m^^^s063'"
+        Dim frm As Object = Activator.CreateInstance(GetType(Evvovo.FenmeNo.UIL.ClassProp.FrmProperty).Assembly.GetType("Evvovo.FenmeNo.UIL.ClassProp.FrmSignImg"), True)
+        Try
+            frm.PsnId = "s063"
+            frm.Show()
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub() If ConfigAdminTests.ChooseFile(frm.cdgImgOpen, bmp) Then timer.Stop()
+            timer.Start()
+            Raise(frm.cmdOpen, "OnClick")
+            timer.Dispose()
+            Raise(frm.cmdUpdate, "OnClick")
+            Assert.Equal(1, CInt(AccessDatabase.ExecuteScalar(stored)))
+            frm.lvSign.FocusedItem = frm.lvSign.Items(0)
+            AdminTests.Answering(Sub() Raise(frm.cmdDel, "OnClick"))
+            Assert.Equal(0, CInt(AccessDatabase.ExecuteScalar(stored)))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
     ' A document whose name has an apostrophe is linked to its part under that name.
     <Fact>
     Public Sub APartIsLinkedToADocumentWhoseNameHasAnApostrophe()
