@@ -128,18 +128,11 @@ Public Class ConfigJobTests
     Public Sub AComponentRightIsGrantedAndRevokedWithTheDialogsButtons()
         Define.InitFunctionConfig(265)   ' as the login leaves it (with parts)
         Define.InitClientConfig(0)
-        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('CAR039','支架',0,0,0,'','CAR039')")
-        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('CAR039',1,'CAR039','支架',1,'通用零件','sa','2026-01-01 08:00:00')")
         Dim dialog As Form = Nothing
         Dim outside As New List(Of String)
         Dim granted As Object = Nothing
         Using main As New TiConfig.FrmMain, screen As Form = main.CreateScreen("mnuSecurityAccess")
-            screen.Show()
-            Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
-            tree.SelectedNode = tree.Nodes(0).Nodes("partrevision")
-            Assert.Empty(DocumentJobTests.Answer(Sub() Handler(screen, "ToolStripButtonQuery_Click")))
-            Handler(screen, "Toolbar2_Whole_Click")   ' 全部显示，不分页
-            Member(Of ListView)(screen, "LvObject").FindItemWithText("CAR039").Focused = True
+            QueryParts(screen, "CAR039", "支架").Focused = True
             ' 部件访问权限：按钮须在窗口内；给 sa 授“查看、检出”，再取消授权，退出
             Answering("FrmComponentAccessRight", Sub(f)
                                                      If dialog IsNot Nothing Then Return
@@ -168,26 +161,31 @@ Public Class ConfigJobTests
     Public Sub ObjectRightsOfListedPartsKeepThePartClassAfterAnotherNodeIsSelected()
         Define.InitFunctionConfig(265)
         Define.InitClientConfig(0)
-        AccessDatabase.ExecuteNonQuery("insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('OAR064','轴',0,0,0,'','OAR064')")
-        AccessDatabase.ExecuteNonQuery("insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('OAR064',1,'OAR064','轴',1,'通用零件','sa','2026-01-01 08:00:00')")
         Dim clsid As String = Nothing
         Using main As New TiConfig.FrmMain, screen As Form = main.CreateScreen("mnuSecurityAccess")
-            screen.Show()
+            QueryParts(screen, "OAR064", "轴").Selected = True
             Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
-            tree.SelectedNode = tree.Nodes(0).Nodes("partrevision")
-            Assert.Empty(DocumentJobTests.Answer(Sub() Handler(screen, "ToolStripButtonQuery_Click")))
-            ' The list shows one page; the part is read from whichever row it shows first.
-            Dim listed As ListViewItem = Member(Of ListView)(screen, "LvObject").Items(0)
-            listed.Selected = True
             tree.SelectedNode = tree.Nodes(0).Nodes("pdmdocmaster").Nodes("drawing")
             Answering("FrmObjectAccessRight", Sub(f)
-                                                  clsid = CStr(CType(Member(Of Collection)(f, "accessRightObjects")(listed.Text), Collection)("clsid"))
+                                                  clsid = CStr(CType(Member(Of Collection)(f, "accessRightObjects")("OAR064"), Collection)("clsid"))
                                                   f.DialogResult = DialogResult.Cancel
                                               End Sub,
                       Sub() Handler(screen, "ToolStripMenuItemObjectAccessRight_Click"))
         End Using
         Assert.Equal("partmaster", clsid)
     End Sub
+
+    ' Stores part id, shows the object rights screen, queries the parts (all on one page) and gives the part's row.
+    Private Shared Function QueryParts(screen As Form, id As String, name As String) As ListViewItem
+        AccessDatabase.ExecuteNonQuery($"insert into pmaster (id,name,class,attr,securitylevel,holder,EvvovoObjectId) values ('{id}','{name}',0,0,0,'','{id}')")
+        AccessDatabase.ExecuteNonQuery($"insert into partrevision (id,version,EvvovoObjectId,name,status,type,creater,createtime) values ('{id}',1,'{id}','{name}',1,'通用零件','sa','2026-01-01 08:00:00')")
+        screen.Show()
+        Dim tree As TreeView = Member(Of TreeView)(screen, "TvClass")
+        tree.SelectedNode = tree.Nodes(0).Nodes("partrevision")
+        Assert.Empty(DocumentJobTests.Answer(Sub() Handler(screen, "ToolStripButtonQuery_Click")))
+        Handler(screen, "Toolbar2_Whole_Click")   ' 全部显示，不分页
+        Return Member(Of ListView)(screen, "LvObject").FindItemWithText(id)
+    End Function
 
     ' A repowered administrator whose two delegations both hold direct check-in: download saved alone on a form class shows under download.
     <Fact>
